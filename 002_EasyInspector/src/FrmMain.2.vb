@@ -1,0 +1,111 @@
+Imports System.Net
+
+Partial Public Class FrmMain
+    Inherits System.Windows.Forms.Form
+
+    '定義 Dlg_CaptureDevice 參數放置區
+    Friend captureDeviceDialog As New Dlg_CaptureDevice
+
+#Region "變數設定"
+
+    ''' <summary>
+    ''' ResolutionWidths and ResolutionHeights are parallel: the same index gives one width-height
+    ''' pair, so both lists must stay 26 entries long and in step. Width 1280 appears three times,
+    ''' with heights 720, 1024 and 960, so a width alone does not identify one resolution.
+    ''' </summary>
+    Private ResolutionWidths() As Integer = {320, 640, 752, 800, 1024, 1280, 1280, 1292, 1296, 1280, 1392, 1600, 1628, 1920, _
+                                  2048, 2304, 2560, 2592, 2592, 3000, 3200, 3488, 3840, 3856, 4384, 4608}
+
+    Private ResolutionHeights() As Integer = {240, 480, 480, 600, 768, 720, 960, 960, 966, 1024, 1040, 1200, 1236, 1080, _
+                                  1536, 1728, 1920, 1942, 1944, 2208, 2400, 2616, 2768, 2764, 3288, 3288}
+
+    Private CameraInterface As Integer = 0
+
+    Public LicenseFlag1 As Integer = 1
+
+    Public LicenseFlag2 As Integer = 2
+
+    Public LicenseFlag4 As Integer = 4
+
+    Public LicenseFlag16 As Integer = 16
+
+    Dim PrimaryText As String = ""
+    Dim MasterImagePath As String = ""
+
+    '主程式抬頭
+    Public SoftTitle As String = "EasyInspector"
+
+    '設定儲存的檢測結果 array大小
+    Dim PixelBufferOne(120400 * 3) As Integer
+    ''' <summary>
+    ''' The bound is the upper index, so each buffer holds 120400 * 3 + 1 = 361201 elements.
+    ''' </summary>
+    Dim HistogramBuffer(120400 * 3) As Integer
+    Dim PixelBufferThree(120400 * 3) As Integer
+
+    ''' <summary>
+    ''' A bound of -1 gives an empty array rather than Nothing, so Length is 0.
+    ''' </summary>
+    Dim RegionBoxes(-1)() As Rectangle
+    Dim PointGroups(-1)() As Point
+
+    Dim IsFlagThreeSet As Boolean = False
+
+    Dim IsFlagFourSet As Boolean = False
+
+    Private WithEvents tmrCamCtrl As New Timer
+
+    Dim IsFlagFiveSet As Boolean = False
+    Dim IsFlagSixSet As Boolean = False
+    Dim ControlBusyLamp As Boolean = False
+    Dim BaslerActive As Boolean = False
+
+    Dim BaslerBayerActive As Boolean = False
+    Dim CubeActive As Boolean = False
+    Dim CubeBayerActive As Boolean = False
+
+    Dim IsFlagTwelveSet As Boolean = False
+    Dim IsDirty As Boolean = False
+    Dim BitmapCopyActive As Boolean = False
+
+    Dim GrabberActive As Boolean = False
+
+    Dim LastPositionX As Integer = -999
+    Dim FrameIndex As Integer = -9
+
+    Dim IsFlagSixteenSet As Boolean = False
+    Dim IsFlagSeventeenSet As Boolean = False
+
+    Dim LastResultScore As Integer = -99999
+    Dim IsAutoGain As Boolean = False
+    Dim LiveDisplay As New LiveDisp
+
+    Dim IsFlagTwentyOneSet As Boolean = False
+    Friend IsBusy As Boolean = False
+
+    '字母識別
+    Dim OcrEngines(999) As OcrEngine
+    ''' <summary>
+    ''' OcrEngines(999) has 1000 slots, so this pool size must match its bound.
+    ''' </summary>
+    Dim OcrPoolSize As Integer = 1000
+    Dim MaxResultCount As Integer = 100000
+
+    Dim IsFlagTwentyFourSet As Boolean = False
+
+#End Region
+
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        ' MyBase.Dispose still runs when Components is Nothing.
+        If disposing AndAlso Components IsNot Nothing Then
+            Components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+End Class

@@ -1,0 +1,729 @@
+Imports System.Net.Sockets
+Imports System.Threading
+Imports System.Runtime.InteropServices
+
+Partial Public Class FrmMain
+    Inherits System.Windows.Forms.Form
+
+    Private Const ErrorFatal As Integer = -99
+
+    Private IsStaticInitDone As Boolean
+    Private LastClickPoint As Point
+    Private RecordIndex As Integer
+    Private CachedHeight As Integer
+    Private PresetName As String
+    Private OcrStatusText As String
+
+    Private Function HandleReceivedMessage(ByVal receivedText As String) As String
+
+        Try
+
+            receivedText = receivedText.Trim(InspectionEngine.CrLfSplitChars)
+
+            Dim reply As String = ExecuteCommand(receivedText)
+
+            reply &= InspectionEngine.SocketNewline
+            Return reply
+
+        Catch ex As Exception
+            MsgBox("Error [" & InspectionEngine.InstanceNumber.ToString & "]:" & vbCrLf & ex.Message.ToString & vbCrLf)
+            Return "-1"
+        End Try
+
+
+    End Function
+
+    Private Sub bgwListener_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bgwListener.DoWork
+        Dim params As Object() = e.Argument
+
+        Dim strIP As String = params(0)
+        Dim intPort As Integer = params(1)
+
+        'Specify the IPAddress and Port Number to receive on
+        Dim address As System.Net.IPAddress = System.Net.IPAddress.Any
+
+        Dim listener As New TcpListener(address, intPort)
+
+        Dim encoding As System.Text.Encoding = System.Text.Encoding.Default
+
+        'Start Listening
+        listener.Start()
+
+        'Enter the listening loop.
+        Do While True
+
+            'Accept the connection. 
+            Dim client As TcpClient = listener.AcceptTcpClient
+            Dim networkStream As NetworkStream = client.GetStream()
+
+            Dim ms As New System.IO.MemoryStream
+            Dim buffer(256) As Byte
+
+            Dim numberOfBytesRead As Integer
+            Do
+
+                numberOfBytesRead = _
+                    networkStream.Read(buffer, 0, buffer.Length)
+
+                If numberOfBytesRead = 0 Then Exit Do
+
+                ms.Write(buffer, 0, numberOfBytesRead)
+
+                If Not networkStream.DataAvailable Then Exit Do
+
+            Loop
+            If numberOfBytesRead = 0 Then Exit Do
+
+            Dim strMsg As String = encoding.GetString(ms.ToArray)
+            ms.Close()
+
+            Dim strReplay As String = Me.Invoke(New dlgMsgReceived(AddressOf Me.HandleReceivedMessage), strMsg)
+
+            Dim bufferOut As Byte() = encoding.GetBytes(strReplay)
+
+            client.SendBufferSize = 32768
+            networkStream.Write(bufferOut, 0, bufferOut.Length)
+            client.Close()
+
+
+        Loop
+
+        MsgBox("The connection has been disconnected.")
+
+    End Sub 'bgwListener_DoWork
+
+    Private Sub OnTimerElapsed(ByVal sender As Object, ByVal e As System.EventArgs) Handles pr_tabProfItemSelect.SelectedIndexChanged
+        UpdateMeasureOverlay(True)
+    End Sub
+
+    Private Sub OnStopRequested(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnStop.Click
+        ResetLiveState()
+
+    End Sub
+    Friend Sub ResetLiveState()
+        IsFlagTwentyOneSet = True
+        If ControlBusyLamp Or IsDirty Or BaslerBayerActive Then
+            btnStop.Visible = False
+            Grb_PicSw.Enabled = True
+
+            Pnl_Settings.Enabled = True
+
+        End If
+
+    End Sub
+    Private Sub tmrLive_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmrLive.Tick
+        tmrLive.Enabled = False
+
+        tmrLive.Enabled = False
+
+
+        If GrabberActive Then
+            If CaptureLiveFrame() = False Then
+                '-------------------------- 軸以上 BaumerSXG -----------------------
+            End If
+        ElseIf IsFlagFiveSet Then
+            '-------------------------- 軸以上 -----------------------
+
+
+            Pic_View.Invalidate()
+
+        ElseIf BitmapCopyActive Then
+            If LoadCameraImage() <> 0 Then Exit Sub
+
+        Else
+
+            Dim sendTrigger As Boolean = True
+            If FrameIndex <> ErrorFatal Then
+                FrameIndex = ErrorFatal
+                IsFlagSixteenSet = True
+            Else
+                RecordIndex += 1
+                If RecordIndex > 200 Then
+                    SetLblStatus("Callback timeout (10sec) occurred.", Color.Red)
+                Else
+                    sendTrigger = False
+                End If
+            End If
+            If sendTrigger Then
+                If BaslerBayerActive Or BaslerActive Then
+                    BaslerCamForm.SendSWTrigger()
+                ElseIf CubeBayerActive Or CubeActive Then
+                    CubeCamera.SendSWTrigger()
+                ElseIf IsDirty Or IsFlagTwelveSet Then
+                    TeliCamForm.SendSWTrigger()
+
+                End If
+                RecordIndex = 0
+            End If
+        End If
+
+
+        If Rdo_ViewChange_Li.Checked Then tmrLive.Enabled = True
+    End Sub
+
+    Private Function OnBaumerImageReceived(ByVal cameraObject As Object, ByRef bgImage As BGAPI.Image) As Integer
+        Dim img As IntPtr
+        If btnStop.Visible Then
+            img = Nothing
+            bgImage.get(img)
+
+            If CaptureImage(0, img) = 1 Then
+                My.Forms.FrmMain.IsExternalCapture = True
+            End If
+
+            '                                       ユニバーサルビューアー 以上 ￣
+            '-----------------------------------------------------------------
+            '                                       ユニバーサルビューアー 以下 ＿
+        ElseIf Rdo_ViewChange_Li.Checked Then
+            If CachedHeight < 5 Then
+                CachedHeight += 1
+            Else
+                CachedHeight = 0
+                img = Nothing
+                bgImage.get(img)
+                If Not IsNothing(CachedBitmap) Then CachedBitmap.Dispose()
+
+                CachedBitmap = New Bitmap(InspectionEngine.ImageSize.Width, InspectionEngine.ImageSize.Height, InspectionEngine.ImageSize.Width * 3, System.Drawing.Imaging.PixelFormat.Format24bppRgb, img)
+                Pic_View.Image = CachedBitmap
+
+                Application.DoEvents()
+
+            End If
+        End If
+
+
+        Dim num As Integer = CType(cameraObject, BGAPI.Camera).setImage(bgImage)
+        If num <> 1 AndAlso num <> -4 Then
+            MsgBox("BGAPI::Camera::setImage Error: " + num.ToString())
+        End If
+    End Function
+
+    Friend Function InvokeBaumerImage(ByVal cameraObject As Object, ByRef bgImage As BGAPI.Image) As Integer
+        Dim processDelegate As New BaumerProcessDelegate(AddressOf OnBaumerImageReceived)
+        Dim parameters() As Object = {cameraObject, bgImage}
+        Invoke(processDelegate, parameters)
+        Return 0
+    End Function
+
+    Private Sub UpdateTitleWithMasterName(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtMasterGazou.TextChanged
+        If Not Visible Then Exit Sub
+        Dim dlgHeadTxt() As String = Split(Text, " --- ")
+        Text = dlgHeadTxt(0) & " --- " & txtMasterGazou.Text
+    End Sub
+    Private Sub UpdateSaveCheckVisibility(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnStop.VisibleChanged
+        chkSaveImg.Visible = btnStop.Visible
+    End Sub
+
+
+    Private Sub cboZoom_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboZoom.SelectedIndexChanged
+
+
+        If cboZoom.Focused = False Then Exit Sub
+        Dim screenCenter, clientPoint As Point
+        screenCenter = Pnl_Pic.PointToScreen(New Point(Pnl_Pic.Width / 2, Pnl_Pic.Height / 2))
+        clientPoint = Pic_Master.PointToClient(screenCenter)
+        Dim imagePoint As New Point
+
+        imagePoint.X = (clientPoint.X * InspectionEngine.ImageSize.Width) / Pic_Master.Width
+        imagePoint.Y = (clientPoint.Y * InspectionEngine.ImageSize.Width) / Pic_Master.Width
+        SetScrollCenter(imagePoint, True)
+
+        ApplyZoomLevel(cboZoom.SelectedIndex)
+        SetScrollCenter(Nothing, False)
+
+    End Sub
+    Private Sub SetScrollCenter(ByVal center As Point, ByVal storeOnly As Boolean)
+        If storeOnly Then
+            LastClickPoint = center
+        Else
+            Dim scrollPoint As Point = ToPictureLocation(Pnl_Pic.Width, Pnl_Pic.Height, LastClickPoint.X, LastClickPoint.Y, False)
+            scrollPoint.X -= CInt(Pnl_Pic.Width / 2)
+            scrollPoint.Y -= CInt(Pnl_Pic.Height / 2)
+            Pnl_Pic.AutoScrollPosition = scrollPoint
+            Return
+        End If
+    End Sub
+    Private Sub ApplyZoomLevel(ByVal zoomIndex As Integer)
+
+        Dim pictureBoxes(3) As PictureBox
+        pictureBoxes(0) = Pic_View
+        pictureBoxes(1) = Pic_Master
+        pictureBoxes(2) = Pic_Mask
+        pictureBoxes(3) = Pic_DUT
+
+        Dim fitWidth As Integer = 0
+        Dim fitHeight As Integer = 0
+        If zoomIndex = 0 Then
+            '最大縮小率のとき
+            Dim availWidth As Integer = Pnl_Pic.Width - 2
+            Dim availHeight As Integer = Pnl_Pic.Height - 2
+            fitWidth = availWidth
+            fitHeight = (availWidth * InspectionEngine.ImageSize.Height) / InspectionEngine.ImageSize.Width
+            If fitHeight > availHeight Then
+                fitWidth = (availHeight * InspectionEngine.ImageSize.Width) / InspectionEngine.ImageSize.Height
+                fitHeight = availHeight
+            End If
+
+        End If
+        For intCnt As Integer = 0 To 3
+            Try
+                Select Case zoomIndex
+                    Case 0
+                        pictureBoxes(intCnt).Width = CInt(fitWidth)
+                        pictureBoxes(intCnt).Height = CInt(fitHeight)
+                    Case 1
+                        pictureBoxes(intCnt).Width = InspectionEngine.ImageSize.Width
+                        pictureBoxes(intCnt).Height = InspectionEngine.ImageSize.Height
+                    Case 2
+                        pictureBoxes(intCnt).Width = InspectionEngine.ImageSize.Width * 2
+                        pictureBoxes(intCnt).Height = InspectionEngine.ImageSize.Height * 2
+                    Case 3
+                        pictureBoxes(intCnt).Width = InspectionEngine.ImageSize.Width * 4
+                        pictureBoxes(intCnt).Height = InspectionEngine.ImageSize.Height * 4
+                    Case 4
+                        pictureBoxes(intCnt).Width = InspectionEngine.ImageSize.Width * 8
+                        pictureBoxes(intCnt).Height = InspectionEngine.ImageSize.Height * 8
+                End Select
+            Catch
+            End Try
+        Next
+
+        If Visible AndAlso My.Forms.Frm_Settings.chkDispCrossLine.Checked Then
+            If zoomIndex = 0 Then
+                '最大縮小率のとき
+                pctReticleH0.Visible = True
+                pctReticleH1.Visible = True
+                pctReticleV0.Visible = True
+                pctReticleV1.Visible = True
+
+                pctReticleH0.Width = Pic_Master.Width
+                pctReticleH1.Width = Pic_Master.Width
+                pctReticleV0.Height = Pic_Master.Height
+                pctReticleV1.Height = Pic_Master.Height
+
+                If Rdo_ViewChange_Li.Checked Then
+                    SetReticleParent(Pic_Master)
+
+                    SetReticleParent(Pic_View)
+
+                End If
+
+            Else
+                pctReticleH0.Visible = False
+                pctReticleH1.Visible = False
+                pctReticleV0.Visible = False
+                pctReticleV1.Visible = False
+            End If
+
+
+        End If
+
+    End Sub
+
+    Private Sub OnZoomIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Pnl_Pic.ClientSizeChanged
+        ApplyZoomLevel(cboZoom.SelectedIndex)
+    End Sub
+    Private Sub ApplyExposureGainOnMouse(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles nudExposure.MouseUp, nudGain.MouseUp
+
+        If IsDirty Or IsFlagTwelveSet Then
+            TeliCamForm.SetExposureTime(nudExposure.Value)
+            TeliCamForm.SetGain(nudGain.Value)
+
+        ElseIf BaslerBayerActive Or BaslerActive Then
+            '-------------------------- 軸以下 Baumer -----------------------
+            Dim exposure As Integer
+            exposure = CInt(nudExposure.Value)
+            If exposure Mod nudExposure.Increment <> 0 Then
+                exposure = (exposure \ CInt(nudExposure.Increment)) * CInt(nudExposure.Increment)
+
+                If exposure < nudExposure.Increment Then
+                    Exit Sub
+                Else
+                    nudExposure.Value = exposure
+                End If
+
+
+            End If
+            BaslerCamForm.SetExposure(nudExposure.Value)
+            BaslerCamForm.SetGain(nudGain.Value)
+            '-------------------------- 軸以上 Baumer -----------------------
+        ElseIf CubeBayerActive Or CubeActive Then
+            '-------------------------- 軸以下 ICube -----------------------       
+            CubeCamera.SetExposure(nudExposure.Value)
+            CubeCamera.SetGain(nudGain.Value)
+            '-------------------------- 軸以上 ICube -----------------------
+        ElseIf GrabberActive Then
+            'BaumerSXG
+            DirectShowUtility.ExposureAndGainSet(CaptureDeviceDialog.Filter, CInt(nudExposure.Value), CInt(nudGain.Value))
+        End If
+
+    End Sub
+
+    Private Sub ApplyExposureGainOnKey(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles nudExposure.KeyDown, nudGain.KeyDown
+        If e.KeyCode <> Keys.Enter Then Exit Sub
+        If IsDirty Or IsFlagTwelveSet Then
+            TeliCamForm.SetExposureTime(nudExposure.Value)
+            TeliCamForm.SetGain(nudGain.Value)
+
+        ElseIf BaslerBayerActive Or BaslerActive Then
+            '-------------------------- 軸以下 Baumer -----------------------
+            Dim exposure As Integer
+            exposure = nudExposure.Value
+            If exposure Mod nudExposure.Increment <> 0 Then
+                exposure = (exposure \ CInt(nudExposure.Increment)) * CInt(nudExposure.Increment)
+                If exposure < nudExposure.Increment Then
+                    Exit Sub
+                Else
+                    nudExposure.Value = exposure
+                End If
+
+
+            End If
+            BaslerCamForm.SetExposure(nudExposure.Value)
+            BaslerCamForm.SetGain(nudGain.Value)
+
+            '-------------------------- 軸以上 Baumer -----------------------
+        ElseIf CubeBayerActive Or CubeActive Then
+            '-------------------------- 軸以下 ICube -----------------------       
+            CubeCamera.SetExposure(nudExposure.Value)
+            CubeCamera.SetGain(nudGain.Value)
+
+            '-------------------------- 軸以上 ICube -----------------------
+        Else
+            DirectShowUtility.ExposureAndGainSet(CaptureDeviceDialog.Filter, CInt(nudExposure.Value), CInt(nudGain.Value))
+        End If
+
+    End Sub
+
+    Private Sub OnWhiteBalanceKey(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles nudWhiteBalance.KeyDown
+        If e.KeyCode = Keys.Enter Then ApplyWhiteBalance()
+    End Sub
+
+    Private Sub OnWhiteBalanceMouse(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles nudWhiteBalance.MouseUp
+        ApplyWhiteBalance()
+    End Sub
+
+    Private Sub ApplyWhiteBalance()
+        'ホワイトバランス値が取得できた場合に表示する
+        DirectShowUtility.WB_Set(CaptureDeviceDialog.Filter, CInt(nudWhiteBalance.Value))
+
+        If IsStaticInitDone Then Exit Sub
+        IsStaticInitDone = True
+
+        IsStaticInitDone = False
+    End Sub
+
+#Region " 接続状況を確認するBBS2品番・チェック用 Socket通信 "
+    Private Sub btnMasterSaveAs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMasterSaveAs.Click
+        Dim fileName As String
+        OcrStatusText = txtWakuFolder.Text
+        CurrentState = CurrentState Or 1US
+        fileName = StdUtilities.MakeFName(Lang.LoadedSentences.VI150, OcrStatusText, "JPGBMP")
+        If fileName = "" Then Exit Sub
+        SaveMasterImage2(fileName)
+        txtMasterGazou.Text = StdUtilities.DeletePathNameFromFileName(fileName)
+        txtWakuFolder.Text = StdUtilities.DeleteStrAfterCharX(fileName, "\")
+        CurrentState = CurrentState And Not 1US
+
+    End Sub
+
+
+    Private Sub ReconnectUsbDevice()
+
+        'タイマー OFF
+        tmr_IOChk.Enabled = False
+        Thread.Sleep(300)
+        SetLblStatus("", Color.Black)
+        Application.DoEvents()
+
+
+        If CameraInterface = 2 Then 'BBS2パワー接続ケーブル未使用(USB)
+            My.Forms.UsbIOBoard.CloseDevice()
+            Application.DoEvents()
+            Thread.Sleep(100)
+        ElseIf CameraInterface = 1 Then 'BBS2パワー接続ケーブル使用
+            USBIO.uio_free()
+            Application.DoEvents()
+            Thread.Sleep(100)
+            USBIO.uio_find()
+        End If
+
+
+        InitUsbDevice()
+
+    End Sub
+
+    Private Sub InitUsbDevice()
+        Dim ret As Integer, v As Byte
+
+        Try
+            My.Forms.UsbIOBoard.OpenDevice()
+            If My.Forms.UsbIOBoard.Capabilities.InputReportByteLength > 0 Then 'BBS2パワー接続ケーブル未使用(USB)
+                SetLblStatus("*" & Lang.LoadedSentences.VI005, Color.Blue)
+
+                My.Forms.UsbIOBoard.SetBBS2Out0(&H0)
+
+                tmr_IOChk.Enabled = True
+                CameraInterface = 2
+            Else
+                tmr_IOChk.Enabled = False
+                CameraInterface = 0
+
+            End If
+        Catch ex As Exception
+        End Try
+
+
+        If CameraInterface = 0 Then
+            Try
+                ret = USBIO.uio_out_retry(1, &H4, 0) 'OM/IM
+                ret = USBIO.uio_inp_retry(v, 1, 0)
+                ret = USBIO.uio_out_retry(1, (v And Not &H8) Or &H3, 0)
+                ret = USBIO.uio_inp_retry(v, 1, 0)
+                ret = USBIO.uio_out_retry(1, v Or &H3 Or &H3, 0)
+                If ret = 0 Then
+                    SetLblStatus(Lang.LoadedSentences.VI005, Color.Blue)
+                    tmr_IOChk.Enabled = True
+                    CameraInterface = 1
+
+                Else
+                    tmr_IOChk.Enabled = False
+                    CameraInterface = 0
+                End If
+            Catch ex As Exception
+            End Try
+        End If
+
+    End Sub
+
+
+    Private Sub ShowSettingsDialog(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        My.Forms.frmBarcodeSettings.Show(Me)
+
+    End Sub
+#End Region
+
+
+    Private Sub kb_chkMeidosa_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles kb_chkMeidosa.CheckedChanged
+        If DirectShowUtility.camctrl_avail = 1 Then
+            kb_chkAutoGain.Visible = kb_chkMeidosa.Checked
+            kb_nudGainAdjMin.Visible = kb_chkMeidosa.Checked
+            kb_nudGainAdjRange.Visible = kb_chkMeidosa.Checked
+            kb_nudGainAdjMax.Visible = kb_chkMeidosa.Checked
+
+            kb_lblAutoGain1.Visible = kb_chkMeidosa.Checked
+            kb_lblAutoGain2.Visible = kb_chkMeidosa.Checked
+            kb_lblAutoGain3.Visible = kb_chkMeidosa.Checked
+
+
+        End If
+
+    End Sub
+
+
+    Private Sub cr_rdoOCR_CheckedChanged( _
+                ByVal sender As System.Object, _
+                ByVal e As System.EventArgs _
+                ) Handles cr_rdoOCR.CheckedChanged
+        grbFormat.Enabled = cr_rdoOCR.Checked
+    End Sub
+
+    Private Sub ocr_chkFmtString_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ocr_chkFmtString.CheckedChanged
+        cr_txtFmtString.Enabled = ocr_chkFmtString.Checked
+    End Sub
+
+
+    Private Sub pr_txtFocusMin_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles pr_txtFocusMin.Validating, pr_txtFocusMax.Validating, ocr_txtBinFlexSense.Validating, _
+                                                                                                                            cr_txtRotArb.Validating, ocr_TxtRotArb.Validating, _
+         ocr_txtPeriodMinW.Validating, ocr_txtPeriodMinH.Validating, ocr_txtPeriodMaxW.Validating, ocr_txtPeriodMaxH.Validating, _
+         ocr_txtAriNashiMinW.Validating, ocr_txtAriNashiMinH.Validating, ocr_txtAriNashiMaxW.Validating, ocr_txtAriNashiMaxH.Validating, _
+         ocr_txtThBinary.Validating, ocr_txtBinFlexWidth.Validating, _
+         ocr_txtMaxHeight.Validating, ocr_txtMinHeight.Validating, ocr_txtMaxWidth.Validating, ocr_txtMinWidth.Validating
+        If IsNumeric(DirectCast(sender, TextBox).Text) = False Then
+            MsgBox("Invalid input", MsgBoxStyle.Exclamation)
+            e.Cancel = True
+        End If
+
+    End Sub
+
+
+    Private Function InvokeBaslerCallback() As Integer
+
+        Try
+            Dim d As New Basler_CallbackDelegate(AddressOf HandleBaslerFrame)
+            Invoke(d)
+            Return 0
+        Catch
+            Return -1
+        End Try
+    End Function
+
+    Private Function HandleBaslerFrame() As Integer
+        If Me.btnStop.Visible Or (LastPositionX <> -999) Then
+            Dim wasEnabled As Boolean
+            wasEnabled = tmrLive.Enabled
+            tmrLive.Enabled = False
+
+            Dim captureResult As Integer = CaptureImage(LastPositionX, 0)
+            FrameIndex = captureResult
+
+            Me.tmrLive.Enabled = wasEnabled
+        Else
+
+            If IsNothing(Pic_View.Image) = False Then Pic_View.Image.Dispose()
+
+            If IsNothing(Me.NativeHandle) = False Then
+                Marshal.FreeHGlobal(Me.NativeHandle)
+            End If
+
+            Dim imageSize As Size = Me.BaslerCamForm.imgsz
+
+            If Me.BaslerCamForm.GetImageFormat = Me.BaslerCamForm.IMGFMT_BAYERGB8 Then
+                Me.NativeHandle = ImageProcessor.DemosaicPatternA(Me.BaslerCamForm.GetByteArr, Me.BaslerCamForm.GetByteArr.Length, imageSize.Width, imageSize.Height)
+            ElseIf Me.BaslerCamForm.GetImageFormat = Me.BaslerCamForm.IMGFMT_BAYERBG8 Then
+                Me.NativeHandle = ImageProcessor.DemosaicPatternB(Me.BaslerCamForm.GetByteArr, Me.BaslerCamForm.GetByteArr.Length, imageSize.Width, imageSize.Height)
+            ElseIf Me.BaslerCamForm.GetImageFormat = Me.BaslerCamForm.IMGFMT_BAYERRG8 Then
+                Me.NativeHandle = ImageProcessor.DemosaicPatternC(Me.BaslerCamForm.GetByteArr, Me.BaslerCamForm.GetByteArr.Length, imageSize.Width, imageSize.Height)
+            Else
+                Me.NativeHandle = ImageProcessor.DemosaicPatternD(Me.BaslerCamForm.GetByteArr, Me.BaslerCamForm.GetByteArr.Length, imageSize.Width, imageSize.Height)
+            End If
+
+            Dim bmp As New Bitmap(imageSize.Width, imageSize.Height, imageSize.Width * 3, System.Drawing.Imaging.PixelFormat.Format24bppRgb, Me.NativeHandle)
+
+            If InspectionEngine.kensaPar_Com_0.cbocamrotflip > 0 Then        '2012/03/31
+
+                If InspectionEngine.kensaPar_Com_0.cbocamrotflip = 1 Then bmp.RotateFlip(System.Drawing.RotateFlipType.Rotate270FlipNone)
+                If InspectionEngine.kensaPar_Com_0.cbocamrotflip = 2 Then bmp.RotateFlip(System.Drawing.RotateFlipType.Rotate90FlipNone)
+                If InspectionEngine.kensaPar_Com_0.cbocamrotflip = 3 Then bmp.RotateFlip(System.Drawing.RotateFlipType.Rotate180FlipNone)
+                If InspectionEngine.kensaPar_Com_0.cbocamrotflip = 4 Then bmp.RotateFlip(System.Drawing.RotateFlipType.RotateNoneFlipX)
+                If InspectionEngine.kensaPar_Com_0.cbocamrotflip = 5 Then bmp.RotateFlip(System.Drawing.RotateFlipType.Rotate180FlipX)
+
+            End If
+
+            If My.Forms.Frm_Settings.chkOvlToLive.Checked Then ApplyOverlayToBitmap(bmp)
+            If IsNothing(Pic_View.Image) = False Then Pic_View.Image.Dispose()
+
+            Pic_View.Image = bmp
+
+            FrameIndex = -9
+            IsFlagSixteenSet = False
+        End If
+
+        Return 0
+    End Function
+
+    Private Function InvokeICubeCallback() As Integer
+
+        Try
+            Dim d As New ICube_CallbackDelegate(AddressOf HandleICubeFrame)
+            Invoke(d)
+            Return 0
+        Catch
+            Return -1
+        End Try
+    End Function
+
+    Private Function HandleICubeFrame() As Integer
+        If Me.btnStop.Visible Or (LastPositionX <> -999) Then
+            Dim wasEnabled As Boolean
+            wasEnabled = tmrLive.Enabled
+            tmrLive.Enabled = False
+
+            Dim captureResult As Integer = CaptureImage(LastPositionX, 0)
+            FrameIndex = captureResult
+
+
+            Me.tmrLive.Enabled = wasEnabled
+        Else
+            If IsNothing(Pic_View.Image) = False Then Pic_View.Image.Dispose()
+
+            Dim imageSize As Size = Me.CubeCamera.imgsz
+
+            Dim bmp As Bitmap = ImageProcessor.CreateBitmapFromBytes( _
+                                            Me.CubeCamera.GetByteArr, _
+                                            imageSize.Width, imageSize.Height, _
+                                            System.Drawing.Imaging.PixelFormat.Format24bppRgb)
+            If InspectionEngine.kensaPar_Com_0.cbocamrotflip > 0 Then        '2012/03/31
+                If InspectionEngine.kensaPar_Com_0.cbocamrotflip = 1 Then bmp.RotateFlip(System.Drawing.RotateFlipType.Rotate270FlipNone)
+                If InspectionEngine.kensaPar_Com_0.cbocamrotflip = 2 Then bmp.RotateFlip(System.Drawing.RotateFlipType.Rotate90FlipNone)
+                If InspectionEngine.kensaPar_Com_0.cbocamrotflip = 3 Then bmp.RotateFlip(System.Drawing.RotateFlipType.Rotate180FlipNone)
+                If InspectionEngine.kensaPar_Com_0.cbocamrotflip = 4 Then bmp.RotateFlip(System.Drawing.RotateFlipType.RotateNoneFlipX)
+                If InspectionEngine.kensaPar_Com_0.cbocamrotflip = 5 Then bmp.RotateFlip(System.Drawing.RotateFlipType.Rotate180FlipX)
+
+            End If
+
+            If My.Forms.Frm_Settings.chkOvlToLive.Checked Then ApplyOverlayToBitmap(bmp)
+            If IsNothing(Pic_View.Image) = False Then Pic_View.Image.Dispose()
+            Pic_View.Image = bmp
+            FrameIndex = -9
+
+        End If
+
+        Return 0
+    End Function
+
+    Private Function InvokeTeliCamCallback(ByVal frameNumber As Integer) As Integer
+        Dim d As New TeliCam_CallbackDelegate(AddressOf HandleTeliCamFrame)
+        Invoke(d, New Object() {frameNumber})
+        Return 0
+    End Function
+
+    Private Function HandleTeliCamFrame(ByVal frameNumber As Integer) As Integer
+
+        If Me.btnStop.Visible Or (LastPositionX <> -999) Then
+            Dim wasEnabled As Boolean
+            wasEnabled = tmrLive.Enabled
+            tmrLive.Enabled = False
+
+            Dim captureResult As Integer = CaptureImage(LastPositionX, 0)
+            FrameIndex = captureResult
+
+            Me.tmrLive.Enabled = wasEnabled
+        Else
+            Dim bmp As Bitmap
+            bmp = Me.TeliCamForm.GetBitmap
+
+            If InspectionEngine.kensaPar_Com_0.cbocamrotflip > 0 Then        '2012/03/31
+
+                If InspectionEngine.kensaPar_Com_0.cbocamrotflip = 1 Then bmp.RotateFlip(System.Drawing.RotateFlipType.Rotate270FlipNone)
+                If InspectionEngine.kensaPar_Com_0.cbocamrotflip = 2 Then bmp.RotateFlip(System.Drawing.RotateFlipType.Rotate90FlipNone)
+                If InspectionEngine.kensaPar_Com_0.cbocamrotflip = 3 Then bmp.RotateFlip(System.Drawing.RotateFlipType.Rotate180FlipNone)
+                If InspectionEngine.kensaPar_Com_0.cbocamrotflip = 4 Then bmp.RotateFlip(System.Drawing.RotateFlipType.RotateNoneFlipX)
+                If InspectionEngine.kensaPar_Com_0.cbocamrotflip = 5 Then bmp.RotateFlip(System.Drawing.RotateFlipType.Rotate180FlipX)
+
+            End If
+
+            If My.Forms.Frm_Settings.chkOvlToLive.Checked Then ApplyOverlayToBitmap(bmp)
+            If IsNothing(Pic_View.Image) = False Then Pic_View.Image.Dispose()
+            Pic_View.Image = bmp
+
+            FrameIndex = -9
+
+        End If
+
+    End Function
+
+
+    Private Sub ocr_TabFunc_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ocr_TabFunc.SelectedIndexChanged
+
+        If ocr_TabFunc.SelectedTab.Equals(ocr_tabpageDictionary) Then
+
+
+            Dim frameIndexNo As Integer = CInt(nudKensaWakuBangou.Value - 1)
+            If OcrEngines(frameIndexNo) Is Nothing Then
+                InitOcrEngine(frameIndexNo)
+            End If
+            If Not OcrEngines(frameIndexNo).LearningBusy() Then
+                FontReloadAndDisplay(frameIndexNo)
+            End If
+
+        End If
+
+
+    End Sub
+
+    Private Sub OnPanelMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Pic_Master.MouseDown, Pic_DUT.MouseDown
+        IsFlagTwentyFourSet = True
+    End Sub
+
+End Class

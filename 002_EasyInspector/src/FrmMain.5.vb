@@ -1,0 +1,201 @@
+Option Strict Off
+Option Explicit On
+
+Imports System.IO
+
+Partial Public Class FrmMain
+
+    Inherits System.Windows.Forms.Form
+
+
+    Public WithEvents ocr_chkHDoublesizeFont As System.Windows.Forms.CheckBox
+    Private WithEvents ocr_lblCharRectSize_W As System.Windows.Forms.Label
+    Private WithEvents Label145 As System.Windows.Forms.Label
+    Private WithEvents Label144 As System.Windows.Forms.Label
+    Private WithEvents Label147 As System.Windows.Forms.Label
+    Private WithEvents ocr_lblCharRectSize_H As System.Windows.Forms.Label
+
+    ''' <summary>
+    ''' Each call builds the size from the per-camera width and height tables at index CamNo, so it
+    ''' reflects the current resolution settings.
+    ''' </summary>
+    Friend Function GetFrameSize(ByVal CamNo As Integer) As Drawing.Size
+        Dim imageSize As New Drawing.Size(ResolutionWidths(CamNo), ResolutionHeights(CamNo))
+        Return imageSize
+    End Function
+
+    ''' <summary>
+    ''' The checks run in priority order and the first match wins, so with several flags set only
+    ''' the earliest code is returned. Returns Nothing when no camera flag is set.
+    ''' </summary>
+    Friend Function GetModeCode() As String
+        If IsFlagSixSet Or ControlBusyLamp Then
+            Return "BM"
+        End If
+        If IsFlagFiveSet Then
+            Return "EP"
+        End If
+        If BaslerActive Or BaslerBayerActive Then
+            Return "BL"
+        End If
+        If CubeActive Then
+            Return "IC"
+        End If
+        If IsFlagTwelveSet Or IsDirty Then
+            Return "TL"
+        End If
+        If BitmapCopyActive Then
+            Return "NW"
+        End If
+        If GrabberActive Then
+            Return "DS"
+        End If
+        Return Nothing
+    End Function
+
+    Private Sub FrmMain_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        Dim i As Integer
+        ' While btnStop is shown, the close is cancelled with a message and nothing below runs, so
+        ' no link, board or camera is shut down.
+        If btnStop.Visible Then
+            MsgBox(Lang.LoadedSentences.VI272, MsgBoxStyle.Information)
+            e.Cancel = True
+            Exit Sub
+        End If
+
+        ' The I/O check timer is stopped before any board is closed. For interface 2, output 0 is
+        ' written before the Arduino I/O form closes.
+        If CameraInterface > 0 Then
+            tmr_IOChk.Enabled = False
+            If CameraInterface = 2 Then
+                frmArduinoIO.Output(0)
+                frmArduinoIO.Close()
+            End If
+        End If
+
+        If Not InspectionEngine.RefreshPending AndAlso Not IsAutoTrim Then
+            If IsAutoGain Then
+                ' With AlignmentState 4 the default button is No; otherwise it is Yes. Cancel
+                ' aborts the close before anything is saved or released.
+                Select Case InspectionEngine.AlignmentState
+                    Case 4
+                        Select Case MessageBox.Show(Lang.LoadedSentences.VI000, SoftTitle, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
+                            ' IsAutoScan set here decides whether the master image is saved
+                            ' further down.
+                            Case Windows.Forms.DialogResult.Yes : IsAutoScan = True
+                            Case Windows.Forms.DialogResult.No : IsAutoScan = False
+                            Case Else : e.Cancel = True : Exit Sub
+                        End Select
+                    Case Else
+                        Select Case MessageBox.Show(Lang.LoadedSentences.VI000, SoftTitle, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
+                            Case Windows.Forms.DialogResult.Yes : IsAutoScan = True
+                            Case Windows.Forms.DialogResult.No : IsAutoScan = False
+                            Case Else : e.Cancel = True : Exit Sub
+                        End Select
+                End Select
+            End If
+        End If
+        If frmKensa.Visible Then frmKensa.Close()
+        Call CloseSettingsPanel()
+        ' Lets queued window messages from the closes above run before saving and shutdown
+        ' continue.
+        Call Application.DoEvents()
+
+        If Not InspectionEngine.RefreshPending Then
+            If IsAutoScan Then
+                Call SaveMasterImage2("")
+            End If
+        End If
+
+        ' Only one link type is shut down. The socket option takes no action here.
+        If InspectionEngine.kensaPar_Com_0.comm_rdo_remoting Then
+            frmRmtLgSvr.Terminate()
+        ElseIf InspectionEngine.kensaPar_Com_0.comm_rdo_socket Then
+        ElseIf InspectionEngine.kensaPar_Com_0.comm_rdo_232c Then
+            Call CloseSerialPort()
+        End If
+        If InspectionEngine.AlignmentState = 3 Then
+            frmReceptDLLOCX.Terminate()
+        End If
+        If Not InspectionEngine.RefreshPending Then
+            Select Case MasterImagePath
+                Case "EI ROBO - F"
+                    frmFisUnit.SerialPort_Close()
+                    frmFisUnit.Close()
+
+                    FrmConfig_Facility.Terminate()
+                    FrmRemote.Terminate()
+                Case "EI ROBO - O"
+                    frmOskUnit.SerialPort_Close()
+                    frmOskUnit.Write_DM_Data_All()
+                    frmOskUnit.Close()
+                    FrmConfig_Facility.Terminate()
+                    FrmRemote.Terminate()
+            End Select
+
+            'faillog
+            If InspectionEngine.kensaPar_Com_0.chkfaillog Then
+                Dim FirstFlg As Boolean
+                Dim mytext As String
+                Dim sw As StreamWriter
+
+                ' One log file per month, named from the two-digit year and month, is appended to
+                ' under the export folder.
+                mytext = InspectionEngine.AppRootDir & "\" & ExportFileName & "\EILOG_" & Format(Now, "yyMM") & ".csv"
+
+                ' Checked before the writer opens the file, because opening creates it. The header
+                ' is written only for a new file.
+                FirstFlg = File.Exists(mytext)
+                sw = New StreamWriter(mytext, True, System.Text.Encoding.Default)
+                If FirstFlg = False Then sw.Write("Date,Time,Frame No.,X,Y,W,H" & ControlChars.CrLf)
+                ' Only the first PassCount entries are written.
+                For i = 0 To PassCount - 1
+                    ' wakuno is written as a one-based, three-digit frame number, e.g. 4 becomes
+                    ' "005".
+                    sw.Write(Format(FailLogs(i).datetime, "yy/MM/dd,HH:mm:ss") & "," & Format(FailLogs(i).wakuno + 1, "000") & "," & FailLogs(i).point_0.X.ToString & "," & FailLogs(i).point_0.Y.ToString & "," & FailLogs(i).size_0.Width.ToString & "," & FailLogs(i).size_0.Height.ToString & ControlChars.CrLf)
+                Next
+                ' When the count has reached the array length, this line marks that further
+                ' entries were not kept.
+                If PassCount >= FailLogs.Length Then sw.Write("The number of items reached to the set maximum number of items." & ControlChars.CrLf)
+                sw.Close()
+            End If
+            ' A negative instance number uses the shared init_com.xml; otherwise the file is per
+            ' instance, e.g. 3 gives init_com_03.xml.
+            If InspectionEngine.InstanceNumber < 0 Then
+                InspectionEngine.SaveCommonSettings(Me, FrmSettings, InspectionEngine.AppRootDir & "\SetupFiles\init_com.xml")
+            Else
+                InspectionEngine.SaveCommonSettings(Me, FrmSettings, InspectionEngine.AppRootDir & "\SetupFiles\init_com_" & Format(InspectionEngine.InstanceNumber, "00") & ".xml")
+            End If
+        End If
+        ' Live display is stopped before the camera that feeds it is released.
+        tmrLive.Enabled = False
+        If InspectionEngine.kensaPar_Com_0.chk_use_iotype4 Then
+            If Not IsNothing(ArduinoForm) Then
+                If ArduinoForm.opened Then
+                    ' These outputs are driven to 0 before the board is closed, so they are not
+                    ' left on.
+                    ArduinoForm.Output(23, 0)
+                    ArduinoForm.Output(18, 0)
+                    ArduinoForm.Output(19, 0)
+                    ArduinoForm.Output(HitResize, 0)
+                    ArduinoForm.CloseArduino()
+                End If
+            End If
+        End If
+
+        ' Only the first matching camera type is released, following nearly the same priority as
+        ' GetModeCode.
+        If IsFlagFiveSet Then
+            FrameGrabber.StopLive()
+            FrameGrabber.CloseCamera()
+        ElseIf IsFlagSixSet Then
+            CameraController.ReleaseCamera()
+        ElseIf BaslerBayerActive Or BaslerActive Then
+            BaslerCamForm.Terminate()
+        ElseIf CubeBayerActive Or CubeActive Then
+            CubeCamera.Terminate()
+        ElseIf IsDirty Or IsFlagTwelveSet Then
+            TeliCamForm.[End]()
+        End If
+    End Sub
+End Class

@@ -1,0 +1,4 @@
+Partial Public Class FrmSettings
+    Inherits System.Windows.Forms.Form
+
+End Class

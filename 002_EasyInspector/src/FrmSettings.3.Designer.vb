@@ -1,0 +1,4 @@
+Partial Class FrmSettings
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,139 @@
+''' <summary>
+''' Wizard state lives in lblStep.Text; each step string set here must match a Case label in
+''' btnOK_Click exactly, or a click does nothing.
+''' </summary>
+Public Class frmHotPixel
+    Dim flg_ShowResult As Boolean
+    Dim NGColor As Color
+    Dim Waku As String
+    Dim Master As String
+    Dim DefectFileName As String
+
+    ''' <summary>
+    ''' Must run before the form is shown, since it captures the values that Step 0 overwrites and
+    ''' RestoreSavedSettings puts back.
+    ''' </summary>
+    Friend Sub BeginHotPixelCheck()
+        lblStep.Text = "Step 0"
+        pctHotpixel.Visible = True
+        pctDetected.Visible = False
+
+        lblDirection.Text = Lang.LoadedSentences.HP000
+
+        ' A negative instance number gives Defect.bmp; instance 3 gives Defect_03.bmp.
+        If InspectionEngine.InstanceNumber < 0 Then
+            DefectFileName = InspectionEngine.AppRootDir & "\SetupFiles\Defect.bmp"
+        Else
+            DefectFileName = InspectionEngine.AppRootDir & "\SetupFiles\Defect_" & Format(InspectionEngine.InstanceNumber, "00") & ".bmp"
+        End If
+
+        flg_ShowResult = My.Forms.FrmSetting.chkShowResult.Checked
+        NGColor = My.Forms.FrmSetting.Pic_NGColor.BackColor
+        Waku = My.Forms.FrmMain.txtWakuFolder.Text
+        Master = My.Forms.FrmMain.txtMasterGazou.Text
+
+    End Sub
+
+    Friend Sub RestoreSavedSettings()
+        My.Forms.FrmSetting.chkShowResult.Checked = flg_ShowResult
+        My.Forms.FrmSetting.Pic_NGColor.BackColor = NGColor
+
+        My.Forms.FrmMain.OpenMasterAndSettings(Waku & "\" & Master)
+    End Sub
+
+    Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
+
+        Select Case lblStep.Text
+            Case "Step 0"
+                My.Forms.FrmSetting.chkShowResult.Checked = True
+                My.Forms.FrmSetting.Pic_NGColor.BackColor = Color.Red
+
+                ' Clicked before the folder and file boxes are redirected below, while they still
+                ' hold the values captured for restore.
+                My.Forms.FrmMain.Btn_MasterSave.PerformClick()
+                My.Forms.FrmMain.txtWakuFolder.Text = Environment.GetFolderPath(System.Environment.SpecialFolder.DesktopDirectory)
+                My.Forms.FrmMain.txtMasterGazou.Text = "tmp.jpg"
+
+                ' One area covering the whole image less a one-pixel border; for 640x480 it spans
+                ' 1,1 to 638,478.
+                InspectionEngine.InspectionParamsList = New KensaPar(0) {}
+                InspectionEngine.InspectionParamsList(0) = New KensaPar
+                InspectionEngine.InspectionParamsList(0).waku_left = 1
+                InspectionEngine.InspectionParamsList(0).waku_top = 1
+                InspectionEngine.InspectionParamsList(0).waku_right = InspectionEngine.ImageSize.Width - 2
+                InspectionEngine.InspectionParamsList(0).waku_bottom = InspectionEngine.ImageSize.Height - 2
+                My.Forms.FrmMain.SelectedAreaIndex = 0
+                InspectionEngine.ApplyParamsToForm(My.Forms.FrmMain, 0)
+                My.Forms.FrmMain.al_rdoNoAlgn.Checked = True
+
+                My.Forms.FrmMain.rdoKenshutuhoushiki_shiteishoku.Checked = True
+                My.Forms.FrmMain.Trk_B.Value = 60
+                My.Forms.FrmMain.Trk_G.Value = 60
+                My.Forms.FrmMain.Trk_R.Value = 60
+                My.Forms.FrmMain.pctColorPicker.BackColor = Color.Black
+                My.Forms.FrmMain.rdoSC_OtherColor.Checked = True
+
+                My.Forms.FrmMain.tabMasterMask.SelectedTab = My.Forms.FrmMain.tabSColor
+
+                If (System.IO.File.Exists(DefectFileName) = True) Then
+                    ' Cancelling here restores the settings and leaves the existing defect file
+                    ' untouched.
+                    If MessageBox.Show(Lang.LoadedSentences.HP001, "", MessageBoxButtons.OKCancel, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Cancel Then
+                        RestoreSavedSettings()
+                        Me.Hide()
+                        Return
+                    End If
+
+                    InspectionEngine.ScratchGrid = Nothing
+                End If
+
+                lblDirection.Text = Lang.LoadedSentences.HP002
+                My.Forms.FrmMain.Rdo_ViewChange_Li.PerformClick()
+                lblStep.Text = "Step 1"
+
+            Case "Step 1"
+
+                lblDirection.Text = Lang.LoadedSentences.HP003
+                lblStep.Text = "Step 2"
+
+            Case "Step 2"
+                lblDirection.Text = Lang.LoadedSentences.HP004
+
+                pctHotpixel.Visible = False
+                pctDetected.Visible = True
+                lblStep.Text = "Step 3"
+
+            Case "Step 3"
+
+                ' Without an image the wizard stays at Step 3, so the operator can capture and
+                ' press OK again.
+                If (My.Forms.FrmMain.Pic_DUT.Image Is Nothing) Then
+                    MessageBox.Show(Lang.LoadedSentences.HP005, "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    Return
+                End If
+
+                ' Overwrites any existing file at DefectFileName.
+                My.Forms.FrmMain.Pic_DUT.Image.Save(DefectFileName, System.Drawing.Imaging.ImageFormat.Bmp)
+                My.Forms.FrmMain.LoadDefectImage(DefectFileName)
+                lblDirection.Text = Lang.LoadedSentences.HP006
+                lblStep.Text = "-"
+
+            Case "-"
+                RestoreSavedSettings()
+                Me.Hide()
+        End Select
+
+    End Sub
+
+
+    ''' <summary>
+    ''' Restores from any step, including after Step 0 has changed the main screen.
+    ''' </summary>
+    Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
+        RestoreSavedSettings()
+
+        Me.Hide()
+    End Sub
+
+
+End Class
