@@ -43,12 +43,6 @@ Partial Public Class FrmMain
     Dim HistogramBuffer(120400 * 3) As Integer
     Dim PixelBufferThree(120400 * 3) As Integer
 
-    ''' <summary>
-    ''' A bound of -1 gives an empty array rather than Nothing, so Length is 0.
-    ''' </summary>
-    Dim RegionBoxes(-1)() As Rectangle
-    Dim PointGroups(-1)() As Point
-
     Dim IsFlagThreeSet As Boolean = False
 
     Dim IsFlagFourSet As Boolean = False

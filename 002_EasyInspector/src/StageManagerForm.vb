@@ -72,11 +72,6 @@ Partial Public Class StageManagerForm
 #Region "Member Variables"
 
     Const DisabledFlag As Boolean = False
-    ''' <summary>
-    ''' This is -2^31, the smallest Integer value. It is held as a Long constant, and the
-    ''' trailing comment ties it to read timeouts.
-    ''' </summary>
-    Const MinIntValue As Long = -2147483648 'Read TimeOut
     Const EnabledFlag As Boolean = False
     ''' <summary>
     ''' This is 3000 ms, which is three seconds.
