@@ -256,6 +256,37 @@ lb01retry:
 
     End Sub
 
+    ''' <summary>
+    ''' Renders the capture pin through a sample grabber into the video window. The grabber takes
+    ''' any video subtype, so it connects in the format SetFormat put on the pin and keeps the last
+    ''' frame for GetCurrentBuffer; GetConnectedMediaType reports that format.
+    ''' </summary>
+    Private Sub AddFiltersToFilterGraph(ByVal graph As DirectShowDefine.IGraphBuilder, ByVal pin As DirectShowDefine.IPin)
+        Dim hr As Integer
+        Dim grabberFilter As DirectShowDefine.IBaseFilter
+        Dim builder As DirectShowDefine.ICaptureGraphBuilder2
+        Dim mt As New DirectShowDefine.AMMediaType
+
+        GraphBuilder = graph
+        SampleGrabber = DirectCast(New DirectShowDefine.SampleGrabber, DirectShowDefine.ISampleGrabber)
+        grabberFilter = DirectCast(SampleGrabber, DirectShowDefine.IBaseFilter)
+
+        mt.majorType = New Guid(DirectShowDefine.GUIDString.MediaType.MEDIATYPE_Video)
+        SampleGrabber.SetMediaType(mt)
+        SampleGrabber.SetBufferSamples(True)
+        SampleGrabber.SetOneShot(False)
+
+        hr = GraphBuilder.AddFilter(grabberFilter, "Sample Grabber")
+        If hr < 0 Then Throw New DirectShowUtility.DirectShowException(hr, "Sample grabber not added to the graph.")
+
+        builder = DirectCast(New DirectShowDefine.CaptureGraphBuilder2, DirectShowDefine.ICaptureGraphBuilder2)
+        builder.SetFiltergraph(GraphBuilder)
+        hr = builder.RenderStream(IntPtr.Zero, IntPtr.Zero, pin, grabberFilter, Nothing)
+        If hr < 0 Then Throw New DirectShowUtility.DirectShowException(hr, "Capture pin not rendered.")
+
+        AttachVideoRenderer()
+    End Sub
+
     Friend Function CaptureImage(ByVal mode As Integer, Optional ByVal bm As Object = 0) As Integer
 
         Dim bmp As Bitmap
