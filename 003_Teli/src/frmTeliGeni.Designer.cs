@@ -154,6 +154,8 @@ namespace Teli
             this.Controls.Add(this.buttonStart);
             this.Name = "frmTeliGeni";
             this.Text = "frmTeliGeni";
+            this.FormClosing += new System.Windows.Forms.FormClosingEventHandler(this.Form1_FormClosing);
+            this.Load += new System.EventHandler(this.Form1_Load);
             ((System.ComponentModel.ISupportInitialize)(this.pictureBox1)).EndInit();
             this.ResumeLayout(false);
             this.PerformLayout();

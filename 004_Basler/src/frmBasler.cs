@@ -42,6 +42,7 @@ namespace Basler
         public string imgfmt = "";
         public string IMGFMT_BAYERGB8 = "BayerGB8";
         public string IMGFMT_BAYERBG8 = "BayerBG8";
+        public string IMGFMT_BAYERRG8 = "BayerRG8";
 
         private float expmin = -1;
         private float expmax = -1;

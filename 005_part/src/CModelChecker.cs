@@ -179,5 +179,6 @@ public class FilterSortParam
     public Boolean search_string;       // これが検査個所だということを確定させる
 
     public Boolean search_periodhyphen; // ピリオドとハイフンも解析対象にする
+    public Boolean h_doublesize;        // 横幅２倍サイズのフォント: 左右に分かれた文字片を１文字として検出する
     public string timestring;
 }

@@ -116,6 +116,10 @@ public class COcr
     {
         get { return iniok; }
     }
+    public System.Drawing.Size areasize
+    {
+        get { return areasz; }
+    }
 
     public void Init(string s, int w)
     {
@@ -582,7 +586,7 @@ public class COcr
                 binBmp_tmp.Dispose();
             }
             binBmp_tmp = pub.skyip.OpenImageFile(
-                foldername + "\\" + finfo[ii].ToString(), false);
+                foldername + "\\" + finfo[ii].Name, false);
             arrinsparea = pub.skyip.Bmp24ToByteArray8(binBmp_tmp);
             MakeBoundaryData(ref fontbnd[ii], 
                 new System.Drawing.Rectangle(0, 0, binBmp_tmp.Width, binBmp_tmp.Height),
@@ -592,15 +596,15 @@ public class COcr
             // Font files named "_ASCxx…" give their character as two hex digits, for files whose
             // character cannot appear in a file name; other files use their first letter. Names
             // shorter than 6 characters that start with "_ASC" throw.
-            if (finfo[ii].ToString().Substring(0, 4) == "_ASC")
+            if (finfo[ii].Name.Substring(0, 4) == "_ASC")
             {
                 int aa;
-                aa = Convert.ToInt32(finfo[ii].ToString().Substring(4, 2), 16);
+                aa = Convert.ToInt32(finfo[ii].Name.Substring(4, 2), 16);
                 fontbnd[ii].name = Convert.ToChar(aa);
             }
             else
             {
-                fontbnd[ii].name = finfo[ii].ToString().ToCharArray()[0];
+                fontbnd[ii].name = finfo[ii].Name.ToCharArray()[0];
             }
         }
         if (bu.Length > 0)
@@ -745,6 +749,10 @@ public class COcr
     public void DetectCharRect(FilterSortParam fspar)
     {
         charrect = pub.skyip.DetectInspArea(areasz, arrinsparea, ref boundlen);
+        if (fspar.h_doublesize)
+        {
+            JoinCharPieces(fspar);
+        }
         if (charrect_excl != null)
         {
             charrect_excl = null;
@@ -797,6 +805,48 @@ public class COcr
                 charrect_excl[ii] = CREXCL_IGNORE;
             }
         }
+    }
+
+    /// <summary>
+    /// For h_doublesize: a character printed at double width can fall apart into a left and a
+    /// right piece, each narrower than min_width, which would be detected as several periods,
+    /// hyphens or nothing. Two such pieces that overlap vertically and together fit in one
+    /// character box (max_width by max_height) are joined into one rectangle.
+    /// </summary>
+    private void JoinCharPieces(FilterSortParam fspar)
+    {
+        System.Collections.Generic.List<Rectangle> rects = new System.Collections.Generic.List<Rectangle>(charrect);
+        System.Collections.Generic.List<int> lens = new System.Collections.Generic.List<int>(boundlen);
+        for (int ii = 0; ii < rects.Count; ii++)
+        {
+            for (int jj = ii + 1; jj < rects.Count; jj++)
+            {
+                Rectangle both = Rectangle.Union(rects[ii], rects[jj]);
+                if (rects[ii].Width < fspar.min_width && rects[jj].Width < fspar.min_width
+                    && rects[ii].Top < rects[jj].Bottom && rects[jj].Top < rects[ii].Bottom
+                    && both.Width <= fspar.max_width && both.Height <= fspar.max_height)
+                {
+                    rects[ii] = both;
+                    lens[ii] += lens[jj];
+                    rects.RemoveAt(jj);
+                    lens.RemoveAt(jj);
+                    jj = ii;
+                }
+            }
+        }
+        charrect = rects.ToArray();
+        boundlen = lens.ToArray();
+    }
+
+    /// <summary>
+    /// Hidden diagnostic (Shift with the table-save button, frmMain3 RunDiagnostic(1)): like
+    /// diagnostic 0 there, it reads past the end of an array on purpose, here inside the OCR
+    /// library, so that the host's handling of an exception thrown by this library can be checked.
+    /// </summary>
+    public void Fuschk()
+    {
+        int[] probe = new int[1];
+        MessageBox.Show(probe[1].ToString());
     }
 
     private int[] SortCharRect(FilterSortParam fsp)
