@@ -42,7 +42,7 @@ Public Class frmFolderNameList
             MsgBox("The font name contains a character that cannot be used in a folder name.", MsgBoxStyle.Exclamation)
             Exit Sub
         End If
-        If Directory.Exists(fontsFolder & "\" & name) Then
+        If Directory.Exists(Path.Combine(fontsFolder, name)) Then
             MsgBox("The font " & name & " already exists.", MsgBoxStyle.Exclamation)
             Exit Sub
         End If

@@ -10,7 +10,7 @@ Public Class frmRecovery
     Friend Sub ListDirectories(ByVal directories() As String)
         Dim names As New List(Of String)
         For Each d As String In directories
-            If File.Exists(d & "\bkinfo.txt") Then
+            If File.Exists(Path.Combine(d, "bkinfo.txt")) Then
                 names.Add(Path.GetFileName(d))
             End If
         Next
