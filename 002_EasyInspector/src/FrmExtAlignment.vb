@@ -40,7 +40,7 @@ Public Class frmExtAlignment
     End Sub
 
     Private Sub al360_btnSettings_Click(sender As System.Object, e As System.EventArgs) Handles al360_btnSettings.Click
-        Call MyServiceProviders.GetForms().FrmMain.ShowMasterView()
+        Call My.Forms.FrmMain.ShowMasterView()
 
         Dim flg As DialogResult = MessageBox.Show(Lang.LoadedSentences.VI214, "Alignment frame", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
         If flg = Windows.Forms.DialogResult.No Then
@@ -49,17 +49,17 @@ Public Class frmExtAlignment
         End If
 
         ' The frame number box counts from 1 and the list counts from 0.
-        Dim NO As Integer = Convert.ToInt32(MyServiceProviders.GetForms().FrmMain.nudKensaWakuBangou.Value) - 1
+        Dim NO As Integer = Convert.ToInt32(My.Forms.FrmMain.nudKensaWakuBangou.Value) - 1
 
         Dim l As Integer = InspectionEngine.InspectionParamsList(NO).rect2_l
         Dim t As Integer = InspectionEngine.InspectionParamsList(NO).rect2_t
         Dim w As Integer = InspectionEngine.InspectionParamsList(NO).rect2_r - InspectionEngine.InspectionParamsList(NO).rect2_l
         Dim h As Integer = InspectionEngine.InspectionParamsList(NO).rect2_b - InspectionEngine.InspectionParamsList(NO).rect2_t
 
-        MyServiceProviders.GetForms().InspectionForm.Location = InspectionEngine.ClampPointToScreens(Me.Location, Me.Size)
-        MyServiceProviders.GetForms().InspectionForm.CropSourceImage(New Rectangle(l, t, w, h))
-        MyServiceProviders.GetForms().FrmMain.PanelsEnable(False)
-        MyServiceProviders.GetForms().InspectionForm.Show(Me)
+        My.Forms.InspectionForm.Location = InspectionEngine.ClampPointToScreens(Me.Location, Me.Size)
+        My.Forms.InspectionForm.CropSourceImage(New Rectangle(l, t, w, h))
+        My.Forms.FrmMain.PanelsEnable(False)
+        My.Forms.InspectionForm.Show(Me)
     End Sub
 
     Private Sub al360_chkManual_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles al360_chkManual.CheckedChanged
@@ -67,19 +67,19 @@ Public Class frmExtAlignment
         ' While the dialog is hidden, changes are made without pushing them to the main screen.
         If Me.Visible = True Then
             InspectionEngine.InspectionParamsList(0).ParamsChanged = True
-            InspectionEngine.UpdateAlignmentVisibility(MyServiceProviders.GetForms().FrmMain, Me)
+            InspectionEngine.UpdateAlignmentVisibility(My.Forms.FrmMain, Me)
         End If
     End Sub
 
     Private Sub btnOK_Click(sender As System.Object, e As System.EventArgs) Handles btnOK.Click
-        Call InspectionEngine.UpdateAlignmentVisibility(MyServiceProviders.GetForms().FrmMain, Me)
+        Call InspectionEngine.UpdateAlignmentVisibility(My.Forms.FrmMain, Me)
         Call UpdateDetailsText()
         ' Hide keeps this instance and its settings for the next time it is shown.
         Me.Hide()
     End Sub
 
     Friend Sub UpdateDetailsText()
-        MyServiceProviders.GetForms().FrmMain.lblExtAlgnDetails.Text = rdoMethods(method).Text
+        My.Forms.FrmMain.lblExtAlgnDetails.Text = rdoMethods(method).Text
     End Sub
 
     ''' <summary>
@@ -125,14 +125,14 @@ Public Class frmExtAlignment
         End Select
 
         If Me.Visible = True Then
-            InspectionEngine.UpdateAlignmentVisibility(MyServiceProviders.GetForms().FrmMain, Me)
+            InspectionEngine.UpdateAlignmentVisibility(My.Forms.FrmMain, Me)
         End If
 
     End Sub
 
     Private Sub al2D_chkManual_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles al2D_chkManual.CheckedChanged
         If Me.Visible = True Then
-            InspectionEngine.UpdateAlignmentVisibility(MyServiceProviders.GetForms().FrmMain, Me)
+            InspectionEngine.UpdateAlignmentVisibility(My.Forms.FrmMain, Me)
         End If
     End Sub
 

@@ -36,7 +36,7 @@ Partial Public Class FrmMain
 
         End If
 
-        If Not FrmSetting.chkDisableBGColor.Checked Then
+        If Not FrmSettings.chkDisableBGColor.Checked Then
 
             Me.BackColor = Color.Yellow
 
@@ -107,7 +107,7 @@ Partial Public Class FrmMain
         Dim noPoint As Point
         ' RegionBoxes and PointGroups are cleared so blob frames refill them for this run. The
         ' old BaseImage is disposed before it is replaced.
-        If FrmSetting.chkVisualCheck.Checked Or InspectionEngine.InspectionParamsList(0).extal_chkenable Then
+        If FrmSettings.chkVisualCheck.Checked Or InspectionEngine.InspectionParamsList(0).extal_chkenable Then
 
             '全点検：Flip & KensaWaku幅表示用に個画像準備
             If Not IsNothing(RegionBoxes) Then
@@ -175,8 +175,8 @@ nextExtAligment:
         End If
 
         Dim lastNo As Integer
-        If FrmSetting.chkPassFailTable.Checked Or FrmSetting.Chk_HozonOK.Checked Or FrmSetting.Chk_SoundNg.Checked _
-            Or chkSaveImg.Checked Or FrmSetting.chkLogSave.Checked Then
+        If FrmSettings.chkPassFailTable.Checked Or FrmSettings.Chk_HozonOK.Checked Or FrmSettings.Chk_SoundNg.Checked _
+            Or chkSaveImg.Checked Or FrmSettings.chkLogSave.Checked Then
 
             ' Column 0 of the row above the summary row holds the last run number. A count of
             ' 1 means only the summary row exists.
@@ -337,7 +337,7 @@ nextExtAligment:
             If ngCount > 0 Then
 
                 BaslerCamForm.SetOutput(False)
-                tmrEject.Interval = Convert.ToInt32(FrmSetting.nudS_EjectTime.Value)
+                tmrEject.Interval = Convert.ToInt32(FrmSettings.nudS_EjectTime.Value)
                 tmrEject.Enabled = False
                 tmrEject.Enabled = True
 
@@ -355,20 +355,20 @@ nextExtAligment:
 
         Pic_DUT.Image = resultBitmap
 
-        If FrmSetting.chkOvlToResult.Checked Then
+        If FrmSettings.chkOvlToResult.Checked Then
 
             ApplyOverlayToBitmap(Pic_DUT.Image)
 
         End If
         '全点検：画像に枠とNGマーク、番号描画　ここから
 
-        If FrmSetting.chkOKWaku.Checked Or FrmSetting.chkNGWaku.Checked Then
+        If FrmSettings.chkOKWaku.Checked Or FrmSettings.chkNGWaku.Checked Then
             If Not IsNothing(Pic_DUT.Image) Then
 
                 '枠情報の描画
-                Dim labelFont As New Font("MS UI Gothic", CSng(Convert.ToInt32(FrmSetting.nudFontSize.Value)), FontStyle.Bold)
+                Dim labelFont As New Font("MS UI Gothic", CSng(Convert.ToInt32(FrmSettings.nudFontSize.Value)), FontStyle.Bold)
                 Dim gr As Graphics = Graphics.FromImage(Pic_DUT.Image)
-                Dim frameWidth As Integer = Convert.ToInt32(FrmSetting.nudWakuWidth_Now.Value)
+                Dim frameWidth As Integer = Convert.ToInt32(FrmSettings.nudWakuWidth_Now.Value)
                 Dim waku_left, waku_top As Integer
                 ' Draws frame 0's rect2 box at the current position. For select 1 the position
                 ' is the anchor, so the box corner is offset by anchor minus rect2 corner.
@@ -387,8 +387,8 @@ nextExtAligment:
                                         Color.SkyBlue, 4, "", 16)
                     Application.DoEvents()
                 End If
-                Dim okdraw As Boolean = FrmSetting.chkOKWaku.Checked
-                Dim ngdraw As Boolean = FrmSetting.chkNGWaku.Checked
+                Dim okdraw As Boolean = FrmSettings.chkOKWaku.Checked
+                Dim ngdraw As Boolean = FrmSettings.chkNGWaku.Checked
                 Dim okBrush As SolidBrush = New SolidBrush(Color.Blue)
                 Dim ngBrush As SolidBrush = New SolidBrush(Color.OrangeRed)
 
@@ -441,7 +441,7 @@ nextExtAligment:
             '全点検：画像に枠とNGマーク、番号描画　ここまで
         End If
         '全点検後のOK/NG表示
-        If ngCount > 0 And FrmSetting.chkVisualCheck.Checked Then
+        If ngCount > 0 And FrmSettings.chkVisualCheck.Checked Then
 
             Pic_ShowOK.Visible = False
             Pic_ShowNG.Visible = False
@@ -643,7 +643,7 @@ nextExtAligment:
 
         ' Counting, saving, table, fail log and CSV run only for full runs or a manual save.
         If runMode <> 1 Or chkSaveImg.Checked Then
-            If FrmSetting.CountEnabled Then
+            If FrmSettings.CountEnabled Then
                 If ngCount > 0 Then
                     ' DefectPoints counts passing runs and is shown in lblPassCnt.
                     FailCount += 1
@@ -656,17 +656,17 @@ nextExtAligment:
             ' Save only when the pass or fail setting or the manual save box asks for it. With
             ' extended alignment, save only on the pass for the last position, so one capture
             ' yields one file set.
-            If ((ngCount > 0 And FrmSetting.Chk_HozonNG.Checked) Or (ngCount = 0 And FrmSetting.Chk_HozonOK.Checked) Or chkSaveImg.Checked) _
+            If ((ngCount > 0 And FrmSettings.Chk_HozonNG.Checked) Or (ngCount = 0 And FrmSettings.Chk_HozonOK.Checked) Or chkSaveImg.Checked) _
             And (InspectionEngine.InspectionParamsList(0).extal_chkenable = False Or (InspectionEngine.InspectionParamsList(0).extal_chkenable AndAlso Not IsNothing(extalalgn_cls) AndAlso extal_cnt = extalalgn_cls.Positions.Length - 1)) Then
 
                 Dim pathBox As TextBox
                 If ngCount = 0 Then
 
-                    pathBox = FrmSetting.txtKekkaGazouPathOk
+                    pathBox = FrmSettings.txtKekkaGazouPathOk
 
                 Else
 
-                    pathBox = FrmSetting.txtKekkaGazouPathNg
+                    pathBox = FrmSettings.txtKekkaGazouPathNg
 
                 End If
 
@@ -691,7 +691,7 @@ nextExtAligment:
                 End If
 
                 Dim saveDir As String = pathBox.Text
-                If FrmSetting.chkCreateDateFolder.Checked Then
+                If FrmSettings.chkCreateDateFolder.Checked Then
 
                     saveDir = saveDir & "\" & Format(Now, "yy-MM-dd")
 
@@ -725,23 +725,23 @@ nextExtAligment:
 
                 If WarningCount = 3 AndAlso (MasterImagePath = "EI ROBO - O" Or MasterImagePath = "EI ROBO - F") Then
 
-                    If FrmSetting.chkIncludeAxisAddressToFilename.Checked Then
+                    If FrmSettings.chkIncludeAxisAddressToFilename.Checked Then
 
-                        If FrmRobot.txtAddrX.Text <> "" Then
+                        If frmStgPtsCmd.txtAddrX.Text <> "" Then
 
-                            savePath = savePath & "_" & FrmRobot.txtAddrX.Text
-
-                        End If
-
-                        If FrmRobot.txtAddrY.Text <> "" Then
-
-                            savePath = savePath & "-" & FrmRobot.txtAddrY.Text
+                            savePath = savePath & "_" & frmStgPtsCmd.txtAddrX.Text
 
                         End If
 
-                        If FrmRobot.txtAddrZ.Text <> "" Then
+                        If frmStgPtsCmd.txtAddrY.Text <> "" Then
 
-                            savePath = savePath & "-" & FrmRobot.txtAddrZ.Text
+                            savePath = savePath & "-" & frmStgPtsCmd.txtAddrY.Text
+
+                        End If
+
+                        If frmStgPtsCmd.txtAddrZ.Text <> "" Then
+
+                            savePath = savePath & "-" & frmStgPtsCmd.txtAddrZ.Text
 
                         End If
 
@@ -754,27 +754,27 @@ nextExtAligment:
 
                     ' The lowercased combo text is appended directly to the file name, so it
                     ' must carry the extension's dot.
-                    imgExt = LCase(FrmSetting.cboKekkaGazouFmt_OK.Text)
+                    imgExt = LCase(FrmSettings.cboKekkaGazouFmt_OK.Text)
 
                 Else
 
-                    imgExt = LCase(FrmSetting.cboKekkaGazouFmt_NG.Text)
+                    imgExt = LCase(FrmSettings.cboKekkaGazouFmt_NG.Text)
 
                 End If
 
                 ' The first three characters of the combo text must parse as an integer
                 ' quality.
-                Dim jpegQuality As Integer = CInt(FrmSetting.cboKekkagazouJpegQuality.Text.Substring(0, 3))
+                Dim jpegQuality As Integer = CInt(FrmSettings.cboKekkagazouJpegQuality.Text.Substring(0, 3))
                 ' SelectedIndex + 1 acts as a bit mask, since + binds before And. Bit 1 saves
                 ' the result image with "_res" and bit 2 the source. Index 0 saves the result,
                 ' 1 the source, 2 both.
-                If (FrmSetting.cboSaveImgItem.SelectedIndex + 1 And 1) > 0 Then
+                If (FrmSettings.cboSaveImgItem.SelectedIndex + 1 And 1) > 0 Then
 
                     ImageProcessor.SaveBytesAsImage(resultBytes, savePath & "_res" & imgExt, imgWidth, imgHeight, jpegQuality)
 
                 End If
 
-                If (FrmSetting.cboSaveImgItem.SelectedIndex + 1 And 2) > 0 Then
+                If (FrmSettings.cboSaveImgItem.SelectedIndex + 1 And 2) > 0 Then
 
                     ImageProcessor.SaveBytesAsImage(srcBytes, savePath & imgExt, imgWidth, imgHeight, jpegQuality)
 
@@ -789,7 +789,7 @@ nextExtAligment:
 
             End If
 
-            If FrmSetting.chkPassFailTable.Checked Then
+            If FrmSettings.chkPassFailTable.Checked Then
                 ' The last grid row is the summary row. Its column 2 reads "label = N", and
                 ' the text after "=" is the running NG total. Example: "NG = 12" has "=" at 4,
                 ' so Right takes 3 characters, " 12", which trims to 12.
@@ -828,7 +828,7 @@ nextExtAligment:
 
                 ' Rows.Count - 1 is the number of data rows. The oldest is dropped once it
                 ' exceeds nudTableMax.
-                If Dgv_Result.Rows.Count - 1 > Convert.ToInt32(FrmSetting.nudTableMax.Value) Then
+                If Dgv_Result.Rows.Count - 1 > Convert.ToInt32(FrmSettings.nudTableMax.Value) Then
 
                     Dgv_Result.Rows.RemoveAt(0)
 
@@ -843,7 +843,7 @@ nextExtAligment:
 
             End If
 
-            If FrmSetting.chkPassFailCnt.Checked Then
+            If FrmSettings.chkPassFailCnt.Checked Then
 
                 lblPassCnt.Text = DefectPoints.ToString
                 lblFailCnt.Text = FailCount.ToString
@@ -870,15 +870,15 @@ nextExtAligment:
 
             End If
 
-            If FrmSetting.chkLogSave.Checked Then
+            If FrmSettings.chkLogSave.Checked Then
 
-                ExportResultsCsv(FrmSetting.rdoCsvFormatH.Checked, FrmSetting.chkCSVDaily.Checked, lastNo, Path.GetFileName(savePath), startIdx, endIdx, ngCount)
+                ExportResultsCsv(FrmSettings.rdoCsvFormatH.Checked, FrmSettings.chkCSVDaily.Checked, lastNo, Path.GetFileName(savePath), startIdx, endIdx, ngCount)
 
             End If
 
         End If
 
-        If runMode <> 1 AndAlso FrmSetting.chkVList.Checked Then
+        If runMode <> 1 AndAlso FrmSettings.chkVList.Checked Then
 
             Dim listValues(3) As String
             FrmVList.dgvList.Rows.Clear()
@@ -1006,7 +1006,7 @@ Done_kensa:
                 GC.Collect(GC.MaxGeneration, GCCollectionMode.Forced)
                 GC.WaitForPendingFinalizers()
                 GC.Collect(GC.MaxGeneration, GCCollectionMode.Forced)
-                If Not (ngCount > 0 And FrmSetting.chkVisualCheck.Checked And (FrmFlip.chkStopOnFail.Checked Or for_judg = 2)) Then
+                If Not (ngCount > 0 And FrmSettings.chkVisualCheck.Checked And (FrmFlip.chkStopOnFail.Checked Or for_judg = 2)) Then
 
                     GoTo nextExtAligment
 
@@ -1019,7 +1019,7 @@ Done_kensa:
 
             ImageProcessor.CopyBitmap24ToByteArray(InspectionEngine.PatternBitmap, InspectionEngine.PatternImageBytes)
 
-            If ngCount > 0 And FrmSetting.chkVisualCheck.Checked Then
+            If ngCount > 0 And FrmSettings.chkVisualCheck.Checked Then
 
                 SelectWaku(CInt(nudKensaWakuBangou.Value - 1), True)
 
@@ -1054,7 +1054,7 @@ Done_kensa:
         If ngCount > 0 Or jikkouzumi Or algntoohidoku Then
 
             resultCode = 1
-            If Not FrmSetting.chkDisableBGColor.Checked Then
+            If Not FrmSettings.chkDisableBGColor.Checked Then
 
                 Me.BackColor = Color.HotPink
 
@@ -1065,7 +1065,7 @@ Done_kensa:
         Else
 
             resultCode = 0
-            If Not FrmSetting.chkDisableBGColor.Checked Then
+            If Not FrmSettings.chkDisableBGColor.Checked Then
 
                 Me.BackColor = Color.SkyBlue
 

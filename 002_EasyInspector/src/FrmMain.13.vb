@@ -13,9 +13,9 @@ Partial Public Class FrmMain
         ' With no image, nothing is drawn.
         If Not IsNothing(Pic_DUT.Image) Then
             Dim myFont As System.Drawing.Font
-            myFont = New System.Drawing.Font("MS UI Gothic", Convert.ToInt32(MyServiceProviders.GetForms().GetSettingsForm().nudFontSize.Value), System.Drawing.FontStyle.Bold)
+            myFont = New System.Drawing.Font("MS UI Gothic", Convert.ToInt32(My.Forms.FrmSettings.nudFontSize.Value), System.Drawing.FontStyle.Bold)
             Dim grap As Graphics = Graphics.FromImage(Pic_DUT.Image)
-            Dim penw As Integer = Convert.ToInt32(MyServiceProviders.GetForms().GetSettingsForm().nudWakuWidth_Now.Value)
+            Dim penw As Integer = Convert.ToInt32(My.Forms.FrmSettings.nudWakuWidth_Now.Value)
             Dim framePen As New Pen(frameColor, penw)
             Dim myBrush As New SolidBrush(frameColor)
             Dim r As Rectangle
@@ -42,7 +42,7 @@ Partial Public Class FrmMain
 
 
         Dim graphIC As Graphics = Graphics.FromImage(Pic_DUT.Image)
-        Dim penw As Integer = Convert.ToInt32(MyServiceProviders.GetForms().GetSettingsForm().nudWakuWidth_Now.Value)
+        Dim penw As Integer = Convert.ToInt32(My.Forms.FrmSettings.nudWakuWidth_Now.Value)
         ' Cap sizes scale with pen width: 4 widths wide and 6 long.
         Dim arrowCap As New Drawing2D.AdjustableArrowCap(4.0F, 6.0F)
         Dim arrowPen As New Pen(lineColor)
@@ -59,15 +59,15 @@ Partial Public Class FrmMain
         If aRetOK Then
             Pic_ShowOK.Visible = True
             Pic_ShowNG.Visible = False
-            If MyServiceProviders.GetForms().GetSettingsForm().Chk_SoundOk.Checked Then
+            If My.Forms.FrmSettings.Chk_SoundOk.Checked Then
                 ' Background play returns at once so the sound does not hold up the UI.
-                MyServiceProviders.GetResources().Audio.Play(InspectionEngine.AppRootDir + "\ok.wav", AudioPlayMode.Background)
+                My.Computer.Audio.Play(InspectionEngine.AppRootDir + "\ok.wav", AudioPlayMode.Background)
             End If
         Else
             Pic_ShowNG.Visible = True
             Pic_ShowOK.Visible = False
-            If MyServiceProviders.GetForms().GetSettingsForm().Chk_SoundNg.Checked Then
-                MyServiceProviders.GetResources().Audio.Play(InspectionEngine.AppRootDir + "\ng.wav", AudioPlayMode.Background)
+            If My.Forms.FrmSettings.Chk_SoundNg.Checked Then
+                My.Computer.Audio.Play(InspectionEngine.AppRootDir + "\ng.wav", AudioPlayMode.Background)
             End If
         End If
     End Sub
@@ -196,7 +196,7 @@ SkipFlag1:
         btnApplyToAllWaku.Enabled = False
 
         '全枠コピーダイアログを呼び出し
-        Dim frmParCopyAll As frmParCopyAll = MyServiceProviders.GetForms().GetParCopyAllForm()
+        Dim frmParCopyAll As frmParCopyAll = My.Forms.frmParCopyAll
         ' All groups are hidden first so that only the one for the current tab shows. The gauges
         ' tab shows none.
         frmParCopyAll.grbColor.Visible = False
@@ -235,17 +235,17 @@ SkipFlag1:
         '枠番号をパラメータから取得
         Dim no As Integer = Convert.ToInt32(nudKensaWakuBangou.Value) - 1
         '枠数をコントロールにセット
-        If MyServiceProviders.GetForms().GetParCopyForm().nudKensaWakuBangou.Maximum < no + 1 Then
-            MyServiceProviders.GetForms().GetParCopyForm().nudKensaWakuBangou.Maximum = no + 1
+        If My.Forms.frmParCopy.nudKensaWakuBangou.Maximum < no + 1 Then
+            My.Forms.frmParCopy.nudKensaWakuBangou.Maximum = no + 1
         End If
-        If MyServiceProviders.GetForms().GetParCopyAllForm().NudWaku_BunkatsuTaishou.Maximum < no + 1 Then
-            MyServiceProviders.GetForms().GetParCopyAllForm().NudWaku_BunkatsuTaishou.Maximum = no + 1
+        If My.Forms.frmParCopyAll.NudWaku_BunkatsuTaishou.Maximum < no + 1 Then
+            My.Forms.frmParCopyAll.NudWaku_BunkatsuTaishou.Maximum = no + 1
         End If
-        MyServiceProviders.GetForms().GetParCopyForm().nudKensaWakuBangou.Value = no + 1
-        MyServiceProviders.GetForms().GetParCopyAllForm().NudWaku_BunkatsuTaishou.Value = no + 1
+        My.Forms.frmParCopy.nudKensaWakuBangou.Value = no + 1
+        My.Forms.frmParCopyAll.NudWaku_BunkatsuTaishou.Value = no + 1
         '枠サイズは左上座標と大きさが異なるので変換してコントロールにセット
-        MyServiceProviders.GetForms().GetParCopyAllForm().nudWakuSize_W.Value = InspectionEngine.InspectionParamsList(no).waku_right - InspectionEngine.InspectionParamsList(no).waku_left + 1
-        MyServiceProviders.GetForms().GetParCopyAllForm().nudWakuSize_H.Value = InspectionEngine.InspectionParamsList(no).waku_bottom - InspectionEngine.InspectionParamsList(no).waku_top + 1
+        My.Forms.frmParCopyAll.nudWakuSize_W.Value = InspectionEngine.InspectionParamsList(no).waku_right - InspectionEngine.InspectionParamsList(no).waku_left + 1
+        My.Forms.frmParCopyAll.nudWakuSize_H.Value = InspectionEngine.InspectionParamsList(no).waku_bottom - InspectionEngine.InspectionParamsList(no).waku_top + 1
 
         frmParCopyAll.method_4()
 
@@ -306,7 +306,7 @@ SkipFlag1:
                     capturedBitmap = TeliCamForm.GetBitmap()
 
                 ElseIf BitmapCopyActive Then 'IPCAM
-                    Dim ret As Integer = DownloadImageSync(InspectionEngine.kensaPar_Com_0.txtNWCamURL, InspectionEngine.kensaPar_Com_0.txtNWCamID, InspectionEngine.kensaPar_Com_0.txtNWCamPasswd)
+                    Dim ret As Integer = DownloadImageSync(InspectionEngine.CommonParams.txtNWCamURL, InspectionEngine.CommonParams.txtNWCamID, InspectionEngine.CommonParams.txtNWCamPasswd)
                     Pic_View.Image = Nothing
                     If ret = 0 Then
                         capturedBitmap = ImageProcessor.CopyBMP24toBMP24(CurrentFrame)
@@ -403,16 +403,16 @@ SkipFlag1:
                 End If
 
                 '2016.2.24追加:db key SECTION=KENSAPARA_COM,KEY= cbocamrotflip
-                If InspectionEngine.kensaPar_Com_0.cbocamrotflip > 0 Then
-                    If InspectionEngine.kensaPar_Com_0.cbocamrotflip = 1 Then
+                If InspectionEngine.CommonParams.cbocamrotflip > 0 Then
+                    If InspectionEngine.CommonParams.cbocamrotflip = 1 Then
                         capturedBitmap.RotateFlip(RotateFlipType.Rotate270FlipNone)
-                    ElseIf InspectionEngine.kensaPar_Com_0.cbocamrotflip = 2 Then
+                    ElseIf InspectionEngine.CommonParams.cbocamrotflip = 2 Then
                         capturedBitmap.RotateFlip(RotateFlipType.Rotate90FlipNone)
-                    ElseIf InspectionEngine.kensaPar_Com_0.cbocamrotflip = 3 Then
+                    ElseIf InspectionEngine.CommonParams.cbocamrotflip = 3 Then
                         capturedBitmap.RotateFlip(RotateFlipType.RotateNoneFlipXY)
-                    ElseIf InspectionEngine.kensaPar_Com_0.cbocamrotflip = 4 Then
+                    ElseIf InspectionEngine.CommonParams.cbocamrotflip = 4 Then
                         capturedBitmap.RotateFlip(RotateFlipType.RotateNoneFlipX)
-                    ElseIf InspectionEngine.kensaPar_Com_0.cbocamrotflip = 5 Then
+                    ElseIf InspectionEngine.CommonParams.cbocamrotflip = 5 Then
                         capturedBitmap.RotateFlip(RotateFlipType.RotateNoneFlipY)
                     End If
                 End If
@@ -464,15 +464,15 @@ SkipFlag1:
             InspectionEngine.MaskBitmap = ImageProcessor.CreateBitmapFromBytes(InspectionEngine.ThumbnailBytes, InspectionEngine.ImageSize.Width, InspectionEngine.ImageSize.Height, PixelFormat.Format24bppRgb)
 
             ' nudKensaWakuBangou is 1-based and the list index is 0-based.
-            MyServiceProviders.GetForms().GetMaskForm().DispMaskLayer(InspectionEngine.InspectionParamsList(nudKensaWakuBangou.Value - 1).masklayer, InspectionEngine.MaskImageBytes)
+            My.Forms.frmMask.DispMaskLayer(InspectionEngine.InspectionParamsList(nudKensaWakuBangou.Value - 1).masklayer, InspectionEngine.MaskImageBytes)
 
             SetCurrentWaku(CInt(nudKensaWakuBangou.Value) - 1)
 
             '拡張アライメント設定表示
-            Dim forms As MyServiceProviders.FormsCollection = MyServiceProviders.GetForms()
-            Dim extAlignment As frmExtAlignment = forms.GetExtAlignmentForm()
+            Dim forms As My.MyProject.MyForms = My.Forms
+            Dim extAlignment As frmExtAlignment = forms.frmExtAlignment
             InspectionEngine.UpdateAlignmentVisibility(Me, extAlignment)
-            forms.SetExtAlignmentForm(extAlignment)
+            forms.frmExtAlignment = extAlignment
 
 
             If chkDispAllWaku.Checked = True Then
@@ -523,7 +523,7 @@ SkipFlag1:
         End If
         InspectionEngine.MaskBitmap = ImageProcessor.CreateBitmapFromBytes(InspectionEngine.ThumbnailBytes, InspectionEngine.ImageSize.Width, InspectionEngine.ImageSize.Height, PixelFormat.Format24bppRgb)
 
-        MyServiceProviders.GetForms().GetMaskForm().DispMaskLayer(InspectionEngine.InspectionParamsList(nudKensaWakuBangou.Value - 1).masklayer, InspectionEngine.MaskImageBytes)
+        My.Forms.frmMask.DispMaskLayer(InspectionEngine.InspectionParamsList(nudKensaWakuBangou.Value - 1).masklayer, InspectionEngine.MaskImageBytes)
 
     End Function
 
@@ -621,7 +621,7 @@ SkipFlag1:
         Dim colorB As Byte
         Dim colorG As Byte
         Dim colorR As Byte
-        MyServiceProviders.GetForms().GetMaskForm().Layer2MaskColor(maskLayer, colorB, colorG, colorR)
+        My.Forms.frmMask.Layer2MaskColor(maskLayer, colorB, colorG, colorR)
 
         Dim nt_width As Integer = InspectionEngine.ImageSize.Width
         Dim nt_height As Integer = InspectionEngine.ImageSize.Height
@@ -719,7 +719,7 @@ SkipFlag1:
                     objMediaControl.Stop()
                     objMediaControl.Run()
                     objMediaControl = Nothing
-                    If Not InspectionEngine.kensaPar_Com_0.chknocamctrl Then
+                    If Not InspectionEngine.CommonParams.chknocamctrl Then
                         tmrCamCtrl.Enabled = True
                     End If
                     tmrLive.Enabled = True

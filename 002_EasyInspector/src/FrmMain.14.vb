@@ -10,7 +10,7 @@ Partial Public Class FrmMain
     Inherits System.Windows.Forms.Form
 
     Private Sub btnSettings_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSettings.Click
-        KishuSettingForm.ShowDialog()
+        FrmSettings.ShowDialog()
         ' After the settings dialog, the current frame is reselected and redrawn so the new
         ' colours and widths show at once.
         If Rdo_ViewChange_Mst.Checked Then
@@ -19,10 +19,10 @@ Partial Public Class FrmMain
                 DrawWakuRectangles(True, Nothing, False, True)
             End If
         End If
-        If KishuSettingForm.OpenBatchSettings Then
+        If FrmSettings.OpenBatchSettings Then
             ' The flag is cleared before the batch window opens, so it opens only once per
             ' request. The batch window opens modeless.
-            KishuSettingForm.OpenBatchSettings = False
+            FrmSettings.OpenBatchSettings = False
             BatchSettingsForm.LoadSettings()
             BatchSettingsForm.Show(Me)
         End If
@@ -111,8 +111,8 @@ Partial Public Class FrmMain
         End If
 
 
-        FormKensa.DispInit()
-        FormKensa.DispMaskLayer(InspectionEngine.InspectionParamsList(0).masklayer, InspectionEngine.MaskImageBytes)
+        frmMask.DispInit()
+        frmMask.DispMaskLayer(InspectionEngine.InspectionParamsList(0).masklayer, InspectionEngine.MaskImageBytes)
     End Function
 
     Private Sub gau_btnKobetsu_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles _
@@ -220,7 +220,7 @@ Partial Public Class FrmMain
             txtWakuFolder.SelectionStart = Len(txtWakuFolder.Text)
             txtMasterGazou.Text = StdUtilities.DeleteStrBeforeCharX(fname, "\")
             txtMasterGazou.SelectionStart = Len(txtMasterGazou.Text)
-            NCMasterForm.txtNCMaster.Text = fname
+            FrmNoCamMode.txtNCMaster.Text = fname
 
             ' A True result shows a warning, but loading still goes on.
             If InspectionEngine.LoadParams(Me, txtWakuFolder.Text, StdUtilities.DeletePathNameFromFileName(fname)) Then
@@ -568,22 +568,22 @@ Partial Public Class FrmMain
     ''' frame. With includeCurrent False, the current frame is skipped.
     ''' </summary>
     Friend Sub DrawWakuRectangles(ByVal drawAllOthers As Boolean, ByVal selectedFlags() As Boolean, ByVal includeCurrent As Boolean, ByVal refreshView As Boolean)
-        Dim sb_internal As New SolidBrush(KishuSettingForm.pctWakuColor_Others.BackColor)
+        Dim sb_internal As New SolidBrush(FrmSettings.pctWakuColor_Others.BackColor)
         Dim sb_selectedWaku As New SolidBrush(GetOthersWakuColor())
         Dim currentIndex = CInt(nudKensaWakuBangou.Value - 1)
         If refreshView AndAlso Rdo_ViewChange_Mst.Checked = False Then ShowMasterView()
         For i As Integer = 0 To InspectionEngine.InspectionParamsList.Length - 1
             If includeCurrent Or i <> currentIndex Then
                 If drawAllOthers = True Then
-                    InspectionEngine.MouseRectangle.SetPen(sb_internal.Color, CInt(KishuSettingForm.nudWakuWidth_Others.Value))
-                    InspectionEngine.MouseRectangle.SetLabelBrush(sb_internal, CInt(KishuSettingForm.nudFontSize.Value))
+                    InspectionEngine.MouseRectangle.SetPen(sb_internal.Color, CInt(FrmSettings.nudWakuWidth_Others.Value))
+                    InspectionEngine.MouseRectangle.SetLabelBrush(sb_internal, CInt(FrmSettings.nudFontSize.Value))
                 Else
                     If selectedFlags(i) = False Then
-                        InspectionEngine.MouseRectangle.SetPen(sb_internal.Color, CInt(KishuSettingForm.nudWakuWidth_Others.Value))
-                        InspectionEngine.MouseRectangle.SetLabelBrush(sb_internal, CInt(KishuSettingForm.nudFontSize.Value))
+                        InspectionEngine.MouseRectangle.SetPen(sb_internal.Color, CInt(FrmSettings.nudWakuWidth_Others.Value))
+                        InspectionEngine.MouseRectangle.SetLabelBrush(sb_internal, CInt(FrmSettings.nudFontSize.Value))
                     Else
-                        InspectionEngine.MouseRectangle.SetPen(sb_selectedWaku.Color, CInt(KishuSettingForm.nudWakuWidth_Others.Value))
-                        InspectionEngine.MouseRectangle.SetLabelBrush(sb_selectedWaku, CInt(KishuSettingForm.nudFontSize.Value))
+                        InspectionEngine.MouseRectangle.SetPen(sb_selectedWaku.Color, CInt(FrmSettings.nudWakuWidth_Others.Value))
+                        InspectionEngine.MouseRectangle.SetLabelBrush(sb_selectedWaku, CInt(FrmSettings.nudFontSize.Value))
                     End If
                 End If
                 ' The label shows the 1-based frame number padded to three digits, for example
@@ -603,9 +603,9 @@ Partial Public Class FrmMain
     ''' opaque.
     ''' </summary>
     Private Function GetOthersWakuColor() As Color
-        Return Color.FromArgb(KishuSettingForm.pctWakuColor_Others.BackColor.B, _
-            KishuSettingForm.pctWakuColor_Others.BackColor.R, _
-            KishuSettingForm.pctWakuColor_Others.BackColor.G)
+        Return Color.FromArgb(FrmSettings.pctWakuColor_Others.BackColor.B, _
+            FrmSettings.pctWakuColor_Others.BackColor.R, _
+            FrmSettings.pctWakuColor_Others.BackColor.G)
     End Function
 
     Friend Sub SelectWaku(ByVal wakuIndex As Integer, ByVal updateOverlay As Boolean)

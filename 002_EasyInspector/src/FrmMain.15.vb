@@ -9,12 +9,12 @@ Partial Public Class FrmMain
     ''' </summary>
     Private Sub DrawItemLabel(ByVal itemIndex As Integer)
         ' 枠とフォント設定
-        InspectionEngine.MouseRectangle.SetFrameStyle(MyServiceProviders.GetForms().GetDisplaySettingsForm().pctWakuColor_Now.BackColor, Convert.ToInt32(MyServiceProviders.GetForms().GetDisplaySettingsForm().nudWakuWidth_Now.Value))
+        InspectionEngine.MouseRectangle.SetFrameStyle(My.Forms.FrmSettings.pctWakuColor_Now.BackColor, Convert.ToInt32(My.Forms.FrmSettings.nudWakuWidth_Now.Value))
         ' 枠ラベルセット
         InspectionEngine.MouseRectangle.SetCaption("[" + Format(itemIndex + 1, "000") + "] " + InspectionEngine.InspectionParamsList(itemIndex).kensamei)
         ' フォント設定
-        Dim solidBrush As New SolidBrush(MyServiceProviders.GetForms().GetDisplaySettingsForm().pctWakuColor_Now.BackColor)
-        InspectionEngine.MouseRectangle.SetCaptionFont(solidBrush, Convert.ToInt32(MyServiceProviders.GetForms().GetDisplaySettingsForm().nudFontSize.Value))
+        Dim solidBrush As New SolidBrush(My.Forms.FrmSettings.pctWakuColor_Now.BackColor)
+        InspectionEngine.MouseRectangle.SetCaptionFont(solidBrush, Convert.ToInt32(My.Forms.FrmSettings.nudFontSize.Value))
         solidBrush.Dispose()
 
     End Sub
@@ -37,7 +37,7 @@ Partial Public Class FrmMain
             '▼▼▼▼▼プロファイルパラメータセット▼▼▼▼▼
             If (pr_tabProfItemSelect.SelectedIndex = 0) Then '位置ずれ
                 ' 外周
-                Select Case MyServiceProviders.GetForms().GetProfileSettingsForm().selected_method
+                Select Case My.Forms.frmMethod_pr.selected_method
                     ' Methods 0 and 2 mark edges and 1 and 3 mark background. Any other value
                     ' leaves both marks off.
                     Case 2, 0

@@ -11,15 +11,15 @@ Partial Public Class FrmMain
             Dim strCmd As String = UCase(Trim(aryItem(0)))
             Select Case strCmd
                 Case "T0"
-                    If InspectionEngine.kensaPar_Com_0.chkkeepngstat AndAlso btnNGReset.Visible Then 'NG状態保持モード＆RESETボタン表示中：コマンド抑制
+                    If InspectionEngine.CommonParams.chkkeepngstat AndAlso btnNGReset.Visible Then 'NG状態保持モード＆RESETボタン表示中：コマンド抑制
                         SetLblStatus(Lang.LoadedSentences.VI271, Color.Red)
                         ExecuteCommand = "-1"
                         Exit Select
                     End If
 
-                    If (Not My.Forms.FrmGUI.chkVisualCheck.Checked _
-                      Or Not InspectionEngine.kensaPar_Com_0.chk_use_vccommand) _
-                      And Not My.Forms.FrmGUI.chkKurikaeshi.Checked Then '新アプリ:外観チェック無効ならばT0は検査実施しない
+                    If (Not My.Forms.FrmSettings.chkVisualCheck.Checked _
+                      Or Not InspectionEngine.CommonParams.chk_use_vccommand) _
+                      And Not My.Forms.FrmSettings.chkKurikaeshi.Checked Then '新アプリ:外観チェック無効ならばT0は検査実施しない
                         Dim tmpkekkaint As Integer
                         If UBound(aryItem) = 0 Then
                             tmpkekkaint = RunInspection(0)
@@ -29,12 +29,12 @@ Partial Public Class FrmMain
                                 tmpkekkaint = RunInspection(0)
                             Else
                                 tmpkekkaint = InspectImageFile(Trim(aryItem(1)), 0)
-                                My.Forms.FrmNoCamera.txtNCDUT.Text = Trim(aryItem(1))
+                                My.Forms.FrmNoCamMode.txtNCDUT.Text = Trim(aryItem(1))
                             End If
                         Else
                             txtID.Text = Trim(aryItem(1)).Substring(3)
                             tmpkekkaint = InspectImageFile(Trim(aryItem(2)), 0)
-                            My.Forms.FrmNoCamera.txtNCDUT.Text = Trim(aryItem(2))
+                            My.Forms.FrmNoCamMode.txtNCDUT.Text = Trim(aryItem(2))
                         End If
                         ExecuteCommand = tmpkekkaint.ToString
                     Else
@@ -46,19 +46,19 @@ Partial Public Class FrmMain
                                 txtID.Text = Trim(aryItem(1)).Substring(3)
                             Else
                                 LastMessage = Trim(aryItem(1))
-                                My.Forms.FrmNoCamera.txtNCDUT.Text = Trim(aryItem(1))
+                                My.Forms.FrmNoCamMode.txtNCDUT.Text = Trim(aryItem(1))
                             End If
                         Else
                             txtID.Text = Trim(aryItem(1)).Substring(3)
                             LastMessage = Trim(aryItem(2))
-                            My.Forms.FrmNoCamera.txtNCDUT.Text = Trim(aryItem(2))
+                            My.Forms.FrmNoCamMode.txtNCDUT.Text = Trim(aryItem(2))
                         End If
                         ExecuteCommand = "0" 'コマンド受付・実行するで
                         CurrentState = CurrentState Or 1US
                         tmrExecInspect.Enabled = True
                     End If
                 Case "T1"
-                    If InspectionEngine.kensaPar_Com_0.chkkeepngstat AndAlso btnNGReset.Visible Then 'NG状態保持モード＆RESETボタン表示中：コマンド抑制
+                    If InspectionEngine.CommonParams.chkkeepngstat AndAlso btnNGReset.Visible Then 'NG状態保持モード＆RESETボタン表示中：コマンド抑制
                         SetLblStatus(Lang.LoadedSentences.VI271, Color.Red)
                         ExecuteCommand = "-1"
                         Exit Select
@@ -68,11 +68,11 @@ Partial Public Class FrmMain
                         RunInspection(0) '検査実施
                     ElseIf UBound(aryItem) = 1 Then
                         InspectImageFile(Trim(aryItem(1)), 0)
-                        My.Forms.FrmNoCamera.txtNCDUT.Text = Trim(aryItem(1))
+                        My.Forms.FrmNoCamMode.txtNCDUT.Text = Trim(aryItem(1))
                     Else
                         txtID.Text = Trim(aryItem(1)).Substring(3)
                         InspectImageFile(Trim(aryItem(2)), 0)
-                        My.Forms.FrmNoCamera.txtNCDUT.Text = Trim(aryItem(2))
+                        My.Forms.FrmNoCamMode.txtNCDUT.Text = Trim(aryItem(2))
                     End If
                     Dim str1 As String = ""
                     For i As Integer = 0 To UBound(InspectionEngine.InspectionParamsList)
@@ -83,7 +83,7 @@ Partial Public Class FrmMain
                     Next
                     ExecuteCommand = str1
                 Case "T2"
-                    If InspectionEngine.kensaPar_Com_0.chkkeepngstat AndAlso btnNGReset.Visible Then 'NG状態保持モード＆RESETボタン表示中：コマンド抑制
+                    If InspectionEngine.CommonParams.chkkeepngstat AndAlso btnNGReset.Visible Then 'NG状態保持モード＆RESETボタン表示中：コマンド抑制
                         SetLblStatus(Lang.LoadedSentences.VI271, Color.Red)
                         ExecuteCommand = "-1"
                         Exit Select
@@ -93,11 +93,11 @@ Partial Public Class FrmMain
                         RunInspection(0) '検査実施
                     ElseIf UBound(aryItem) = 1 Then
                         InspectImageFile(Trim(aryItem(1)), 0)
-                        My.Forms.FrmNoCamera.txtNCDUT.Text = Trim(aryItem(1))
+                        My.Forms.FrmNoCamMode.txtNCDUT.Text = Trim(aryItem(1))
                     Else
                         txtID.Text = Trim(aryItem(1)).Substring(3)
                         InspectImageFile(Trim(aryItem(2)), 0)
-                        My.Forms.FrmNoCamera.txtNCDUT.Text = Trim(aryItem(2))
+                        My.Forms.FrmNoCamMode.txtNCDUT.Text = Trim(aryItem(2))
                     End If
                     Dim str1 As String = ""
                     For i As Integer = 0 To UBound(InspectionEngine.InspectionParamsList)
@@ -158,7 +158,7 @@ Partial Public Class FrmMain
                                     RunInspection(modeint) '検査実施
                                 ElseIf UBound(aryItem) = 2 Then
                                     InspectImageFile(Trim(aryItem(2)), modeint)
-                                    My.Forms.FrmNoCamera.txtNCDUT.Text = Trim(aryItem(2))
+                                    My.Forms.FrmNoCamMode.txtNCDUT.Text = Trim(aryItem(2))
                                 End If
                                 Dim str1 As String = ""
                                 For i As Integer = 0 To UBound(InspectionEngine.InspectionParamsList)
@@ -203,7 +203,7 @@ Partial Public Class FrmMain
                     ExecuteCommand = LastResultScore.ToString
                 Case "M0"
                     If File.Exists(Trim(aryItem(1))) Then
-                        My.Forms.FrmNoCamera.txtNCMaster.Text = Trim(aryItem(1))
+                        My.Forms.FrmNoCamMode.txtNCMaster.Text = Trim(aryItem(1))
                         txtWakuFolder.Text = StdUtilities.DeleteStrAfterCharX(Trim(aryItem(1)), "\")
                         If OpenMasterAndSettings(Trim(aryItem(1))) <> 0 Then
                             ExecuteCommand = "-1"
@@ -225,7 +225,7 @@ Partial Public Class FrmMain
                             Else
                                 ExecuteCommand = "0"
                             End If
-                            My.Forms.FrmNoCamera.txtNCMaster.Text = Trim(aryItem(1))
+                            My.Forms.FrmNoCamMode.txtNCMaster.Text = Trim(aryItem(1))
                             txtMasterGazou.Text = StdUtilities.DeletePathNameFromFileName(Trim(aryItem(1)))
                             txtWakuFolder.Text = StdUtilities.DeleteStrAfterCharX(Trim(aryItem(1)), "\")
                         Else
@@ -290,15 +290,15 @@ Partial Public Class FrmMain
                     End If
                 Case "R"
                     '繰り返し検査
-                    If (My.Forms.FrmLicense.GetFlags() And 16) <> 0 Then
+                    If (My.Forms.LicenseForm.GetFlags() And 16) <> 0 Then
                         If UBound(aryItem) >= 1 Then
                             '繰り返し設定
                             If CInt(Trim(aryItem(1))) = 0 Then
-                                My.Forms.FrmGUI.chkKurikaeshi.Checked = True
+                                My.Forms.FrmSettings.chkKurikaeshi.Checked = True
                                 tmrExecInspect.Enabled = True
                                 ExecuteCommand = "0"
                             ElseIf CInt(Trim(aryItem(1))) = 1 Then
-                                My.Forms.FrmGUI.chkKurikaeshi.Checked = False
+                                My.Forms.FrmSettings.chkKurikaeshi.Checked = False
                                 ResetLiveState()
                                 ExecuteCommand = "0"
                             ElseIf CInt(Trim(aryItem(1))) = -1 Then
@@ -309,8 +309,8 @@ Partial Public Class FrmMain
                                 Try
                                     If Trim(aryItem(2)) <> "" Then
                                         Dim tmpval As Single = CSng(Trim(aryItem(2)))
-                                        If tmpval > My.Forms.FrmGUI.nudKurikaeshiInterval.Minimum And tmpval < My.Forms.FrmGUI.nudKurikaeshiInterval.Maximum Then
-                                            My.Forms.FrmGUI.nudKurikaeshiInterval.Value = CDec(Trim(aryItem(2)))
+                                        If tmpval > My.Forms.FrmSettings.nudKurikaeshiInterval.Minimum And tmpval < My.Forms.FrmSettings.nudKurikaeshiInterval.Maximum Then
+                                            My.Forms.FrmSettings.nudKurikaeshiInterval.Value = CDec(Trim(aryItem(2)))
                                         Else
                                             SetLblStatus("Interval out of range", Color.Red)
                                             ExecuteCommand = "-1"
@@ -331,7 +331,7 @@ Partial Public Class FrmMain
                     End If
                 Case "P"
                     '外観チェック前の位置補正
-                    If (My.Forms.FrmLicense.GetFlags() And 16) <> 0 Then
+                    If (My.Forms.LicenseForm.GetFlags() And 16) <> 0 Then
                         If UBound(aryItem) > 0 Then 'P,mode,point
                             If CInt(Trim(aryItem(1))) = 0 Then 'P,0
                                 RunInspection(2) 'オフセットのみ
@@ -353,7 +353,7 @@ Partial Public Class FrmMain
                     End If
                 Case "F"
                     'ファイル保存
-                    If (My.Forms.FrmLicense.GetFlags() And 16) <> 0 Then
+                    If (My.Forms.LicenseForm.GetFlags() And 16) <> 0 Then
                         Try 'F,ファイル名
                             Select Case UCase(Strings.Right(aryItem(1), 3))
                                 Case "JPG"
@@ -379,54 +379,54 @@ Partial Public Class FrmMain
                     End If
                 Case "CS"
                     'Control Set
-                    If (My.Forms.FrmLicense.GetFlags() And 16) <> 0 Then
+                    If (My.Forms.LicenseForm.GetFlags() And 16) <> 0 Then
                         Try
                             Dim GuiSubCmd As String = UCase(Trim(aryItem(1)))
                             Select Case GuiSubCmd
                                 Case "CHK_RESULTFILE_SAVE"
                                     If UCase(Trim(aryItem(2))) = "TRUE" Then
-                                        My.Forms.FrmGUI.chkLogSave.Checked = True
+                                        My.Forms.FrmSettings.chkLogSave.Checked = True
                                     ElseIf UCase(Trim(aryItem(2))) = "FALSE" Then
-                                        My.Forms.FrmGUI.chkLogSave.Checked = False
+                                        My.Forms.FrmSettings.chkLogSave.Checked = False
                                     Else
                                         SetLblStatus(strCmd & ": Invalid parameter.", Color.Red)
                                         ExecuteCommand = "-1"
                                         Exit Try
                                     End If
                                 Case "TXT_RESULTFILE_PATH"
-                                    My.Forms.FrmGUI.txtKekkaFilePath.Text = Trim(aryItem(2))
+                                    My.Forms.FrmSettings.txtKekkaFilePath.Text = Trim(aryItem(2))
                                 Case "CHK_SAVE_OK"
                                     If UCase(Trim(aryItem(2))) = "TRUE" Then
-                                        My.Forms.FrmGUI.Chk_HozonOK.Checked = True
+                                        My.Forms.FrmSettings.Chk_HozonOK.Checked = True
                                     ElseIf UCase(Trim(aryItem(2))) = "FALSE" Then
-                                        My.Forms.FrmGUI.Chk_HozonOK.Checked = False
+                                        My.Forms.FrmSettings.Chk_HozonOK.Checked = False
                                     Else
                                         SetLblStatus(strCmd & ": Invalid parameter.", Color.Red)
                                         ExecuteCommand = "-1"
                                         Exit Try
                                     End If
                                 Case "TXT_SAVE_OK"
-                                    My.Forms.FrmGUI.txtKekkaGazouPathOk.Text = Trim(aryItem(2))
+                                    My.Forms.FrmSettings.txtKekkaGazouPathOk.Text = Trim(aryItem(2))
                                 Case "CHK_SAVE_NG"
                                     If UCase(Trim(aryItem(2))) = "TRUE" Then
-                                        My.Forms.FrmGUI.Chk_HozonNG.Checked = True
+                                        My.Forms.FrmSettings.Chk_HozonNG.Checked = True
                                     ElseIf UCase(Trim(aryItem(2))) = "FALSE" Then
-                                        My.Forms.FrmGUI.Chk_HozonNG.Checked = False
+                                        My.Forms.FrmSettings.Chk_HozonNG.Checked = False
                                     Else
                                         SetLblStatus(strCmd & ": Invalid parameter.", Color.Red)
                                         ExecuteCommand = "-1"
                                         Exit Try
                                     End If
                                 Case "TXT_SAVE_NG"
-                                    My.Forms.FrmGUI.txtKekkaGazouPathNg.Text = Trim(aryItem(2))
+                                    My.Forms.FrmSettings.txtKekkaGazouPathNg.Text = Trim(aryItem(2))
                                 Case "CBO_SAVE_ITEM"
                                     If UBound(aryItem) > 1 Then
                                         If CInt(Trim(aryItem(2))) = 0 Then
-                                            My.Forms.FrmGUI.cboSaveImgItem.SelectedIndex = 0
+                                            My.Forms.FrmSettings.cboSaveImgItem.SelectedIndex = 0
                                         ElseIf CInt(Trim(aryItem(2))) = 1 Then
-                                            My.Forms.FrmGUI.cboSaveImgItem.SelectedIndex = 1
+                                            My.Forms.FrmSettings.cboSaveImgItem.SelectedIndex = 1
                                         ElseIf CInt(Trim(aryItem(2))) = 2 Then
-                                            My.Forms.FrmGUI.cboSaveImgItem.SelectedIndex = 2
+                                            My.Forms.FrmSettings.cboSaveImgItem.SelectedIndex = 2
                                         Else
                                             ExecuteCommand = "-1"
                                             Exit Try
@@ -437,21 +437,21 @@ Partial Public Class FrmMain
                                     End If
                                 Case "CHK_REPEAT_INSPECTION"
                                     If UCase(Trim(aryItem(2))) = "TRUE" Then
-                                        My.Forms.FrmGUI.chkKurikaeshi.Checked = True
+                                        My.Forms.FrmSettings.chkKurikaeshi.Checked = True
                                     ElseIf UCase(Trim(aryItem(2))) = "FALSE" Then
-                                        My.Forms.FrmGUI.chkKurikaeshi.Checked = False
+                                        My.Forms.FrmSettings.chkKurikaeshi.Checked = False
                                     Else
                                         SetLblStatus(strCmd & ": Invalid parameter.", Color.Red)
                                         ExecuteCommand = "-1"
                                         Exit Try
                                     End If
                                 Case "NUD_REPEAT_INTERVAL"
-                                    My.Forms.FrmGUI.nudKurikaeshiInterval.Value = CDec(Trim(aryItem(2)))
+                                    My.Forms.FrmSettings.nudKurikaeshiInterval.Value = CDec(Trim(aryItem(2)))
                                 Case "CHK_OVERLAY_MASTER_TORESULT"
                                     If UCase(Trim(aryItem(2))) = "TRUE" Then
-                                        My.Forms.FrmGUI.chkOvlToResult.Checked = True
+                                        My.Forms.FrmSettings.chkOvlToResult.Checked = True
                                     ElseIf UCase(Trim(aryItem(2))) = "FALSE" Then
-                                        My.Forms.FrmGUI.chkOvlToResult.Checked = False
+                                        My.Forms.FrmSettings.chkOvlToResult.Checked = False
                                     Else
                                         SetLblStatus(strCmd & ": Invalid parameter.", Color.Red)
                                         ExecuteCommand = "-1"
@@ -459,9 +459,9 @@ Partial Public Class FrmMain
                                     End If
                                 Case "CHK_OVERLAY_MASTER_TOLIVE"
                                     If UCase(Trim(aryItem(2))) = "TRUE" Then
-                                        My.Forms.FrmGUI.chkOvlToLive.Checked = True
+                                        My.Forms.FrmSettings.chkOvlToLive.Checked = True
                                     ElseIf UCase(Trim(aryItem(2))) = "FALSE" Then
-                                        My.Forms.FrmGUI.chkOvlToLive.Checked = False
+                                        My.Forms.FrmSettings.chkOvlToLive.Checked = False
                                     Else
                                         SetLblStatus(strCmd & ": Invalid parameter.", Color.Red)
                                         ExecuteCommand = "-1"
@@ -469,9 +469,9 @@ Partial Public Class FrmMain
                                     End If
                                 Case "CHK_OVERLAY_USEOVLFILE"
                                     If UCase(Trim(aryItem(2))) = "TRUE" Then
-                                        My.Forms.FrmGUI.chkOvlFromFile.Checked = True
+                                        My.Forms.FrmSettings.chkOvlFromFile.Checked = True
                                     ElseIf UCase(Trim(aryItem(2))) = "FALSE" Then
-                                        My.Forms.FrmGUI.chkOvlFromFile.Checked = False
+                                        My.Forms.FrmSettings.chkOvlFromFile.Checked = False
                                     Else
                                         SetLblStatus(strCmd & ": Invalid parameter.", Color.Red)
                                         ExecuteCommand = "-1"
@@ -494,7 +494,7 @@ Partial Public Class FrmMain
                     End If
                 Case "RS"
                     'Resize
-                    If (My.Forms.FrmLicense.GetFlags() And 16) <> 0 Then
+                    If (My.Forms.LicenseForm.GetFlags() And 16) <> 0 Then
                         If (licensefunc And LicenseFlag16) <> 0 Then
                             Try
                                 Dim camsize As New System.Drawing.Size
@@ -517,17 +517,17 @@ Partial Public Class FrmMain
                                     Dim s2 As Integer = Text.IndexOf(")")
                                     Text = Text.Substring(0, s1 + 1) & InspectionEngine.ImageSize.Width.ToString & "x" & InspectionEngine.ImageSize.Height.ToString & Text.Substring(s2)
                                     If aryItem.Length = 2 Then
-                                        My.Forms.FrmGUI.cboCamResol.SelectedIndex = CInt(aryItem(1))
-                                        InspectionEngine.kensaPar_Com_0.camresolution_idx = CInt(aryItem(1))
-                                        My.Forms.FrmGUI.chkResolArb.Checked = False
-                                        InspectionEngine.kensaPar_Com_0.chkresolarb = False
+                                        My.Forms.FrmSettings.cboCamResol.SelectedIndex = CInt(aryItem(1))
+                                        InspectionEngine.CommonParams.camresolution_idx = CInt(aryItem(1))
+                                        My.Forms.FrmSettings.chkResolArb.Checked = False
+                                        InspectionEngine.CommonParams.chkresolarb = False
                                     ElseIf aryItem.Length = 3 Then
-                                        My.Forms.FrmGUI.txtResolW.Text = InspectionEngine.ImageSize.Width.ToString
-                                        My.Forms.FrmGUI.txtResolH.Text = InspectionEngine.ImageSize.Height.ToString
-                                        InspectionEngine.kensaPar_Com_0.txtresolw = InspectionEngine.ImageSize.Width.ToString
-                                        InspectionEngine.kensaPar_Com_0.txtresolh = InspectionEngine.ImageSize.Height.ToString
-                                        My.Forms.FrmGUI.chkResolArb.Checked = True
-                                        InspectionEngine.kensaPar_Com_0.chkresolarb = True
+                                        My.Forms.FrmSettings.txtResolW.Text = InspectionEngine.ImageSize.Width.ToString
+                                        My.Forms.FrmSettings.txtResolH.Text = InspectionEngine.ImageSize.Height.ToString
+                                        InspectionEngine.CommonParams.txtresolw = InspectionEngine.ImageSize.Width.ToString
+                                        InspectionEngine.CommonParams.txtresolh = InspectionEngine.ImageSize.Height.ToString
+                                        My.Forms.FrmSettings.chkResolArb.Checked = True
+                                        InspectionEngine.CommonParams.chkresolarb = True
                                     End If
 
                                     Dim tmpcount As Integer = 0
@@ -573,7 +573,7 @@ Partial Public Class FrmMain
                 Case "ECHO"
                     ExecuteCommand = strCmd
                 Case "CONNECT"
-                    My.Forms.FrmComm.Connect()
+                    My.Forms.RemotingServerForm.Connect()
                     ExecuteCommand = "0"
                 Case "LOADENVFILE"
                     If IO.File.Exists(Trim(aryItem(1))) Then
@@ -589,7 +589,7 @@ Partial Public Class FrmMain
                     ExecuteCommand = "0"
                 Case "SETMASTERIMAGE"
                     If IO.File.Exists(Trim(aryItem(1))) Then
-                        My.Forms.FrmNoCamera.txtNCMaster.Text = Trim(aryItem(1))
+                        My.Forms.FrmNoCamMode.txtNCMaster.Text = Trim(aryItem(1))
                         txtWakuFolder.Text = StdUtilities.DeleteStrAfterCharX(Trim(aryItem(1)), "\")
                         If OpenMasterAndSettings(Trim(aryItem(1))) <> 0 Then
                             ExecuteCommand = "-1"
@@ -617,7 +617,7 @@ Partial Public Class FrmMain
                         CurrentState = CurrentState Or 1US
                     Else
                         If IO.File.Exists(Trim(aryItem(1))) Then
-                            My.Forms.FrmNoCamera.txtNCDUT.Text = Trim(aryItem(1))
+                            My.Forms.FrmNoCamMode.txtNCDUT.Text = Trim(aryItem(1))
                             LastMessage = Trim(aryItem(1))
                             tmrExecInspect.Enabled = True
                             ExecuteCommand = "0"
@@ -681,12 +681,12 @@ Partial Public Class FrmMain
             ExecuteCommand = "-1"
         End Try
 
-        If InspectionEngine.kensaPar_Com_0.comm_rdo_remoting Then '通信：リモーティング
-            My.Forms.FrmComm.SendResponse(ExecuteCommand)
-        ElseIf InspectionEngine.kensaPar_Com_0.comm_rdo_txt Then 'txt通信
+        If InspectionEngine.CommonParams.comm_rdo_remoting Then '通信：リモーティング
+            My.Forms.RemotingServerForm.SendResponse(ExecuteCommand)
+        ElseIf InspectionEngine.CommonParams.comm_rdo_txt Then 'txt通信
             WriteResponseFile(ExecuteCommand)
-        ElseIf InspectionEngine.kensaPar_Com_0.comm_rdo_socket Then 'ソケット通信
-        ElseIf InspectionEngine.kensaPar_Com_0.comm_rdo_232c Then '232C
+        ElseIf InspectionEngine.CommonParams.comm_rdo_socket Then 'ソケット通信
+        ElseIf InspectionEngine.CommonParams.comm_rdo_232c Then '232C
         End If
 
     End Function

@@ -22,7 +22,7 @@ Partial Public Class FrmMain
 
         Do
             Try
-                objWriter = New IO.StreamWriter(My.Forms.FrmCommSetting.txtTxtExchResp.Text)
+                objWriter = New IO.StreamWriter(My.Forms.FrmSettings.txtTxtExchResp.Text)
                 Exit Do
             Catch
             End Try
@@ -48,10 +48,10 @@ Partial Public Class FrmMain
         ' but_end, which turns it back on.
         Me.tmrRemotingCheck.Enabled = False
 
-        If InspectionEngine.CommSettings.comm_rdo_remoting = True Then
+        If InspectionEngine.CommonParams.comm_rdo_remoting = True Then
             strPath = InspectionEngine.AppRootDir & "\remotingmsg.txt"
-        ElseIf InspectionEngine.CommSettings.comm_rdo_txt = True Then
-            strPath = My.Forms.FrmCommSetting.txtTxtExchCommand.Text
+        ElseIf InspectionEngine.CommonParams.comm_rdo_txt = True Then
+            strPath = My.Forms.FrmSettings.txtTxtExchCommand.Text
         Else
             ' With neither exchange mode set, the path is empty and File.Exists returns False, so
             ' nothing is read.
@@ -97,7 +97,7 @@ but_end:
     End Sub
 
     Private Sub SP_DataReceived(sender As Object, e As System.IO.Ports.SerialDataReceivedEventArgs) Handles SP.DataReceived
-        Dim invoker As New ProcDataDelegate(AddressOf Me.HandleSerialLine)
+        Dim invoker As New LedControlForm.ProcDataDelegateLED(AddressOf Me.HandleSerialLine)
         Try
             ' This runs on a SerialPort worker thread. ReadLine blocks until SP.NewLine arrives,
             ' and read errors are dropped.
@@ -430,7 +430,7 @@ sw_master_end:
             ' reset and copies the form state into its params.
             InspectionEngine.InspectionParamsList(i).NeedsReset = True
 
-            If chkExtAlgnEnable.Checked = True And My.Forms.FrmAlignSetting.method <= 1 Then
+            If chkExtAlgnEnable.Checked = True And My.Forms.frmExtAlignment.method <= 1 Then
                 ' With external alignment on and method 0 or 1, region 0 also gets the external
                 ' reset flag.
                 InspectionEngine.InspectionParamsList(0).NeedsExtReset = True

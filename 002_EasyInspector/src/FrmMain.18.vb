@@ -75,11 +75,11 @@ Partial Public Class FrmMain
     ''' </summary>
     Private Sub MaskMouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Pic_Mask.MouseDown
         'MaskEditゾーンでないならリターン
-        If Not My.Forms.FrmMaskEdit.Visible Then Exit Sub
+        If Not My.Forms.frmMask.Visible Then Exit Sub
 
         ' The undo snapshot is taken only on press. MouseMove takes none, so the snapshot precedes
         ' the whole drag.
-        My.Forms.FrmMaskEdit.UndoStore()
+        My.Forms.frmMask.UndoStore()
 
         Dim pos As Point
 
@@ -93,18 +93,18 @@ Partial Public Class FrmMain
         End If
 
         ' FillMask
-        If My.Forms.FrmMaskEdit.chkFill.Checked = True Then
+        If My.Forms.frmMask.chkFill.Checked = True Then
             ' Indices 0 to 2 are the three mask layers. Anything else counts as no mask selected.
             If Me.cboMaskNo.SelectedIndex < 3 Then
-                My.Forms.FrmMaskEdit.FillMask(Me.cboMaskNo.SelectedIndex, pos)
+                My.Forms.frmMask.FillMask(Me.cboMaskNo.SelectedIndex, pos)
                 Me.SetLblStatus("", Color.Black)
             Else
                 Me.SetLblStatus("Mask No. not selected.", Color.Red)
             End If
             ' Fill applies to this one click only. The box is cleared so the next press paints or
             ' erases again.
-            My.Forms.FrmMaskEdit.chkFill.Checked = False
-        ElseIf My.Forms.FrmMaskEdit.Rdo_MskPen.Checked Then
+            My.Forms.frmMask.chkFill.Checked = False
+        ElseIf My.Forms.frmMask.Rdo_MskPen.Checked Then
             If e.Button = Windows.Forms.MouseButtons.Left Then
                 Dim myBrush As New SolidBrush(Color.Red)
                 ' Each mask layer has its own colour: 0 cyan, 1 lime, 2 red. With no valid layer
@@ -124,13 +124,13 @@ Partial Public Class FrmMain
                 Dim g As Graphics = Graphics.FromImage(Pic_Mask.Image)
                 ' The dot is centred on the pointer. With width 10 at (50,50) it fills the
                 ' rectangle (45,45,10,10).
-                g.FillEllipse(myBrush, New Drawing.RectangleF(CSng(pos.X - My.Forms.FrmMaskEdit.nud_Width.Value / 2), CSng(pos.Y - My.Forms.FrmMaskEdit.nud_Width.Value / 2), CSng(My.Forms.FrmMaskEdit.nud_Width.Value), CSng(My.Forms.FrmMaskEdit.nud_Width.Value)))
+                g.FillEllipse(myBrush, New Drawing.RectangleF(CSng(pos.X - My.Forms.frmMask.nud_Width.Value / 2), CSng(pos.Y - My.Forms.frmMask.nud_Width.Value / 2), CSng(My.Forms.frmMask.nud_Width.Value), CSng(My.Forms.frmMask.nud_Width.Value)))
 
                 'shiftキーが押されていれば、前回の位置と現在の位置を結ぶ線を引く(mod 090126)
                 If System.Windows.Forms.Control.ModifierKeys = Keys.Shift Then
                     ' The line uses the same width as the dots, so its ends join them without a
                     ' step.
-                    Dim myPen As New Pen(myBrush, CSng(My.Forms.FrmMaskEdit.nud_Width.Value))
+                    Dim myPen As New Pen(myBrush, CSng(My.Forms.frmMask.nud_Width.Value))
                     g.DrawLine(myPen, Me.ClickedIndex, Me.DragStartX, pos.X, pos.Y)
                 End If
                 Pic_Mask.Refresh()
@@ -139,13 +139,13 @@ Partial Public Class FrmMain
                 Me.ClickedIndex = pos.X
                 Me.DragStartX = pos.Y
             End If
-        ElseIf My.Forms.FrmMaskEdit.Rdo_MskEraser.Checked Then
+        ElseIf My.Forms.frmMask.Rdo_MskEraser.Checked Then
             If e.Button = Windows.Forms.MouseButtons.Left Then
                 Dim g As Graphics = Graphics.FromImage(Pic_Mask.Image)
                 ' Erasing copies the same square from InspectionEngine.MaskBitmap back onto the
                 ' mask image. Source and destination rectangles are equal, so pixels land 1:1 in
                 ' place.
-                g.DrawImage(InspectionEngine.MaskBitmap, New Rectangle(pos.X - My.Forms.FrmMaskEdit.nud_Width.Value / 2, pos.Y - My.Forms.FrmMaskEdit.nud_Width.Value / 2, CInt(My.Forms.FrmMaskEdit.nud_Width.Value), CInt(My.Forms.FrmMaskEdit.nud_Width.Value)), New Rectangle(pos.X - My.Forms.FrmMaskEdit.nud_Width.Value / 2, pos.Y - My.Forms.FrmMaskEdit.nud_Width.Value / 2, CInt(My.Forms.FrmMaskEdit.nud_Width.Value), CInt(My.Forms.FrmMaskEdit.nud_Width.Value)), GraphicsUnit.Pixel)
+                g.DrawImage(InspectionEngine.MaskBitmap, New Rectangle(pos.X - My.Forms.frmMask.nud_Width.Value / 2, pos.Y - My.Forms.frmMask.nud_Width.Value / 2, CInt(My.Forms.frmMask.nud_Width.Value), CInt(My.Forms.frmMask.nud_Width.Value)), New Rectangle(pos.X - My.Forms.frmMask.nud_Width.Value / 2, pos.Y - My.Forms.frmMask.nud_Width.Value / 2, CInt(My.Forms.frmMask.nud_Width.Value), CInt(My.Forms.frmMask.nud_Width.Value)), GraphicsUnit.Pixel)
                 Pic_Mask.Refresh()
                 g.Dispose()
             End If
@@ -156,13 +156,13 @@ Partial Public Class FrmMain
         Dim pos As Point
 
         'MaskEditゾーンでないならリターン
-        If Not My.Forms.FrmMaskEdit.Visible Then Exit Sub
+        If Not My.Forms.frmMask.Visible Then Exit Sub
 
         pos = Me.ToPictureLocation(CType(sender, PictureBox).Width, CType(sender, PictureBox).Height, e.X, e.Y, True)
 
         ' While Fill is armed, moving draws nothing. Fill happens only on press.
-        If My.Forms.FrmMaskEdit.chkFill.Checked = False Then
-            If My.Forms.FrmMaskEdit.Rdo_MskPen.Checked Then
+        If My.Forms.frmMask.chkFill.Checked = False Then
+            If My.Forms.frmMask.Rdo_MskPen.Checked Then
                 If e.Button = Windows.Forms.MouseButtons.Left Then
 
                     Dim myBrush As New SolidBrush(Color.Red)
@@ -178,10 +178,10 @@ Partial Public Class FrmMain
                             Exit Sub
                     End Select
                     Me.SetLblStatus("", Color.Black)
-                    Dim myPen As New Pen(myBrush, CSng(My.Forms.FrmMaskEdit.nud_Width.Value))
+                    Dim myPen As New Pen(myBrush, CSng(My.Forms.frmMask.nud_Width.Value))
                     Dim g As Graphics = Graphics.FromImage(Pic_Mask.Image)
 
-                    g.FillEllipse(myBrush, New Drawing.RectangleF(CSng(pos.X - My.Forms.FrmMaskEdit.nud_Width.Value / 2), CSng(pos.Y - My.Forms.FrmMaskEdit.nud_Width.Value / 2), CSng(My.Forms.FrmMaskEdit.nud_Width.Value), CSng(My.Forms.FrmMaskEdit.nud_Width.Value)))
+                    g.FillEllipse(myBrush, New Drawing.RectangleF(CSng(pos.X - My.Forms.frmMask.nud_Width.Value / 2), CSng(pos.Y - My.Forms.frmMask.nud_Width.Value / 2), CSng(My.Forms.frmMask.nud_Width.Value), CSng(My.Forms.frmMask.nud_Width.Value)))
 
                     'shiftキーが押されていれば、前回の位置と現在の位置を結ぶ線を引く(mod 090126)
                     If System.Windows.Forms.Control.ModifierKeys = Keys.Shift Then
@@ -195,10 +195,10 @@ Partial Public Class FrmMain
                     Me.ClickedIndex = pos.X
                     Me.DragStartX = pos.Y
                 End If
-            ElseIf My.Forms.FrmMaskEdit.Rdo_MskEraser.Checked Then
+            ElseIf My.Forms.frmMask.Rdo_MskEraser.Checked Then
                 If e.Button = Windows.Forms.MouseButtons.Left Then
                     Dim g As Graphics = Graphics.FromImage(Pic_Mask.Image)
-                    g.DrawImage(InspectionEngine.MaskBitmap, New Rectangle(pos.X - My.Forms.FrmMaskEdit.nud_Width.Value / 2, pos.Y - My.Forms.FrmMaskEdit.nud_Width.Value / 2, CInt(My.Forms.FrmMaskEdit.nud_Width.Value), CInt(My.Forms.FrmMaskEdit.nud_Width.Value)), New Rectangle(pos.X - My.Forms.FrmMaskEdit.nud_Width.Value / 2, pos.Y - My.Forms.FrmMaskEdit.nud_Width.Value / 2, CInt(My.Forms.FrmMaskEdit.nud_Width.Value), CInt(My.Forms.FrmMaskEdit.nud_Width.Value)), GraphicsUnit.Pixel)
+                    g.DrawImage(InspectionEngine.MaskBitmap, New Rectangle(pos.X - My.Forms.frmMask.nud_Width.Value / 2, pos.Y - My.Forms.frmMask.nud_Width.Value / 2, CInt(My.Forms.frmMask.nud_Width.Value), CInt(My.Forms.frmMask.nud_Width.Value)), New Rectangle(pos.X - My.Forms.frmMask.nud_Width.Value / 2, pos.Y - My.Forms.frmMask.nud_Width.Value / 2, CInt(My.Forms.frmMask.nud_Width.Value), CInt(My.Forms.frmMask.nud_Width.Value)), GraphicsUnit.Pixel)
 
                     Pic_Mask.Refresh()
                     g.Dispose()
@@ -213,10 +213,10 @@ Partial Public Class FrmMain
     ''' </summary>
     Private Sub MaskMouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Pic_Mask.MouseUp
         'MaskEditゾーンでないならリターン
-        If Not My.Forms.FrmMaskEdit.Visible Then Exit Sub
+        If Not My.Forms.frmMask.Visible Then Exit Sub
 
         'マスクを格納
-        My.Forms.FrmMaskEdit.StoreMaskLayer(Me.cboMaskNo.SelectedIndex)
+        My.Forms.frmMask.StoreMaskLayer(Me.cboMaskNo.SelectedIndex)
 
     End Sub
 
@@ -224,15 +224,15 @@ Partial Public Class FrmMain
     ''' Double-clicking the picture and clicking the change button both open the method selection.
     ''' </summary>
     Private Sub da_pctMethod_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles da_pctMethod.DoubleClick, da_cmdMethodChange.Click
-        My.Forms.FrmMethodSelect.Initform()
-        My.Forms.FrmMethodSelect.ShowDialog() '各ｵﾌﾞｼﾞｪｸﾄの検査手法選択
+        My.Forms.frmMethod.Initform()
+        My.Forms.frmMethod.ShowDialog() '各ｵﾌﾞｼﾞｪｸﾄの検査手法選択
         ' ItemName is the key of the chosen method's image in IL.
-        Me.da_pctMethod.Image = (My.Forms.FrmMethodSelect.IL.Images.Item(My.Forms.FrmMethodSelect.ItemName)) '画像リストの(displaymethod)の行番号の画像を表示
+        Me.da_pctMethod.Image = (My.Forms.frmMethod.IL.Images.Item(My.Forms.frmMethod.ItemName)) '画像リストの(displaymethod)の行番号の画像を表示
 
         ' ItemName is read by character position, so it must be at least 4 characters long. The
         ' first character "a" hides the da_btnSunpouHenkan controls and allows the A judgement.
         ' Any other first character clears and locks the A judgement.
-        Select Case My.Forms.FrmMethodSelect.ItemName.Substring(0, 1)
+        Select Case My.Forms.frmMethod.ItemName.Substring(0, 1)
             Case "a"
                 Me.da_btnSunpouHenkan.Visible = False
                 Me.da_lblSunpouHenkan.Visible = False
@@ -245,7 +245,7 @@ Partial Public Class FrmMain
         End Select
 
         ' The fourth character h, v or a enables the width and centre-position choice.
-        Select Case My.Forms.FrmMethodSelect.ItemName.Substring(3, 1)
+        Select Case My.Forms.frmMethod.ItemName.Substring(3, 1)
             Case "h", "v", "a"
                 Me.da_rdoCalcWidth.Enabled = True
                 Me.da_rdoCalcCenterPos.Enabled = True
@@ -255,7 +255,7 @@ Partial Public Class FrmMain
         End Select
         ' The second character x or y leaves only that axis judgeable and clears the other. "p"
         ' enables both, and any other value leaves both boxes as they were.
-        Select Case My.Forms.FrmMethodSelect.ItemName.Substring(1, 1)
+        Select Case My.Forms.frmMethod.ItemName.Substring(1, 1)
             Case "x"
                 Me.da_chkJudgX.Enabled = True
                 Me.da_chkJudgY.Checked = False
@@ -287,12 +287,12 @@ Partial Public Class FrmMain
             '保存先のパスを生成
             If useDailyFile Then
                 '履歴機能で使用(mod 081209)
-                strPath = System.IO.Path.GetDirectoryName(My.Forms.FrmSetting.txtKekkaFilePath.Text)
+                strPath = System.IO.Path.GetDirectoryName(My.Forms.FrmSettings.txtKekkaFilePath.Text)
                 ' A setting of result.csv becomes result_ followed by the yyMMdd date and .csv.
                 ' Any extension in the setting is replaced by .csv.
-                strPath = strPath & "\" & System.IO.Path.GetFileNameWithoutExtension(My.Forms.FrmSetting.txtKekkaFilePath.Text) & "_" & DateTime.Now.ToString("yyMMdd") & ".csv"
+                strPath = strPath & "\" & System.IO.Path.GetFileNameWithoutExtension(My.Forms.FrmSettings.txtKekkaFilePath.Text) & "_" & DateTime.Now.ToString("yyMMdd") & ".csv"
             Else
-                strPath = My.Forms.FrmSetting.txtKekkaFilePath.Text
+                strPath = My.Forms.FrmSettings.txtKekkaFilePath.Text
             End If
 
             '検査結果出力文字列生成

@@ -111,11 +111,11 @@ Partial Public Class FrmMain
     Private Function MapCharacter(ByVal character As String, ByVal mode As String) As String
         Dim table As DataGridView
         If mode = "n" Then
-            table = MyServiceProviders.GetForms().OcrConversionForm.dgvToN
+            table = My.Forms.frmDictionary.dgvToN
         ElseIf mode = "A" Then
-            table = MyServiceProviders.GetForms().OcrConversionForm.dgvToA
+            table = My.Forms.frmDictionary.dgvToA
         Else
-            table = MyServiceProviders.GetForms().OcrConversionForm.dgvToN
+            table = My.Forms.frmDictionary.dgvToN
         End If
 
         For rowIndex As Integer = 0 To table.RowCount - 1

@@ -1,3 +1,4 @@
+Imports EasyInspector.InspectionEngine
 Imports Microsoft.VisualBasic
 Imports System.Runtime.InteropServices
 Imports System.Threading.Thread
@@ -1001,7 +1002,7 @@ Partial Public Class FrmMain
                     End If
                 End If
 
-                DirectShowUtility.ExposureAndGainSet(dlgCaptureDevice.Filter, CInt(nudExposure.Value), CInt(nudGain.Value))
+                DirectShowUtility.ExposureAndGainSet(CaptureDeviceDialog.Filter, CInt(nudExposure.Value), CInt(nudGain.Value))
 
             End If
         End If

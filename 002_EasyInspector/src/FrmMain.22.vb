@@ -553,13 +553,13 @@ Partial Public Class FrmMain
         ' Marked pixels are painted in the NG colour for master comparison and in the found colour
         ' otherwise, written blue, green, red.
         If InspectionEngine.InspectionParamsList(int_flowIndex).kenshutuhoushiki_master Then
-            byte_NG_35B = MyServiceProviders.GetForms().SettingsForm.Pic_NGColor.BackColor.B
-            byte_NG_35G = MyServiceProviders.GetForms().SettingsForm.Pic_NGColor.BackColor.G
-            byte_NG_35R = MyServiceProviders.GetForms().SettingsForm.Pic_NGColor.BackColor.R
+            byte_NG_35B = My.Forms.FrmSettings.Pic_NGColor.BackColor.B
+            byte_NG_35G = My.Forms.FrmSettings.Pic_NGColor.BackColor.G
+            byte_NG_35R = My.Forms.FrmSettings.Pic_NGColor.BackColor.R
         Else '指定色の前処理
-            byte_NG_35B = MyServiceProviders.GetForms().SettingsForm.Pic_FoundColor.BackColor.B
-            byte_NG_35G = MyServiceProviders.GetForms().SettingsForm.Pic_FoundColor.BackColor.G
-            byte_NG_35R = MyServiceProviders.GetForms().SettingsForm.Pic_FoundColor.BackColor.R
+            byte_NG_35B = My.Forms.FrmSettings.Pic_FoundColor.BackColor.B
+            byte_NG_35G = My.Forms.FrmSettings.Pic_FoundColor.BackColor.G
+            byte_NG_35R = My.Forms.FrmSettings.Pic_FoundColor.BackColor.R
         End If
         For i_pixellist As Integer = 0 To InspectionEngine.InspectionParamsList(int_flowIndex).TargetPixels.Length - 1
             Dim int_pixelnum As Integer = InspectionEngine.InspectionParamsList(int_flowIndex).TargetPixels(i_pixellist)
@@ -609,10 +609,10 @@ Partial Public Class FrmMain
             ' after drawing.
             Dim g As Graphics = Graphics.FromImage(bmp3)
 
-            Dim m_Font_Mark As New Font("MS UI Gothic", Convert.ToSingle(MyServiceProviders.GetForms().SettingsForm.nudFontSize.Value))
-            Dim Int_PenWidth As Int32 = Convert.ToInt32(MyServiceProviders.GetForms().SettingsForm.nudWakuWidth_Now.Value)
+            Dim m_Font_Mark As New Font("MS UI Gothic", Convert.ToSingle(My.Forms.FrmSettings.nudFontSize.Value))
+            Dim Int_PenWidth As Int32 = Convert.ToInt32(My.Forms.FrmSettings.nudWakuWidth_Now.Value)
             Dim Sb_Result As New SolidBrush(System.Drawing.Color.OrangeRed)
-            Dim pn_HanteiRed As New Pen(Sb_Result, InspectionEngine.kensaPar_Com_0.wakuwidth_now)
+            Dim pn_HanteiRed As New Pen(Sb_Result, InspectionEngine.CommonParams.wakuwidth_now)
             Dim hantei_xxx As Integer = 0
 
             If Not IsNothing(int_blobcount) And int_blobcount.Length > 0 Then
@@ -772,7 +772,7 @@ Partial Public Class FrmMain
                 InspectionEngine.InspectionResults(int_flowIndex).strvalue = sb.ToString
             End If
 
-            If MyServiceProviders.GetForms().SettingsForm.chkVisualCheck.Checked Then
+            If My.Forms.FrmSettings.chkVisualCheck.Checked Then
                 'ビジュアルチェック処理 =======================================================
                 If IsNothing(RegionBoxes) Then
                     ReDim RegionBoxes(-1)
@@ -832,7 +832,7 @@ Partial Public Class FrmMain
         Next
 
         Dim flo_haniPer As Double '発見パーセント
-        If MyServiceProviders.GetForms().SettingsForm.rdoKenshuturituKeisan_Pixels.Checked Then
+        If My.Forms.FrmSettings.rdoKenshuturituKeisan_Pixels.Checked Then
             flo_haniPer = int_NGPixCnt
         Else
             ' This guard makes an empty TargetPixels list give 0 instead of 0 / 0, which is NaN.
@@ -867,7 +867,7 @@ Partial Public Class FrmMain
         InspectionEngine.InspectionResults(int_flowIndex).Values(0) = flo_haniPer
 
         If int_flowIndex = SelectedFrameIndex Then
-            If MyServiceProviders.GetForms().SettingsForm.rdoKenshuturituKeisan_Pixels.Checked Then
+            If My.Forms.FrmSettings.rdoKenshuturituKeisan_Pixels.Checked Then
                 ' Pixel mode shows a whole count. Percent mode shows five decimals, matching the
                 ' 1/100000 scale of the limits.
                 txtOKNG.Text = Format(InspectionEngine.InspectionResults(int_flowIndex).Values(0), "0")

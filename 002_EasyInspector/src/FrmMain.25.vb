@@ -288,7 +288,7 @@ Partial Public Class FrmMain
             End Try
         Next
 
-        If Visible AndAlso My.Forms.Frm_Settings.chkDispCrossLine.Checked Then
+        If Visible AndAlso My.Forms.FrmSettings.chkDispCrossLine.Checked Then
             If zoomIndex = 0 Then
                 '最大縮小率のとき
                 pctReticleH0.Visible = True
@@ -438,7 +438,7 @@ Partial Public Class FrmMain
 
 
         If CameraInterface = 2 Then 'BBS2パワー接続ケーブル未使用(USB)
-            My.Forms.UsbIOBoard.CloseDevice()
+            My.Forms.frmUsbio.CloseDevice()
             Application.DoEvents()
             Thread.Sleep(100)
         ElseIf CameraInterface = 1 Then 'BBS2パワー接続ケーブル使用
@@ -457,11 +457,11 @@ Partial Public Class FrmMain
         Dim ret As Integer, v As Byte
 
         Try
-            My.Forms.UsbIOBoard.OpenDevice()
-            If My.Forms.UsbIOBoard.Capabilities.InputReportByteLength > 0 Then 'BBS2パワー接続ケーブル未使用(USB)
+            My.Forms.frmUsbio.OpenDevice()
+            If My.Forms.frmUsbio.Capabilities.InputReportByteLength > 0 Then 'BBS2パワー接続ケーブル未使用(USB)
                 SetLblStatus("*" & Lang.LoadedSentences.VI005, Color.Blue)
 
-                My.Forms.UsbIOBoard.SetBBS2Out0(&H0)
+                My.Forms.frmUsbio.SetBBS2Out0(&H0)
 
                 tmr_IOChk.Enabled = True
                 CameraInterface = 2
@@ -550,7 +550,7 @@ Partial Public Class FrmMain
     Private Function InvokeBaslerCallback() As Integer
 
         Try
-            Dim d As New Basler_CallbackDelegate(AddressOf HandleBaslerFrame)
+            Dim d As New Basler.frmBasler.Basler_CallbackDelegate(AddressOf HandleBaslerFrame)
             Invoke(d)
             Return 0
         Catch
@@ -590,17 +590,17 @@ Partial Public Class FrmMain
 
             Dim bmp As New Bitmap(imageSize.Width, imageSize.Height, imageSize.Width * 3, System.Drawing.Imaging.PixelFormat.Format24bppRgb, Me.NativeHandle)
 
-            If InspectionEngine.kensaPar_Com_0.cbocamrotflip > 0 Then        '2012/03/31
+            If InspectionEngine.CommonParams.cbocamrotflip > 0 Then        '2012/03/31
 
-                If InspectionEngine.kensaPar_Com_0.cbocamrotflip = 1 Then bmp.RotateFlip(System.Drawing.RotateFlipType.Rotate270FlipNone)
-                If InspectionEngine.kensaPar_Com_0.cbocamrotflip = 2 Then bmp.RotateFlip(System.Drawing.RotateFlipType.Rotate90FlipNone)
-                If InspectionEngine.kensaPar_Com_0.cbocamrotflip = 3 Then bmp.RotateFlip(System.Drawing.RotateFlipType.Rotate180FlipNone)
-                If InspectionEngine.kensaPar_Com_0.cbocamrotflip = 4 Then bmp.RotateFlip(System.Drawing.RotateFlipType.RotateNoneFlipX)
-                If InspectionEngine.kensaPar_Com_0.cbocamrotflip = 5 Then bmp.RotateFlip(System.Drawing.RotateFlipType.Rotate180FlipX)
+                If InspectionEngine.CommonParams.cbocamrotflip = 1 Then bmp.RotateFlip(System.Drawing.RotateFlipType.Rotate270FlipNone)
+                If InspectionEngine.CommonParams.cbocamrotflip = 2 Then bmp.RotateFlip(System.Drawing.RotateFlipType.Rotate90FlipNone)
+                If InspectionEngine.CommonParams.cbocamrotflip = 3 Then bmp.RotateFlip(System.Drawing.RotateFlipType.Rotate180FlipNone)
+                If InspectionEngine.CommonParams.cbocamrotflip = 4 Then bmp.RotateFlip(System.Drawing.RotateFlipType.RotateNoneFlipX)
+                If InspectionEngine.CommonParams.cbocamrotflip = 5 Then bmp.RotateFlip(System.Drawing.RotateFlipType.Rotate180FlipX)
 
             End If
 
-            If My.Forms.Frm_Settings.chkOvlToLive.Checked Then ApplyOverlayToBitmap(bmp)
+            If My.Forms.FrmSettings.chkOvlToLive.Checked Then ApplyOverlayToBitmap(bmp)
             If IsNothing(Pic_View.Image) = False Then Pic_View.Image.Dispose()
 
             Pic_View.Image = bmp
@@ -615,7 +615,7 @@ Partial Public Class FrmMain
     Private Function InvokeICubeCallback() As Integer
 
         Try
-            Dim d As New ICube_CallbackDelegate(AddressOf HandleICubeFrame)
+            Dim d As New ICube.ICube_CallbackDelegate(AddressOf HandleICubeFrame)
             Invoke(d)
             Return 0
         Catch
@@ -643,16 +643,16 @@ Partial Public Class FrmMain
                                             Me.CubeCamera.GetByteArr, _
                                             imageSize.Width, imageSize.Height, _
                                             System.Drawing.Imaging.PixelFormat.Format24bppRgb)
-            If InspectionEngine.kensaPar_Com_0.cbocamrotflip > 0 Then        '2012/03/31
-                If InspectionEngine.kensaPar_Com_0.cbocamrotflip = 1 Then bmp.RotateFlip(System.Drawing.RotateFlipType.Rotate270FlipNone)
-                If InspectionEngine.kensaPar_Com_0.cbocamrotflip = 2 Then bmp.RotateFlip(System.Drawing.RotateFlipType.Rotate90FlipNone)
-                If InspectionEngine.kensaPar_Com_0.cbocamrotflip = 3 Then bmp.RotateFlip(System.Drawing.RotateFlipType.Rotate180FlipNone)
-                If InspectionEngine.kensaPar_Com_0.cbocamrotflip = 4 Then bmp.RotateFlip(System.Drawing.RotateFlipType.RotateNoneFlipX)
-                If InspectionEngine.kensaPar_Com_0.cbocamrotflip = 5 Then bmp.RotateFlip(System.Drawing.RotateFlipType.Rotate180FlipX)
+            If InspectionEngine.CommonParams.cbocamrotflip > 0 Then        '2012/03/31
+                If InspectionEngine.CommonParams.cbocamrotflip = 1 Then bmp.RotateFlip(System.Drawing.RotateFlipType.Rotate270FlipNone)
+                If InspectionEngine.CommonParams.cbocamrotflip = 2 Then bmp.RotateFlip(System.Drawing.RotateFlipType.Rotate90FlipNone)
+                If InspectionEngine.CommonParams.cbocamrotflip = 3 Then bmp.RotateFlip(System.Drawing.RotateFlipType.Rotate180FlipNone)
+                If InspectionEngine.CommonParams.cbocamrotflip = 4 Then bmp.RotateFlip(System.Drawing.RotateFlipType.RotateNoneFlipX)
+                If InspectionEngine.CommonParams.cbocamrotflip = 5 Then bmp.RotateFlip(System.Drawing.RotateFlipType.Rotate180FlipX)
 
             End If
 
-            If My.Forms.Frm_Settings.chkOvlToLive.Checked Then ApplyOverlayToBitmap(bmp)
+            If My.Forms.FrmSettings.chkOvlToLive.Checked Then ApplyOverlayToBitmap(bmp)
             If IsNothing(Pic_View.Image) = False Then Pic_View.Image.Dispose()
             Pic_View.Image = bmp
             FrameIndex = -9
@@ -663,7 +663,7 @@ Partial Public Class FrmMain
     End Function
 
     Private Function InvokeTeliCamCallback(ByVal frameNumber As Integer) As Integer
-        Dim d As New TeliCam_CallbackDelegate(AddressOf HandleTeliCamFrame)
+        Dim d As New Teli.frmTeliGeni.TeliCam_CallbackDelegate(AddressOf HandleTeliCamFrame)
         Invoke(d, New Object() {frameNumber})
         Return 0
     End Function
@@ -683,17 +683,17 @@ Partial Public Class FrmMain
             Dim bmp As Bitmap
             bmp = Me.TeliCamForm.GetBitmap
 
-            If InspectionEngine.kensaPar_Com_0.cbocamrotflip > 0 Then        '2012/03/31
+            If InspectionEngine.CommonParams.cbocamrotflip > 0 Then        '2012/03/31
 
-                If InspectionEngine.kensaPar_Com_0.cbocamrotflip = 1 Then bmp.RotateFlip(System.Drawing.RotateFlipType.Rotate270FlipNone)
-                If InspectionEngine.kensaPar_Com_0.cbocamrotflip = 2 Then bmp.RotateFlip(System.Drawing.RotateFlipType.Rotate90FlipNone)
-                If InspectionEngine.kensaPar_Com_0.cbocamrotflip = 3 Then bmp.RotateFlip(System.Drawing.RotateFlipType.Rotate180FlipNone)
-                If InspectionEngine.kensaPar_Com_0.cbocamrotflip = 4 Then bmp.RotateFlip(System.Drawing.RotateFlipType.RotateNoneFlipX)
-                If InspectionEngine.kensaPar_Com_0.cbocamrotflip = 5 Then bmp.RotateFlip(System.Drawing.RotateFlipType.Rotate180FlipX)
+                If InspectionEngine.CommonParams.cbocamrotflip = 1 Then bmp.RotateFlip(System.Drawing.RotateFlipType.Rotate270FlipNone)
+                If InspectionEngine.CommonParams.cbocamrotflip = 2 Then bmp.RotateFlip(System.Drawing.RotateFlipType.Rotate90FlipNone)
+                If InspectionEngine.CommonParams.cbocamrotflip = 3 Then bmp.RotateFlip(System.Drawing.RotateFlipType.Rotate180FlipNone)
+                If InspectionEngine.CommonParams.cbocamrotflip = 4 Then bmp.RotateFlip(System.Drawing.RotateFlipType.RotateNoneFlipX)
+                If InspectionEngine.CommonParams.cbocamrotflip = 5 Then bmp.RotateFlip(System.Drawing.RotateFlipType.Rotate180FlipX)
 
             End If
 
-            If My.Forms.Frm_Settings.chkOvlToLive.Checked Then ApplyOverlayToBitmap(bmp)
+            If My.Forms.FrmSettings.chkOvlToLive.Checked Then ApplyOverlayToBitmap(bmp)
             If IsNothing(Pic_View.Image) = False Then Pic_View.Image.Dispose()
             Pic_View.Image = bmp
 

@@ -87,10 +87,10 @@ Partial Public Class FrmMain
         End If
 
         'Wakuの位置をコントロールにも反映
-        If MyServiceProviders.GetForms().GetParCopyAllForm().Visible AndAlso MyServiceProviders.GetForms().GetParCopyAllForm().chkWakuSelect.Checked Then
+        If My.Forms.frmParCopyAll.Visible AndAlso My.Forms.frmParCopyAll.chkWakuSelect.Checked Then
             ' While the copy-all form is open with frame selection checked, the click goes to that
             ' form and the main form's current frame is left unchanged.
-            MyServiceProviders.GetForms().GetParCopyAllForm().method_0(min_idx)
+            My.Forms.frmParCopyAll.method_0(min_idx)
         Else
             ' The spinner is 1-based and frame indices are 0-based.
             nudKensaWakuBangou.Value = min_idx + 1
@@ -498,7 +498,7 @@ Partial Public Class FrmMain
             pr_Btn_MaskPaint.Enabled = True
         End If
 
-        MyServiceProviders.GetForms().GetMaskForm().DispMaskLayer(cboMaskNo.SelectedIndex, InspectionEngine.MaskImageBytes)
+        My.Forms.frmMask.DispMaskLayer(cboMaskNo.SelectedIndex, InspectionEngine.MaskImageBytes)
         ' The stripe and width handlers below set the same flag on the current frame.
         InspectionEngine.InspectionParamsList(CInt(nudKensaWakuBangou.Value) - 1).bool_0 = True
 
@@ -533,9 +533,9 @@ Partial Public Class FrmMain
             Btn_Snap.Enabled = True
         End If
 
-        If InspectionEngine.kensaPar_Com_0.chk_use_iotype4 AndAlso Not IsNothing(ArduinoForm) AndAlso ArduinoForm.opened Then ArduinoForm.Output(23, 1)
+        If InspectionEngine.CommonParams.chk_use_iotype4 AndAlso Not IsNothing(ArduinoForm) AndAlso ArduinoForm.opened Then ArduinoForm.Output(23, 1)
 
-        If MyServiceProviders.GetForms().GetSettingsForm().em_chkKurikaeshiAutoStart.Checked Then RunInspection(0)
+        If My.Forms.FrmSettings.em_chkKurikaeshiAutoStart.Checked Then RunInspection(0)
 
     End Sub
 
@@ -551,11 +551,11 @@ Partial Public Class FrmMain
 
         Dim posStandard As Point
         ' Places the form at the main window's bottom-right corner, kept within the screens.
-        posStandard.X = Me.Right - MyServiceProviders.GetForms().GetExtAlignmentForm().Width
-        posStandard.Y = Me.Bottom - MyServiceProviders.GetForms().GetExtAlignmentForm().Height
-        MyServiceProviders.GetForms().GetExtAlignmentForm().Location = InspectionEngine.ClampPointToScreens(posStandard, MyServiceProviders.GetForms().GetExtAlignmentForm().Size)
+        posStandard.X = Me.Right - My.Forms.frmExtAlignment.Width
+        posStandard.Y = Me.Bottom - My.Forms.frmExtAlignment.Height
+        My.Forms.frmExtAlignment.Location = InspectionEngine.ClampPointToScreens(posStandard, My.Forms.frmExtAlignment.Size)
 
-        If Not MyServiceProviders.GetForms().GetExtAlignmentForm().Visible Then MyServiceProviders.GetForms().GetExtAlignmentForm().Show(Me)
+        If Not My.Forms.frmExtAlignment.Visible Then My.Forms.frmExtAlignment.Show(Me)
 
     End Sub
 
@@ -580,10 +580,10 @@ Partial Public Class FrmMain
         ' bool_1 is set on frame 0 only when extal_rdo2d360_select is 1 or less.
         If chkExtAlgnEnable.Checked And InspectionEngine.InspectionParamsList(0).extal_rdo2d360_select <= 1 Then InspectionEngine.InspectionParamsList(0).bool_1 = True
 
-        Dim forms As MyServiceProviders.FormsCollection = MyServiceProviders.GetForms()
-        Dim extAlignment As frmExtAlignment = forms.GetExtAlignmentForm()
+        Dim forms As My.MyProject.MyForms = My.Forms
+        Dim extAlignment As frmExtAlignment = forms.frmExtAlignment
         InspectionEngine.UpdateAlignmentVisibility(Me, extAlignment)
-        forms.SetExtAlignmentForm(extAlignment)
+        forms.frmExtAlignment = extAlignment
 
     End Sub
 
@@ -707,23 +707,23 @@ Partial Public Class FrmMain
         End If
 
         'カメラの向き指定
-        If InspectionEngine.kensaPar_Com_0.cbocamrotflip > 0 Then
-            If InspectionEngine.kensaPar_Com_0.cbocamrotflip = 1 Then
+        If InspectionEngine.CommonParams.cbocamrotflip > 0 Then
+            If InspectionEngine.CommonParams.cbocamrotflip = 1 Then
                 ' 90° and 270° rotations swap the bitmap's width and height.
                 bmap.RotateFlip(System.Drawing.RotateFlipType.Rotate270FlipNone)
-            ElseIf InspectionEngine.kensaPar_Com_0.cbocamrotflip = 2 Then
+            ElseIf InspectionEngine.CommonParams.cbocamrotflip = 2 Then
                 bmap.RotateFlip(System.Drawing.RotateFlipType.Rotate90FlipNone)
-            ElseIf InspectionEngine.kensaPar_Com_0.cbocamrotflip = 3 Then
+            ElseIf InspectionEngine.CommonParams.cbocamrotflip = 3 Then
                 bmap.RotateFlip(System.Drawing.RotateFlipType.Rotate180FlipNone)
-            ElseIf InspectionEngine.kensaPar_Com_0.cbocamrotflip = 4 Then
+            ElseIf InspectionEngine.CommonParams.cbocamrotflip = 4 Then
                 bmap.RotateFlip(System.Drawing.RotateFlipType.RotateNoneFlipX)
-            ElseIf InspectionEngine.kensaPar_Com_0.cbocamrotflip = 5 Then
+            ElseIf InspectionEngine.CommonParams.cbocamrotflip = 5 Then
                 bmap.RotateFlip(System.Drawing.RotateFlipType.Rotate180FlipX)
             End If
         End If
 
         ' The overlay is drawn after orientation, so it lines up with the image as displayed.
-        If MyServiceProviders.GetForms().GetSettingsForm().chkOvlToLive.Checked Then ApplyOverlayToBitmap(bmap)
+        If My.Forms.FrmSettings.chkOvlToLive.Checked Then ApplyOverlayToBitmap(bmap)
 
         'ピクチャー表示
         If Not IsNothing(Pic_View.Image) Then Pic_View.Image.Dispose()
@@ -740,7 +740,7 @@ Partial Public Class FrmMain
         Try
             Dim done As Boolean = False
             '前回のオーバーレイ画像がある場合
-            If MyServiceProviders.GetForms().GetSettingsForm().chkOvlFromFile.Checked Then
+            If My.Forms.FrmSettings.chkOvlFromFile.Checked Then
                 If Not IsNothing(InspectionEngine.ThumbnailBitmap) Then
                     Dim displayedImage As Graphics = Graphics.FromImage(bmp)
                     Dim imageAttributes1 As New System.Drawing.Imaging.ImageAttributes 'なんで必要か不明
@@ -756,7 +756,7 @@ Partial Public Class FrmMain
 
             ' Falls back to the pattern overlay when the file overlay is chosen but
             ' ThumbnailBitmap is missing.
-            If Not MyServiceProviders.GetForms().GetSettingsForm().chkOvlFromFile.Checked Or Not done Then
+            If Not My.Forms.FrmSettings.chkOvlFromFile.Checked Or Not done Then
 
                 Dim displayedImage As Graphics = Graphics.FromImage(bmp)
 
@@ -765,7 +765,7 @@ Partial Public Class FrmMain
                 mx.Matrix11 = 1
                 mx.Matrix22 = 1
                 ' The opacity percent becomes the alpha scale, e.g. 40 gives 0.4.
-                mx.Matrix33 = MyServiceProviders.GetForms().GetSettingsForm().nudOvlOpacity.Value / 100
+                mx.Matrix33 = My.Forms.FrmSettings.nudOvlOpacity.Value / 100
                 mx.Matrix44 = 1
                 Dim imageAttributes1 As New System.Drawing.Imaging.ImageAttributes 'なんで必要か不明
                 imageAttributes1.SetColorMatrix(mx)

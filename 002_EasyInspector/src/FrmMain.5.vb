@@ -108,10 +108,10 @@ Partial Public Class FrmMain
         End If
 
         ' Only one link type is shut down. The socket option takes no action here.
-        If InspectionEngine.kensaPar_Com_0.comm_rdo_remoting Then
+        If InspectionEngine.CommonParams.comm_rdo_remoting Then
             frmRmtLgSvr.Terminate()
-        ElseIf InspectionEngine.kensaPar_Com_0.comm_rdo_socket Then
-        ElseIf InspectionEngine.kensaPar_Com_0.comm_rdo_232c Then
+        ElseIf InspectionEngine.CommonParams.comm_rdo_socket Then
+        ElseIf InspectionEngine.CommonParams.comm_rdo_232c Then
             Call CloseSerialPort()
         End If
         If InspectionEngine.AlignmentState = 3 Then
@@ -134,7 +134,7 @@ Partial Public Class FrmMain
             End Select
 
             'faillog
-            If InspectionEngine.kensaPar_Com_0.chkfaillog Then
+            If InspectionEngine.CommonParams.chkfaillog Then
                 Dim FirstFlg As Boolean
                 Dim mytext As String
                 Dim sw As StreamWriter
@@ -169,7 +169,7 @@ Partial Public Class FrmMain
         End If
         ' Live display is stopped before the camera that feeds it is released.
         tmrLive.Enabled = False
-        If InspectionEngine.kensaPar_Com_0.chk_use_iotype4 Then
+        If InspectionEngine.CommonParams.chk_use_iotype4 Then
             If Not IsNothing(ArduinoForm) Then
                 If ArduinoForm.opened Then
                     ' These outputs are driven to 0 before the board is closed, so they are not

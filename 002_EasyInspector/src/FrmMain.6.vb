@@ -175,10 +175,10 @@ Partial Public Class FrmMain
         Dim sTime2 As String
         ' "---" marks the feature as unset or cleared. 224-228 write the same marker on any date
         ' error.
-        If Not (InspectionEngine.kensaPar_Com_0.sykg0 = "---") Then
-            sTime0 = My.Forms.LicenseForm.DeStr(InspectionEngine.kensaPar_Com_0.skyk0)
-            sTime1 = My.Forms.LicenseForm.DeStr(InspectionEngine.kensaPar_Com_0.zkkd)
-            sTime2 = My.Forms.LicenseForm.DeStr(InspectionEngine.kensaPar_Com_0.sykg0)
+        If Not (InspectionEngine.CommonParams.sykg0 = "---") Then
+            sTime0 = My.Forms.LicenseForm.DeStr(InspectionEngine.CommonParams.skyk0)
+            sTime1 = My.Forms.LicenseForm.DeStr(InspectionEngine.CommonParams.zkkd)
+            sTime2 = My.Forms.LicenseForm.DeStr(InspectionEngine.CommonParams.sykg0)
             Dim kt As DateTime
             Dim info_code As Integer = 0
             If sTime0 = "" Then
@@ -258,18 +258,18 @@ Partial Public Class FrmMain
                 End If
                 ' Stores the start time for the checks at 196, 200 and 204 on the next run. It is
                 ' written with the invariant culture in the same format that 175-184 parse.
-                InspectionEngine.kensaPar_Com_0.zkkd = My.Forms.LicenseForm.EnStr(DateTime.Now.ToString("MM/dd/yyyy HH:mm:ss", CultureInfo.InvariantCulture))
+                InspectionEngine.CommonParams.zkkd = My.Forms.LicenseForm.EnStr(DateTime.Now.ToString("MM/dd/yyyy HH:mm:ss", CultureInfo.InvariantCulture))
                 My.Forms.FrmSettings.em_lblExpirationDate.Text = kt.ToString("MM/dd/yyyy", CultureInfo.InvariantCulture)
 
                 My.Forms.FrmSettings.chkKurikaeshi.Checked = True
             Else
                 ' With sykg0 set to "---", the test at 154 skips this block whenever these values
                 ' are read back unchanged.
-                InspectionEngine.kensaPar_Com_0.zkkd = "---"
+                InspectionEngine.CommonParams.zkkd = "---"
 
-                InspectionEngine.kensaPar_Com_0.skyk0 = "---"
-                InspectionEngine.kensaPar_Com_0.sykg0 = "---"
-                InspectionEngine.kensaPar_Com_0.otpk0 = "---"
+                InspectionEngine.CommonParams.skyk0 = "---"
+                InspectionEngine.CommonParams.sykg0 = "---"
+                InspectionEngine.CommonParams.otpk0 = "---"
 
                 MessageBox.Show("EM 1cam: Date error code = " & info_code.ToString)
                 My.Forms.FrmSettings.tabSettings.TabPages.Remove(My.Forms.FrmSettings.tpEasyMonitoring)
@@ -365,7 +365,7 @@ Partial Public Class FrmMain
                     If MasterImagePath = "EI ROBO - F" Then
                         ' Only a 0 result from method_2 continues setup on this path. Any other
                         ' result only shows the failure text.
-                        If My.Forms.FrmDioH.method_2() = 0 Then
+                        If My.Forms.frmDIO_H.method_2() = 0 Then
                             My.Forms.FrmRoboF.method_0()
                             My.Forms.FrmRoboCommon.method_0()
                             My.Forms.FrmRobo.tgt_robo = 0
@@ -418,24 +418,24 @@ Partial Public Class FrmMain
                 ' Clamps the stored index to the last list entry, 3 for the four-entry list and 9
                 ' otherwise, so an index saved under a larger list still selects an entry.
                 If WarningCount = 0 Then
-                    If InspectionEngine.kensaPar_Com_0.camresolution_idx > 3 Then
-                        InspectionEngine.kensaPar_Com_0.camresolution_idx = 3
+                    If InspectionEngine.CommonParams.camresolution_idx > 3 Then
+                        InspectionEngine.CommonParams.camresolution_idx = 3
                     End If
                 Else
-                    If InspectionEngine.kensaPar_Com_0.camresolution_idx > 9 Then
-                        InspectionEngine.kensaPar_Com_0.camresolution_idx = 9
+                    If InspectionEngine.CommonParams.camresolution_idx > 9 Then
+                        InspectionEngine.CommonParams.camresolution_idx = 9
                     End If
                 End If
 
             End With
             Try
-                li = CInt(InspectionEngine.kensaPar_Com_0.txtresolw)
-                lx = CInt(InspectionEngine.kensaPar_Com_0.txtresolh)
+                li = CInt(InspectionEngine.CommonParams.txtresolw)
+                lx = CInt(InspectionEngine.CommonParams.txtresolh)
                 ' li*lx is Integer arithmetic with overflow checking on. For example, 50000 x
                 ' 50000 = 2.5e9 exceeds 2147483647 and throws, and the Catch at 382 resets the
                 ' size to 640x480.
                 If Not IsSizeAllowed(li * lx) Then
-                    MessageBox.Show(InspectionEngine.kensaPar_Com_0.txtresolw.ToString & " x " & InspectionEngine.kensaPar_Com_0.txtresolh.ToString & " exceeds the image size limitation.")
+                    MessageBox.Show(InspectionEngine.CommonParams.txtresolw.ToString & " x " & InspectionEngine.CommonParams.txtresolh.ToString & " exceeds the image size limitation.")
                     ' Only WarningCount 0 and 1 get a replacement size. For other counts the
                     ' rejected values are written back unchanged.
                     If WarningCount = 0 Then
@@ -445,19 +445,19 @@ Partial Public Class FrmMain
                         li = 1280
                         lx = 1024
                     End If
-                    InspectionEngine.kensaPar_Com_0.txtresolw = li.ToString
-                    InspectionEngine.kensaPar_Com_0.txtresolh = lx.ToString
+                    InspectionEngine.CommonParams.txtresolw = li.ToString
+                    InspectionEngine.CommonParams.txtresolh = lx.ToString
                     My.Forms.FrmSettings.txtResolW.Text = li.ToString
                     My.Forms.FrmSettings.txtResolH.Text = lx.ToString
                 End If
 
             Catch exc As Exception
                 SetLblStatus("resolw x resolh: " & exc.Message, Color.Red)
-                InspectionEngine.kensaPar_Com_0.txtresolw = "640"
-                InspectionEngine.kensaPar_Com_0.txtresolh = "480"
+                InspectionEngine.CommonParams.txtresolw = "640"
+                InspectionEngine.CommonParams.txtresolh = "480"
                 My.Forms.FrmSettings.txtResolW.Text = "640"
                 My.Forms.FrmSettings.txtResolH.Text = "480"
-                InspectionEngine.kensaPar_Com_0.chkresolarb = False
+                InspectionEngine.CommonParams.chkresolarb = False
                 My.Forms.FrmSettings.chkResolArb.Checked = False
 
             End Try
@@ -532,20 +532,20 @@ Partial Public Class FrmMain
 
         '############### start--communication to remote pc ##############
         'Init remoting
-        If InspectionEngine.kensaPar_Com_0.comm_rdo_remoting Then
-            My.Forms.FrmRemoting.WindowState = FormWindowState.Minimized
-            My.Forms.FrmRemoting.Show()
-            My.Forms.FrmRemoting.method_0()
+        If InspectionEngine.CommonParams.comm_rdo_remoting Then
+            My.Forms.RemotingServerForm.WindowState = FormWindowState.Minimized
+            My.Forms.RemotingServerForm.Show()
+            My.Forms.RemotingServerForm.method_0()
             tmrRemotingCheck.Enabled = True
-        ElseIf InspectionEngine.kensaPar_Com_0.comm_rdo_txt Then
+        ElseIf InspectionEngine.CommonParams.comm_rdo_txt Then
             tmrRemotingCheck.Enabled = True
-        ElseIf InspectionEngine.kensaPar_Com_0.comm_rdo_socket Then
+        ElseIf InspectionEngine.CommonParams.comm_rdo_socket Then
             Try
                 Dim args(1) As Object
-                args(0) = InspectionEngine.kensaPar_Com_0.comm_socket_txt_ip
+                args(0) = InspectionEngine.CommonParams.comm_socket_txt_ip
                 ' A non-numeric port makes CInt throw here before the worker starts. The Catch
                 ' shows the message on one line.
-                args(1) = CInt(InspectionEngine.kensaPar_Com_0.comm_socket_txt_port)
+                args(1) = CInt(InspectionEngine.CommonParams.comm_socket_txt_port)
                 Dim listArgs As Object() = args
                 bgwListener.RunWorkerAsync(listArgs)
             Catch ex As Exception
@@ -553,7 +553,7 @@ Partial Public Class FrmMain
 
             End Try
 
-        ElseIf InspectionEngine.kensaPar_Com_0.comm_rdo_232c Then
+        ElseIf InspectionEngine.CommonParams.comm_rdo_232c Then
             SP.NewLine = vbCrLf
             OpenSerialPort(My.Forms.FrmSettings.cboComPort.Text)
         End If
@@ -568,8 +568,8 @@ Partial Public Class FrmMain
         '############### end--communication to remote pc ##############
 
         If InspectionEngine.AlignmentState = 3 Then
-            My.Forms.FrmLed.SPLED.NewLine = vbCrLf
-            My.Forms.FrmLed.method_2("COM" & My.Forms.FrmSettings.txtLED_ComPort.Text)
+            My.Forms.LedControlForm.SPLED.NewLine = vbCrLf
+            My.Forms.LedControlForm.method_2("COM" & My.Forms.FrmSettings.txtLED_ComPort.Text)
         End If
 
         Dim bkColor As String
@@ -607,7 +607,7 @@ Partial Public Class FrmMain
                     .grpComm.Visible = False
                     .grpOthers.Top = .grpComm.Top
                     ' Case 6 forces arbitrary resolution on and fills the size boxes with 744x480.
-                    InspectionEngine.kensaPar_Com_0.chkresolarb = True
+                    InspectionEngine.CommonParams.chkresolarb = True
                     .chkResolArb.Checked = True
                     .txtResolW.Text = "744"
                     .txtResolH.Text = "480"
@@ -646,7 +646,7 @@ Partial Public Class FrmMain
             Dim fn As String = InspectionEngine.AppRootDir & "\cam.ini"
             ' cam.ini is ignored when always_nocam is set. An empty camType then reaches Case Else
             ' at 623, the DirectShow grabber.
-            If File.Exists(fn) And InspectionEngine.kensaPar_Com_0.always_nocam = False Then
+            If File.Exists(fn) And InspectionEngine.CommonParams.always_nocam = False Then
                 Dim rtxt As New StreamReader(fn, System.Text.Encoding.UTF8)
                 camType = rtxt.ReadLine
                 rtxt.Close()
@@ -759,13 +759,13 @@ goIOTypeCheck:
                     ' Fallback size rule used by every failed or no-camera path: the table entry
                     ' when arbitrary resolution is off, else the typed width and height, else
                     ' 640x480.
-                    If InspectionEngine.kensaPar_Com_0.chkresolarb = False Then
-                        InspectionEngine.ImageSize.Width = ResolutionWidths(InspectionEngine.kensaPar_Com_0.camresolution_idx)
-                        InspectionEngine.ImageSize.Height = ResolutionHeights(InspectionEngine.kensaPar_Com_0.camresolution_idx)
+                    If InspectionEngine.CommonParams.chkresolarb = False Then
+                        InspectionEngine.ImageSize.Width = ResolutionWidths(InspectionEngine.CommonParams.camresolution_idx)
+                        InspectionEngine.ImageSize.Height = ResolutionHeights(InspectionEngine.CommonParams.camresolution_idx)
                     Else
                         Try
-                            InspectionEngine.ImageSize.Width = CInt(InspectionEngine.kensaPar_Com_0.txtresolw)
-                            InspectionEngine.ImageSize.Height = CInt(InspectionEngine.kensaPar_Com_0.txtresolh)
+                            InspectionEngine.ImageSize.Width = CInt(InspectionEngine.CommonParams.txtresolw)
+                            InspectionEngine.ImageSize.Height = CInt(InspectionEngine.CommonParams.txtresolh)
                         Catch ex As Exception
                             InspectionEngine.ImageSize.Width = 640
                             InspectionEngine.ImageSize.Height = 480
@@ -791,13 +791,13 @@ goIOTypeCheck:
                     If actcaminit = False Then
                         MessageBox.Show("Basler camera not found.")
                         IsFlagThreeSet = True
-                        If InspectionEngine.kensaPar_Com_0.chkresolarb = False Then
-                            InspectionEngine.ImageSize.Width = ResolutionWidths(InspectionEngine.kensaPar_Com_0.camresolution_idx)
-                            InspectionEngine.ImageSize.Height = ResolutionHeights(InspectionEngine.kensaPar_Com_0.camresolution_idx)
+                        If InspectionEngine.CommonParams.chkresolarb = False Then
+                            InspectionEngine.ImageSize.Width = ResolutionWidths(InspectionEngine.CommonParams.camresolution_idx)
+                            InspectionEngine.ImageSize.Height = ResolutionHeights(InspectionEngine.CommonParams.camresolution_idx)
                         Else
                             Try
-                                InspectionEngine.ImageSize.Width = CInt(InspectionEngine.kensaPar_Com_0.txtresolw)
-                                InspectionEngine.ImageSize.Height = CInt(InspectionEngine.kensaPar_Com_0.txtresolh)
+                                InspectionEngine.ImageSize.Width = CInt(InspectionEngine.CommonParams.txtresolw)
+                                InspectionEngine.ImageSize.Height = CInt(InspectionEngine.CommonParams.txtresolh)
                             Catch ex As Exception
                                 InspectionEngine.ImageSize.Width = 640
                                 InspectionEngine.ImageSize.Height = 480
@@ -826,13 +826,13 @@ goIOTypeCheck:
                             End If
                         Else
                             'EI310/70 does not check this
-                            InspectionEngine.kensaPar_Com_0.chkresolarb = True
+                            InspectionEngine.CommonParams.chkresolarb = True
                             My.Forms.FrmSettings.chkResolArb.Checked = True
                         End If
                         ' The opened camera's native size overwrites the stored resolution and the
                         ' settings boxes.
-                        InspectionEngine.kensaPar_Com_0.txtresolw = BaslerCamForm.imgsz.Width.ToString
-                        InspectionEngine.kensaPar_Com_0.txtresolh = BaslerCamForm.imgsz.Height.ToString
+                        InspectionEngine.CommonParams.txtresolw = BaslerCamForm.imgsz.Width.ToString
+                        InspectionEngine.CommonParams.txtresolh = BaslerCamForm.imgsz.Height.ToString
                         My.Forms.FrmSettings.txtResolW.Text = BaslerCamForm.imgsz.Width.ToString
                         My.Forms.FrmSettings.txtResolH.Text = BaslerCamForm.imgsz.Height.ToString
 
@@ -840,7 +840,7 @@ goIOTypeCheck:
                         InspectionEngine.ImageSize.Height = BaslerCamForm.imgsz.Height
                         ' Exposure, gain and white-balance ranges are loaded only when camera
                         ' control is not disabled.
-                        If Not InspectionEngine.kensaPar_Com_0.chknocamctrl Then
+                        If Not InspectionEngine.CommonParams.chknocamctrl Then
                             LoadExposureGainRanges()
                             LoadWhiteBalanceRange()
                         End If
@@ -859,13 +859,13 @@ goIOTypeCheck:
                         MessageBox.Show("iCube camera not found.")
                         IsFlagThreeSet = True
 
-                        If InspectionEngine.kensaPar_Com_0.chkresolarb = False Then
-                            InspectionEngine.ImageSize.Width = ResolutionWidths(InspectionEngine.kensaPar_Com_0.camresolution_idx)
-                            InspectionEngine.ImageSize.Height = ResolutionHeights(InspectionEngine.kensaPar_Com_0.camresolution_idx)
+                        If InspectionEngine.CommonParams.chkresolarb = False Then
+                            InspectionEngine.ImageSize.Width = ResolutionWidths(InspectionEngine.CommonParams.camresolution_idx)
+                            InspectionEngine.ImageSize.Height = ResolutionHeights(InspectionEngine.CommonParams.camresolution_idx)
                         Else
                             Try
-                                InspectionEngine.ImageSize.Width = CInt(InspectionEngine.kensaPar_Com_0.txtresolw)
-                                InspectionEngine.ImageSize.Height = CInt(InspectionEngine.kensaPar_Com_0.txtresolh)
+                                InspectionEngine.ImageSize.Width = CInt(InspectionEngine.CommonParams.txtresolw)
+                                InspectionEngine.ImageSize.Height = CInt(InspectionEngine.CommonParams.txtresolh)
                             Catch ex As Exception
                                 InspectionEngine.ImageSize.Width = 640
                                 InspectionEngine.ImageSize.Height = 480
@@ -887,17 +887,17 @@ goIOTypeCheck:
                             End If
                         Else
                             'EI310/70 does not check this
-                            InspectionEngine.kensaPar_Com_0.chkresolarb = True
+                            InspectionEngine.CommonParams.chkresolarb = True
                             My.Forms.FrmSettings.chkResolArb.Checked = True
                         End If
-                        InspectionEngine.kensaPar_Com_0.txtresolw = CubeCamera.imgsz.Width.ToString
-                        InspectionEngine.kensaPar_Com_0.txtresolh = CubeCamera.imgsz.Height.ToString
+                        InspectionEngine.CommonParams.txtresolw = CubeCamera.imgsz.Width.ToString
+                        InspectionEngine.CommonParams.txtresolh = CubeCamera.imgsz.Height.ToString
                         My.Forms.FrmSettings.txtResolW.Text = CubeCamera.imgsz.Width.ToString
                         My.Forms.FrmSettings.txtResolH.Text = CubeCamera.imgsz.Height.ToString
 
                         InspectionEngine.ImageSize.Width = CubeCamera.imgsz.Width
                         InspectionEngine.ImageSize.Height = CubeCamera.imgsz.Height
-                        If Not InspectionEngine.kensaPar_Com_0.chknocamctrl Then
+                        If Not InspectionEngine.CommonParams.chknocamctrl Then
                             LoadExposureGainRanges()
                             LoadWhiteBalanceRange()
                         End If
@@ -918,13 +918,13 @@ goIOTypeCheck:
                     If Not actcaminit Then
                         MessageBox.Show("Teli camera not found.")
                         IsFlagThreeSet = True
-                        If InspectionEngine.kensaPar_Com_0.chkresolarb = False Then
-                            InspectionEngine.ImageSize.Width = ResolutionWidths(InspectionEngine.kensaPar_Com_0.camresolution_idx)
-                            InspectionEngine.ImageSize.Height = ResolutionHeights(InspectionEngine.kensaPar_Com_0.camresolution_idx)
+                        If InspectionEngine.CommonParams.chkresolarb = False Then
+                            InspectionEngine.ImageSize.Width = ResolutionWidths(InspectionEngine.CommonParams.camresolution_idx)
+                            InspectionEngine.ImageSize.Height = ResolutionHeights(InspectionEngine.CommonParams.camresolution_idx)
                         Else
                             Try
-                                InspectionEngine.ImageSize.Width = CInt(InspectionEngine.kensaPar_Com_0.txtresolw)
-                                InspectionEngine.ImageSize.Height = CInt(InspectionEngine.kensaPar_Com_0.txtresolh)
+                                InspectionEngine.ImageSize.Width = CInt(InspectionEngine.CommonParams.txtresolw)
+                                InspectionEngine.ImageSize.Height = CInt(InspectionEngine.CommonParams.txtresolh)
                             Catch ex As Exception
                                 InspectionEngine.ImageSize.Width = 640
                                 InspectionEngine.ImageSize.Height = 480
@@ -963,14 +963,14 @@ goIOTypeCheck:
                             End If
                         Else
                             'EI310/70 does not check this
-                            InspectionEngine.kensaPar_Com_0.chkresolarb = True
+                            InspectionEngine.CommonParams.chkresolarb = True
                             My.Forms.FrmSettings.chkResolArb.Checked = True
                         End If
-                        InspectionEngine.kensaPar_Com_0.txtresolw = InspectionEngine.ImageSize.Width.ToString
-                        InspectionEngine.kensaPar_Com_0.txtresolh = InspectionEngine.ImageSize.Height.ToString
+                        InspectionEngine.CommonParams.txtresolw = InspectionEngine.ImageSize.Width.ToString
+                        InspectionEngine.CommonParams.txtresolh = InspectionEngine.ImageSize.Height.ToString
                         My.Forms.FrmSettings.txtResolW.Text = InspectionEngine.ImageSize.Width.ToString
                         My.Forms.FrmSettings.txtResolH.Text = InspectionEngine.ImageSize.Height.ToString
-                        If Not InspectionEngine.kensaPar_Com_0.chknocamctrl Then
+                        If Not InspectionEngine.CommonParams.chknocamctrl Then
                             LoadExposureGainRanges()
                             LoadWhiteBalanceRange()
                         End If
@@ -979,15 +979,15 @@ goIOTypeCheck:
                     End If
 
                 ElseIf BitmapCopyActive Then
-                    If InspectionEngine.kensaPar_Com_0.chkresolarb = False Then
-                        InspectionEngine.ImageSize.Width = ResolutionWidths(InspectionEngine.kensaPar_Com_0.camresolution_idx)
-                        InspectionEngine.ImageSize.Height = ResolutionHeights(InspectionEngine.kensaPar_Com_0.camresolution_idx)
+                    If InspectionEngine.CommonParams.chkresolarb = False Then
+                        InspectionEngine.ImageSize.Width = ResolutionWidths(InspectionEngine.CommonParams.camresolution_idx)
+                        InspectionEngine.ImageSize.Height = ResolutionHeights(InspectionEngine.CommonParams.camresolution_idx)
                     Else
                         Try
                             ' If parsing fails here, the Catch keeps the previous ImageSize, with
                             ' no 640x480 default. The same holds at 916 and 933.
-                            InspectionEngine.ImageSize.Width = CInt(InspectionEngine.kensaPar_Com_0.txtresolw)
-                            InspectionEngine.ImageSize.Height = CInt(InspectionEngine.kensaPar_Com_0.txtresolh)
+                            InspectionEngine.ImageSize.Width = CInt(InspectionEngine.CommonParams.txtresolw)
+                            InspectionEngine.ImageSize.Height = CInt(InspectionEngine.CommonParams.txtresolh)
                         Catch ex As Exception
 
                         End Try
@@ -999,15 +999,15 @@ goIOTypeCheck:
 
                         ' By the branches below, a False result is treated as an opened device and
                         ' True as no camera.
-                        camera_avail = SelectDevice(InspectionEngine.kensaPar_Com_0.lastcamera)
+                        camera_avail = SelectDevice(InspectionEngine.CommonParams.lastcamera)
                         If Not camera_avail Then
                             If Not IsNothing(GraphBuilder) Then
-                                If Not InspectionEngine.kensaPar_Com_0.chknocamctrl Then
+                                If Not InspectionEngine.CommonParams.chknocamctrl Then
 
                                     ' -1 means no camera control. The camera paths above set 2, 3
                                     ' or 4, so only this result can yield 1, the value 1559
                                     ' requires for the auto-gain controls.
-                                    DirectShowUtility.camctrl_avail = DirectShowUtility.CameraControlAvailableCheck(dlg_CaptureDevice_0.Filter)
+                                    DirectShowUtility.camctrl_avail = DirectShowUtility.CameraControlAvailableCheck(CaptureDeviceDialog.Filter)
                                     If DirectShowUtility.camctrl_avail <> -1 Then
                                         tabpWakuCommon_CamCtrl.Enabled = True
                                         LoadExposureGainRanges()
@@ -1026,14 +1026,14 @@ goIOTypeCheck:
                         Else
                             tabpWakuCommon_CamCtrl.Enabled = False
 
-                            If InspectionEngine.kensaPar_Com_0.chkresolarb = False Then
-                                InspectionEngine.ImageSize.Width = ResolutionWidths(InspectionEngine.kensaPar_Com_0.camresolution_idx)
-                                InspectionEngine.ImageSize.Height = ResolutionHeights(InspectionEngine.kensaPar_Com_0.camresolution_idx)
+                            If InspectionEngine.CommonParams.chkresolarb = False Then
+                                InspectionEngine.ImageSize.Width = ResolutionWidths(InspectionEngine.CommonParams.camresolution_idx)
+                                InspectionEngine.ImageSize.Height = ResolutionHeights(InspectionEngine.CommonParams.camresolution_idx)
                             Else
                                 Try
 
-                                    InspectionEngine.ImageSize.Width = CInt(InspectionEngine.kensaPar_Com_0.txtresolw)
-                                    InspectionEngine.ImageSize.Height = CInt(InspectionEngine.kensaPar_Com_0.txtresolh)
+                                    InspectionEngine.ImageSize.Width = CInt(InspectionEngine.CommonParams.txtresolw)
+                                    InspectionEngine.ImageSize.Height = CInt(InspectionEngine.CommonParams.txtresolh)
 
                                 Catch ex As Exception
 
@@ -1044,13 +1044,13 @@ goIOTypeCheck:
                         End If
                     Else
                         tabpWakuCommon_CamCtrl.Enabled = False
-                        If InspectionEngine.kensaPar_Com_0.chkresolarb = False Then
-                            InspectionEngine.ImageSize.Width = ResolutionWidths(InspectionEngine.kensaPar_Com_0.camresolution_idx)
-                            InspectionEngine.ImageSize.Height = ResolutionHeights(InspectionEngine.kensaPar_Com_0.camresolution_idx)
+                        If InspectionEngine.CommonParams.chkresolarb = False Then
+                            InspectionEngine.ImageSize.Width = ResolutionWidths(InspectionEngine.CommonParams.camresolution_idx)
+                            InspectionEngine.ImageSize.Height = ResolutionHeights(InspectionEngine.CommonParams.camresolution_idx)
                         Else
                             Try
-                                InspectionEngine.ImageSize.Width = CInt(InspectionEngine.kensaPar_Com_0.txtresolw)
-                                InspectionEngine.ImageSize.Height = CInt(InspectionEngine.kensaPar_Com_0.txtresolh)
+                                InspectionEngine.ImageSize.Width = CInt(InspectionEngine.CommonParams.txtresolw)
+                                InspectionEngine.ImageSize.Height = CInt(InspectionEngine.CommonParams.txtresolh)
 
                             Catch ex As Exception
 
@@ -1077,7 +1077,7 @@ goIOTypeCheck:
 
             ' Modes 1 and 2 swap width and height, e.g. 1280x1024 becomes 1024x1280. This runs for
             ' every camera path, including the no-camera fallbacks.
-            If InspectionEngine.kensaPar_Com_0.cbocamrotflip = 1 Or InspectionEngine.kensaPar_Com_0.cbocamrotflip = 2 Then
+            If InspectionEngine.CommonParams.cbocamrotflip = 1 Or InspectionEngine.CommonParams.cbocamrotflip = 2 Then
                 bw = InspectionEngine.ImageSize.Width
                 bh = InspectionEngine.ImageSize.Height
                 InspectionEngine.ImageSize.Width = bh
@@ -1097,13 +1097,13 @@ goIOTypeCheck:
             IsDirty = False
             BitmapCopyActive = False
 
-            If InspectionEngine.kensaPar_Com_0.chkresolarb = False Then
-                InspectionEngine.ImageSize.Width = ResolutionWidths(InspectionEngine.kensaPar_Com_0.camresolution_idx)
-                InspectionEngine.ImageSize.Height = ResolutionHeights(InspectionEngine.kensaPar_Com_0.camresolution_idx)
+            If InspectionEngine.CommonParams.chkresolarb = False Then
+                InspectionEngine.ImageSize.Width = ResolutionWidths(InspectionEngine.CommonParams.camresolution_idx)
+                InspectionEngine.ImageSize.Height = ResolutionHeights(InspectionEngine.CommonParams.camresolution_idx)
             Else
                 Try
-                    InspectionEngine.ImageSize.Width = CInt(InspectionEngine.kensaPar_Com_0.txtresolw)
-                    InspectionEngine.ImageSize.Height = CInt(InspectionEngine.kensaPar_Com_0.txtresolh)
+                    InspectionEngine.ImageSize.Width = CInt(InspectionEngine.CommonParams.txtresolw)
+                    InspectionEngine.ImageSize.Height = CInt(InspectionEngine.CommonParams.txtresolh)
 
                 Catch
                 End Try
@@ -1150,7 +1150,7 @@ goIOTypeCheck:
             pr_Btn_MasterRefresh.Enabled = False
             ShowMasterView()
             If Not My.Forms.FrmSettings.chkNoCamWindowHideAlways.Checked Then
-                My.Forms.FrmNoCamera.Show(Me)
+                My.Forms.FrmNoCamMode.Show(Me)
             End If
 
         End If
@@ -1619,13 +1619,13 @@ goIOTypeCheck:
 
         End With
 
-        If InspectionEngine.kensaPar_Com_0.chk_use_iotype4 Then
+        If InspectionEngine.CommonParams.chk_use_iotype4 Then
 
             frm.lblMessage.Text = "Opening I/O type 4 .."
             frm.lblMessage.Refresh()
 
             ArduinoForm = New LattePanda.Firmata.frmArduino
-            If Not ArduinoForm.OpenArduino(InspectionEngine.kensaPar_Com_0.cbo_commport_type4, False) Then
+            If Not ArduinoForm.OpenArduino(InspectionEngine.CommonParams.cbo_commport_type4, False) Then
                 MessageBox.Show("Failed to open I/O type 4.  Please check the serial port number.")
             Else
                 SetLblStatus("Type4 " & Lang.LoadedSentences.VI005, Color.Blue)
@@ -1674,7 +1674,7 @@ goIOTypeCheck:
             End If
         End If
 
-        If InspectionEngine.kensaPar_Com_0.chkfaillog Then
+        If InspectionEngine.CommonParams.chkfaillog Then
             If InspectionEngine.InstanceNumber < 0 Then
                 ExportFileName = "LOG"
             Else
@@ -1684,9 +1684,9 @@ goIOTypeCheck:
 
             ' nudfaillog_maxitems 0 gives an empty array (ReDim to -1), and the loop below does
             ' not run.
-            ReDim FailLogs(InspectionEngine.kensaPar_Com_0.nudfaillog_maxitems - 1)
+            ReDim FailLogs(InspectionEngine.CommonParams.nudfaillog_maxitems - 1)
 
-            For m As Integer = 0 To InspectionEngine.kensaPar_Com_0.nudfaillog_maxitems - 1
+            For m As Integer = 0 To InspectionEngine.CommonParams.nudfaillog_maxitems - 1
                 FailLogs(m) = New FailLog
             Next
 
@@ -1704,7 +1704,7 @@ goIOTypeCheck:
 
                 ' Age uses last write time in fractional days. With a 30-day limit, a file last
                 ' written 30.5 days ago goes to the Recycle Bin.
-                If (ts.TotalDays > InspectionEngine.kensaPar_Com_0.nudfaillog_expiration) Then
+                If (ts.TotalDays > InspectionEngine.CommonParams.nudfaillog_expiration) Then
                     My.Computer.FileSystem.DeleteFile(stries, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.SendToRecycleBin)
                 End If
 
@@ -1793,7 +1793,7 @@ goIOTypeCheck:
 
         DrawWakuRectangles(True, Nothing, False, False)
 
-        If InspectionEngine.kensaPar_Com_0.chkrefreshliveloc Then
+        If InspectionEngine.CommonParams.chkrefreshliveloc Then
             Me.WindowState = FormWindowState.Minimized
             Me.WindowState = FormWindowState.Normal
         End If

@@ -285,19 +285,19 @@ Partial Public Class FrmMain
                 btnStop.Visible = False
                 Grb_PicSw.Enabled = True
             Else
-                If (My.Forms.FrmNoCamera.txtNCMaster.Text = "") And (InspectionEngine.InstanceNumber <> 101) Then
+                If (My.Forms.FrmNoCamMode.txtNCMaster.Text = "") And (InspectionEngine.InstanceNumber <> 101) Then
                     MessageBox.Show(Lang.LoadedSentences.VI099, "", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Return False
                 End If
-                If My.Forms.FrmNoCamera.txtNCDUT.Text = "" Then
+                If My.Forms.FrmNoCamMode.txtNCDUT.Text = "" Then
                     MessageBox.Show(Lang.LoadedSentences.VI100, "", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Return False
                 End If
-                If File.Exists(My.Forms.FrmNoCamera.txtNCDUT.Text) = False Then
+                If File.Exists(My.Forms.FrmNoCamMode.txtNCDUT.Text) = False Then
                     MessageBox.Show(Lang.LoadedSentences.VI217, "", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Return False
                 End If
-                result = InspectImageFile(My.Forms.FrmNoCamera.txtNCDUT.Text, mode)
+                result = InspectImageFile(My.Forms.FrmNoCamMode.txtNCDUT.Text, mode)
             End If
         ElseIf ControlBusyLamp Or IsDirty Or BaslerBayerActive Or CubeBayerActive Then 'Teli CISSAMercury Or Basler pylon2 Or ICube Firefly MV
             ' No capture is taken on this path and result is never assigned, so it always returns

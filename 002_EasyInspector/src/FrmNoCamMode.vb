@@ -5,19 +5,19 @@ Public Class FrmNoCamMode
         Location = My.Forms.FrmMain.Pnl_Top.PointToScreen(My.Forms.FrmMain.Pnl_Top.Location)
         ' An empty saved path falls back to the bundled sample images under the application
         ' folder.
-        If InspectionEngine.CurrentKensaPar.txtncmaster = "" Then
+        If InspectionEngine.CommonParams.txtncmaster = "" Then
             txtNCMaster.Text = InspectionEngine.AppRootDir + "\SetupFiles\Defaults\sample.jpg"
         Else
-            txtNCMaster.Text = InspectionEngine.CurrentKensaPar.txtncmaster
+            txtNCMaster.Text = InspectionEngine.CommonParams.txtncmaster
         End If
 
-        If InspectionEngine.CurrentKensaPar.txtncdut = "" Then
+        If InspectionEngine.CommonParams.txtncdut = "" Then
             txtNCDUT.Text = InspectionEngine.AppRootDir + "\SetupFiles\Defaults\sample_undertest.jpg"
         Else
-            txtNCDUT.Text = InspectionEngine.CurrentKensaPar.txtncdut
+            txtNCDUT.Text = InspectionEngine.CommonParams.txtncdut
         End If
 
-        chkFileNameToID.Checked = InspectionEngine.CurrentKensaPar.chknc_fnametoid
+        chkFileNameToID.Checked = InspectionEngine.CommonParams.chknc_fnametoid
 
     End Sub
 

@@ -104,7 +104,7 @@ Partial Public Class FrmSettings
 
         ' The save dialog starts from the stored result path, and the text box changes only on a
         ' non-empty result.
-        ret = StdUtilities.MakeFName(Lang.LoadedSentences.SE002, InspectionEngine.kensaPar_Com.kekkahozon_path, "CSV")
+        ret = StdUtilities.MakeFName(Lang.LoadedSentences.SE002, InspectionEngine.CommonParams.kekkahozon_path, "CSV")
         If ret <> "" Then
             txtKekkaFilePath.Text = ret
         End If
@@ -506,10 +506,10 @@ Partial Public Class FrmSettings
             ' The saved size passes through EnforceMinFormSize and the saved position is clamped
             ' to the screens. The saved column width array needs an entry for every column of
             ' dgvList.
-            frmVList.Size = InspectionEngine.EnforceMinFormSize(New System.Drawing.Size(InspectionEngine.kensaPar_Com.frmvlistwidth, InspectionEngine.kensaPar_Com.frmvlistheight))
-            frmVList.Location = InspectionEngine.ClampPointToScreens(New Point(InspectionEngine.kensaPar_Com.frmvlistposx, InspectionEngine.kensaPar_Com.frmvlistposy), frmVList.Size)
+            frmVList.Size = InspectionEngine.EnforceMinFormSize(New System.Drawing.Size(InspectionEngine.CommonParams.frmvlistwidth, InspectionEngine.CommonParams.frmvlistheight))
+            frmVList.Location = InspectionEngine.ClampPointToScreens(New Point(InspectionEngine.CommonParams.frmvlistposx, InspectionEngine.CommonParams.frmvlistposy), frmVList.Size)
             For i = 0 To frmVList.dgvList.ColumnCount - 1
-                frmVList.dgvList.Columns(i).Width = InspectionEngine.kensaPar_Com.frmvlistcolwidth(i)
+                frmVList.dgvList.Columns(i).Width = InspectionEngine.CommonParams.frmvlistcolwidth(i)
             Next
 
             ' The list window is shown, owned by the main form, only while the main form is

@@ -134,7 +134,7 @@ Partial Public Class FrmSettings
             str &= vbNewLine
             str &= vbNewLine
             str &= "Is admin grp. = " & Me.GetAdminGroupStatus() & vbNewLine
-            str &= "Camera sel. = " & InspectionEngine.kensaPar_Com_0.lastcamera.ToString & vbNewLine
+            str &= "Camera sel. = " & InspectionEngine.CommonParams.lastcamera.ToString & vbNewLine
             Dim strArray As String() = My.Forms.FrmMain.ListCamra()
             Dim lastIndex As Integer = strArray.Length - 1
             For index = 0 To lastIndex
@@ -434,7 +434,7 @@ Partial Public Class FrmSettings
         If chkKurikaeshi.Checked Then
             ' Kurikaeshi is only available when Keep NG state is off
             chkKeepNGState.Checked = False
-            InspectionEngine.kensaPar_Com_0.chkkeepngstat = False
+            InspectionEngine.CommonParams.chkkeepngstat = False
         End If
         ' Change EMonitoring chk when change Kurikaeshi chk
         em_chkEnableMonitoring.Checked = chkKurikaeshi.Checked
@@ -474,22 +474,22 @@ Partial Public Class FrmSettings
             End If
             ' "---" means no pending one-time value. A new random one is stored encoded and reused
             ' on every retry until an unlock succeeds.
-            If InspectionEngine.kensaPar_Com_0.otpk0 = "---" Then
-                InspectionEngine.kensaPar_Com_0.otpk0 = My.Forms.FrmLicense.EnStr(My.Forms.FrmLicense.GenerateRandomString(16))
+            If InspectionEngine.CommonParams.otpk0 = "---" Then
+                InspectionEngine.CommonParams.otpk0 = My.Forms.LicenseForm.EnStr(My.Forms.LicenseForm.GenerateRandomString(16))
             End If
-            Dim rt As Integer = My.Forms.FrmLicense.RequestUnlock(key, Me, My.Forms.FrmLicense.DeStr(InspectionEngine.kensaPar_Com_0.otpk0))
+            Dim rt As Integer = My.Forms.LicenseForm.RequestUnlock(key, Me, My.Forms.LicenseForm.DeStr(InspectionEngine.CommonParams.otpk0))
             ' 2 unlocked, 0 refused, -1 cancelled; anything else is rejected.
             If rt = 2 Then
                 MessageBox.Show(Lang.LoadedSentences.SE058, "Optional Features", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Dim unLockDate As DateTime
                 ' Set timestamp
-                InspectionEngine.kensaPar_Com_0.skyk0 = My.Forms.FrmLicense.EnStr(Date.Now.ToString("MM/dd/yyyy HH:mm:ss", CultureInfo.InvariantCulture))
-                InspectionEngine.kensaPar_Com_0.zkkd = My.Forms.FrmLicense.EnStr(Date.Now.ToString("MM/dd/yyyy HH:mm:ss", CultureInfo.InvariantCulture))
+                InspectionEngine.CommonParams.skyk0 = My.Forms.LicenseForm.EnStr(Date.Now.ToString("MM/dd/yyyy HH:mm:ss", CultureInfo.InvariantCulture))
+                InspectionEngine.CommonParams.zkkd = My.Forms.LicenseForm.EnStr(Date.Now.ToString("MM/dd/yyyy HH:mm:ss", CultureInfo.InvariantCulture))
                 ' Extends by one year plus one day from the later of the stored expiry and now.
                 ' For example, an expiry 10 days ahead moves to that date plus 1 year and 1 day,
                 ' and a past expiry moves to now plus 1 year and 1 day.
                 If key = 61 Then
-                    Dim extStr As String = My.Forms.FrmLicense.DeStr(InspectionEngine.kensaPar_Com_0.sykg0)
+                    Dim extStr As String = My.Forms.LicenseForm.DeStr(InspectionEngine.CommonParams.sykg0)
                     Dim isBrokenDate As Boolean = False
                     If extStr <> "" Then
                         If DateTime.TryParseExact(extStr, "MM/dd/yyyy HH:mm:ss", Nothing, DateTimeStyles.AllowWhiteSpaces, unLockDate) = False Then
@@ -511,11 +511,11 @@ Partial Public Class FrmSettings
                     unLockDate = DateTime.MaxValue
                 End If
                 ' Stored in the same invariant format that the exact parse above expects.
-                InspectionEngine.kensaPar_Com_0.sykg0 = My.Forms.FrmLicense.EnStr(unLockDate.ToString("MM/dd/yyyy HH:mm:ss", CultureInfo.InvariantCulture))
+                InspectionEngine.CommonParams.sykg0 = My.Forms.LicenseForm.EnStr(unLockDate.ToString("MM/dd/yyyy HH:mm:ss", CultureInfo.InvariantCulture))
                 ' Display expiration date
                 em_lblExpirationDate.Text = unLockDate.ToString("MM/dd/yyyy", CultureInfo.InvariantCulture)
                 ' Cleared so the next unlock request generates a new one-time value.
-                InspectionEngine.kensaPar_Com_0.otpk0 = "---"
+                InspectionEngine.CommonParams.otpk0 = "---"
             ElseIf rt = 0 Then
                 MessageBox.Show(Lang.LoadedSentences.SE059, "Optional Features", MessageBoxButtons.OK, MessageBoxIcon.Information)
             ElseIf rt = -1 Then

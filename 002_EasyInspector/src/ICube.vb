@@ -348,7 +348,7 @@ Public Class ICube
 
 
             If rv <> 0 Then
-                MyServiceProviders.GetForms().getLF().SetLblStatus("Error SetTrigger", System.Drawing.Color.Red)
+                My.Forms.FrmMain.SetLblStatus("Error SetTrigger", System.Drawing.Color.Red)
                 Return False
             End If
             Return True

@@ -479,7 +479,7 @@ Public Class InspectionEngine
                 InspectionParamsList(il).pr_tab_idx = 2
             End If
 
-            InspectionParamsList(il).pr_method = My.Forms.frmMethodPr.selected_method 'プロファイル検測方法,pr_pctMethodへ移動 20151020
+            InspectionParamsList(il).pr_method = My.Forms.frmMethod_pr.selected_method 'プロファイル検測方法,pr_pctMethodへ移動 20151020
 
             If .pr_cboKando.SelectedIndex = -1 Then MsgBox("pr_cboKando = -1.") : Return -1
             InspectionParamsList(il).pr_cboKando = .pr_cboKando.SelectedIndex
@@ -686,10 +686,10 @@ Public Class InspectionEngine
             InspectionParamsList(0).al2d_chkshadingcorr = My.Forms.frmExtAlignment.al2D_chkShadingCorr.Checked
 
             InspectionParamsList(0).al360_chkmanual = My.Forms.frmExtAlignment.al360_chkManual.Checked
-            InspectionParamsList(0).al360_binthresh = My.Forms.frm360.al360_trkBinThresh.Value
-            InspectionParamsList(0).al360_chk_bwreverse = My.Forms.frm360.al360_chkBWReverse.Checked
-            InspectionParamsList(0).al360_chk_rotalgn = My.Forms.frm360.al360_chkRotAlgn.Checked
-            InspectionParamsList(0).al360_chk_finematch = My.Forms.frm360.al360_chkFineMatch.Checked
+            InspectionParamsList(0).al360_binthresh = My.Forms.InspectionForm.al360_trkBinThresh.Value
+            InspectionParamsList(0).al360_chk_bwreverse = My.Forms.InspectionForm.al360_chkBWReverse.Checked
+            InspectionParamsList(0).al360_chk_rotalgn = My.Forms.InspectionForm.al360_chkRotAlgn.Checked
+            InspectionParamsList(0).al360_chk_finematch = My.Forms.InspectionForm.al360_chkFineMatch.Checked
             InspectionParamsList(0).al360_cbocoincidence = My.Forms.frmExtAlignment.al360_cboConincidence.SelectedIndex
             InspectionParamsList(0).al360_chkkosuu = My.Forms.frmExtAlignment.al360_chkKosuu.Checked
             InspectionParamsList(0).al360_nudkosuu = Convert.ToInt32(My.Forms.frmExtAlignment.al360_nudKosuu.Value)
@@ -712,8 +712,8 @@ Public Class InspectionEngine
 
             ' A pending master registration in slot 0 runs only while frm360 is hidden. Otherwise
             ' the flag stays set and a later capture retries.
-            If InspectionParamsList(0).AlignmentPending = True AndAlso My.Forms.frm360.Visible = False Then
-                My.Forms.frm360.subExecMasterRegist()
+            If InspectionParamsList(0).AlignmentPending = True AndAlso My.Forms.InspectionForm.Visible = False Then
+                My.Forms.InspectionForm.subExecMasterRegist()
                 InspectionParamsList(0).AlignmentPending = False
             End If
         End With
@@ -1540,8 +1540,8 @@ Public Class InspectionEngine
 
             ' pr_method is the key into frmMethodPr's image list and is copied back for the next
             ' capture.
-            .pr_pctMethod.Image = My.Forms.frmMethodPr.IL.Images(InspectionParamsList(li).pr_method)
-            My.Forms.frmMethodPr.selected_method = InspectionParamsList(li).pr_method
+            .pr_pctMethod.Image = My.Forms.frmMethod_pr.IL.Images(InspectionParamsList(li).pr_method)
+            My.Forms.frmMethod_pr.selected_method = InspectionParamsList(li).pr_method
 
             .pr_cboKando.SelectedIndex = InspectionParamsList(li).pr_cboKando
             .pr_chkCounts.Checked = InspectionParamsList(li).pr_chkCounts                  'ピッチ測定時のパラメータ
@@ -1861,10 +1861,10 @@ Public Class InspectionEngine
                 My.Forms.frmExtAlignment.al2D_chkShadingCorr.Checked = InspectionParamsList(0).al2d_chkshadingcorr
 
                 My.Forms.frmExtAlignment.al360_chkManual.Checked = InspectionParamsList(0).al360_chkmanual
-                My.Forms.frm360.al360_trkBinThresh.Value = InspectionParamsList(0).al360_binthresh
-                My.Forms.frm360.al360_chkBWReverse.Checked = InspectionParamsList(0).al360_chk_bwreverse
-                My.Forms.frm360.al360_chkRotAlgn.Checked = InspectionParamsList(0).al360_chk_rotalgn
-                My.Forms.frm360.al360_chkFineMatch.Checked = InspectionParamsList(0).al360_chk_finematch
+                My.Forms.InspectionForm.al360_trkBinThresh.Value = InspectionParamsList(0).al360_binthresh
+                My.Forms.InspectionForm.al360_chkBWReverse.Checked = InspectionParamsList(0).al360_chk_bwreverse
+                My.Forms.InspectionForm.al360_chkRotAlgn.Checked = InspectionParamsList(0).al360_chk_rotalgn
+                My.Forms.InspectionForm.al360_chkFineMatch.Checked = InspectionParamsList(0).al360_chk_finematch
                 My.Forms.frmExtAlignment.al360_cboConincidence.SelectedIndex = InspectionParamsList(0).al360_cbocoincidence
                 My.Forms.frmExtAlignment.al360_chkKosuu.Checked = InspectionParamsList(0).al360_chkkosuu
                 My.Forms.frmExtAlignment.al360_nudKosuu.Value = InspectionParamsList(0).al360_nudkosuu
@@ -2062,7 +2062,7 @@ Public Class InspectionEngine
                         .Pct_Rect_IN2.Visible = True
                         .Pct_Rect_OUT2.Visible = True
                         'Add 2018.2.17 マルチアライメント処理において1つめのツールは360マッチングとする場合の処理
-                        If My.Forms.frm360.al360_chkFineMatch.Checked AndAlso _
+                        If My.Forms.InspectionForm.al360_chkFineMatch.Checked AndAlso _
                             Convert.ToInt32(ldrMain.nudKensaWakuBangou.Value - 1) = 0 Then
                             .Pct_Rect_IN0.Visible = True
                             .Pct_Rect_IN1.Visible = True
@@ -2569,7 +2569,7 @@ Public Class InspectionEngine
         CommonParams.em_txtsmtpaccount = ldrSettings.em_txt_SMTP_Account.Text
         ' The password is stored as returned by frmLicense.EnStr, and ApplyCommonSettingsToForms
         ' passes it through DeStr when showing it.
-        CommonParams.em_txtsmtppasswd = My.Forms.frmLicense.EnStr(ldrSettings.em_txt_SMTP_Password.Text)
+        CommonParams.em_txtsmtppasswd = My.Forms.LicenseForm.EnStr(ldrSettings.em_txt_SMTP_Password.Text)
         CommonParams.em_txtmailfrom = ldrSettings.em_txt_SMTP_Mailfrom.Text
         CommonParams.em_txtmailto = ldrSettings.em_txt_SMTP_Mail_To.Text
         CommonParams.em_dgvsendcc = ldrMain.GetGridText(ldrSettings.em_dgvSend_cc, 0, ldrSettings.em_dgvSend_cc.Rows.Count - 1)
@@ -2928,7 +2928,7 @@ Public Class InspectionEngine
         ldrSettings.em_txt_SMTP_Host.Text = CommonParams.em_txtsmtphost
         ldrSettings.em_txt_SMTP_Port.Text = CommonParams.em_txtsmtpport
         ldrSettings.em_txt_SMTP_Account.Text = CommonParams.em_txtsmtpaccount
-        ldrSettings.em_txt_SMTP_Password.Text = My.Forms.frmLicense.DeStr(CommonParams.em_txtsmtppasswd)
+        ldrSettings.em_txt_SMTP_Password.Text = My.Forms.LicenseForm.DeStr(CommonParams.em_txtsmtppasswd)
         ldrSettings.em_txt_SMTP_Mailfrom.Text = CommonParams.em_txtmailfrom
         ldrSettings.em_txt_SMTP_Mail_To.Text = CommonParams.em_txtmailto
 

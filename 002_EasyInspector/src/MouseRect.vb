@@ -1,3 +1,4 @@
+Imports EasyInspector.InspectionEngine
 ''' <summary>
 ''' Draws the detection rectangle and meter overlay on the picture box, and lets the operator draw,
 ''' resize or move the rectangle. image keeps the untouched frame, and imageBack is the copy that is
@@ -100,7 +101,7 @@ Public Class MouseRect
         Dim g As Graphics = Graphics.FromImage(dstpbx.Image)
         ' This local font is sized from TAB7 and hides the field set by SetLabelStyle for the rest
         ' of this method.
-        Dim printfont As Font = New Font("MS UI Gothic", Convert.ToInt32(My.Forms.TAB7.nudFontSize.Value), FontStyle.Bold)
+        Dim printfont As Font = New Font("MS UI Gothic", Convert.ToInt32(My.Forms.FrmSettings.nudFontSize.Value), FontStyle.Bold)
         g.DrawString(txt, printfont, printbrush, rctTarget.X - printsize, rctTarget.Y - printsize - printfont.Height + 3)
         If bSerkuru Then
             g.DrawEllipse(pen, rctTarget)
@@ -202,21 +203,21 @@ Public Class MouseRect
             g.DrawLine(pen, paramDisp.pt_pointer_rotcenter.X, paramDisp.pt_pointer_rotcenter.Y - 7, paramDisp.pt_pointer_rotcenter.X, paramDisp.pt_pointer_rotcenter.Y + 7)
             g.DrawLine(pen, paramDisp.pt_pointer_tip.X - 7, paramDisp.pt_pointer_tip.Y, paramDisp.pt_pointer_tip.X + 7, paramDisp.pt_pointer_tip.Y)
             g.DrawLine(pen, paramDisp.pt_pointer_tip.X, paramDisp.pt_pointer_tip.Y - 7, paramDisp.pt_pointer_tip.X, paramDisp.pt_pointer_tip.Y + 7)
-            Dim cl As Color = My.Forms.TAB7.pctWakuColor_Now.BackColor
+            Dim cl As Color = My.Forms.FrmSettings.pctWakuColor_Now.BackColor
             Dim arrowlen As Integer = 30
             Dim arrowtick As Integer = 5
             Call DrawArrow(g, paramDisp.pt_scalemin, paramDisp.pt_pointer_rotcenter, arrowlen, arrowtick, cl)
             Call DrawArrow(g, paramDisp.pt_scalemax, paramDisp.pt_pointer_rotcenter, arrowlen, arrowtick, cl)
-            Dim btbr = New SolidBrush(My.Forms.TAB7.pctWakuColor_Others.BackColor)
+            Dim btbr = New SolidBrush(My.Forms.FrmSettings.pctWakuColor_Others.BackColor)
             g.DrawString("MIN: " + paramDisp.scalemin.ToString, printfont, btbr, paramDisp.pt_scalemin)
             g.DrawString("MAX: " + paramDisp.scalemax.ToString, printfont, btbr, paramDisp.pt_scalemax)
             ' The mid arrows follow the TAB2 checkboxes, not chk_scalemid1 or chk_scalemid2 of
             ' paramDisp.
-            If My.Forms.TAB2.gau_chkMiddlePoint1.Checked Then
+            If My.Forms.FrmMain.gau_chkMiddlePoint1.Checked Then
                 Call DrawArrow(g, paramDisp.pt_scalemid1, paramDisp.pt_pointer_rotcenter, arrowlen, arrowtick, cl)
                 g.DrawString("MID1: " + paramDisp.scalemid1.ToString, printfont, btbr, paramDisp.pt_scalemid1)
             End If
-            If My.Forms.TAB2.gau_chkMiddlePoint2.Checked Then
+            If My.Forms.FrmMain.gau_chkMiddlePoint2.Checked Then
                 Call DrawArrow(g, paramDisp.pt_scalemid2, paramDisp.pt_pointer_rotcenter, arrowlen, arrowtick, cl)
                 g.DrawString("MID2: " + paramDisp.scalemid2.ToString, printfont, btbr, paramDisp.pt_scalemid2)
             End If
@@ -246,15 +247,15 @@ Public Class MouseRect
     End Sub
     Private Sub dstpbx_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dstpbx.MouseDown
         ' Ignored unless the settings panel is shown.
-        If My.Forms.TAB2.Pnl_Settings.Visible = False Then Exit Sub
+        If My.Forms.FrmMain.Pnl_Settings.Visible = False Then Exit Sub
         Dim ptOrg As Point
         ' At any zoom other than 100 % the click is mapped to image pixels, so mrect always stays
         ' in image coordinates.
-        If My.Forms.TAB2.cboZoom.Text = "100 %" Then
+        If My.Forms.FrmMain.cboZoom.Text = "100 %" Then
             ptOrg.X = e.X
             ptOrg.Y = e.Y
         Else
-            ptOrg = My.Forms.TAB2.ConvPt_GraphicBox2Image(dstpbx.Width, dstpbx.Height, e.X, e.Y, True)
+            ptOrg = My.Forms.FrmMain.ConvPt_GraphicBox2Image(dstpbx.Width, dstpbx.Height, e.X, e.Y, True)
         End If
         ' New-rectangle mode anchors at the click. Otherwise the anchor is the current rectangle
         ' corner.
@@ -280,14 +281,14 @@ Public Class MouseRect
         If bFirst AndAlso enumDrag Then active = True
     End Sub
     Private Sub dstpbx_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dstpbx.MouseMove
-        If My.Forms.TAB2.Pnl_Settings.Visible = False Then Exit Sub
-        If My.Forms.TAB2.MouseMoveLock = 1 Then Exit Sub
+        If My.Forms.FrmMain.Pnl_Settings.Visible = False Then Exit Sub
+        If My.Forms.FrmMain.MouseMoveLock = 1 Then Exit Sub
         Dim ptSht As Point
-        If My.Forms.TAB2.cboZoom.Text = "100 %" Then
+        If My.Forms.FrmMain.cboZoom.Text = "100 %" Then
             ptSht.X = e.X
             ptSht.Y = e.Y
         Else
-            ptSht = My.Forms.TAB2.ConvPt_GraphicBox2Image(dstpbx.Width, dstpbx.Height, e.X, e.Y, True)
+            ptSht = My.Forms.FrmMain.ConvPt_GraphicBox2Image(dstpbx.Width, dstpbx.Height, e.X, e.Y, True)
         End If
         ' Points on or past the image border are ignored.
         If 0 < ptSht.X And ptSht.X < image.Width And 0 < ptSht.Y And ptSht.Y < image.Height Then
@@ -373,11 +374,11 @@ Public Class MouseRect
                     End If
                 End If
                 ' Redraws every detection area on TAB2 and flags that a drag has taken place.
-                Call My.Forms.TAB2.refreshalldetectarea(True)
-                If My.Forms.TAB2.chkDispAllWaku.Checked Then
-                    Call My.Forms.TAB2.CoverHokan_refwakus(True, Nothing, False, True)
+                Call My.Forms.FrmMain.refreshalldetectarea(True)
+                If My.Forms.FrmMain.chkDispAllWaku.Checked Then
+                    Call My.Forms.FrmMain.CoverHokan_refwakus(True, Nothing, False, True)
                 End If
-                My.Forms.TAB2.wakudrag = True
+                My.Forms.FrmMain.wakudrag = True
             Else
                 ' This is a hover with no drag running. enumDrag is chosen anew here and stays
                 ' fixed while a drag runs.
@@ -425,7 +426,7 @@ Public Class MouseRect
                     If bmouseMode Then
                         dstpbx.Cursor = Cursors.Cross
                     Else
-                        If My.Forms.TAB2.bLButtonDown Then dstpbx.Cursor = Cursors.Default
+                        If My.Forms.FrmMain.bLButtonDown Then dstpbx.Cursor = Cursors.Default
                         outofrect = True
                     End If
                 End If
@@ -433,7 +434,7 @@ Public Class MouseRect
         End If
     End Sub
     Private Sub dstpbx_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dstpbx.MouseUp
-        If My.Forms.TAB2.Pnl_Settings.Visible = False Then Exit Sub
+        If My.Forms.FrmMain.Pnl_Settings.Visible = False Then Exit Sub
         ' New-rectangle mode ends after the first release, and only ResetRect brings it back. The
         ' edges saved here bound the next resize.
         bFirst = False

@@ -44,26 +44,26 @@ Public Class ShiftRot
         Next
 
         ' nudKensaWakuBangou counts from 1, while the list counts from 0.
-        Dim ret() As Byte = My.Forms.frmKensaWaku.ComposeMaskImage(InspectionEngine.PatternImageBytes, shiftedMask, InspectionEngine.InspectionParamsList(CInt(My.Forms.frmKensaWaku.nudKensaWakuBangou.Value) - 1).masklayer)
+        Dim ret() As Byte = My.Forms.FrmMain.ComposeMaskImage(InspectionEngine.PatternImageBytes, shiftedMask, InspectionEngine.InspectionParamsList(CInt(My.Forms.FrmMain.nudKensaWakuBangou.Value) - 1).masklayer)
 
         bmp1 = ImageProcessor.CreateBitmapFromBytes(ret, InspectionEngine.ImageSize.Width, InspectionEngine.ImageSize.Height, Imaging.PixelFormat.Format24bppRgb)
         bmp2.Dispose()
         ' The previous image is disposed before it is replaced.
-        My.Forms.frmKensaWaku.Pic_Mask.Image.Dispose()
-        My.Forms.frmKensaWaku.Pic_Mask.Image = bmp1
+        My.Forms.FrmMain.Pic_Mask.Image.Dispose()
+        My.Forms.FrmMain.Pic_Mask.Image = bmp1
     End Sub
 
     ''' <summary>
     ''' OK and Cancel both end in Dispose, so the panels are re-enabled on either path.
     ''' </summary>
     Private Sub ShiftRot_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
-        My.Forms.frmKensaWaku.PanelsEnable(True)
+        My.Forms.FrmMain.PanelsEnable(True)
     End Sub
 
     Private Sub ShiftRot_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Places the dialog over the tabSMask client area, in screen coordinates.
-        Me.Location = My.Forms.frmKensaWaku.tabSMask.PointToScreen(My.Forms.frmKensaWaku.tabSMask.ClientRectangle.Location)
-        Me.Size = My.Forms.frmKensaWaku.tabSMask.ClientRectangle.Size
+        Me.Location = My.Forms.FrmMain.tabSMask.PointToScreen(My.Forms.FrmMain.tabSMask.ClientRectangle.Location)
+        Me.Size = My.Forms.FrmMain.tabSMask.ClientRectangle.Size
     End Sub
 
     Private shiftedMask() As Byte
@@ -75,10 +75,10 @@ Public Class ShiftRot
 
     Private Sub Btn_Cancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn_Cancel.Click
         ' Redraws from the unchanged MaskImageBytes, which discards the preview.
-        Dim ret() As Byte = My.Forms.frmKensaWaku.ComposeMaskImage(InspectionEngine.PatternImageBytes, InspectionEngine.MaskImageBytes, InspectionEngine.InspectionParamsList(CInt(My.Forms.frmKensaWaku.nudKensaWakuBangou.Value) - 1).masklayer)
+        Dim ret() As Byte = My.Forms.FrmMain.ComposeMaskImage(InspectionEngine.PatternImageBytes, InspectionEngine.MaskImageBytes, InspectionEngine.InspectionParamsList(CInt(My.Forms.FrmMain.nudKensaWakuBangou.Value) - 1).masklayer)
         Dim bmp1 As Bitmap = ImageProcessor.CreateBitmapFromBytes(ret, InspectionEngine.ImageSize.Width, InspectionEngine.ImageSize.Height, Imaging.PixelFormat.Format24bppRgb)
-        My.Forms.frmKensaWaku.Pic_Mask.Image.Dispose()
-        My.Forms.frmKensaWaku.Pic_Mask.Image = bmp1
+        My.Forms.FrmMain.Pic_Mask.Image.Dispose()
+        My.Forms.FrmMain.Pic_Mask.Image = bmp1
         Dispose()
     End Sub
 End Class

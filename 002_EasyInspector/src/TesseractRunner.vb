@@ -1,3 +1,4 @@
+Imports EasyInspector.InspectionEngine
 Imports System.IO
 Imports System.Drawing.Imaging
 

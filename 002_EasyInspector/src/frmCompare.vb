@@ -43,11 +43,11 @@ Public Class frmCompare
         p_boolStep1 = boolStep1
 
         '表示縮小率設定を取得
-        If IsNumeric(frmDetail.cboVisualDispSize.Text.Substring(0, 3)) = True Then
+        If IsNumeric(FrmSettings.cboVisualDispSize.Text.Substring(0, 3)) = True Then
             ' The combo text must have at least three characters; its first three give the zoom
             ' percent.
             p_boolAutoSize = False
-            p_sizRatio = CInt(frmDetail.cboVisualDispSize.Text.Substring(0, 3))
+            p_sizRatio = CInt(FrmSettings.cboVisualDispSize.Text.Substring(0, 3))
         Else
             ' The whole frame is shown only in edit mode with a non-numeric zoom; result mode
             ' falls back to 100%.
@@ -132,9 +132,9 @@ Public Class frmCompare
             g1.DrawImageUnscaled(inspector.Pic_DUT.Image, (0 - p_rectWaku.X), (0 - p_rectWaku.Y))
 
             If p_area.Width > 0 Then
-                Dim wd As Integer = CInt(frmDetail.nudWakuWidth_Now.Value)
+                Dim wd As Integer = CInt(FrmSettings.nudWakuWidth_Now.Value)
                 Dim adjCap As New System.Drawing.Drawing2D.AdjustableArrowCap(4, 6)
-                Dim p As New Pen(frmDetail.pctWakuColor_Now.BackColor)
+                Dim p As New Pen(FrmSettings.pctWakuColor_Now.BackColor)
                 p.Width = wd
                 p.CustomEndCap = adjCap
 
@@ -242,15 +242,15 @@ Public Class frmCompare
     Private Sub frmCompare_LocationChanged(sender As Object, e As EventArgs) Handles Me.LocationChanged
         ' Stored only while the left button is down, so moves made by code are not saved.
         If (Control.MouseButtons And MouseButtons.Left) = MouseButtons.Left Then
-            InspectionEngine.kensaPar_Com_0.frmcompposx = Me.Left
-            InspectionEngine.kensaPar_Com_0.frmcompposy = Me.Top
+            InspectionEngine.CommonParams.frmcompposx = Me.Left
+            InspectionEngine.CommonParams.frmcompposy = Me.Top
         End If
     End Sub
 
     Private Sub frmCompare_SizeChanged(sender As Object, e As EventArgs) Handles Me.SizeChanged
         If (Control.MouseButtons And MouseButtons.Left) = MouseButtons.Left Then
-            InspectionEngine.kensaPar_Com_0.frmcompwidth = Me.Width
-            InspectionEngine.kensaPar_Com_0.frmcompheight = Me.Height
+            InspectionEngine.CommonParams.frmcompwidth = Me.Width
+            InspectionEngine.CommonParams.frmcompheight = Me.Height
         End If
     End Sub
 

@@ -96,7 +96,7 @@ Public Class frmConci
     ''' </summary>
     Private Sub methodMoveForm(ByVal nextFlow As Integer)
 
-        Dim mainForm As FrmMain = MyServiceProviders.GetForms().GetFrmMain()
+        Dim mainForm As FrmMain = My.Forms.FrmMain
 
         Select Case nextFlow
 
@@ -202,7 +202,7 @@ Public Class frmConci
     Private Sub methodFormPos(ByVal pos As Integer)
 
         Dim screen_area As Rectangle = Screen.PrimaryScreen.WorkingArea
-        Dim mainForm As FrmMain = MyServiceProviders.GetForms().GetFrmMain()
+        Dim mainForm As FrmMain = My.Forms.FrmMain
         Dim nowY As Integer
         Dim nowX As Integer
 
@@ -247,7 +247,7 @@ Public Class frmConci
     ''' </summary>
     Private Sub methodFirstPos(ByVal nextFlow As Integer)
         ' 最初のページギミック
-        Dim mainForm As FrmMain = MyServiceProviders.GetForms().GetFrmMain()
+        Dim mainForm As FrmMain = My.Forms.FrmMain
 
         Select Case nextFlow
             Case 11
@@ -274,7 +274,7 @@ Public Class frmConci
                 rdo2.Enabled = True
             Case 35
                 ' 自該値
-                Dim head As String = MyServiceProviders.GetForms().GetSagHeadZikkenFormResultData().ItemName.Substring(0, 1)
+                Dim head As String = My.Forms.frmMethod.ItemName.Substring(0, 1)
                 If head = "a" Then
                     rdo1.Checked = True
                 Else

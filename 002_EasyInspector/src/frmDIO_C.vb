@@ -31,7 +31,7 @@ Public Class frmDIO_C
                     Call SetOutputBit(0, 1)
                     ' Sleep blocks this thread for the eject time in milliseconds, holding output
                     ' bit 0 high for that long.
-                    Threading.Thread.Sleep(CInt(MyServiceProviders.GetForms().GetTestForm().nudS_EjectTime.Value))
+                    Threading.Thread.Sleep(CInt(My.Forms.FrmSettings.nudS_EjectTime.Value))
                     Call SetOutputBit(0, 0)
                 Case 1
                     MyServiceProviders.GetForms().GetMainForm().callback(0)
@@ -115,7 +115,7 @@ Public Class frmDIO_C
     Friend Sub InitializeBoard()
 
         'DIO初期化
-        strDevName = InspectionEngine.KensaParCom.dioname
+        strDevName = InspectionEngine.CommonParams.dioname
         nErr = DioDriver.DioInit(strDevName, nPortNo)
 
         '初期化できなかった場合

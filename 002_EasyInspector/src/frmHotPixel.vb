@@ -27,16 +27,16 @@ Public Class frmHotPixel
             DefectFileName = InspectionEngine.AppRootDir & "\SetupFiles\Defect_" & Format(InspectionEngine.InstanceNumber, "00") & ".bmp"
         End If
 
-        flg_ShowResult = My.Forms.FrmSetting.chkShowResult.Checked
-        NGColor = My.Forms.FrmSetting.Pic_NGColor.BackColor
+        flg_ShowResult = My.Forms.FrmSettings.chkShowResult.Checked
+        NGColor = My.Forms.FrmSettings.Pic_NGColor.BackColor
         Waku = My.Forms.FrmMain.txtWakuFolder.Text
         Master = My.Forms.FrmMain.txtMasterGazou.Text
 
     End Sub
 
     Friend Sub RestoreSavedSettings()
-        My.Forms.FrmSetting.chkShowResult.Checked = flg_ShowResult
-        My.Forms.FrmSetting.Pic_NGColor.BackColor = NGColor
+        My.Forms.FrmSettings.chkShowResult.Checked = flg_ShowResult
+        My.Forms.FrmSettings.Pic_NGColor.BackColor = NGColor
 
         My.Forms.FrmMain.OpenMasterAndSettings(Waku & "\" & Master)
     End Sub
@@ -45,8 +45,8 @@ Public Class frmHotPixel
 
         Select Case lblStep.Text
             Case "Step 0"
-                My.Forms.FrmSetting.chkShowResult.Checked = True
-                My.Forms.FrmSetting.Pic_NGColor.BackColor = Color.Red
+                My.Forms.FrmSettings.chkShowResult.Checked = True
+                My.Forms.FrmSettings.Pic_NGColor.BackColor = Color.Red
 
                 ' Clicked before the folder and file boxes are redirected below, while they still
                 ' hold the values captured for restore.

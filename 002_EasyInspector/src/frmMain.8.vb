@@ -122,9 +122,9 @@ lb01retry:
                     Next
 
                     If Not validmedia Then
-                        MessageBox.Show("Selected media subtype[" + My.Forms.Formzoom.cboCamFormat.Text + "] is not found on this camera.", "Media Subtype Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                        MessageBox.Show("Selected media subtype[" + My.Forms.FrmSettings.cboCamFormat.Text + "] is not found on this camera.", "Media Subtype Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                         InspectionEngine.CommonParams.cbocamfmt = 0
-                        My.Forms.Formzoom.cboCamFormat.SelectedIndex = 0
+                        My.Forms.FrmSettings.cboCamFormat.SelectedIndex = 0
                         GoTo lb01retry
                     End If
                 Else
@@ -174,13 +174,13 @@ lb01retry:
                         End If
                     Next i
                     If InspectionEngine.CommonParams.camresolution_idx <> best_format_idx Then
-                        If My.Forms.Formzoom.cboCamResol.Items.Count > best_format_idx Then
-                            MsgBox(Lang.LoadedSentences.VI015 + Strings.Left(My.Forms.Formzoom.cboCamResol.Text, 4) + Lang.LoadedSentences.VI016 + vbCrLf + Lang.LoadedSentences.VI017, MsgBoxStyle.Information)
+                        If My.Forms.FrmSettings.cboCamResol.Items.Count > best_format_idx Then
+                            MsgBox(Lang.LoadedSentences.VI015 + Strings.Left(My.Forms.FrmSettings.cboCamResol.Text, 4) + Lang.LoadedSentences.VI016 + vbCrLf + Lang.LoadedSentences.VI017, MsgBoxStyle.Information)
                             InspectionEngine.CommonParams.camresolution_idx = best_format_idx
-                            My.Forms.Formzoom.cboCamResol.SelectedIndex = best_format_idx
+                            My.Forms.FrmSettings.cboCamResol.SelectedIndex = best_format_idx
                             ExecuteCommand("RS," + best_format_idx.ToString())
                         Else
-                            MsgBox(Lang.LoadedSentences.VI015 + Strings.Left(My.Forms.Formzoom.cboCamResol.Text, 4) + Lang.LoadedSentences.VI016, MsgBoxStyle.Information)
+                            MsgBox(Lang.LoadedSentences.VI015 + Strings.Left(My.Forms.FrmSettings.cboCamResol.Text, 4) + Lang.LoadedSentences.VI016, MsgBoxStyle.Information)
                             Return True
                         End If
                     End If
@@ -298,8 +298,8 @@ lb01retry:
         start = Now
         SetLblStatus("", Color.Black)
         ' nudDelay and nudResultDispSec are in seconds, multiplied to milliseconds for Sleep.
-        If My.Forms.Formzoom.nudDelay.Value <> 0 Then
-            System.Threading.Thread.Sleep(My.Forms.Formzoom.nudDelay.Value * 1000)
+        If My.Forms.FrmSettings.nudDelay.Value <> 0 Then
+            System.Threading.Thread.Sleep(My.Forms.FrmSettings.nudDelay.Value * 1000)
         End If
 
         bmp = Nothing
@@ -385,7 +385,7 @@ lb01retry:
                 '  Allocate unmanaged memory for image buffer
                 rawbuf = Marshal.AllocHGlobal(pulbyteCount)
 
-                If CInt(My.Forms.Formzoom.nudImageAvgCount.Value) = 1 Then
+                If CInt(My.Forms.FrmSettings.nudImageAvgCount.Value) = 1 Then
                     ' GetCurrentBuffer: Get the image data
                     ret = SampleGrabber.GetCurrentBuffer(pulbyteCount, rawbuf)
                     If ret <> DirectShowDefine.S_OK Then
@@ -396,7 +396,7 @@ lb01retry:
                     ' 255-per-frame byte sum.
                     sum_buf = New Int32(pulbyteCount - 1) {}
                     Dim smppic2(pulbyteCount - 1) As Byte
-                    m_avg = My.Forms.Formzoom.nudImageAvgCount.Value
+                    m_avg = My.Forms.FrmSettings.nudImageAvgCount.Value
                     For snapCounter = 0 To m_avg - 1
 lbGrabRetry:
                         ' GetCurrentBuffer: Get the image data
@@ -507,7 +507,7 @@ lbGrabRetry:
 
         If IsFlagFourSet Then
             ' The first three characters of the quality text must convert to an integer.
-            Dim val As Integer = CInt(My.Forms.Formzoom.cboKekkagazouJpegQuality.Text.Substring(0, 3))
+            Dim val As Integer = CInt(My.Forms.FrmSettings.cboKekkagazouJpegQuality.Text.Substring(0, 3))
             ImageProcessor.SaveJpegImageWithQuality(bmp, InspectionEngine.CurrentWakuName, val)
         End If
 
@@ -518,14 +518,14 @@ lbGrabRetry:
             Marshal.FreeHGlobal(pBmp)
         End If
 
-        If My.Forms.Formzoom.chkShowResult.Checked Then
+        If My.Forms.FrmSettings.chkShowResult.Checked Then
             ShowDutView()
         Else
             If Not Rdo_ViewChange_DUT.Checked Then
-                If My.Forms.Formzoom.nudResultDispSec.Value > 0 Then
+                If My.Forms.FrmSettings.nudResultDispSec.Value > 0 Then
                     ShowOnlyPicture(Pic_DUT)
                     System.Windows.Forms.Application.DoEvents()
-                    System.Threading.Thread.Sleep(My.Forms.Formzoom.nudResultDispSec.Value * 1000)
+                    System.Threading.Thread.Sleep(My.Forms.FrmSettings.nudResultDispSec.Value * 1000)
                     If Rdo_ViewChange_Li.Checked Then
                         ShowOnlyPicture(Pic_View)
                     End If
@@ -558,10 +558,10 @@ lbGrabRetry:
 
         If IsBusy Then
             If CameraInterface = 2 Then
-                My.Forms.FrmIoBoard.WritePort1(My.Forms.FrmIoBoard.P1Byte Or &H1)
+                My.Forms.frmUsbio.WritePort1(My.Forms.frmUsbio.P1Byte Or &H1)
                 ' &HF1 clears bits 1 to 3, dropping the previous OK and NG result while keeping
                 ' busy and the upper bits.
-                My.Forms.FrmIoBoard.WritePort1((My.Forms.FrmIoBoard.P1Byte) And &HF1)
+                My.Forms.frmUsbio.WritePort1((My.Forms.frmUsbio.P1Byte) And &HF1)
             ElseIf CameraInterface = 1 Then
                 ret = USBIO.uio_inp_retry(lpulvalue8, 1, 0)
                 System.Threading.Thread.Sleep(1)
@@ -578,9 +578,9 @@ lbGrabRetry:
                 ' With DontSwOffWhenBusyIsOn the OK and NG lamps keep their last state during busy
                 ' and change only when the result arrives; DontSwOffUntilResetIsOn additionally
                 ' never switches the NG lamp off here.
-                If Not My.Forms.Formzoom.chkS_DontSwOffWhenBusyIsOn.Checked Then
+                If Not My.Forms.FrmSettings.chkS_DontSwOffWhenBusyIsOn.Checked Then
                     My.Forms.FrmLampControl.SetLamp(1, 0)
-                    If Not My.Forms.Formzoom.chkS_DontSwOffUntilResetIsOn.Checked Then
+                    If Not My.Forms.FrmSettings.chkS_DontSwOffUntilResetIsOn.Checked Then
                         My.Forms.FrmLampControl.SetLamp(2, 0)
                     End If
                 End If
@@ -591,11 +591,11 @@ lbGrabRetry:
                 If IsOK Then
                     ' The result bits are written before busy (bit 0) is cleared, so the result is
                     ' already on the port when busy falls.
-                    My.Forms.FrmIoBoard.WritePort1(My.Forms.FrmIoBoard.P1Byte Or &HF2)
+                    My.Forms.frmUsbio.WritePort1(My.Forms.frmUsbio.P1Byte Or &HF2)
                 Else
-                    My.Forms.FrmIoBoard.WritePort1(My.Forms.FrmIoBoard.P1Byte Or &HF4)
+                    My.Forms.frmUsbio.WritePort1(My.Forms.frmUsbio.P1Byte Or &HF4)
                 End If
-                My.Forms.FrmIoBoard.WritePort1((My.Forms.FrmIoBoard.P1Byte) And &HFE)
+                My.Forms.frmUsbio.WritePort1((My.Forms.frmUsbio.P1Byte) And &HFE)
             ElseIf CameraInterface = 1 Then
                 ret = USBIO.uio_inp_retry(lpulvalue8, 1, 0)
                 If IsOK Then
@@ -619,9 +619,9 @@ lbGrabRetry:
                 ArduinoForm.Output(18, 0)
             End If
             If ControlBusyLamp Then
-                If My.Forms.Formzoom.chkS_DontSwOffWhenBusyIsOn.Checked Then
+                If My.Forms.FrmSettings.chkS_DontSwOffWhenBusyIsOn.Checked Then
                     If IsOK Then
-                        If Not My.Forms.Formzoom.chkS_DontSwOffUntilResetIsOn.Checked Then
+                        If Not My.Forms.FrmSettings.chkS_DontSwOffUntilResetIsOn.Checked Then
                             My.Forms.FrmLampControl.SetLamp(2, 0)
                         End If
                         My.Forms.FrmLampControl.SetLamp(1, 1)

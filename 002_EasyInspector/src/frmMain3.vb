@@ -27,10 +27,10 @@ Partial Public Class FrmMain
         ShowOnlyPicture(Pic_Master)
 
         SetupPctRects()
-        Dim forms As MyServiceProviders.FormsCollection = MyServiceProviders.GetForms()
-        Dim extAlignment As frmExtAlignment = forms.GetExtAlignmentForm()
+        Dim forms As My.MyProject.MyForms = My.Forms
+        Dim extAlignment As frmExtAlignment = forms.frmExtAlignment
         InspectionEngine.UpdateAlignmentVisibility(Me, extAlignment)
-        forms.SetExtAlignmentForm(extAlignment)
+        forms.frmExtAlignment = extAlignment
 
         lblPos_RGB.Visible = True
         lblInspTime.Visible = False
@@ -230,8 +230,8 @@ Partial Public Class FrmMain
         Dim wakunum As Integer = Convert.ToInt32(nudKensaWakuBangou.Value) - 1
 
         ShowMaskView()
-        MyServiceProviders.GetForms().GetMaskForm().DispInit()
-        MyServiceProviders.GetForms().GetMaskForm().Show(Me)
+        My.Forms.frmMask.DispInit()
+        My.Forms.frmMask.Show(Me)
 
         ' The main panels are disabled while the mask form is shown modeless.
         PanelsEnable(False)
@@ -252,7 +252,7 @@ Partial Public Class FrmMain
         Try
             ' The 0 to 100 range applies only when the frame-based option on the settings form is
             ' checked.
-            If MyServiceProviders.GetForms().GetSettingsForm().rdoKenshuturituKeisan_WAKU.Checked Then
+            If My.Forms.FrmSettings.rdoKenshuturituKeisan_WAKU.Checked Then
                 If Double.Parse(Txt_ToleL.Text) > 100 Or Double.Parse(Txt_ToleL.Text) < 0 Then
                     e.Cancel = True
                     MsgBox(Lang.LoadedSentences.VI134)
@@ -299,8 +299,8 @@ Partial Public Class FrmMain
                     RunInspection(0)
                 End If
             Case Keys.F12
-                If MyServiceProviders.GetForms().GetStgPtsForm().Visible Then
-                    MyServiceProviders.GetForms().GetStgPtsForm().method_0()
+                If My.Forms.frmStgPtsCmd.Visible Then
+                    My.Forms.frmStgPtsCmd.method_0()
                 End If
         End Select
 
@@ -310,14 +310,14 @@ Partial Public Class FrmMain
 
         If Pnl_Settings.Visible Then Exit Sub
 
-        If MyServiceProviders.GetForms().GetSettingsForm().chkPasswd.Checked Then
+        If My.Forms.FrmSettings.chkPasswd.Checked Then
             MyServiceProviders.GetForms().GetPasswdForm().ShowDialog(Me)
             If Not MyServiceProviders.GetForms().GetPasswdForm().PassOK Then Exit Sub
         End If
 
         ' The height is saved before widening so that CloseSettingsPanel can restore it.
         IsAutoGain = True
-        InspectionEngine.kensaPar_Com_0.frmheight = Me.Height
+        InspectionEngine.CommonParams.frmheight = Me.Height
 
         ' The width grows by the panel width plus 8. CloseSettingsPanel subtracts the same amount,
         ' so the two must stay equal.
@@ -338,15 +338,15 @@ Partial Public Class FrmMain
         Pnl_Settings.Visible = False
 
         Me.Width = Me.Width - (Pnl_Settings.Width + 8)
-        Me.Height = InspectionEngine.kensaPar_Com_0.frmheight
+        Me.Height = InspectionEngine.CommonParams.frmheight
         ' DoEvents lets the resize apply before the resulting size is stored.
         Application.DoEvents()
 
-        InspectionEngine.kensaPar_Com_0.frmwidth = Me.Width
-        InspectionEngine.kensaPar_Com_0.frmheight = Me.Height
+        InspectionEngine.CommonParams.frmwidth = Me.Width
+        InspectionEngine.CommonParams.frmheight = Me.Height
 
         If InspectionEngine.AlignmentState = 3 Then
-            MyServiceProviders.GetForms().GetLedForm().Hide()
+            My.Forms.LedControlForm.Hide()
         End If
 
     End Sub
@@ -383,8 +383,8 @@ Partial Public Class FrmMain
 
         'Table Save
         If InspectionEngine.AlignmentState = 2 Then
-            If Not IO.File.Exists(MyServiceProviders.GetForms().GetSettingsForm().txtKekkaFilePath.Text) Then MyServiceProviders.GetForms().GetSettingsForm().txtKekkaFilePath.Text = System.Environment.GetFolderPath(System.Environment.SpecialFolder.MyDocuments) & "\EasyInspector_Default.csv"
-            Dim saveFileName As String = StdUtilities.DelExt(MyServiceProviders.GetForms().GetSettingsForm().txtKekkaFilePath.Text) & "_table.csv"
+            If Not IO.File.Exists(My.Forms.FrmSettings.txtKekkaFilePath.Text) Then My.Forms.FrmSettings.txtKekkaFilePath.Text = System.Environment.GetFolderPath(System.Environment.SpecialFolder.MyDocuments) & "\EasyInspector_Default.csv"
+            Dim saveFileName As String = StdUtilities.DelExt(My.Forms.FrmSettings.txtKekkaFilePath.Text) & "_table.csv"
 
             Dim s As String = GetGridText(Dgv_Result, 0, Dgv_Result.Rows.Count - 1)
             s = Replace(s, vbTab, ",")
@@ -394,7 +394,7 @@ TryAgain:
             saveFileName = StdUtilities.MakeFName(Lang.LoadedSentences.SE002,
                    StdUtilities.DeleteStrAfterCharX(
                    StdUtilities.DeleteStrAfterCharX(
-                   MyServiceProviders.GetForms().GetSettingsForm().txtKekkaFilePath.Text, "\"), "\"), "CSV")
+                   My.Forms.FrmSettings.txtKekkaFilePath.Text, "\"), "\"), "CSV")
             If saveFileName = "" Then
                 MsgBox("File name must be specified.", vbExclamation)
                 GoTo TryAgain
@@ -403,12 +403,12 @@ TryAgain:
             Dim saveFolder As String = StdUtilities.DelExt(saveFileName)
             IO.Directory.CreateDirectory(saveFolder)
             Dim saveName As String = StdUtilities.DeletePathNameFromFileName(saveFileName)
-            MyServiceProviders.GetForms().GetSettingsForm().txtKekkaFilePath.Text = saveFolder & "\" & saveName
+            My.Forms.FrmSettings.txtKekkaFilePath.Text = saveFolder & "\" & saveName
 
             IO.Directory.CreateDirectory(saveFolder & "\OK")
-            MyServiceProviders.GetForms().GetSettingsForm().txtKekkaGazouPathOk.Text = saveFolder & "\OK"
+            My.Forms.FrmSettings.txtKekkaGazouPathOk.Text = saveFolder & "\OK"
             IO.Directory.CreateDirectory(saveFolder & "\NG")
-            MyServiceProviders.GetForms().GetSettingsForm().txtKekkaGazouPathNg.Text = saveFolder & "\NG"
+            My.Forms.FrmSettings.txtKekkaGazouPathNg.Text = saveFolder & "\NG"
 
         End If
 
@@ -539,12 +539,12 @@ TryAgain:
 
         ' When the no-camera form is visible its checkbox decides whether the file name becomes
         ' the ID. Otherwise the saved parameter decides.
-        If MyServiceProviders.GetForms().GetNoCamModeForm().Visible Then
-            If MyServiceProviders.GetForms().GetNoCamModeForm().chkFileNameToID.Checked Then
+        If My.Forms.FrmNoCamMode.Visible Then
+            If My.Forms.FrmNoCamMode.chkFileNameToID.Checked Then
                 txtID.Text = System.IO.Path.GetFileName(fileName)
             End If
         Else
-            If InspectionEngine.kensaPar_Com_0.chknc_fnametoid Then
+            If InspectionEngine.CommonParams.chknc_fnametoid Then
                 txtID.Text = System.IO.Path.GetFileName(fileName)
             End If
         End If
@@ -562,18 +562,18 @@ TryAgain:
 
         Dim kensaResult As Integer = RunInspection(img_bytes, viewBmp, mode)
 
-        If MyServiceProviders.GetForms().GetSettingsForm().chkShowResult.Checked Then
+        If My.Forms.FrmSettings.chkShowResult.Checked Then
             ShowDutView()
         Else
             ' If the result view is not kept, the result picture is shown for nudResultDispSec
             ' seconds and then the view matching the checked radio button comes back. DoEvents
             ' lets it paint before Sleep blocks the UI thread. For example, 1.5 gives 1500 ms.
             If Not Rdo_ViewChange_DUT.Checked AndAlso
-                MyServiceProviders.GetForms().GetSettingsForm().nudResultDispSec.Value > 0 Then
+                My.Forms.FrmSettings.nudResultDispSec.Value > 0 Then
 
                 ShowOnlyPicture(Pic_DUT)
                 Application.DoEvents()
-                System.Threading.Thread.Sleep(CInt(MyServiceProviders.GetForms().GetSettingsForm().nudResultDispSec.Value * 1000))
+                System.Threading.Thread.Sleep(CInt(My.Forms.FrmSettings.nudResultDispSec.Value * 1000))
                 If Rdo_ViewChange_Li.Checked Then ShowOnlyPicture(Pic_View)
                 If Rdo_ViewChange_Mst.Checked Then ShowOnlyPicture(Pic_Master)
                 If Rdo_ViewChange_Msk.Checked Then ShowOnlyPicture(Pic_Mask)
@@ -602,7 +602,7 @@ TryAgain:
 
         If CameraInterface = 2 Then '外部制御
 
-            MaskFlags = MyServiceProviders.GetForms().GetUsbioForm().method_5()
+            MaskFlags = My.Forms.frmUsbio.method_5()
 
             If Not IsBusy Then
 
@@ -614,12 +614,12 @@ TryAgain:
                     RunInspection(0)
                 End If
                 If ((ExtraFlags And 2) > 0) And ((MaskFlags And 2) = 0) Then
-                    If InspectionEngine.kensaPar_Com_0.chkkeepngstat Then
+                    If InspectionEngine.CommonParams.chkkeepngstat Then
                         ExecuteCommand("TR")
                     End If
                     ' And &HF8 clears bits 0 to 2 and keeps bits 3 to 7. For example, &H0F becomes
                     ' &H08.
-                    MyServiceProviders.GetForms().GetUsbioForm().method_4((MyServiceProviders.GetForms().GetUsbioForm().P1Byte And &HF8))
+                    My.Forms.frmUsbio.method_4((My.Forms.frmUsbio.P1Byte And &HF8))
                 End If
 
                 ' The current read becomes the previous one only while idle. While busy,
@@ -809,16 +809,16 @@ TryAgain:
 
         ' The copy-all form is synced only when its frame number differs, and its Maximum is
         ' raised first so that Value stays in range.
-        If nudKensaWakuBangou.Value <> MyServiceProviders.GetForms().GetParCopyAllForm().NudWaku_BunkatsuTaishou.Value Then
-            If MyServiceProviders.GetForms().GetParCopyAllForm().NudWaku_BunkatsuTaishou.Maximum <> nudKensaWakuBangou.Maximum Then
-                MyServiceProviders.GetForms().GetParCopyAllForm().NudWaku_BunkatsuTaishou.Maximum = nudKensaWakuBangou.Maximum
+        If nudKensaWakuBangou.Value <> My.Forms.frmParCopyAll.NudWaku_BunkatsuTaishou.Value Then
+            If My.Forms.frmParCopyAll.NudWaku_BunkatsuTaishou.Maximum <> nudKensaWakuBangou.Maximum Then
+                My.Forms.frmParCopyAll.NudWaku_BunkatsuTaishou.Maximum = nudKensaWakuBangou.Maximum
             End If
-            MyServiceProviders.GetForms().GetParCopyAllForm().NudWaku_BunkatsuTaishou.Value = nudKensaWakuBangou.Value
+            My.Forms.frmParCopyAll.NudWaku_BunkatsuTaishou.Value = nudKensaWakuBangou.Value
 
             ' The frame size counts both edges. For example, left 10 and right 19 gives a width of
             ' 10.
-            MyServiceProviders.GetForms().GetParCopyAllForm().nudWakuSize_W.Value = InspectionEngine.InspectionParamsList(index).waku_right - InspectionEngine.InspectionParamsList(index).waku_left + 1
-            MyServiceProviders.GetForms().GetParCopyAllForm().nudWakuSize_H.Value = InspectionEngine.InspectionParamsList(index).waku_bottom - InspectionEngine.InspectionParamsList(index).waku_top + 1
+            My.Forms.frmParCopyAll.nudWakuSize_W.Value = InspectionEngine.InspectionParamsList(index).waku_right - InspectionEngine.InspectionParamsList(index).waku_left + 1
+            My.Forms.frmParCopyAll.nudWakuSize_H.Value = InspectionEngine.InspectionParamsList(index).waku_bottom - InspectionEngine.InspectionParamsList(index).waku_top + 1
         End If
 
         nudKensaWakuBangou.Focus()

@@ -5,6 +5,8 @@ Imports System.Drawing.Bitmap
 Imports System.Drawing.Imaging
 Imports System.Runtime.InteropServices
 Imports System.Drawing.Drawing2D
+Imports EasyInspector.InspectionEngine
+Imports EasyInspector.ImageProcessor
 
 Public Class frmMask
 
@@ -80,7 +82,7 @@ Public Class frmMask
         Me.btnDilate.Image = bmpDilateFrom
 
         'ウィンドウの位置を領域の計測タブ内にある、Mask用のPictureBoxの位置にあわせる
-        Me.Location = frmMainForm.tabSMask.PointToScreen(frmMainForm.tabSMask.ClientRectangle.Location)
+        Me.Location = FrmMain.tabSMask.PointToScreen(FrmMain.tabSMask.ClientRectangle.Location)
 
     End Sub
 
@@ -110,7 +112,7 @@ Public Class frmMask
 
         Dim left As Integer, top As Integer, right As Integer, bottom As Integer
 
-        Dim i As Integer = CInt(frmMainForm.nudKensaWakuBangou.Value) - 1
+        Dim i As Integer = CInt(FrmMain.nudKensaWakuBangou.Value) - 1
         left = InspectionParamsList(i).waku_left
         top = InspectionParamsList(i).waku_top
         right = InspectionParamsList(i).waku_right
@@ -140,16 +142,16 @@ Public Class frmMask
         '________byteMask(マスク用配列)_______>MaskImageBytesへコピー________
         Array.Copy(byteMask, MaskImageBytes, MaskImageBytes.Length)
 
-        DispMaskLayer(frmMainForm.cboMaskNo.SelectedIndex, MaskImageBytes)
+        DispMaskLayer(FrmMain.cboMaskNo.SelectedIndex, MaskImageBytes)
 
-        Call CaptureFormToParams(frmMainForm, CInt(frmMainForm.nudKensaWakuBangou.Value) - 1)
+        Call CaptureFormToParams(FrmMain, CInt(FrmMain.nudKensaWakuBangou.Value) - 1)
 
         For i As Integer = 0 To InspectionParamsList.Length - 1
             Call BuildInspectionMask(i, MaskImageBytes)
             InspectionParamsList(i).bool_0 = False
         Next
 
-        frmMainForm.PanelsEnable(True)
+        FrmMain.PanelsEnable(True)
         Me.Hide()
     End Sub
 
@@ -157,16 +159,16 @@ Public Class frmMask
                                  ByVal e As System.EventArgs) Handles Btn_Cancel.Click
         ' The picture is redrawn from the saved mask, so edits not confirmed disappear from the
         ' display.
-        DispMaskLayer(frmMainForm.cboMaskNo.SelectedIndex, MaskImageBytes)
+        DispMaskLayer(FrmMain.cboMaskNo.SelectedIndex, MaskImageBytes)
 
-        frmMainForm.PanelsEnable(True)
+        FrmMain.PanelsEnable(True)
         Me.Hide()
     End Sub
 
     Private Sub Btn_MaskClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn_MaskClear.Click
         UndoStore()
 
-        Dim layer As Integer = frmMainForm.cboMaskNo.SelectedIndex
+        Dim layer As Integer = FrmMain.cboMaskNo.SelectedIndex
 
         Dim intReturnValue As Integer = _
                 MsgBox("Clearing the Mask " & _
@@ -178,8 +180,8 @@ Public Class frmMask
 
         ' The picture is reset to the blank mask, so storing it finds no pixels in the layer color
         ' and clears the whole layer.
-        frmMainForm.Pic_Mask.Image.Dispose()
-        frmMainForm.Pic_Mask.Image = CType(MaskBitmap.Clone, Image)
+        FrmMain.Pic_Mask.Image.Dispose()
+        FrmMain.Pic_Mask.Image = CType(MaskBitmap.Clone, Image)
 
         StoreMaskLayer(layer)
     End Sub
@@ -189,16 +191,16 @@ Public Class frmMask
         Dim bmpMask As Bitmap
 
         If layer < 3 Then
-            Dim bmp24bit As Byte() = frmMainForm.ByteArrayOr(PatternImageBytes, arrmask, layer)
-            bmpMask = CreateBitmapFromBytes(bmp24bit, ImageSize.Width, ImageSize.Height, PixelFormat.Format24bppRgb)
+            Dim bmp24bit As Byte() = FrmMain.ByteArrayOr(PatternImageBytes, arrmask, layer)
+            bmpMask = CreateBitmapFromBytes(bmp24bit, ImageSize.Width, ImageSize.Height, Imaging.PixelFormat.Format24bppRgb)
         Else    'マスク非表示の場合
             bmpMask = CType(MaskBitmap.Clone, Bitmap)
         End If
 
-        If Not IsNothing(frmMainForm.Pic_Mask.Image) Then
-            frmMainForm.Pic_Mask.Image.Dispose()
+        If Not IsNothing(FrmMain.Pic_Mask.Image) Then
+            FrmMain.Pic_Mask.Image.Dispose()
         End If
-        frmMainForm.Pic_Mask.Image = bmpMask
+        FrmMain.Pic_Mask.Image = bmpMask
 
         ' Later stores, fills and dilations act on the layer shown last.
         currentLayer = layer
@@ -214,7 +216,7 @@ Public Class frmMask
         Dim intX As Integer, intY As Integer
         Dim intPixel As Integer
 
-        Dim srcbmp As Bitmap = CopyImage32ToBitmap24(frmMainForm.Pic_Mask.Image)
+        Dim srcbmp As Bitmap = CopyImage32ToBitmap24(FrmMain.Pic_Mask.Image)
         CopyBitmap24ToByteArray(srcbmp, srcBuffer)
         Dim intWidth As Integer = ImageSize.Width
         Dim intHeight As Integer = ImageSize.Height
@@ -236,7 +238,7 @@ Public Class frmMask
 
     Private Sub btnUndo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUndo.Click
         Array.Copy(byteUndo, byteMask, byteMask.Length)
-        DispMaskLayer(frmMainForm.cboMaskNo.SelectedIndex, byteMask)
+        DispMaskLayer(FrmMain.cboMaskNo.SelectedIndex, byteMask)
         ' The snapshot has been used, and there is no older one to return to.
         btnUndo.Enabled = False
     End Sub
@@ -253,26 +255,26 @@ Public Class frmMask
         Btn_MaskClear.Enabled = Not chkFill.Checked
 
         If chkFill.Checked Then
-            Dim gr As Graphics = Graphics.FromImage(frmMainForm.Pic_Mask.Image)
+            Dim gr As Graphics = Graphics.FromImage(FrmMain.Pic_Mask.Image)
             Dim myPen As New Pen(Brushes.Magenta)
-            myPen.Width = CInt(frmKensaSettei.nudWakuWidth_Now.Value)
+            myPen.Width = CInt(FrmSettings.nudWakuWidth_Now.Value)
             myPen.DashStyle = System.Drawing.Drawing2D.DashStyle.Dot
 
             Dim rec As Rectangle
 
-            Dim i As Integer = CInt(frmMainForm.nudKensaWakuBangou.Value) - 1
+            Dim i As Integer = CInt(FrmMain.nudKensaWakuBangou.Value) - 1
             rec = New Rectangle(InspectionParamsList(i).waku_left, InspectionParamsList(i).waku_top, InspectionParamsList(i).waku_right - InspectionParamsList(i).waku_left, InspectionParamsList(i).waku_bottom - InspectionParamsList(i).waku_top)
 
             gr.DrawRectangle(myPen, rec)
 
             gr.Dispose()
 
-            frmMainForm.Pic_Mask.Refresh()
-            frmMainForm.Cursor = Cursors.Cross
+            FrmMain.Pic_Mask.Refresh()
+            FrmMain.Cursor = Cursors.Cross
         Else
             ' Redrawing from the buffer removes the frame outline from the picture.
-            DispMaskLayer(frmMainForm.cboMaskNo.SelectedIndex, byteMask)
-            frmMainForm.Cursor = Cursors.Default
+            DispMaskLayer(FrmMain.cboMaskNo.SelectedIndex, byteMask)
+            FrmMain.Cursor = Cursors.Default
         End If
 
     End Sub

@@ -27,14 +27,14 @@ Public Class frmParCopy
     Private Sub nudKensaWakuBangou_ValueChanged(sender As Object, e As System.EventArgs) Handles nudKensaWakuBangou.ValueChanged
         ' Runs only while shown, so values set before the dialog opens leave the main screen
         ' alone, and is skipped when both frame numbers already match.
-        If Me.Visible AndAlso CInt(MyServiceProviders.GetForms().frmSP_GetUIs().nudKensaWakuBangou.Value) <> CInt(nudKensaWakuBangou.Value) Then
-            MyServiceProviders.GetForms().frmSP_GetUIs().nudKensaWakuBangou.Value = nudKensaWakuBangou.Value
+        If Me.Visible AndAlso CInt(My.Forms.FrmMain.nudKensaWakuBangou.Value) <> CInt(nudKensaWakuBangou.Value) Then
+            My.Forms.FrmMain.nudKensaWakuBangou.Value = nudKensaWakuBangou.Value
             ' Frame numbers run 1 to 31, but the active frame takes a zero-based index, so frame 5
             ' selects 4.
-            MyServiceProviders.GetForms().frmSP_GetUIs().SetActiveWakuBangou(CInt(nudKensaWakuBangou.Value - 1))
+            My.Forms.FrmMain.SetActiveWakuBangou(CInt(nudKensaWakuBangou.Value - 1))
 
-            If MyServiceProviders.GetForms().frmSP_GetUIs().chkDispAllWaku.Checked Then
-                MyServiceProviders.GetForms().frmSP_GetUIs().ShowAllWaku(True, Nothing, False, True)
+            If My.Forms.FrmMain.chkDispAllWaku.Checked Then
+                My.Forms.FrmMain.ShowAllWaku(True, Nothing, False, True)
             End If
         End If
 

@@ -54,7 +54,7 @@ Public Class frmStgPtsCmd
                         '
                         System.Threading.Thread.Sleep(CInt(frmMain.txtDelay_ms.Text))
                         '
-                        Return frmWaku.DoTestCmd(0)
+                        Return FrmMain.DoTestCmd(0)
                     '
                     '-------------------------------- Master --------------------------------
                     '
@@ -62,17 +62,17 @@ Public Class frmStgPtsCmd
                         '
                         If System.IO.File.Exists(txtComment.Text) = True Then
                             '
-                            frmNCSetting.txtNCMaster.Text = txtComment.Text
-                            frmWaku.txtWakuFolder.Text = StdUtilities.DeleteStrAfterCharX(txtComment.Text, "\")
+                            FrmNoCamMode.txtNCMaster.Text = txtComment.Text
+                            FrmMain.txtWakuFolder.Text = StdUtilities.DeleteStrAfterCharX(txtComment.Text, "\")
                             '
-                            If frmWaku.OpenMasterAndSettings(txtComment.Text) <> 0 Then
+                            If FrmMain.OpenMasterAndSettings(txtComment.Text) <> 0 Then
                                 Return -1
                             End If
                             '
-                            frmWaku.txtMasterGazou.Text = _
+                            FrmMain.txtMasterGazou.Text = _
                                 StdUtilities.DeleteStrBeforeCharX(txtComment.Text, "\")
-                            frmWaku.txtMasterGazou.SelectionStart = _
-                                Len(frmWaku.txtMasterGazou.Text)
+                            FrmMain.txtMasterGazou.SelectionStart = _
+                                Len(FrmMain.txtMasterGazou.Text)
                         Else
                             Return -1
                         End If
@@ -605,7 +605,7 @@ Public Class frmStgPtsCmd
     '
     Private Sub btnOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOpen.Click
         '
-        masterFolder = frmWaku.txtWakuFolder.Text
+        masterFolder = FrmMain.txtWakuFolder.Text
         '
         Dim master_name As String = _
                 StdUtilities.GetFName(Lang.LoadedSentences.VI146, masterFolder, "JPGBMP")

@@ -8,7 +8,7 @@ Public Class frmVList
         Dim i As Integer
 
         For i = 0 To dgvList.ColumnCount - 1
-            kensaPar_Com.frmvlistcolwidth(i) = dgvList.Columns(i).Width
+            InspectionEngine.CommonParams.frmvlistcolwidth(i) = dgvList.Columns(i).Width
         Next
     End Sub
 
@@ -16,15 +16,15 @@ Public Class frmVList
         ' Saved only while the left button is down, so moves or resizes made by code do not
         ' overwrite the stored values.
         If (System.Windows.Forms.Control.MouseButtons And Windows.Forms.MouseButtons.Left) = Windows.Forms.MouseButtons.Left Then
-            kensaPar_Com.frmvlistposx = Me.Left
-            kensaPar_Com.frmvlistposy = Me.Top
+            InspectionEngine.CommonParams.frmvlistposx = Me.Left
+            InspectionEngine.CommonParams.frmvlistposy = Me.Top
         End If
 
     End Sub
     Private Sub frmVList_SizeChanged(sender As Object, e As System.EventArgs) Handles Me.SizeChanged
         If (System.Windows.Forms.Control.MouseButtons And Windows.Forms.MouseButtons.Left) = Windows.Forms.MouseButtons.Left Then
-            kensaPar_Com.frmvlistwidth = Me.Width
-            kensaPar_Com.frmvlistheight = Me.Height
+            InspectionEngine.CommonParams.frmvlistwidth = Me.Width
+            InspectionEngine.CommonParams.frmvlistheight = Me.Height
         End If
     End Sub
 
