@@ -66,7 +66,7 @@ Public Class frmExtAlignment
         al360_btnSettings.Enabled = al360_chkManual.Checked
         ' While the dialog is hidden, changes are made without pushing them to the main screen.
         If Me.Visible = True Then
-            InspectionEngine.InspectionParamsList(0).ParamsChanged = True
+            InspectionEngine.InspectionParamsList(0).AlignmentPending = True
             InspectionEngine.UpdateAlignmentVisibility(My.Forms.FrmMain, Me)
         End If
     End Sub

@@ -115,7 +115,7 @@ Partial Public Class FrmMain
         ' all colours as they were.
         Try
             If da_chkJudgX.Checked Then
-                If InspectionEngine.InspectionResults(index).float_0(0) >= CSng(da_txtRangeXL.Text) And InspectionEngine.InspectionResults(index).float_0(0) <= CSng(da_txtRangeXH.Text) Then
+                If InspectionEngine.InspectionResults(index).values(0) >= CSng(da_txtRangeXL.Text) And InspectionEngine.InspectionResults(index).values(0) <= CSng(da_txtRangeXH.Text) Then
                     inRange = True
                 Else
                     inRange = False
@@ -144,7 +144,7 @@ Partial Public Class FrmMain
                 da_txtRangeXH.BackColor = SystemColors.Window
             End If
             If da_chkJudgY.Checked Then
-                If InspectionEngine.InspectionResults(index).float_0(1) >= CSng(da_txtRangeYL.Text) And InspectionEngine.InspectionResults(index).float_0(1) <= CSng(da_txtRangeYH.Text) Then
+                If InspectionEngine.InspectionResults(index).values(1) >= CSng(da_txtRangeYL.Text) And InspectionEngine.InspectionResults(index).values(1) <= CSng(da_txtRangeYH.Text) Then
                     inRange = True
                 Else
                     inRange = False
@@ -171,7 +171,7 @@ Partial Public Class FrmMain
                 da_txtRangeYH.BackColor = SystemColors.Window
             End If
             If da_chkJudgA.Checked Then
-                If InspectionEngine.InspectionResults(index).float_0(2) >= CSng(da_txtRangeAL.Text) And InspectionEngine.InspectionResults(index).float_0(2) <= CSng(da_txtRangeAH.Text) Then
+                If InspectionEngine.InspectionResults(index).values(2) >= CSng(da_txtRangeAL.Text) And InspectionEngine.InspectionResults(index).values(2) <= CSng(da_txtRangeAH.Text) Then
                     inRange = True
                 Else
                     inRange = False

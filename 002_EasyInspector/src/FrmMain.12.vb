@@ -121,8 +121,8 @@ Partial Public Class FrmMain
 
             End If
 
-            If Not IsNothing(FrmFlip.BaseImage) Then FrmFlip.BaseImage.Dispose()
-            FrmFlip.BaseImage = ImageProcessor.CopyBMP24toBMP24(InspectionEngine.PatternBitmap)
+            If Not IsNothing(frmCompare._masterImage) Then frmCompare._masterImage.Dispose()
+            frmCompare._masterImage = ImageProcessor.CopyBMP24toBMP24(InspectionEngine.PatternBitmap)
 
             '実行時のExtended Alignment処理
             If InspectionEngine.InspectionParamsList(0).extal_chkenable Then
@@ -471,8 +471,8 @@ nextExtAligment:
 
             End If
 
-            FrmFlip.Show(Me)
-            FrmFlip.tmrFlip.Enabled = True
+            frmCompare.Show(Me)
+            frmCompare.tmrFlip.Enabled = True
 
             ' Bit &H4 is set only while the operator reviews failures. txtID is restored after
             ' the loop, before it is used in the file name.
@@ -495,7 +495,7 @@ nextExtAligment:
 
                 nudKensaWakuBangou.Value = i + 1
                 SetCurrentWaku(i)
-                FrmFlip.Activate()
+                frmCompare.Activate()
 
                 If InspectionEngine.InspectionParamsList(i).inspmode = 3 Or (InspectionEngine.InspectionParamsList(i).inspmode = 0 And InspectionEngine.InspectionParamsList(i).chkjudgblob_enable) Then
                     'BLOB検査の場合
@@ -505,10 +505,10 @@ nextExtAligment:
                     ' False only for the last region of the last frame in range. JudgeVisually
                     ' returns 0 to accept, 1 to reject and 2 to end the review.
                     For i_Lotate = 0 To RegionBoxes(blobIdx).Length - 1
-                        If Not IsNothing(FrmFlip.ViewImage) Then
-                            FrmFlip.ViewImage.Dispose()
+                        If Not IsNothing(frmCompare._spareImage) Then
+                            frmCompare._spareImage.Dispose()
                         End If
-                        FrmFlip.ViewImage = ImageProcessor.CopyBMP24toBMP24(Pic_DUT.Image)
+                        frmCompare._spareImage = ImageProcessor.CopyBMP24toBMP24(Pic_DUT.Image)
 
                         If i = endIdx And i_Lotate = RegionBoxes(blobIdx).Length - 1 Then
                             judglotate_all = False
@@ -520,23 +520,23 @@ nextExtAligment:
                         ' dutBitmap.
                         If InspectionEngine.InspectionParamsList(i).algn_maewakutekiyou And IsNothing(alignedBytes) Then
                             SetLblStatus(Lang.LoadedSentences.VI218, Color.Red)
-                            for_judg = FrmFlip.JudgeVisually(i, targetBitmap, RegionBoxes(blobIdx)(i_Lotate), PointGroups(blobIdx)(i_Lotate), judglotate_all, anyFail)
+                            for_judg = frmCompare.RunComparison(i, targetBitmap, RegionBoxes(blobIdx)(i_Lotate), PointGroups(blobIdx)(i_Lotate), judglotate_all, anyFail)
                         Else
-                            for_judg = FrmFlip.JudgeVisually(i, dutBitmap, RegionBoxes(blobIdx)(i_Lotate), PointGroups(blobIdx)(i_Lotate), judglotate_all, anyFail)
+                            for_judg = frmCompare.RunComparison(i, dutBitmap, RegionBoxes(blobIdx)(i_Lotate), PointGroups(blobIdx)(i_Lotate), judglotate_all, anyFail)
                         End If
 
                         If Not IsNothing(Pic_DUT.Image) Then
                             Pic_DUT.Image.Dispose()
                         End If
 
-                        Pic_DUT.Image = ImageProcessor.CopyBMP24toBMP24(FrmFlip.ViewImage)
+                        Pic_DUT.Image = ImageProcessor.CopyBMP24toBMP24(frmCompare._spareImage)
 
                         If for_judg = 0 Then
 
                         ElseIf for_judg = 1 Then
                             blobFail = True
                             anyFail = True
-                            If FrmFlip.chkStopOnFail.Checked Then
+                            If frmCompare.chkStopOnFail.Checked Then
                                 Exit For
                             End If
 
@@ -558,11 +558,11 @@ nextExtAligment:
 
                 Else
                     'BLOB以外
-                    If Not IsNothing(FrmFlip.ViewImage) Then
-                        FrmFlip.ViewImage.Dispose()
+                    If Not IsNothing(frmCompare._spareImage) Then
+                        frmCompare._spareImage.Dispose()
                     End If
 
-                    FrmFlip.ViewImage = ImageProcessor.CopyBMP24toBMP24(Pic_DUT.Image)
+                    frmCompare._spareImage = ImageProcessor.CopyBMP24toBMP24(Pic_DUT.Image)
                     Dim judgelotateing As Boolean
                     If i = endIdx Then
                         judgelotateing = False
@@ -571,9 +571,9 @@ nextExtAligment:
                     End If
                     If InspectionEngine.InspectionParamsList(i).algn_maewakutekiyou And IsNothing(alignedBytes) Then
                         SetLblStatus(Lang.LoadedSentences.VI218, Color.Red)
-                        for_judg = FrmFlip.JudgeVisually(i, targetBitmap, noRect, noPoint, judgelotateing, anyFail)
+                        for_judg = frmCompare.RunComparison(i, targetBitmap, noRect, noPoint, judgelotateing, anyFail)
                     Else
-                        for_judg = FrmFlip.JudgeVisually(i, dutBitmap, noRect, noPoint, judgelotateing, anyFail)
+                        for_judg = frmCompare.RunComparison(i, dutBitmap, noRect, noPoint, judgelotateing, anyFail)
                     End If
 
                     If Not IsNothing(Pic_DUT.Image) Then
@@ -582,7 +582,7 @@ nextExtAligment:
 
                     End If
 
-                    Pic_DUT.Image = ImageProcessor.CopyBMP24toBMP24(FrmFlip.ViewImage)
+                    Pic_DUT.Image = ImageProcessor.CopyBMP24toBMP24(frmCompare._spareImage)
 
                 End If
 
@@ -598,7 +598,7 @@ nextExtAligment:
                 ElseIf for_judg = 1 Then
                     anyFail = True
                     DrawWakuFrame(i, Color.OrangeRed)
-                    If FrmFlip.chkStopOnFail.Checked Then
+                    If frmCompare.chkStopOnFail.Checked Then
                         Exit For
                     End If
 
@@ -610,8 +610,8 @@ nextExtAligment:
 
             Next
 
-            FrmFlip.Hide()
-            FrmFlip.tmrFlip.Enabled = False
+            frmCompare.Hide()
+            frmCompare.tmrFlip.Enabled = False
             CurrentState = CurrentState And Not &H4US
             txtID.Text = savedId
 
@@ -859,10 +859,10 @@ nextExtAligment:
 
                         FailLogs(PassCount).datetime = LastInspectTime
                         FailLogs(PassCount).wakuno = i
-                        FailLogs(PassCount).Location.X = InspectionEngine.InspectionParamsList(i).waku_left
-                        FailLogs(PassCount).Location.Y = InspectionEngine.InspectionParamsList(i).waku_top
-                        FailLogs(PassCount).Size.Width = InspectionEngine.InspectionParamsList(i).waku_right - InspectionEngine.InspectionParamsList(i).waku_left
-                        FailLogs(PassCount).Size.Height = InspectionEngine.InspectionParamsList(i).waku_bottom - InspectionEngine.InspectionParamsList(i).waku_top
+                        FailLogs(PassCount).Position.X = InspectionEngine.InspectionParamsList(i).waku_left
+                        FailLogs(PassCount).Position.Y = InspectionEngine.InspectionParamsList(i).waku_top
+                        FailLogs(PassCount).Dimensions.Width = InspectionEngine.InspectionParamsList(i).waku_right - InspectionEngine.InspectionParamsList(i).waku_left
+                        FailLogs(PassCount).Dimensions.Height = InspectionEngine.InspectionParamsList(i).waku_bottom - InspectionEngine.InspectionParamsList(i).waku_top
                         PassCount += 1
 
                     End If
@@ -1006,7 +1006,7 @@ Done_kensa:
                 GC.Collect(GC.MaxGeneration, GCCollectionMode.Forced)
                 GC.WaitForPendingFinalizers()
                 GC.Collect(GC.MaxGeneration, GCCollectionMode.Forced)
-                If Not (ngCount > 0 And FrmSettings.chkVisualCheck.Checked And (FrmFlip.chkStopOnFail.Checked Or for_judg = 2)) Then
+                If Not (ngCount > 0 And FrmSettings.chkVisualCheck.Checked And (frmCompare.chkStopOnFail.Checked Or for_judg = 2)) Then
 
                     GoTo nextExtAligment
 

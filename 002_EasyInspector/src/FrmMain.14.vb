@@ -405,7 +405,7 @@ Partial Public Class FrmMain
             ' External alignment is initialised only when it is enabled on frame 0 and
             ' extal_rdo2d360_select is 0 or 1.
             If InspectionEngine.InspectionParamsList(0).extal_chkenable And (InspectionEngine.InspectionParamsList(0).extal_rdo2d360_select <= 1) Then
-                EasyExtalForm.InitExternalAlignment()
+                InspectionForm.subExecMasterRegist()
                 InspectionEngine.InspectionParamsList(0).AlignmentPending = False
             End If
             '画面表示-----------------------------------------------------------------------------

@@ -102,32 +102,32 @@ Partial Public Class FrmMain
                     Dim str1 As String = ""
                     For i As Integer = 0 To UBound(InspectionEngine.InspectionParamsList)
                         If InspectionEngine.InspectionParamsList(i).inspmode = 0 Then
-                            str1 = str1 & InspectionEngine.InspectionResults(i).passfail.ToString & "," & Format(InspectionEngine.InspectionResults(i).float_0(0), "0.00000")
+                            str1 = str1 & InspectionEngine.InspectionResults(i).passfail.ToString & "," & Format(InspectionEngine.InspectionResults(i).values(0), "0.00000")
                             If InspectionEngine.InspectionParamsList(i).chkjudgblob_enable Then '判定面積が有効なら
-                                str1 = str1 & InspectionEngine.InspectionResults(i).passfail.ToString & "," & Format(InspectionEngine.InspectionResults(i).float_0(1), "0")
+                                str1 = str1 & InspectionEngine.InspectionResults(i).passfail.ToString & "," & Format(InspectionEngine.InspectionResults(i).values(1), "0")
                             End If
                             If i < UBound(InspectionEngine.InspectionParamsList) Then
                                 str1 = str1 & " "
                             End If
                         ElseIf InspectionEngine.InspectionParamsList(i).inspmode = 1 Then
-                            str1 = str1 & InspectionEngine.InspectionResults(i).passfail.ToString & "," & Format(InspectionEngine.InspectionResults(i).float_0(0), "0.000") & "," & Format(InspectionEngine.InspectionResults(i).float_0(1), "0.000") & "," & Format(InspectionEngine.InspectionResults(i).float_0(2), "0.000") & ","
+                            str1 = str1 & InspectionEngine.InspectionResults(i).passfail.ToString & "," & Format(InspectionEngine.InspectionResults(i).values(0), "0.000") & "," & Format(InspectionEngine.InspectionResults(i).values(1), "0.000") & "," & Format(InspectionEngine.InspectionResults(i).values(2), "0.000") & ","
                             If i < UBound(InspectionEngine.InspectionParamsList) Then
                                 str1 = str1 & " "
                             End If
                         ElseIf InspectionEngine.InspectionParamsList(i).inspmode = 2 Then
                             If InspectionEngine.InspectionParamsList(i).pr_tab_idx = 0 Then
-                                str1 = str1 & InspectionEngine.InspectionResults(i).passfail.ToString & "," & Format(InspectionEngine.InspectionResults(i).float_0(0), "0") & "," & Format(InspectionEngine.InspectionResults(i).float_0(1), "0.000") & "," & Format(InspectionEngine.InspectionResults(i).float_0(2), "0.000")
+                                str1 = str1 & InspectionEngine.InspectionResults(i).passfail.ToString & "," & Format(InspectionEngine.InspectionResults(i).values(0), "0") & "," & Format(InspectionEngine.InspectionResults(i).values(1), "0.000") & "," & Format(InspectionEngine.InspectionResults(i).values(2), "0.000")
                             ElseIf InspectionEngine.InspectionParamsList(i).pr_tab_idx = 1 Then
-                                str1 = str1 & InspectionEngine.InspectionResults(i).passfail.ToString & "," & Format(InspectionEngine.InspectionResults(i).float_0(0), "0.000") & "," & Format(InspectionEngine.InspectionResults(i).float_0(1), "0.000") & "," & Format(InspectionEngine.InspectionResults(i).float_0(2), "0") & "," & Format(InspectionEngine.InspectionResults(i).float_0(3), "0.000") & "," & Format(InspectionEngine.InspectionResults(i).float_0(4), "0")
+                                str1 = str1 & InspectionEngine.InspectionResults(i).passfail.ToString & "," & Format(InspectionEngine.InspectionResults(i).values(0), "0.000") & "," & Format(InspectionEngine.InspectionResults(i).values(1), "0.000") & "," & Format(InspectionEngine.InspectionResults(i).values(2), "0") & "," & Format(InspectionEngine.InspectionResults(i).values(3), "0.000") & "," & Format(InspectionEngine.InspectionResults(i).values(4), "0")
                             ElseIf InspectionEngine.InspectionParamsList(i).pr_tab_idx = 2 Then
-                                str1 = str1 & InspectionEngine.InspectionResults(i).passfail.ToString & "," & Format(InspectionEngine.InspectionResults(i).float_0(0), "0.000")
+                                str1 = str1 & InspectionEngine.InspectionResults(i).passfail.ToString & "," & Format(InspectionEngine.InspectionResults(i).values(0), "0.000")
                             End If
                             If i < UBound(InspectionEngine.InspectionParamsList) Then
                                 str1 = str1 & " "
                             End If
 
                         ElseIf InspectionEngine.InspectionParamsList(i).inspmode = 3 Then
-                            str1 = str1 & InspectionEngine.InspectionResults(i).passfail.ToString & "," & Format(InspectionEngine.InspectionResults(i).float_0(0), "0")
+                            str1 = str1 & InspectionEngine.InspectionResults(i).passfail.ToString & "," & Format(InspectionEngine.InspectionResults(i).values(0), "0")
                             If i < UBound(InspectionEngine.InspectionParamsList) Then
                                 str1 = str1 & " "
                             End If
@@ -137,7 +137,7 @@ Partial Public Class FrmMain
                                 str1 = str1 & " "
                             End If
                         ElseIf InspectionEngine.InspectionParamsList(i).inspmode = 6 Then
-                            str1 = str1 & InspectionEngine.InspectionResults(i).passfail.ToString & "," & Format(InspectionEngine.InspectionResults(i).float_0(0), "0.00")
+                            str1 = str1 & InspectionEngine.InspectionResults(i).passfail.ToString & "," & Format(InspectionEngine.InspectionResults(i).values(0), "0.00")
                             If i < UBound(InspectionEngine.InspectionParamsList) Then
                                 str1 = str1 & " "
                             End If
@@ -182,7 +182,7 @@ Partial Public Class FrmMain
                     Dim Param As Integer = Trim(aryItem(1))
                     Select Case Param
                         Case 0, 1, 2
-                            ExecuteCommand = My.Forms.FrmVisualCheck.ExecuteVisualCheck(Param)
+                            ExecuteCommand = My.Forms.frmCompare.MapResultToCode(Param)
                         Case Else '未定義は無視
                             ExecuteCommand = "-1"
                             SetLblStatus(Lang.LoadedSentences.VI162, Color.Red)

@@ -428,12 +428,12 @@ sw_master_end:
 
             ' Every release on Pic_Master, with or without a drag, flags the selected region for
             ' reset and copies the form state into its params.
-            InspectionEngine.InspectionParamsList(i).NeedsReset = True
+            InspectionEngine.InspectionParamsList(i).AlignmentEnabled = True
 
             If chkExtAlgnEnable.Checked = True And My.Forms.frmExtAlignment.method <= 1 Then
                 ' With external alignment on and method 0 or 1, region 0 also gets the external
                 ' reset flag.
-                InspectionEngine.InspectionParamsList(0).NeedsExtReset = True
+                InspectionEngine.InspectionParamsList(0).AlignmentPending = True
             End If
 
             InspectionEngine.CaptureFormToParams(Me, i)

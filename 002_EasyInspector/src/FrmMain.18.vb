@@ -321,17 +321,17 @@ Partial Public Class FrmMain
                         ' The item number is an asterisk and at least three digits. Index 4 gives
                         ' *005.
                         sb.Append((i + 1).ToString("*000") & ",")
-                        sb.Append(Format(InspectionEngine.InspectionResults(i).MeasuredValues(0), "0.00000") & ",")
-                        sb.Append(Format(InspectionEngine.InspectionResults(i).MeasuredValues(1), "0") & ",")
+                        sb.Append(Format(InspectionEngine.InspectionResults(i).values(0), "0.00000") & ",")
+                        sb.Append(Format(InspectionEngine.InspectionResults(i).values(1), "0") & ",")
                         ' For -1 and 1 the row gets NG plus the lower or upper NG text. "OK,"
                         ' carries a trailing comma so both outcomes have the same column count.
                         ' Any other passfail writes an empty field.
                         sb.Append(Switch(InspectionEngine.InspectionResults(i).passfail = -1, "NG," & InspectionEngine.InspectionParamsList(i).txtNGStrL, InspectionEngine.InspectionResults(i).passfail = 1, "NG," & InspectionEngine.InspectionParamsList(i).txtNGStrU, InspectionEngine.InspectionResults(i).passfail = 0, "OK,") & comma)
                     Case 1 'RGB
                         sb.Append((i + 1).ToString("*000") & ",")
-                        sb.Append(Format(InspectionEngine.InspectionResults(i).MeasuredValues(0), "0.000") & ",")
-                        sb.Append(Format(InspectionEngine.InspectionResults(i).MeasuredValues(1), "0.000") & ",")
-                        sb.Append(Format(InspectionEngine.InspectionResults(i).MeasuredValues(2), "0.000") & ",")
+                        sb.Append(Format(InspectionEngine.InspectionResults(i).values(0), "0.000") & ",")
+                        sb.Append(Format(InspectionEngine.InspectionResults(i).values(1), "0.000") & ",")
+                        sb.Append(Format(InspectionEngine.InspectionResults(i).values(2), "0.000") & ",")
                         sb.Append(Switch(InspectionEngine.InspectionResults(i).passfail <> 0, "NG", InspectionEngine.InspectionResults(i).passfail = 0, "OK") & comma)
 
                     Case 2 '線幅・線中央位置
@@ -340,26 +340,26 @@ Partial Public Class FrmMain
                         If InspectionEngine.InspectionParamsList(i).pr_tab_idx = 0 Then '水平走査時
 
                             sb.Append((i + 1).ToString("*000") & ",")
-                            sb.Append(Format(InspectionEngine.InspectionResults(i).MeasuredValues(0), "0") & ",")
-                            sb.Append(Format(InspectionEngine.InspectionResults(i).MeasuredValues(1), "0.00") & ",")
-                            sb.Append(Format(InspectionEngine.InspectionResults(i).MeasuredValues(2), "0.00") & ",")
+                            sb.Append(Format(InspectionEngine.InspectionResults(i).values(0), "0") & ",")
+                            sb.Append(Format(InspectionEngine.InspectionResults(i).values(1), "0.00") & ",")
+                            sb.Append(Format(InspectionEngine.InspectionResults(i).values(2), "0.00") & ",")
                             sb.Append(Switch(InspectionEngine.InspectionResults(i).passfail <> 0, "NG", InspectionEngine.InspectionResults(i).passfail = 0, "OK") & comma)
 
 
                         Else '垂直走査時
 
                             sb.Append((i + 1).ToString("*000") & ",")
-                            sb.Append(Format(InspectionEngine.InspectionResults(i).MeasuredValues(0), "0.00") & ",")
-                            sb.Append(Format(InspectionEngine.InspectionResults(i).MeasuredValues(1), "0.00") & ",")
-                            sb.Append(Format(InspectionEngine.InspectionResults(i).MeasuredValues(2), "0") & ",")
-                            sb.Append(Format(InspectionEngine.InspectionResults(i).MeasuredValues(3), "0.00") & ",")
-                            sb.Append(Format(InspectionEngine.InspectionResults(i).MeasuredValues(4), "0") & ",")
+                            sb.Append(Format(InspectionEngine.InspectionResults(i).values(0), "0.00") & ",")
+                            sb.Append(Format(InspectionEngine.InspectionResults(i).values(1), "0.00") & ",")
+                            sb.Append(Format(InspectionEngine.InspectionResults(i).values(2), "0") & ",")
+                            sb.Append(Format(InspectionEngine.InspectionResults(i).values(3), "0.00") & ",")
+                            sb.Append(Format(InspectionEngine.InspectionResults(i).values(4), "0") & ",")
                             sb.Append(Switch(InspectionEngine.InspectionResults(i).passfail <> 0, "NG", InspectionEngine.InspectionResults(i).passfail = 0, "OK") & comma)
                         End If
 
                     Case 3 '文字列(PE)
                         sb.Append((i + 1).ToString("*000") & ",")
-                        sb.Append(InspectionEngine.InspectionResults(i).MeasuredValues(0).ToString & ",")
+                        sb.Append(InspectionEngine.InspectionResults(i).values(0).ToString & ",")
                         sb.Append(Switch(InspectionEngine.InspectionResults(i).passfail <> 0, "NG", InspectionEngine.InspectionResults(i).passfail = 0, "OK") & comma)
 
                     Case 4, 5

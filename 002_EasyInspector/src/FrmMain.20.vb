@@ -507,8 +507,8 @@ Cont:
             InspectionEngine.InspectionResults(index).passfail = 0
         End If
         If Not IsNothing(contourLengths) Then
-            InspectionEngine.InspectionResults(index).float_0(0) = contourLengths(0)
-            InspectionEngine.InspectionResults(index).float_0(1) = maxRadius - minRadius
+            InspectionEngine.InspectionResults(index).values(0) = contourLengths(0)
+            InspectionEngine.InspectionResults(index).values(1) = maxRadius - minRadius
             ' Back colours are set for every index, but the numbers are written only for the
             ' selected frame and only when a part was found.
             If index = SelectedFrameIndex Then
@@ -516,8 +516,8 @@ Cont:
                 cust1_txtFurihabaResult.Text = Format((maxRadius - minRadius), "0.0")
             End If
         Else
-            InspectionEngine.InspectionResults(index).float_0(0) = -1
-            InspectionEngine.InspectionResults(index).float_0(1) = -1
+            InspectionEngine.InspectionResults(index).values(0) = -1
+            InspectionEngine.InspectionResults(index).values(1) = -1
         End If
         Return result
     End Function

@@ -57,14 +57,14 @@ Partial Public Class FrmMain
         If InspectionParamsList(kensaIdx).kb_bgstripe <> 3 Then
             sumMaster = 0
             sumNow = 0
-            For i = 0 To InspectionParamsList(kensaIdx).PixelIndices.Length - 1
-                pos = InspectionParamsList(kensaIdx).PixelIndices(i)
+            For i = 0 To InspectionParamsList(kensaIdx).AlignmentIndices.Length - 1
+                pos = InspectionParamsList(kensaIdx).AlignmentIndices(i)
                 sumMaster = sumMaster + PatternImageBytes(pos + colorOffset)
                 sumNow = sumNow + alignedImage(pos + colorOffset)
             Next
 
             meidoDiff = sumNow - sumMaster
-            meidoDiff = meidoDiff / InspectionParamsList(kensaIdx).PixelIndices.Length
+            meidoDiff = meidoDiff / InspectionParamsList(kensaIdx).AlignmentIndices.Length
             SetLblStatus("", Color.Black)
         End If
 
@@ -129,8 +129,8 @@ Partial Public Class FrmMain
                     ' it. There is no bounds check, and an index outside alignedImage raises
                     ' IndexOutOfRangeException. Horizontal offsets near the left or right edge
                     ' read the neighbouring row.
-                    For i = 0 To InspectionParamsList(kensaIdx).PixelIndices.Length - 1
-                        pos = InspectionParamsList(kensaIdx).PixelIndices(i) + colorOffset
+                    For i = 0 To InspectionParamsList(kensaIdx).AlignmentIndices.Length - 1
+                        pos = InspectionParamsList(kensaIdx).AlignmentIndices(i) + colorOffset
                         For j = 0 To halfWidth - 1
                             diff = CInt(alignedImage(pos + offsUp(j))) - CInt(alignedImage(pos))
                             If diff > threshold Then
@@ -174,9 +174,9 @@ Partial Public Class FrmMain
                         colorOffset = 1
                     End If
 
-                    For i = 0 To InspectionParamsList(kensaIdx).PixelIndices.Length - 1
+                    For i = 0 To InspectionParamsList(kensaIdx).AlignmentIndices.Length - 1
 
-                        pos = InspectionParamsList(kensaIdx).PixelIndices(i) + colorOffset
+                        pos = InspectionParamsList(kensaIdx).AlignmentIndices(i) + colorOffset
                         ' Pixels flagged by an earlier pass are skipped. Flags are only OR-ed in
                         ' here, so skipping changes no result.
                         If ((ImageBuffer(pos - colorOffset) And &H80) = 0) Then
@@ -216,8 +216,8 @@ Partial Public Class FrmMain
 
                 If InspectionParamsList(kensaIdx).kb_cbobw = 0 Or InspectionParamsList(kensaIdx).kb_cbobw = 1 Then
                     colorOffset = InspectionParamsList(kensaIdx).kb_cbobasecolor
-                    For i = 0 To InspectionParamsList(kensaIdx).PixelIndices.Length - 1
-                        pos = InspectionParamsList(kensaIdx).PixelIndices(i) + colorOffset
+                    For i = 0 To InspectionParamsList(kensaIdx).AlignmentIndices.Length - 1
+                        pos = InspectionParamsList(kensaIdx).AlignmentIndices(i) + colorOffset
                         If ((ImageBuffer(pos - colorOffset) And &H80) = 0) Then
                             For j = 0 To halfWidth - 1
                                 diff = CInt(alignedImage(pos + offsLeft(j))) - CInt(alignedImage(pos))
@@ -249,8 +249,8 @@ Partial Public Class FrmMain
                         colorOffset = 1
                     End If
 
-                    For i = 0 To InspectionParamsList(kensaIdx).PixelIndices.Length - 1
-                        pos = InspectionParamsList(kensaIdx).PixelIndices(i) + colorOffset
+                    For i = 0 To InspectionParamsList(kensaIdx).AlignmentIndices.Length - 1
+                        pos = InspectionParamsList(kensaIdx).AlignmentIndices(i) + colorOffset
                         If ((ImageBuffer(pos - colorOffset) And &H80) = 0) Then
                             For j = 0 To halfWidth - 1
                                 diff = CInt(alignedImage(pos + offsLeft(j))) - CInt(alignedImage(pos))
@@ -297,8 +297,8 @@ Partial Public Class FrmMain
 
                 If InspectionParamsList(kensaIdx).kb_cbobw = 0 Or InspectionParamsList(kensaIdx).kb_cbobw = 1 Then
                     colorOffset = InspectionParamsList(kensaIdx).kb_cbobasecolor
-                    For i = 0 To InspectionParamsList(kensaIdx).PixelIndices.Length - 1
-                        pos = InspectionParamsList(kensaIdx).PixelIndices(i) + colorOffset
+                    For i = 0 To InspectionParamsList(kensaIdx).AlignmentIndices.Length - 1
+                        pos = InspectionParamsList(kensaIdx).AlignmentIndices(i) + colorOffset
                         If ((ImageBuffer(pos - colorOffset) And &H80) = 0) Then
                             For j = 0 To halfWidth - 1
                                 diff = CInt(alignedImage(pos + offsDiag1(j))) - CInt(alignedImage(pos))
@@ -350,8 +350,8 @@ Partial Public Class FrmMain
                         colorOffset = 1
                     End If
 
-                    For i = 0 To InspectionParamsList(kensaIdx).PixelIndices.Length - 1
-                        pos = InspectionParamsList(kensaIdx).PixelIndices(i) + colorOffset
+                    For i = 0 To InspectionParamsList(kensaIdx).AlignmentIndices.Length - 1
+                        pos = InspectionParamsList(kensaIdx).AlignmentIndices(i) + colorOffset
                         If ((ImageBuffer(pos - colorOffset) And &H80) = 0) Then
                             For j = 0 To halfWidth - 1
                                 diff = CInt(alignedImage(pos + offsDiag1(j))) - CInt(alignedImage(pos))
@@ -406,8 +406,8 @@ Partial Public Class FrmMain
 
                 If InspectionParamsList(kensaIdx).kb_cbobw = 0 Or InspectionParamsList(kensaIdx).kb_cbobw = 1 Then
                     colorOffset = InspectionParamsList(kensaIdx).kb_cbobasecolor
-                    For i = 0 To InspectionParamsList(kensaIdx).PixelIndices.Length - 1
-                        pos = InspectionParamsList(kensaIdx).PixelIndices(i) + colorOffset
+                    For i = 0 To InspectionParamsList(kensaIdx).AlignmentIndices.Length - 1
+                        pos = InspectionParamsList(kensaIdx).AlignmentIndices(i) + colorOffset
                         diff1 = CInt(alignedImage(pos - stepV)) - CInt(alignedImage(pos))
                         diff2 = CInt(alignedImage(pos + stepV)) - CInt(alignedImage(pos))
 
@@ -437,8 +437,8 @@ Partial Public Class FrmMain
                         colorOffset = 1
                     End If
 
-                    For i = 0 To InspectionParamsList(kensaIdx).PixelIndices.Length - 1
-                        pos = InspectionParamsList(kensaIdx).PixelIndices(i) + colorOffset
+                    For i = 0 To InspectionParamsList(kensaIdx).AlignmentIndices.Length - 1
+                        pos = InspectionParamsList(kensaIdx).AlignmentIndices(i) + colorOffset
                         diff1 = CInt(alignedImage(pos - stepV)) - CInt(alignedImage(pos))
                         diff2 = CInt(alignedImage(pos + stepV)) - CInt(alignedImage(pos))
 
@@ -461,8 +461,8 @@ Partial Public Class FrmMain
 
                 If InspectionParamsList(kensaIdx).kb_cbobw = 0 Or InspectionParamsList(kensaIdx).kb_cbobw = 1 Then
                     colorOffset = InspectionParamsList(kensaIdx).kb_cbobasecolor
-                    For i = 0 To InspectionParamsList(kensaIdx).PixelIndices.Length - 1
-                        pos = InspectionParamsList(kensaIdx).PixelIndices(i) + colorOffset
+                    For i = 0 To InspectionParamsList(kensaIdx).AlignmentIndices.Length - 1
+                        pos = InspectionParamsList(kensaIdx).AlignmentIndices(i) + colorOffset
                         diff1 = CInt(alignedImage(pos - stepH)) - CInt(alignedImage(pos))
                         diff2 = CInt(alignedImage(pos + stepH)) - CInt(alignedImage(pos))
 
@@ -488,8 +488,8 @@ Partial Public Class FrmMain
                         colorOffset = 1
                     End If
 
-                    For i = 0 To InspectionParamsList(kensaIdx).PixelIndices.Length - 1
-                        pos = InspectionParamsList(kensaIdx).PixelIndices(i) + colorOffset
+                    For i = 0 To InspectionParamsList(kensaIdx).AlignmentIndices.Length - 1
+                        pos = InspectionParamsList(kensaIdx).AlignmentIndices(i) + colorOffset
                         diff1 = CInt(alignedImage(pos - stepH)) - CInt(alignedImage(pos))
                         diff2 = CInt(alignedImage(pos + stepH)) - CInt(alignedImage(pos))
 
@@ -511,8 +511,8 @@ Partial Public Class FrmMain
             If int_bgstripe = 3 Then
                 If InspectionParamsList(kensaIdx).kb_cbobw = 0 Or InspectionParamsList(kensaIdx).kb_cbobw = 1 Then
                     colorOffset = InspectionParamsList(kensaIdx).kb_cbobasecolor
-                    For i = 0 To InspectionParamsList(kensaIdx).PixelIndices.Length - 1
-                        pos = InspectionParamsList(kensaIdx).PixelIndices(i) + colorOffset
+                    For i = 0 To InspectionParamsList(kensaIdx).AlignmentIndices.Length - 1
+                        pos = InspectionParamsList(kensaIdx).AlignmentIndices(i) + colorOffset
                         ' diff1 and diff2 pair the up-left and down-right neighbours, and diff3
                         ' and diff4 the up-right and down-left ones. Each neighbour is stepH bytes
                         ' across and stepV bytes up or down.
@@ -549,8 +549,8 @@ Partial Public Class FrmMain
                         colorOffset = 1
                     End If
 
-                    For i = 0 To InspectionParamsList(kensaIdx).PixelIndices.Length - 1
-                        pos = InspectionParamsList(kensaIdx).PixelIndices(i) + colorOffset
+                    For i = 0 To InspectionParamsList(kensaIdx).AlignmentIndices.Length - 1
+                        pos = InspectionParamsList(kensaIdx).AlignmentIndices(i) + colorOffset
                         diff1 = CInt(alignedImage(pos - stepH - stepV)) - CInt(alignedImage(pos))
                         diff2 = CInt(alignedImage(pos + stepH + stepV)) - CInt(alignedImage(pos))
                         diff3 = CInt(alignedImage(pos + stepH - stepV)) - CInt(alignedImage(pos))
@@ -585,12 +585,12 @@ Partial Public Class FrmMain
                     ' min(quarterLen, halfWidth) points before and after, with indices wrapped by
                     ' lastPt. For 101 points (lastPt 100, quarterLen 25) and halfWidth 3, point 1
                     ' compares with points 98 and 4.
-                    For i = 0 To InspectionParamsList(kensaIdx).ContourPoints.Length - 1
+                    For i = 0 To InspectionParamsList(kensaIdx).BoundaryPoints.Length - 1
 
                         ' A contour of fewer than five points gets quarterLen 0 and compares each
                         ' point with itself, so it is never flagged while threshold is 0 or more.
                         ' An empty contour gives lastPt -1 and is skipped.
-                        lastPt = InspectionParamsList(kensaIdx).ContourPoints(i).Length - 1
+                        lastPt = InspectionParamsList(kensaIdx).BoundaryPoints(i).Length - 1
                         quarterLen = lastPt >> 2
 
 
@@ -598,7 +598,7 @@ Partial Public Class FrmMain
 
                             ' The mask byte is read at pos + masklayer, and pos already includes
                             ' colorOffset. Only points whose mask byte is 0 are compared.
-                            pos = (InspectionParamsList(kensaIdx).ContourPoints(i)(ptIdx).Y * imgWidth + InspectionParamsList(kensaIdx).ContourPoints(i)(ptIdx).X) * 3 + colorOffset
+                            pos = (InspectionParamsList(kensaIdx).BoundaryPoints(i)(ptIdx).Y * imgWidth + InspectionParamsList(kensaIdx).BoundaryPoints(i)(ptIdx).X) * 3 + colorOffset
 
                             'マスク画像がOKの時
                             If MaskImageBytes(pos + InspectionParamsList(kensaIdx).masklayer) = 0 Then
@@ -613,8 +613,8 @@ Partial Public Class FrmMain
                                 If prevIdx < 0 Then prevIdx = lastPt + prevIdx
                                 If nextIdx > lastPt Then nextIdx = nextIdx - lastPt
 
-                                pos2 = (InspectionParamsList(kensaIdx).ContourPoints(i)(prevIdx).Y * imgWidth + InspectionParamsList(kensaIdx).ContourPoints(i)(prevIdx).X) * 3 + colorOffset
-                                pos3 = (InspectionParamsList(kensaIdx).ContourPoints(i)(nextIdx).Y * imgWidth + InspectionParamsList(kensaIdx).ContourPoints(i)(nextIdx).X) * 3 + colorOffset
+                                pos2 = (InspectionParamsList(kensaIdx).BoundaryPoints(i)(prevIdx).Y * imgWidth + InspectionParamsList(kensaIdx).BoundaryPoints(i)(prevIdx).X) * 3 + colorOffset
+                                pos3 = (InspectionParamsList(kensaIdx).BoundaryPoints(i)(nextIdx).Y * imgWidth + InspectionParamsList(kensaIdx).BoundaryPoints(i)(nextIdx).X) * 3 + colorOffset
 
                                 diff1 = CInt(alignedImage(pos2)) - CInt(alignedImage(pos))
                                 diff2 = CInt(alignedImage(pos3)) - CInt(alignedImage(pos))
@@ -647,14 +647,14 @@ Partial Public Class FrmMain
                         colorOffset = 1
                     End If
 
-                    For i = 0 To InspectionParamsList(kensaIdx).ContourPoints.Length - 1
+                    For i = 0 To InspectionParamsList(kensaIdx).BoundaryPoints.Length - 1
 
-                        lastPt = InspectionParamsList(kensaIdx).ContourPoints(i).Length - 1
+                        lastPt = InspectionParamsList(kensaIdx).BoundaryPoints(i).Length - 1
                         quarterLen = lastPt >> 2
 
                         For ptIdx = 0 To lastPt
 
-                            pos = (InspectionParamsList(kensaIdx).ContourPoints(i)(ptIdx).Y * imgWidth + InspectionParamsList(kensaIdx).ContourPoints(i)(ptIdx).X) * 3 + colorOffset
+                            pos = (InspectionParamsList(kensaIdx).BoundaryPoints(i)(ptIdx).Y * imgWidth + InspectionParamsList(kensaIdx).BoundaryPoints(i)(ptIdx).X) * 3 + colorOffset
                             'マスク画像がOKの時
                             If MaskImageBytes(pos + InspectionParamsList(kensaIdx).masklayer) = 0 Then
 
@@ -668,8 +668,8 @@ Partial Public Class FrmMain
                                 If prevIdx < 0 Then prevIdx = lastPt + prevIdx
                                 If nextIdx > lastPt Then nextIdx = nextIdx - lastPt
 
-                                pos2 = (InspectionParamsList(kensaIdx).ContourPoints(i)(prevIdx).Y * imgWidth + InspectionParamsList(kensaIdx).ContourPoints(i)(prevIdx).X) * 3 + colorOffset
-                                pos3 = (InspectionParamsList(kensaIdx).ContourPoints(i)(nextIdx).Y * imgWidth + InspectionParamsList(kensaIdx).ContourPoints(i)(nextIdx).X) * 3 + colorOffset
+                                pos2 = (InspectionParamsList(kensaIdx).BoundaryPoints(i)(prevIdx).Y * imgWidth + InspectionParamsList(kensaIdx).BoundaryPoints(i)(prevIdx).X) * 3 + colorOffset
+                                pos3 = (InspectionParamsList(kensaIdx).BoundaryPoints(i)(nextIdx).Y * imgWidth + InspectionParamsList(kensaIdx).BoundaryPoints(i)(nextIdx).X) * 3 + colorOffset
 
                                 diff1 = CInt(alignedImage(pos2)) - CInt(alignedImage(pos))
                                 diff2 = CInt(alignedImage(pos3)) - CInt(alignedImage(pos))
@@ -706,9 +706,9 @@ Partial Public Class FrmMain
         ' counts as flagged for the ones after it.
         If int_bgstripe = 4 Then
 
-            For i = 0 To InspectionParamsList(kensaIdx).PixelIndices.Length - 1
+            For i = 0 To InspectionParamsList(kensaIdx).AlignmentIndices.Length - 1
 
-                pos = InspectionParamsList(kensaIdx).PixelIndices(i)
+                pos = InspectionParamsList(kensaIdx).AlignmentIndices(i)
 
                 If (ImageBuffer(pos) And &H80) = 0 Then
                     If ((ImageBuffer(pos + nUp) And &H80) > 0 And (ImageBuffer(pos + nDown) And &H80) > 0 And (ImageBuffer(pos + nLeft) And &H80) > 0 And (ImageBuffer(pos + nRight) And &H80) > 0) Then
@@ -722,15 +722,15 @@ Partial Public Class FrmMain
         ' Noise removal is two-phase. Pixels to clear are collected first and cleared after the
         ' scan, so every count sees the flags as they were before removal and the result does not
         ' depend on scan order.
-        Dim array1(InspectionParamsList(kensaIdx).PixelIndices.Length - 1) As Integer
+        Dim array1(InspectionParamsList(kensaIdx).AlignmentIndices.Length - 1) As Integer
         Dim cnt2 As Integer = 0
 
         ' blackCnt counts flagged pixels among the 24 others in the 5x5 window around pos, which
         ' needs two rows and columns of margin. A flagged pixel with fewer than kb_noisejokyo
         ' flagged neighbours is cleared. With kb_noisejokyo 3 an isolated pair (one neighbour
         ' each) is removed. A value of 0 removes nothing, and 25 or more removes every flag.
-        For i = 0 To InspectionParamsList(kensaIdx).PixelIndices.Length - 1
-            pos = InspectionParamsList(kensaIdx).PixelIndices(i)
+        For i = 0 To InspectionParamsList(kensaIdx).AlignmentIndices.Length - 1
+            pos = InspectionParamsList(kensaIdx).AlignmentIndices(i)
             blackCnt = 0
             If (ImageBuffer(pos) And &H80) > 0 Then
                 If (ImageBuffer(pos + nUp) And &H80) > 0 Then blackCnt = blackCnt + 1
@@ -772,8 +772,8 @@ Partial Public Class FrmMain
         ' number, so byte 1923 is pixel 641.
         Dim blob_mask(imgWidth * imgHeight - 1) As Byte
 
-        For i = 0 To InspectionParamsList(kensaIdx).PixelIndices.Length - 1
-            pos = InspectionParamsList(kensaIdx).PixelIndices(i)
+        For i = 0 To InspectionParamsList(kensaIdx).AlignmentIndices.Length - 1
+            pos = InspectionParamsList(kensaIdx).AlignmentIndices(i)
             If (ImageBuffer(pos) And &H80) > 0 Then
                 blob_mask(CInt(pos / 3)) = 1
             End If
@@ -810,8 +810,8 @@ Partial Public Class FrmMain
 
         ' Flagged pixels get the NG colour in B, G, R order. Pixels with byte_out above 0 are then
         ' painted with that colour's red and blue exchanged, overwriting the first colour.
-        For i = 0 To InspectionParamsList(kensaIdx).PixelIndices.Length - 1
-            pos = InspectionParamsList(kensaIdx).PixelIndices(i)
+        For i = 0 To InspectionParamsList(kensaIdx).AlignmentIndices.Length - 1
+            pos = InspectionParamsList(kensaIdx).AlignmentIndices(i)
             If (ImageBuffer(pos) And &H80) > 0 Then
                 outImage(pos) = ngColB
                 outImage(pos + 1) = ngColG
@@ -1084,8 +1084,8 @@ Partial Public Class FrmMain
 
         ' Setting flagged region pixels to 4 clears bit &H80. The next call reuses this kept
         ' buffer, so it starts with no stale flags inside the region.
-        For i = 0 To InspectionParamsList(kensaIdx).PixelIndices.Length - 1
-            pos = InspectionParamsList(kensaIdx).PixelIndices(i)
+        For i = 0 To InspectionParamsList(kensaIdx).AlignmentIndices.Length - 1
+            pos = InspectionParamsList(kensaIdx).AlignmentIndices(i)
             If (ImageBuffer(pos) And &H80) > 0 Then
                 ImageBuffer(pos) = 4
             End If

@@ -81,9 +81,9 @@ Partial Public Class FrmMain
             Dim v_shiteikdst As Double
             RgbToHsv(byte_shiteishokuRGB(2), byte_shiteishokuRGB(1), byte_shiteishokuRGB(0), h_shiteikdst, s_shiteikdst, v_shiteikdst)
 
-            For i_pixellist As Integer = 0 To InspectionEngine.InspectionParamsList(int_flowIndex).TargetPixels.Length - 1
+            For i_pixellist As Integer = 0 To InspectionEngine.InspectionParamsList(int_flowIndex).AlignmentIndices.Length - 1
 
-                Dim int_pixelnum As Integer = InspectionEngine.InspectionParamsList(int_flowIndex).TargetPixels(i_pixellist)
+                Dim int_pixelnum As Integer = InspectionEngine.InspectionParamsList(int_flowIndex).AlignmentIndices(i_pixellist)
 
                 ' The pixel passes as soon as any offset in its neighbourhood passes the colour
                 ' test, and it is marked only when the last offset has also failed. With
@@ -163,9 +163,9 @@ Partial Public Class FrmMain
                     ' Appearance check: the test pixel stays fixed and the reference is shifted
                     ' over the neighbourhood. A test pixel is marked only when no reference pixel
                     ' near it is within tolerance.
-                    For i_pixellist As Integer = 0 To InspectionEngine.InspectionParamsList(int_flowIndex).TargetPixels.Length - 1
+                    For i_pixellist As Integer = 0 To InspectionEngine.InspectionParamsList(int_flowIndex).AlignmentIndices.Length - 1
 
-                        Dim int_pixelnum As Integer = InspectionEngine.InspectionParamsList(int_flowIndex).TargetPixels(i_pixellist)
+                        Dim int_pixelnum As Integer = InspectionEngine.InspectionParamsList(int_flowIndex).AlignmentIndices(i_pixellist)
 
                         For int_pixelhyouji As Integer = 0 To int_pixelhyoujihaba
                             Dim nG As Byte = 0
@@ -232,9 +232,9 @@ Partial Public Class FrmMain
                     End If
 
                     '連続点検知の処理
-                    For i_pixellist As Integer = 0 To InspectionEngine.InspectionParamsList(int_flowIndex).TargetPixels.Length - 1
+                    For i_pixellist As Integer = 0 To InspectionEngine.InspectionParamsList(int_flowIndex).AlignmentIndices.Length - 1
 
-                        Dim int_pixelnum As Integer = InspectionEngine.InspectionParamsList(int_flowIndex).TargetPixels(i_pixellist)
+                        Dim int_pixelnum As Integer = InspectionEngine.InspectionParamsList(int_flowIndex).AlignmentIndices(i_pixellist)
 
                         For int_pixelhyouji As Integer = 0 To int_pixelhyoujihaba
                             If byte_img_comp(int_pixelnum + int_selectcolor) > InspectionEngine.PatternImageBytes(int_pixelnum + PixelBufferOne(int_pixelhyouji) + int_selectcolor) Then
@@ -268,9 +268,9 @@ Partial Public Class FrmMain
                     ' Disappearance check: the reference pixel stays fixed and the test image is
                     ' shifted. A pixel is marked only when nothing near it in the test image
                     ' matches the reference.
-                    For i_pixellist As Integer = 0 To InspectionEngine.InspectionParamsList(int_flowIndex).TargetPixels.Length - 1
+                    For i_pixellist As Integer = 0 To InspectionEngine.InspectionParamsList(int_flowIndex).AlignmentIndices.Length - 1
 
-                        Dim int_pixelnum As Integer = InspectionEngine.InspectionParamsList(int_flowIndex).TargetPixels(i_pixellist)
+                        Dim int_pixelnum As Integer = InspectionEngine.InspectionParamsList(int_flowIndex).AlignmentIndices(i_pixellist)
 
                         For int_pixelhyouji As Integer = 0 To int_pixelhyoujihaba
                             Dim nG As Byte = 0
@@ -335,9 +335,9 @@ Partial Public Class FrmMain
                     End If
 
                     '連続点検知の処理
-                    For i_pixellist As Integer = 0 To InspectionEngine.InspectionParamsList(int_flowIndex).TargetPixels.Length - 1
+                    For i_pixellist As Integer = 0 To InspectionEngine.InspectionParamsList(int_flowIndex).AlignmentIndices.Length - 1
 
-                        Dim int_pixelnum As Integer = InspectionEngine.InspectionParamsList(int_flowIndex).TargetPixels(i_pixellist)
+                        Dim int_pixelnum As Integer = InspectionEngine.InspectionParamsList(int_flowIndex).AlignmentIndices(i_pixellist)
 
                         For int_pixelhyouji As Integer = 0 To int_pixelhyoujihaba
                             If byte_img_comp(int_pixelnum + PixelBufferOne(int_pixelhyouji) + int_selectcolor) > InspectionEngine.PatternImageBytes(int_pixelnum + int_selectcolor) Then
@@ -367,12 +367,12 @@ Partial Public Class FrmMain
                 If InspectionEngine.InspectionParamsList(int_flowIndex).kensataishou_all Then 'RGB全て
 
                     '連続点検知の処理
-                    For i_pixellist As Integer = 0 To InspectionEngine.InspectionParamsList(int_flowIndex).TargetPixels.Length - 1
+                    For i_pixellist As Integer = 0 To InspectionEngine.InspectionParamsList(int_flowIndex).AlignmentIndices.Length - 1
 
                         ' Both directions: at a given offset the appearance and the disappearance
                         ' comparison must both pass. The pixel is marked only when no offset
                         ' satisfies both.
-                        Dim int_pixelnum As Integer = InspectionEngine.InspectionParamsList(int_flowIndex).TargetPixels(i_pixellist)
+                        Dim int_pixelnum As Integer = InspectionEngine.InspectionParamsList(int_flowIndex).AlignmentIndices(i_pixellist)
 
                         For int_pixelhyouji As Integer = 0 To int_pixelhyoujihaba
                             Dim nG As Byte = 0
@@ -462,9 +462,9 @@ Partial Public Class FrmMain
                     End If
 
                     '連続点検知の処理
-                    For i_pixellist As Integer = 0 To InspectionEngine.InspectionParamsList(int_flowIndex).TargetPixels.Length - 1
+                    For i_pixellist As Integer = 0 To InspectionEngine.InspectionParamsList(int_flowIndex).AlignmentIndices.Length - 1
 
-                        Dim int_pixelnum As Integer = InspectionEngine.InspectionParamsList(int_flowIndex).TargetPixels(i_pixellist)
+                        Dim int_pixelnum As Integer = InspectionEngine.InspectionParamsList(int_flowIndex).AlignmentIndices(i_pixellist)
 
                         For int_pixelhyouji As Integer = 0 To int_pixelhyoujihaba
                             If byte_img_comp(int_pixelnum + int_selectcolor) > InspectionEngine.PatternImageBytes(int_pixelnum + PixelBufferOne(int_pixelhyouji) + int_selectcolor) Then
@@ -514,11 +514,11 @@ Partial Public Class FrmMain
             ' Pixels to clear are collected first and cleared in a second pass. That way a removal
             ' never changes the neighbour count of a pixel examined later, and the result does not
             ' depend on the order of TargetPixels.
-            Dim List(0 To InspectionEngine.InspectionParamsList(int_flowIndex).TargetPixels.Length - 1) As Integer
+            Dim List(0 To InspectionEngine.InspectionParamsList(int_flowIndex).AlignmentIndices.Length - 1) As Integer
             Dim i As Integer = 0
-            For list_count As Integer = 0 To InspectionEngine.InspectionParamsList(int_flowIndex).TargetPixels.Length - 1
+            For list_count As Integer = 0 To InspectionEngine.InspectionParamsList(int_flowIndex).AlignmentIndices.Length - 1
 
-                Dim int_pixelnum As Integer = InspectionEngine.InspectionParamsList(int_flowIndex).TargetPixels(list_count)
+                Dim int_pixelnum As Integer = InspectionEngine.InspectionParamsList(int_flowIndex).AlignmentIndices(list_count)
 
                 Dim int_4 As Integer = 0
                 ' Bit 7 of a pixel's blue-byte slot in ImageBuffer is this call's NG mark. The
@@ -561,8 +561,8 @@ Partial Public Class FrmMain
             byte_NG_35G = My.Forms.FrmSettings.Pic_FoundColor.BackColor.G
             byte_NG_35R = My.Forms.FrmSettings.Pic_FoundColor.BackColor.R
         End If
-        For i_pixellist As Integer = 0 To InspectionEngine.InspectionParamsList(int_flowIndex).TargetPixels.Length - 1
-            Dim int_pixelnum As Integer = InspectionEngine.InspectionParamsList(int_flowIndex).TargetPixels(i_pixellist)
+        For i_pixellist As Integer = 0 To InspectionEngine.InspectionParamsList(int_flowIndex).AlignmentIndices.Length - 1
+            Dim int_pixelnum As Integer = InspectionEngine.InspectionParamsList(int_flowIndex).AlignmentIndices(i_pixellist)
             If (ImageBuffer(int_pixelnum) And 1 << 7) > 0 Then
                 byte_img_kensasource(int_pixelnum) = byte_NG_35B
                 byte_img_kensasource(int_pixelnum + 1) = byte_NG_35G
@@ -589,8 +589,8 @@ Partial Public Class FrmMain
 
             Dim byte_lpBin(int_width_kensasource * int_height_kensasource - 1) As Byte
 
-            For i_pixellist As Integer = 0 To InspectionEngine.InspectionParamsList(int_flowIndex).TargetPixels.Length - 1
-                Dim int_pixelnum As Integer = InspectionEngine.InspectionParamsList(int_flowIndex).TargetPixels(i_pixellist)
+            For i_pixellist As Integer = 0 To InspectionEngine.InspectionParamsList(int_flowIndex).AlignmentIndices.Length - 1
+                Dim int_pixelnum As Integer = InspectionEngine.InspectionParamsList(int_flowIndex).AlignmentIndices(i_pixellist)
                 If (ImageBuffer(int_pixelnum) And 1 << 7) > 0 Then
                     ' byte_lpBin has one byte per pixel, so the byte offset is divided by 3.
                     ' Offset 3069 becomes pixel 1023.
@@ -818,9 +818,9 @@ Partial Public Class FrmMain
         End If
         ' This counts the marks left after noise removal.
         Dim int_NGPixCnt As Int32 = 0
-        For i_pixellist As Integer = 0 To InspectionEngine.InspectionParamsList(int_flowIndex).TargetPixels.Length - 1
+        For i_pixellist As Integer = 0 To InspectionEngine.InspectionParamsList(int_flowIndex).AlignmentIndices.Length - 1
 
-            Dim int_pixelnum As Integer = InspectionEngine.InspectionParamsList(int_flowIndex).TargetPixels(i_pixellist)
+            Dim int_pixelnum As Integer = InspectionEngine.InspectionParamsList(int_flowIndex).AlignmentIndices(i_pixellist)
 
             If (ImageBuffer(int_pixelnum) And 1 << 7) > 0 Then
                 int_NGPixCnt += 1
@@ -840,7 +840,7 @@ Partial Public Class FrmMain
             If int_NGPixCnt = 0 Then
                 flo_haniPer = 0
             Else
-                flo_haniPer = int_NGPixCnt / InspectionEngine.InspectionParamsList(int_flowIndex).TargetPixels.Length * 100
+                flo_haniPer = int_NGPixCnt / InspectionEngine.InspectionParamsList(int_flowIndex).AlignmentIndices.Length * 100
             End If
         End If
         '検査データが得られた.

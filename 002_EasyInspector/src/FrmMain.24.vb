@@ -795,7 +795,7 @@ Partial Public Class FrmMain
         End If
 
         ' The index is the 1-based frame spinner minus 1.
-        InspectionEngine.InspectionParamsList(CInt(nudKensaWakuBangou.Value) - 1).bool_0 = True
+        InspectionEngine.InspectionParamsList(CInt(nudKensaWakuBangou.Value) - 1).AlignmentEnabled = True
         Call UpdateMeasureOverlay(True)
 
         If chkDispAllWaku.Checked = True Then

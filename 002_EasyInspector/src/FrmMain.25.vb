@@ -438,7 +438,7 @@ Partial Public Class FrmMain
 
 
         If CameraInterface = 2 Then 'BBS2パワー接続ケーブル未使用(USB)
-            My.Forms.frmUsbio.CloseDevice()
+            My.Forms.frmUsbio.DisconnectDevice()
             Application.DoEvents()
             Thread.Sleep(100)
         ElseIf CameraInterface = 1 Then 'BBS2パワー接続ケーブル使用
@@ -457,11 +457,11 @@ Partial Public Class FrmMain
         Dim ret As Integer, v As Byte
 
         Try
-            My.Forms.frmUsbio.OpenDevice()
+            My.Forms.frmUsbio.ConnectDevice()
             If My.Forms.frmUsbio.Capabilities.InputReportByteLength > 0 Then 'BBS2パワー接続ケーブル未使用(USB)
                 SetLblStatus("*" & Lang.LoadedSentences.VI005, Color.Blue)
 
-                My.Forms.frmUsbio.SetBBS2Out0(&H0)
+                My.Forms.frmUsbio.SetPort2Output(&H0)
 
                 tmr_IOChk.Enabled = True
                 CameraInterface = 2

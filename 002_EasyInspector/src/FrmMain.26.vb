@@ -500,7 +500,7 @@ Partial Public Class FrmMain
 
         My.Forms.frmMask.DispMaskLayer(cboMaskNo.SelectedIndex, InspectionEngine.MaskImageBytes)
         ' The stripe and width handlers below set the same flag on the current frame.
-        InspectionEngine.InspectionParamsList(CInt(nudKensaWakuBangou.Value) - 1).bool_0 = True
+        InspectionEngine.InspectionParamsList(CInt(nudKensaWakuBangou.Value) - 1).AlignmentEnabled = True
 
     End Sub
 
@@ -513,15 +513,15 @@ Partial Public Class FrmMain
         Else
             kb_chkMisshu.Enabled = True
         End If
-        InspectionEngine.InspectionParamsList(CInt(nudKensaWakuBangou.Value) - 1).bool_0 = True
+        InspectionEngine.InspectionParamsList(CInt(nudKensaWakuBangou.Value) - 1).AlignmentEnabled = True
     End Sub
 
     Private Sub MarkParamChangedOnHabaClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles kb_nudHaba.Click
-        InspectionEngine.InspectionParamsList(CInt(nudKensaWakuBangou.Value) - 1).bool_0 = True
+        InspectionEngine.InspectionParamsList(CInt(nudKensaWakuBangou.Value) - 1).AlignmentEnabled = True
     End Sub
 
     Private Sub MarkParamChangedOnHabaKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles kb_nudHaba.KeyPress
-        InspectionEngine.InspectionParamsList(CInt(nudKensaWakuBangou.Value) - 1).bool_0 = True
+        InspectionEngine.InspectionParamsList(CInt(nudKensaWakuBangou.Value) - 1).AlignmentEnabled = True
     End Sub
 
     Private Sub tmrAfterBoot_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrAfterBoot.Tick
@@ -578,7 +578,7 @@ Partial Public Class FrmMain
         ShowMasterView()
 
         ' bool_1 is set on frame 0 only when extal_rdo2d360_select is 1 or less.
-        If chkExtAlgnEnable.Checked And InspectionEngine.InspectionParamsList(0).extal_rdo2d360_select <= 1 Then InspectionEngine.InspectionParamsList(0).bool_1 = True
+        If chkExtAlgnEnable.Checked And InspectionEngine.InspectionParamsList(0).extal_rdo2d360_select <= 1 Then InspectionEngine.InspectionParamsList(0).AlignmentPending = True
 
         Dim forms As My.MyProject.MyForms = My.Forms
         Dim extAlignment As frmExtAlignment = forms.frmExtAlignment

@@ -68,8 +68,8 @@ Partial Public Class FrmMain
         If CameraInterface > 0 Then
             tmr_IOChk.Enabled = False
             If CameraInterface = 2 Then
-                frmArduinoIO.Output(0)
-                frmArduinoIO.Close()
+                frmUsbio.SetPort1Output(0)
+                frmUsbio.Close()
             End If
         End If
 
@@ -95,7 +95,7 @@ Partial Public Class FrmMain
                 End Select
             End If
         End If
-        If frmKensa.Visible Then frmKensa.Close()
+        If InspectionForm.Visible Then InspectionForm.Close()
         Call CloseSettingsPanel()
         ' Lets queued window messages from the closes above run before saving and shutdown
         ' continue.
@@ -109,26 +109,26 @@ Partial Public Class FrmMain
 
         ' Only one link type is shut down. The socket option takes no action here.
         If InspectionEngine.CommonParams.comm_rdo_remoting Then
-            frmRmtLgSvr.Terminate()
+            RemotingServerForm.Terminate()
         ElseIf InspectionEngine.CommonParams.comm_rdo_socket Then
         ElseIf InspectionEngine.CommonParams.comm_rdo_232c Then
             Call CloseSerialPort()
         End If
         If InspectionEngine.AlignmentState = 3 Then
-            frmReceptDLLOCX.Terminate()
+            LedControlForm.ClosePort()
         End If
         If Not InspectionEngine.RefreshPending Then
             Select Case MasterImagePath
                 Case "EI ROBO - F"
-                    frmFisUnit.SerialPort_Close()
-                    frmFisUnit.Close()
+                    StageControlForm.StopAllAxes()
+                    StageControlForm.Close()
 
                     FrmConfig_Facility.Terminate()
                     FrmRemote.Terminate()
                 Case "EI ROBO - O"
-                    frmOskUnit.SerialPort_Close()
-                    frmOskUnit.Write_DM_Data_All()
-                    frmOskUnit.Close()
+                    StageManagerForm.CloseSerialPort()
+                    StageManagerForm.SaveSettings()
+                    StageManagerForm.Close()
                     FrmConfig_Facility.Terminate()
                     FrmRemote.Terminate()
             End Select
@@ -152,7 +152,7 @@ Partial Public Class FrmMain
                 For i = 0 To PassCount - 1
                     ' wakuno is written as a one-based, three-digit frame number, e.g. 4 becomes
                     ' "005".
-                    sw.Write(Format(FailLogs(i).datetime, "yy/MM/dd,HH:mm:ss") & "," & Format(FailLogs(i).wakuno + 1, "000") & "," & FailLogs(i).point_0.X.ToString & "," & FailLogs(i).point_0.Y.ToString & "," & FailLogs(i).size_0.Width.ToString & "," & FailLogs(i).size_0.Height.ToString & ControlChars.CrLf)
+                    sw.Write(Format(FailLogs(i).datetime, "yy/MM/dd,HH:mm:ss") & "," & Format(FailLogs(i).wakuno + 1, "000") & "," & FailLogs(i).Position.X.ToString & "," & FailLogs(i).Position.Y.ToString & "," & FailLogs(i).Dimensions.Width.ToString & "," & FailLogs(i).Dimensions.Height.ToString & ControlChars.CrLf)
                 Next
                 ' When the count has reached the array length, this line marks that further
                 ' entries were not kept.

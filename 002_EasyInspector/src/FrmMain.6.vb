@@ -1,3 +1,4 @@
+Imports System.Diagnostics
 Imports System.IO
 Imports System.Threading
 Imports System.Globalization
@@ -365,23 +366,23 @@ Partial Public Class FrmMain
                     If MasterImagePath = "EI ROBO - F" Then
                         ' Only a 0 result from method_2 continues setup on this path. Any other
                         ' result only shows the failure text.
-                        If My.Forms.frmDIO_H.method_2() = 0 Then
-                            My.Forms.FrmRoboF.method_0()
-                            My.Forms.FrmRoboCommon.method_0()
+                        If My.Forms.frmDIO_H.InitializeBoards() = 0 Then
+                            My.Forms.StageControlForm.InitializeAxes()
+                            My.Forms.frmStgPtsCmd.InitializeBitLabels()
                             My.Forms.FrmRobo.tgt_robo = 0
                         Else
                             MessageBox.Show("Failed to Initialize DIO_H.")
                         End If
                     ElseIf MasterImagePath = "EI ROBO - O" Then
-                        My.Forms.FrmRoboO.method_0()
-                        My.Forms.FrmRoboCommon.method_0()
+                        My.Forms.StageManagerForm.InitializeForm()
+                        My.Forms.frmStgPtsCmd.InitializeBitLabels()
                         My.Forms.FrmRobo.tgt_robo = 1
                     End If
                     My.Forms.FrmRobo.Show(Me)
 
                 Case "EI SNIPER"
                     'EI710
-                    My.Forms.FrmSniper.method_3()
+                    My.Forms.frmDIO_C.InitializeBoard()
 
                     File.WriteAllText(InspectionEngine.AppRootDir & "\cam.ini", "TXG_TRIG")
                 Case "EI SNIPER2"
@@ -617,7 +618,7 @@ Partial Public Class FrmMain
                 nudLED2.Visible = True
                 chkLED1.Visible = True
                 chkLED2.Visible = True
-                My.Forms.FrmAbout.link_slinfo.Visible = False
+                My.Forms.frmConci.link_slinfo.Visible = False
 
                 With My.Forms.FrmSettings
                     .cboCamResol.Visible = False

@@ -421,7 +421,7 @@ Partial Public Class FrmMain
                 If IsBusy Then ReconnectUsbDevice()
 
                 If My.Forms.FrmSettings.chkKurikaeshi.Checked Then
-                    If IsFlagFourSet Then SendAlertMail(result, InspectionEngine.InspectionResults(0).Scores(0).ToString)
+                    If IsFlagFourSet Then SendAlertMail(result, InspectionEngine.InspectionResults(0).values(0).ToString)
                     ' A pass waits the pass time on top of the cycle interval.
                     If result = 0 Then WaitSeconds(My.Forms.FrmSettings.nudKurikaeshiPass.Value)
                     WaitSeconds(My.Forms.FrmSettings.nudKurikaeshiInterval.Value)

@@ -10,7 +10,7 @@ Partial Public Class FrmSettings
     ''' (binary 101) marks features 0 and 2 active and the rest inactive.
     ''' </summary>
     Friend Sub UpdateOptionButtons()
-        Dim flags As ULong = frmOptionalFeatures.GetActivatedFlags()
+        Dim flags As ULong = My.Forms.LicenseForm.LoadLicenseFlags()
         Dim bit As ULong
         For i As Integer = 0 To 4
             bit = CULng(1 << i)
@@ -356,11 +356,11 @@ Partial Public Class FrmSettings
     Private Sub chkNoHint_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkNoHint.CheckedChanged
         If chkNoHint.Checked Then
             ToolTips.Active = False
-            frmHoseiGraph.TT.Active = False
+            frmMask.TT_Pen.Active = False
             frmMain.ToolTip1.Active = False
         Else
             ToolTips.Active = True
-            frmHoseiGraph.TT.Active = True
+            frmMask.TT_Pen.Active = True
             frmMain.ToolTip1.Active = True
         End If
     End Sub
@@ -687,16 +687,16 @@ Partial Public Class FrmSettings
         ' ActivateOption is tried first with no owner form. Only when that returns 0 is it called
         ' again with this form as owner. After that, 2 means activated, 0 means not activated, -1
         ' is ignored and any other value is reported as not allowed.
-        Dim ret As Integer = frmOptionalFeatures.ActivateOption(id, Nothing, "")
+        Dim ret As Integer = My.Forms.LicenseForm.CheckLicenseSlot(id, Nothing, "")
         If ret = 0 Then
-            ret = frmOptionalFeatures.ActivateOption(id, Me, "")
+            ret = My.Forms.LicenseForm.CheckLicenseSlot(id, Me, "")
         End If
         If ret = 2 Then
             Select Case id
                 ' Feature 3 opens its own settings dialog straight after activation, before the
                 ' status label and message are updated.
                 Case 3
-                    frmSpecialCameras.ShowDialog(Me)
+                    frmCamChoice.ShowDialog(Me)
             End Select
             StatusLabels(id).Text = Lang.LoadedSentences.SE056
             ActionButtons(id).Enabled = False
@@ -731,7 +731,7 @@ Partial Public Class FrmSettings
 
         ' A True result from DeactivateOption ends the handler, so the label and buttons keep
         ' showing the feature as active.
-        If frmOptionalFeatures.DeactivateOption(id) Then
+        If My.Forms.LicenseForm.DeleteLicenseFile(id) Then
             Exit Sub
         End If
         StatusLabels(id).Text = Lang.LoadedSentences.SE057

@@ -664,7 +664,7 @@ Public Class ImageProcessor
 
         ' ptTmplCenter − recttmpl.Location is the centre's offset inside the template, so
         ' subtracting it from locationptn gives the top-left corner.
-        Dim recttmpl2 As Rectangle = New Rectangle(locationptn.X - (InspectionEngine.InspectionParamsList(0).ptTmplCenter.X - recttmpl.X), locationptn.Y - (InspectionEngine.InspectionParamsList(0).ptTmplCenter.Y - recttmpl.Y), recttmpl.Width, recttmpl.Height)
+        Dim recttmpl2 As Rectangle = New Rectangle(locationptn.X - (InspectionEngine.InspectionParamsList(0).AnchorPoint.X - recttmpl.X), locationptn.Y - (InspectionEngine.InspectionParamsList(0).AnchorPoint.Y - recttmpl.Y), recttmpl.Width, recttmpl.Height)
         Dim rectsearchbase2 As Rectangle = New Rectangle(CInt((bmp4.Width - recttmpl.Width) / 2), CInt((bmp4.Height - recttmpl.Height) / 2), recttmpl.Width, recttmpl.Height)
         DrawBitmapRegion(bmp1, recttmpl2, bmp4, rectsearchbase2)
         bmp4.Dispose()

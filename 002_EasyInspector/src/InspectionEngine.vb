@@ -1884,12 +1884,12 @@ Public Class InspectionEngine
                 Not IsNothing(InspectionResults(li)) Then
                 If InspectionParamsList(li).inspmode = 0 Then
                     If My.Forms.FrmSettings.rdoKenshuturituKeisan_Pixels.Checked Then
-                        .txtOKNG.Text = Format(InspectionResults(li).ResultValues(0), "0")
+                        .txtOKNG.Text = Format(InspectionResults(li).values(0), "0")
                     Else
-                        .txtOKNG.Text = Format(InspectionResults(li).ResultValues(0), "0.00000")
+                        .txtOKNG.Text = Format(InspectionResults(li).values(0), "0.00000")
                     End If
 
-                    .txtJudgBlobCnt.Text = InspectionResults(li).ResultValues(1).ToString("0")
+                    .txtJudgBlobCnt.Text = InspectionResults(li).values(1).ToString("0")
                     My.Forms.FrmMain.UpdateJudgBlobColor()
                 ElseIf InspectionParamsList(li).inspmode = 1 Then
                     Dim lstr_result As String
@@ -1897,21 +1897,21 @@ Public Class InspectionEngine
                     Select Case InspectionParamsList(li).da_itemname.Substring(0, 1)
 
                         Case "a"
-                            .da_lblResult.Text = Format(InspectionResults(li).ResultValues(2), "0.00")
+                            .da_lblResult.Text = Format(InspectionResults(li).values(2), "0.00")
                         Case Else
                             .da_lblResult.Text = "-"
                     End Select
 
                     lstr_result = "("
                     ' -99999 marks a coordinate with no value, which is shown as "-".
-                    If InspectionResults(li).ResultValues(0) <> -99999 Then
-                        lstr_result &= Format(InspectionResults(li).ResultValues(0), "0.00")
+                    If InspectionResults(li).values(0) <> -99999 Then
+                        lstr_result &= Format(InspectionResults(li).values(0), "0.00")
                     Else
                         lstr_result &= "-"
                     End If
                     lstr_result &= ", "
-                    If InspectionResults(li).ResultValues(1) <> -99999 Then
-                        lstr_result &= Format(InspectionResults(li).ResultValues(1), "0.00")
+                    If InspectionResults(li).values(1) <> -99999 Then
+                        lstr_result &= Format(InspectionResults(li).values(1), "0.00")
                     Else
                         lstr_result &= "-"
                     End If
@@ -1922,29 +1922,29 @@ Public Class InspectionEngine
 
                 ElseIf InspectionParamsList(li).inspmode = 2 Then
                     If InspectionParamsList(li).pr_tab_idx = 0 Then
-                        .pr_lblM_Counts.Text = Format(InspectionResults(li).ResultValues(0), "0")
-                        .pr_lblM_Pitch.Text = Format(InspectionResults(li).ResultValues(1), "0.00")
-                        .pr_lblM_Baratsuki.Text = Format(InspectionResults(li).ResultValues(2), "0.00")
-                        .pr_lblKidoMin.Text = InspectionResults(li).ResultValues(3).ToString
-                        .pr_lblKidoMax.Text = InspectionResults(li).ResultValues(4).ToString
+                        .pr_lblM_Counts.Text = Format(InspectionResults(li).values(0), "0")
+                        .pr_lblM_Pitch.Text = Format(InspectionResults(li).values(1), "0.00")
+                        .pr_lblM_Baratsuki.Text = Format(InspectionResults(li).values(2), "0.00")
+                        .pr_lblKidoMin.Text = InspectionResults(li).values(3).ToString
+                        .pr_lblKidoMax.Text = InspectionResults(li).values(4).ToString
                         My.Forms.FrmMain.ApplyLimitColors(0)
                     ElseIf InspectionParamsList(li).pr_tab_idx = 1 Then
-                        .pr_lblM_widthX.Text = Format(InspectionResults(li).ResultValues(0), "0.00")
-                        .pr_lblM_widthY.Text = Format(InspectionResults(li).ResultValues(1), "0.00")
-                        .pr_lblM_peakcnt.Text = Format(InspectionResults(li).ResultValues(2), "0")
-                        .pr_lblM_area.Text = Format(InspectionResults(li).ResultValues(3), "0.00")
-                        .pr_lblM_countsum.Text = Format(InspectionResults(li).ResultValues(4), "0")
+                        .pr_lblM_widthX.Text = Format(InspectionResults(li).values(0), "0.00")
+                        .pr_lblM_widthY.Text = Format(InspectionResults(li).values(1), "0.00")
+                        .pr_lblM_peakcnt.Text = Format(InspectionResults(li).values(2), "0")
+                        .pr_lblM_area.Text = Format(InspectionResults(li).values(3), "0.00")
+                        .pr_lblM_countsum.Text = Format(InspectionResults(li).values(4), "0")
 
                         My.Forms.FrmMain.ApplyLimitColors(1)
                     ElseIf InspectionParamsList(li).pr_tab_idx = 2 Then
-                        .pr_lblFocusIdx.Text = Format(InspectionResults(li).ResultValues(0), "0.00")
+                        .pr_lblFocusIdx.Text = Format(InspectionResults(li).values(0), "0.00")
                     End If
 
                 ElseIf InspectionParamsList(li).inspmode = 3 Then
 
-                    .kb_lblNGKosuu.Text = InspectionResults(li).ResultValues(0).ToString
+                    .kb_lblNGKosuu.Text = InspectionResults(li).values(0).ToString
                     If InspectionParamsList(li).kb_chkmeidosa Then
-                        .kb_lblMeidosa.Text = Format(InspectionResults(li).ResultValues(1), "0.0")
+                        .kb_lblMeidosa.Text = Format(InspectionResults(li).values(1), "0.0")
                     Else
                         .kb_lblMeidosa.Text = ""
                     End If
@@ -1957,15 +1957,15 @@ Public Class InspectionEngine
                     .ocr_txtResult.Text = InspectionResults(li).strvalue
                 ElseIf InspectionParamsList(li).inspmode = 6 Then
                     If InspectionParamsList(li).gau_tabidx = 0 Then
-                        .gau_txtReadValue.Text = Format(InspectionResults(li).ResultValues(0), "0.00")
+                        .gau_txtReadValue.Text = Format(InspectionResults(li).values(0), "0.00")
                     ElseIf InspectionParamsList(li).gau_tabidx = 1 Then
-                        .gau_txtPercenage.Text = Format(InspectionResults(li).ResultValues(0), "0.00")
+                        .gau_txtPercenage.Text = Format(InspectionResults(li).values(0), "0.00")
                     End If
 
 
                 ElseIf InspectionParamsList(li).inspmode = 10 Then
-                    .cust1_txtPtsResult.Text = InspectionResults(li).ResultValues(0).ToString
-                    .cust1_txtFurihabaResult.Text = Format(InspectionResults(li).ResultValues(1), "0.0")
+                    .cust1_txtPtsResult.Text = InspectionResults(li).values(0).ToString
+                    .cust1_txtFurihabaResult.Text = Format(InspectionResults(li).values(1), "0.0")
                 End If
             Else    'Add 2015.9.29
                 .txtOKNG.Text = "---"

@@ -83,13 +83,13 @@ Partial Public Class InspectionForm
             Return -1
         Else
             'Save result
-            ReDim InspectionEngine.InspectionParamsList(0).int360_Pattern(int360Pattern.Length - 1)
-            Array.Copy(int360Pattern, InspectionEngine.InspectionParamsList(0).int360_Pattern, int360Pattern.Length)
+            ReDim InspectionEngine.InspectionParamsList(0).ExtractedIndices(int360Pattern.Length - 1)
+            Array.Copy(int360Pattern, InspectionEngine.InspectionParamsList(0).ExtractedIndices, int360Pattern.Length)
             ' The stored pattern is a fresh array, so a later search does not change the saved
             ' values. Only entry 0 is written, and FindCandidatePoints reads only entry 0.
-            InspectionEngine.InspectionParamsList(0).pt360_Center = ptCenter360
-            InspectionEngine.InspectionParamsList(0).int360_Radius = int360Radius
-            InspectionEngine.InspectionParamsList(0).int360_Min = int360Min
+            InspectionEngine.InspectionParamsList(0).AnchorPoint = ptCenter360
+            InspectionEngine.InspectionParamsList(0).FirstOffset = int360Radius
+            InspectionEngine.InspectionParamsList(0).SecondOffset = int360Min
         End If
 
 
@@ -725,7 +725,7 @@ exit1:
         For j As Integer = 0 To (sizes.Length - 1)
             ' Candidates are ordered by how far their blob size is from the stored master value.
             ' SortedRadius carries each blob's index through Array.Sort.
-            iDiffIntVal(j) = Math.Abs(sizes(j) - InspectionEngine.InspectionParamsList(0).int360_Min)
+            iDiffIntVal(j) = Math.Abs(sizes(j) - InspectionEngine.InspectionParamsList(0).SecondOffset)
             SortedRadius(j) = j
         Next
         Array.Sort(iDiffIntVal, SortedRadius)
@@ -736,7 +736,7 @@ exit1:
         ' tolerance 0.8 gives iMaxDiff 200, which accepts sizes 800 to 1200. If no entry exceeds
         ' the limit, the For loop leaves idim at sizes.Length.
         If candidateCount = 0 Then
-            iMaxDiff = CInt(InspectionEngine.InspectionParamsList(0).int360_Min * (1.0 - tolerance))
+            iMaxDiff = CInt(InspectionEngine.InspectionParamsList(0).SecondOffset * (1.0 - tolerance))
             Dim idim As Integer
             For idim = 0 To sizes.Length - 1
                 If iDiffIntVal(idim) > iMaxDiff Then
@@ -766,7 +766,7 @@ exit1:
                 If (al360_chkRotAlgn.Checked) Then
                     ' The target ring uses the stored radius and EllipseMidpoint, like the master,
                     ' so its samples line up with the stored pattern.
-                    Dim pointCircle As Point() = InspectionEngine.EllipseMidpoint(InspectionEngine.InspectionParamsList(0).int360_Radius, InspectionEngine.InspectionParamsList(0).int360_Radius, pointArray3(i).X, pointArray3(i).Y)
+                    Dim pointCircle As Point() = InspectionEngine.EllipseMidpoint(InspectionEngine.InspectionParamsList(0).FirstOffset, InspectionEngine.InspectionParamsList(0).FirstOffset, pointArray3(i).X, pointArray3(i).Y)
                     Dim int360_Pattern_Target As Integer() = SampleEdgeValues(srcImage, int1width, pointCircle, tgtColor)
 
                     If (IsNothing(int360_Pattern_Target)) Then
@@ -774,19 +774,19 @@ exit1:
                         Return Nothing
                     End If
 
-                    If int360_Pattern_Target.Length <> InspectionEngine.InspectionParamsList(0).int360_Pattern.Length Then
+                    If int360_Pattern_Target.Length <> InspectionEngine.InspectionParamsList(0).ExtractedIndices.Length Then
                         MessageBox.Show("???")
                     End If
 
                     ' The master ring is doubled, like in Search360Radius, so every rotation is a
                     ' straight slice.
-                    Dim int360PatternMaster(InspectionEngine.InspectionParamsList(0).int360_Pattern.Length * 2 - 1) As Integer
-                    Array.Copy(InspectionEngine.InspectionParamsList(0).int360_Pattern, int360PatternMaster, InspectionEngine.InspectionParamsList(0).int360_Pattern.Length)
-                    Array.Copy(InspectionEngine.InspectionParamsList(0).int360_Pattern, 0, int360PatternMaster, InspectionEngine.InspectionParamsList(0).int360_Pattern.Length, InspectionEngine.InspectionParamsList(0).int360_Pattern.Length)
+                    Dim int360PatternMaster(InspectionEngine.InspectionParamsList(0).ExtractedIndices.Length * 2 - 1) As Integer
+                    Array.Copy(InspectionEngine.InspectionParamsList(0).ExtractedIndices, int360PatternMaster, InspectionEngine.InspectionParamsList(0).ExtractedIndices.Length)
+                    Array.Copy(InspectionEngine.InspectionParamsList(0).ExtractedIndices, 0, int360PatternMaster, InspectionEngine.InspectionParamsList(0).ExtractedIndices.Length, InspectionEngine.InspectionParamsList(0).ExtractedIndices.Length)
                     Dim int360AverageMaster As Integer = 0
                     Dim int360AverageTarget As Integer = 0
                     For index As Integer = 0 To int360_Pattern_Target.Length - 1
-                        int360AverageMaster += InspectionEngine.InspectionParamsList(0).int360_Pattern(index)
+                        int360AverageMaster += InspectionEngine.InspectionParamsList(0).ExtractedIndices(index)
                         int360AverageTarget += int360_Pattern_Target(index)
                     Next index
                     ' Means are compared so that a uniform brightness change between master and
@@ -859,8 +859,8 @@ exit1:
     ''' </summary>
     Friend Function DrawCandidateOverlay(ByVal center As Point, ByVal angle As Double, ByRef srcBmp As Bitmap, ByRef dstBmp As Bitmap, ByRef imageBytes() As Byte) As Integer
 
-        Dim int360offsetX As Integer = center.X - InspectionEngine.InspectionParamsList(0).pt360_Center.X
-        Dim int360offsetY As Integer = center.Y - InspectionEngine.InspectionParamsList(0).pt360_Center.Y
+        Dim int360offsetX As Integer = center.X - InspectionEngine.InspectionParamsList(0).AnchorPoint.X
+        Dim int360offsetY As Integer = center.Y - InspectionEngine.InspectionParamsList(0).AnchorPoint.Y
 
         If Not IsNothing(dstBmp) Then dstBmp.Dispose()
         dstBmp = ImageProcessor.RotateBitmapAroundCenter(srcBmp, int360offsetX, int360offsetY, CSng(angle), center.X, center.Y, Color.Blue)

@@ -308,7 +308,7 @@ Public Class StageControlForm
             Me.inivals.ypls = Me.txtStepY.Text
             Me.inivals.ZPulses = Me.txtStepZ.Text
             Me.inivals.HighSpeedX = Me.XMaxSpeedTextBox.Text
-            Me.inivals.HighSpeedY = Me.txtMaxSpdY.Text
+            Me.inivals.spdhy = Me.txtMaxSpdY.Text
             Me.inivals.HighSpeedZ = Me.ZMaxSpeedTextBox.Text
             Me.inivals.LowSpeedX = Me.txtStartSpdX.Text
             Me.inivals.spdly = Me.txtStartSpdY.Text
@@ -357,7 +357,7 @@ Public Class StageControlForm
         Me.txtStepY.Text = inivals.ypls
         Me.txtStepZ.Text = inivals.ZPulses
         Me.XMaxSpeedTextBox.Text = inivals.HighSpeedX
-        Me.txtMaxSpdY.Text = inivals.HighSpeedY
+        Me.txtMaxSpdY.Text = inivals.spdhy
         Me.ZMaxSpeedTextBox.Text = inivals.HighSpeedZ
         Me.txtStartSpdX.Text = inivals.LowSpeedX
         Me.txtStartSpdY.Text = inivals.spdly

@@ -417,7 +417,7 @@ Partial Public Class StageManagerForm
     End Function
 
     'Close the comport opened
-    Private Sub CloseSerialPort()
+    Friend Sub CloseSerialPort()
         If ControllerPort.IsOpen = True Then ControllerPort.Close()
     End Sub
 

@@ -53,9 +53,6 @@ Public Class clsExtAlgn
                 End If
                 Dim rects() As Rectangle = Nothing
                 found = My.Forms.InspectionForm.FindCandidatePoints(srcBytes, CoincidenceRate(.al360_cbocoincidence), count, angles, rects)
-                ' The found centres are anchors: FrmMain draws rect2 around each of them at the
-                ' offset the master's centre has from rect2.
-                .AnchorPoint = .pt360_Center
             Else
                 If .extal_rdo2d360_select = 2 Then
                     count = 1

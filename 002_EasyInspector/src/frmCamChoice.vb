@@ -24,7 +24,7 @@ Public Class frmCamChoice
     End Sub
 
     Private Sub frmCamChoice_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
-        Select Case MyServiceProviders.GetForms().GetOption().GetCameraType()
+        Select Case My.Forms.FrmMain.GetModeCode()
 
             ' BM, EP and unknown codes check nothing, so the designer default, Basler, stays
             ' selected.

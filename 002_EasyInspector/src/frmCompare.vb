@@ -129,7 +129,7 @@ Public Class frmCompare
             g0.DrawImageUnscaled(rawImg, (0 - p_rectWaku.X), (0 - p_rectWaku.Y))
 
             g1 = Graphics.FromImage(p_rsltImg)
-            g1.DrawImageUnscaled(inspector.Pic_DUT.Image, (0 - p_rectWaku.X), (0 - p_rectWaku.Y))
+            g1.DrawImageUnscaled(FrmMain.Pic_DUT.Image, (0 - p_rectWaku.X), (0 - p_rectWaku.Y))
 
             If p_area.Width > 0 Then
                 Dim wd As Integer = CInt(FrmSettings.nudWakuWidth_Now.Value)
@@ -296,9 +296,9 @@ Public Class frmCompare
         End If
 
         '線描画
-        inspector.fncWakuDraw(p_PosStart, p_colBack)
+        FrmMain.DrawArrowLine(p_PosStart, p_colBack)
         '枠色（色点滅→一時的に編集枠色変更）
-        inspector.fncWaku_DUT_Draw(p_intNo, p_colBack)
+        FrmMain.DrawWakuFrame(p_intNo, p_colBack)
 
     End Sub
 #End Region

@@ -558,10 +558,10 @@ lbGrabRetry:
 
         If IsBusy Then
             If CameraInterface = 2 Then
-                My.Forms.frmUsbio.WritePort1(My.Forms.frmUsbio.P1Byte Or &H1)
+                My.Forms.frmUsbio.SetPort1Output(My.Forms.frmUsbio.P1Byte Or &H1)
                 ' &HF1 clears bits 1 to 3, dropping the previous OK and NG result while keeping
                 ' busy and the upper bits.
-                My.Forms.frmUsbio.WritePort1((My.Forms.frmUsbio.P1Byte) And &HF1)
+                My.Forms.frmUsbio.SetPort1Output((My.Forms.frmUsbio.P1Byte) And &HF1)
             ElseIf CameraInterface = 1 Then
                 ret = USBIO.uio_inp_retry(lpulvalue8, 1, 0)
                 System.Threading.Thread.Sleep(1)
@@ -579,23 +579,23 @@ lbGrabRetry:
                 ' and change only when the result arrives; DontSwOffUntilResetIsOn additionally
                 ' never switches the NG lamp off here.
                 If Not My.Forms.FrmSettings.chkS_DontSwOffWhenBusyIsOn.Checked Then
-                    My.Forms.FrmLampControl.SetLamp(1, 0)
+                    My.Forms.frmDIO_C.SetOutputBit(1, 0)
                     If Not My.Forms.FrmSettings.chkS_DontSwOffUntilResetIsOn.Checked Then
-                        My.Forms.FrmLampControl.SetLamp(2, 0)
+                        My.Forms.frmDIO_C.SetOutputBit(2, 0)
                     End If
                 End If
-                My.Forms.FrmLampControl.SetLamp(3, 1)
+                My.Forms.frmDIO_C.SetOutputBit(3, 1)
             End If
         Else
             If CameraInterface = 2 Then
                 If IsOK Then
                     ' The result bits are written before busy (bit 0) is cleared, so the result is
                     ' already on the port when busy falls.
-                    My.Forms.frmUsbio.WritePort1(My.Forms.frmUsbio.P1Byte Or &HF2)
+                    My.Forms.frmUsbio.SetPort1Output(My.Forms.frmUsbio.P1Byte Or &HF2)
                 Else
-                    My.Forms.frmUsbio.WritePort1(My.Forms.frmUsbio.P1Byte Or &HF4)
+                    My.Forms.frmUsbio.SetPort1Output(My.Forms.frmUsbio.P1Byte Or &HF4)
                 End If
-                My.Forms.frmUsbio.WritePort1((My.Forms.frmUsbio.P1Byte) And &HFE)
+                My.Forms.frmUsbio.SetPort1Output((My.Forms.frmUsbio.P1Byte) And &HFE)
             ElseIf CameraInterface = 1 Then
                 ret = USBIO.uio_inp_retry(lpulvalue8, 1, 0)
                 If IsOK Then
@@ -622,21 +622,21 @@ lbGrabRetry:
                 If My.Forms.FrmSettings.chkS_DontSwOffWhenBusyIsOn.Checked Then
                     If IsOK Then
                         If Not My.Forms.FrmSettings.chkS_DontSwOffUntilResetIsOn.Checked Then
-                            My.Forms.FrmLampControl.SetLamp(2, 0)
+                            My.Forms.frmDIO_C.SetOutputBit(2, 0)
                         End If
-                        My.Forms.FrmLampControl.SetLamp(1, 1)
+                        My.Forms.frmDIO_C.SetOutputBit(1, 1)
                     Else
-                        My.Forms.FrmLampControl.SetLamp(1, 0)
-                        My.Forms.FrmLampControl.SetLamp(2, 1)
+                        My.Forms.frmDIO_C.SetOutputBit(1, 0)
+                        My.Forms.frmDIO_C.SetOutputBit(2, 1)
                     End If
                 Else
                     If IsOK Then
-                        My.Forms.FrmLampControl.SetLamp(1, 1)
+                        My.Forms.frmDIO_C.SetOutputBit(1, 1)
                     Else
-                        My.Forms.FrmLampControl.SetLamp(2, 1)
+                        My.Forms.frmDIO_C.SetOutputBit(2, 1)
                     End If
                 End If
-                My.Forms.FrmLampControl.SetLamp(3, 0)
+                My.Forms.frmDIO_C.SetOutputBit(3, 0)
             End If
         End If
 

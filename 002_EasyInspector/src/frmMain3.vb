@@ -299,8 +299,8 @@ Partial Public Class FrmMain
                     RunInspection(0)
                 End If
             Case Keys.F12
-                If My.Forms.frmStgPtsCmd.Visible Then
-                    My.Forms.frmStgPtsCmd.method_0()
+                If My.Forms.FrmRobo.Visible Then
+                    My.Forms.FrmRobo.method_0()
                 End If
         End Select
 
@@ -311,8 +311,8 @@ Partial Public Class FrmMain
         If Pnl_Settings.Visible Then Exit Sub
 
         If My.Forms.FrmSettings.chkPasswd.Checked Then
-            MyServiceProviders.GetForms().GetPasswdForm().ShowDialog(Me)
-            If Not MyServiceProviders.GetForms().GetPasswdForm().PassOK Then Exit Sub
+            My.Forms.frmPasswd.ShowDialog(Me)
+            If Not My.Forms.frmPasswd.PassOK Then Exit Sub
         End If
 
         ' The height is saved before widening so that CloseSettingsPanel can restore it.
@@ -602,7 +602,7 @@ TryAgain:
 
         If CameraInterface = 2 Then '外部制御
 
-            MaskFlags = My.Forms.frmUsbio.method_5()
+            MaskFlags = My.Forms.frmUsbio.ReadPort2Input()
 
             If Not IsBusy Then
 
@@ -619,7 +619,7 @@ TryAgain:
                     End If
                     ' And &HF8 clears bits 0 to 2 and keeps bits 3 to 7. For example, &H0F becomes
                     ' &H08.
-                    My.Forms.frmUsbio.method_4((My.Forms.frmUsbio.P1Byte And &HF8))
+                    My.Forms.frmUsbio.SetPort1Output((My.Forms.frmUsbio.P1Byte And &HF8))
                 End If
 
                 ' The current read becomes the previous one only while idle. While busy,

@@ -31,10 +31,10 @@ Public Class frmParCopy
             My.Forms.FrmMain.nudKensaWakuBangou.Value = nudKensaWakuBangou.Value
             ' Frame numbers run 1 to 31, but the active frame takes a zero-based index, so frame 5
             ' selects 4.
-            My.Forms.FrmMain.SetActiveWakuBangou(CInt(nudKensaWakuBangou.Value - 1))
+            My.Forms.FrmMain.SetCurrentWaku(CInt(nudKensaWakuBangou.Value - 1))
 
             If My.Forms.FrmMain.chkDispAllWaku.Checked Then
-                My.Forms.FrmMain.ShowAllWaku(True, Nothing, False, True)
+                My.Forms.FrmMain.DrawWakuRectangles(True, Nothing, False, True)
             End If
         End If
 

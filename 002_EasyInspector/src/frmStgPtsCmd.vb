@@ -52,7 +52,7 @@ Public Class frmStgPtsCmd
                         '
                         Call ExecuteMove()
                         '
-                        System.Threading.Thread.Sleep(CInt(frmMain.txtDelay_ms.Text))
+                        System.Threading.Thread.Sleep(CInt(FrmRobo.txtDelay_ms.Text))
                         '
                         Return FrmMain.DoTestCmd(0)
                     '
@@ -87,10 +87,10 @@ Public Class frmStgPtsCmd
                     '
                     Case "Digital output"
                         '
-                        If frmMain.tgt_robo = 0 Then
+                        If FrmRobo.tgt_robo = 0 Then
                             '
-                            frmIOBit.SetIOFromString(txtComment.Text)
-                        ElseIf frmMain.tgt_robo = 1 Then
+                            frmDIO_H.WriteBitString(txtComment.Text)
+                        ElseIf FrmRobo.tgt_robo = 1 Then
                             '
                             StageManagerForm.SetOutputBits(txtComment.Text)
                         End If
@@ -157,17 +157,17 @@ Public Class frmStgPtsCmd
         ' tgt_robo 0 and 1 reach different stage forms, and any other value moves nothing. No path
         ' sets the return value, so the result is always 0. The same holds for MoveAxisToOrigin
         ' and ExecuteMove.
-        If frmMain.tgt_robo = 0 Then
+        If FrmRobo.tgt_robo = 0 Then
             StageControlForm.MoveAxisToTarget(axis, position)
-        ElseIf frmMain.tgt_robo = 1 Then
+        ElseIf FrmRobo.tgt_robo = 1 Then
             StageManagerForm.MoveAxisOffset(axis, position)
         End If
     End Function
     '
     Friend Function MoveAxisToOrigin(ByVal axis As Integer) As Integer
-        If frmMain.tgt_robo = 0 Then
+        If FrmRobo.tgt_robo = 0 Then
             StageControlForm.PulseAxisCommand(axis)
-        ElseIf frmMain.tgt_robo = 1 Then
+        ElseIf FrmRobo.tgt_robo = 1 Then
             StageManagerForm.HomeAxis(axis)
         End If
     End Function
@@ -175,9 +175,9 @@ Public Class frmStgPtsCmd
     Friend Function ExecuteMove() As Integer
         ' Called once per step, after every axis command of that step, and for the same tgt_robo
         ' target.
-        If frmMain.tgt_robo = 0 Then
+        If FrmRobo.tgt_robo = 0 Then
             StageControlForm.RefreshAxisStatus()
-        ElseIf frmMain.tgt_robo = 1 Then
+        ElseIf FrmRobo.tgt_robo = 1 Then
             StageManagerForm.Position_move_wait()
         End If
     End Function
@@ -502,14 +502,14 @@ Public Class frmStgPtsCmd
     End Sub
     '
     Private Sub btnAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAdd.Click
-        If frmMain.dgvPos.CurrentCell Is Nothing And frmMain.dgvPos.Rows.Count > 0 Then
+        If FrmRobo.dgvPos.CurrentCell Is Nothing And FrmRobo.dgvPos.Rows.Count > 0 Then
             MsgBox("No row seletced.", MsgBoxStyle.Information)
             Exit Sub
         End If
         '
         If CheckCmd() <> 0 Then Exit Sub
         '
-        PasteRows(frmMain.dgvPos, BuildRowString(), GetCurrentRowIndex(frmMain.dgvPos), False)
+        PasteRows(FrmRobo.dgvPos, BuildRowString(), GetCurrentRowIndex(FrmRobo.dgvPos), False)
     End Sub
     '
     '----------------------------------------------------------------------------------------------------
@@ -587,14 +587,14 @@ Public Class frmStgPtsCmd
     End Sub
     '
     Private Sub btnSetAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSetAll.Click
-        If frmMain.tgt_robo = 0 Then
+        If FrmRobo.tgt_robo = 0 Then
             With StageControlForm
                 txtAddrX.Text = CStr(.ReadAxisPosition(.XAxisIndex))
                 txtAddrY.Text = CStr(.ReadAxisPosition(.YAxisIndex))
                 txtAddrZ.Text = CStr(.ReadAxisPosition(.ZAxisIndex))
             End With
             '
-        ElseIf frmMain.tgt_robo = 1 Then
+        ElseIf FrmRobo.tgt_robo = 1 Then
             With StageManagerForm
                 txtAddrX.Text = CStr(.QueryAxisValue(.AxisXIndex))
                 txtAddrY.Text = CStr(.QueryAxisValue(.AxisYIndex))
