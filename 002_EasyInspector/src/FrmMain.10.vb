@@ -30,9 +30,9 @@ Partial Public Class FrmMain
         Dim edgeAngles(1) As Double
         Dim edgePositions(3) As Double
 
-        Dim ngB As Byte = My.Forms.FrmMain.Pic_NGColor.BackColor.B
-        Dim ngG As Byte = My.Forms.FrmMain.Pic_NGColor.BackColor.G
-        Dim ngR As Byte = My.Forms.FrmMain.Pic_NGColor.BackColor.R
+        Dim ngB As Byte = My.Forms.FrmSettings.Pic_NGColor.BackColor.B
+        Dim ngG As Byte = My.Forms.FrmSettings.Pic_NGColor.BackColor.G
+        Dim ngR As Byte = My.Forms.FrmSettings.Pic_NGColor.BackColor.R
 
         Dim waku_left As Integer = InspectionEngine.InspectionParamsList(frameIndex).waku_left
         Dim waku_right As Integer = InspectionEngine.InspectionParamsList(frameIndex).waku_right
@@ -451,10 +451,10 @@ Partial Public Class FrmMain
 
             Dim crossPoint As PointF = ComputeLineIntersection(InspectionEngine.InspectionResults(frameIndex).Values(3), InspectionEngine.InspectionResults(frameIndex).Values(4), InspectionEngine.InspectionResults(frameIndex).Values(5), InspectionEngine.InspectionResults(crossFrame).Values(3), InspectionEngine.InspectionResults(crossFrame).Values(4), InspectionEngine.InspectionResults(crossFrame).Values(5))
 
-            If My.Forms.FrmMain.da_chkDispLine.Checked = True Then
+            If My.Forms.FrmSettings.da_chkDispLine.Checked = True Then
                 'フレームを描画
                 Dim crossGraphics As Graphics = System.Drawing.Graphics.FromImage(overlayBitmap)
-                Dim crossPen As System.Drawing.Pen = New System.Drawing.Pen(System.Drawing.Color.FromArgb(CType(My.Forms.FrmMain.pctWakuColor_Others.BackColor.R, Integer), CType(My.Forms.FrmMain.pctWakuColor_Others.BackColor.G, Integer), CType(My.Forms.FrmMain.pctWakuColor_Others.BackColor.B, Integer)), 1.0!)
+                Dim crossPen As System.Drawing.Pen = New System.Drawing.Pen(System.Drawing.Color.FromArgb(CType(My.Forms.FrmSettings.pctWakuColor_Others.BackColor.R, Integer), CType(My.Forms.FrmSettings.pctWakuColor_Others.BackColor.G, Integer), CType(My.Forms.FrmSettings.pctWakuColor_Others.BackColor.B, Integer)), 1.0!)
                 ' A 15 x 15 circle starting 7 pixels up and left of the intersection pixel is
                 ' centred on it.
                 crossGraphics.DrawEllipse(crossPen, CInt(crossPoint.X) - 7, CInt(crossPoint.Y) - 7, 15, 15)
@@ -499,9 +499,9 @@ Partial Public Class FrmMain
         End If
 
         '位置補正描画用ガイドライン描画
-        If My.Forms.FrmMain.da_chkDispLine.Checked = True Then
+        If My.Forms.FrmSettings.da_chkDispLine.Checked = True Then
             Dim guideGraphics As Graphics = System.Drawing.Graphics.FromImage(overlayBitmap)
-            Dim guideColor As Color = Color.FromArgb(CType(My.Forms.FrmMain.pctWakuColor_Others.BackColor.R, Integer), CType(My.Forms.FrmMain.pctWakuColor_Others.BackColor.G, Integer), CType(My.Forms.FrmMain.pctWakuColor_Others.BackColor.B, Integer))
+            Dim guideColor As Color = Color.FromArgb(CType(My.Forms.FrmSettings.pctWakuColor_Others.BackColor.R, Integer), CType(My.Forms.FrmSettings.pctWakuColor_Others.BackColor.G, Integer), CType(My.Forms.FrmSettings.pctWakuColor_Others.BackColor.B, Integer))
             Dim guidePen As System.Drawing.Pen = New System.Drawing.Pen(guideColor, 1.0!)
             ' The circle kind draws the measured circle around its center, then switches to
             ' dash-dot so that only the cross lines through the center are dashed.

@@ -29,8 +29,9 @@ Partial Public Class FrmMain
 
         ShowHaspWarning()
 
-        ' An invalid image skips all frames and all bookkeeping.
-        If runMode = 2 AndAlso Not IsImageValid(srcBytes) Then
+        ' runMode 2 only aligns: the search sets the offsets, and unless it reports that the
+        ' alignment runs inside the inspection, all frames and all bookkeeping are skipped.
+        If runMode = 2 AndAlso Not Algn_Search(srcBytes) Then
 
             GoTo Done_kensa
 
@@ -643,7 +644,7 @@ nextExtAligment:
 
         ' Counting, saving, table, fail log and CSV run only for full runs or a manual save.
         If runMode <> 1 Or chkSaveImg.Checked Then
-            If FrmSettings.CountEnabled Then
+            If FrmSettings.IsKeyHandled Then
                 If ngCount > 0 Then
                     ' DefectPoints counts passing runs and is shown in lblPassCnt.
                     FailCount += 1

@@ -19,12 +19,12 @@ Partial Public Class FrmMain
                 DrawWakuRectangles(True, Nothing, False, True)
             End If
         End If
-        If FrmSettings.OpenBatchSettings Then
-            ' The flag is cleared before the batch window opens, so it opens only once per
-            ' request. The batch window opens modeless.
-            FrmSettings.OpenBatchSettings = False
-            BatchSettingsForm.LoadSettings()
-            BatchSettingsForm.Show(Me)
+        If FrmSettings.IsLoaded Then
+            ' The flag is cleared before the hot pixel wizard opens, so it opens only once per
+            ' request. The wizard opens modeless.
+            FrmSettings.IsLoaded = False
+            frmHotPixel.BeginHotPixelCheck()
+            frmHotPixel.Show(Me)
         End If
     End Sub
 
@@ -295,17 +295,17 @@ Partial Public Class FrmMain
             End If
 
             'Select a feature------------------------------------------------------------
-            If (LicenseForm.GetLicenseParallel() And 1UL) = 0 Then
+            If (LicenseForm.GetFlags() And 1UL) = 0 Then
                 InspectionEngine.InspectionParamsList(0).extal_chkenable = False
             End If
-            If (LicenseForm.GetLicenseParallel() And 2UL) = 0 Then
+            If (LicenseForm.GetFlags() And 2UL) = 0 Then
                 For i = 0 To UBound(InspectionEngine.InspectionParamsList)
                     If InspectionEngine.InspectionParamsList(i).masklayer <> 0 Then
                         InspectionEngine.InspectionParamsList(i).masklayer = 0
                     End If
                 Next
             End If
-            If (LicenseForm.GetLicenseParallel() And 4UL) = 0 Then
+            If (LicenseForm.GetFlags() And 4UL) = 0 Then
                 For i = 0 To UBound(InspectionEngine.InspectionParamsList)
                     If InspectionEngine.InspectionParamsList(i).chk_elliptic_waku Then
                         InspectionEngine.InspectionParamsList(i).chk_elliptic_waku = False
@@ -313,10 +313,10 @@ Partial Public Class FrmMain
                 Next
             End If
             ' Bits 8 and 16 are tested but change nothing.
-            If (LicenseForm.GetLicenseParallel() And 8UL) = 0 Then
+            If (LicenseForm.GetFlags() And 8UL) = 0 Then
                 'none
             End If
-            If (LicenseForm.GetLicenseParallel() And 16UL) = 0 Then
+            If (LicenseForm.GetFlags() And 16UL) = 0 Then
                 'none
             End If
             ' Blob judgement stays enabled only when WarningCount is 2 or more, or exactly -1.
@@ -405,7 +405,7 @@ Partial Public Class FrmMain
             ' External alignment is initialised only when it is enabled on frame 0 and
             ' extal_rdo2d360_select is 0 or 1.
             If InspectionEngine.InspectionParamsList(0).extal_chkenable And (InspectionEngine.InspectionParamsList(0).extal_rdo2d360_select <= 1) Then
-                InspectionForm.subExecMasterRegist()
+                InspectionForm.RunMeasurement()
                 InspectionEngine.InspectionParamsList(0).AlignmentPending = False
             End If
             '画面表示-----------------------------------------------------------------------------

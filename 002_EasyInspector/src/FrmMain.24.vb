@@ -777,7 +777,7 @@ Partial Public Class FrmMain
 
             ' Bit &H4 of the license feature flags must be set to enable them. When it is not set,
             ' the controls keep whatever state they had.
-            If (My.Forms.LicenseForm.GetFeatureFlags() And &H4UL) Then
+            If (My.Forms.LicenseForm.GetFlags() And &H4UL) Then
 
                 chkEllipse.Enabled = True
                 nudEllipsePerc.Enabled = True

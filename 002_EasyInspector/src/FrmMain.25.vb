@@ -161,6 +161,38 @@ Partial Public Class FrmMain
         If Rdo_ViewChange_Li.Checked Then tmrLive.Enabled = True
     End Sub
 
+    ''' <summary>
+    ''' Live view of the network camera: one snapshot shown in Pic_View. Returns -1 when the
+    ''' download fails, which leaves the live timer off.
+    ''' </summary>
+    Private Function LoadCameraImage() As Integer
+        If DownloadImageSync(InspectionEngine.CommonParams.txtNWCamURL, InspectionEngine.CommonParams.txtNWCamID, InspectionEngine.CommonParams.txtNWCamPasswd) <> 0 Then Return -1
+        If Not IsNothing(Pic_View.Image) Then Pic_View.Image.Dispose()
+        Pic_View.Image = ImageProcessor.CopyBMP24toBMP24(CurrentFrame)
+        Return 0
+    End Function
+
+    ''' <summary>
+    ''' Fetches one snapshot from the network camera URL with the ID and password as credentials
+    ''' (HTTP basic authentication) and keeps it as a 24-bit bitmap in CurrentFrame. Returns 0 on
+    ''' success and -1 when the download or the decoding fails, with the reason on lblStatus.
+    ''' </summary>
+    Private Function DownloadImageSync(ByVal url As String, ByVal id As String, ByVal passwd As String) As Integer
+        Try
+            If IsNothing(UpdateClient) Then UpdateClient = New Net.WebClient
+            UpdateClient.Credentials = New Net.NetworkCredential(id, passwd)
+            Using ms As New IO.MemoryStream(UpdateClient.DownloadData(url)), bmp As New Bitmap(ms)
+                bmp.SetResolution(96, 96)
+                If Not IsNothing(CurrentFrame) Then CurrentFrame.Dispose()
+                CurrentFrame = ImageProcessor.CopyBMP24toBMP24(bmp)
+            End Using
+            Return 0
+        Catch ex As Exception
+            SetLblStatus(ex.Message, Color.Red)
+            Return -1
+        End Try
+    End Function
+
     Private Function OnBaumerImageReceived(ByVal cameraObject As Object, ByRef bgImage As BGAPI.Image) As Integer
         Dim img As IntPtr
         If btnStop.Visible Then

@@ -477,7 +477,7 @@ Partial Public Class FrmSettings
             If InspectionEngine.CommonParams.otpk0 = "---" Then
                 InspectionEngine.CommonParams.otpk0 = My.Forms.LicenseForm.EnStr(My.Forms.LicenseForm.GenerateRandomString(16))
             End If
-            Dim rt As Integer = My.Forms.LicenseForm.RequestUnlock(key, Me, My.Forms.LicenseForm.DeStr(InspectionEngine.CommonParams.otpk0))
+            Dim rt As Integer = My.Forms.LicenseForm.CheckLicenseSlot(key, Me, My.Forms.LicenseForm.DeStr(InspectionEngine.CommonParams.otpk0))
             ' 2 unlocked, 0 refused, -1 cancelled; anything else is rejected.
             If rt = 2 Then
                 MessageBox.Show(Lang.LoadedSentences.SE058, "Optional Features", MessageBoxButtons.OK, MessageBoxIcon.Information)

@@ -713,7 +713,7 @@ Public Class InspectionEngine
             ' A pending master registration in slot 0 runs only while frm360 is hidden. Otherwise
             ' the flag stays set and a later capture retries.
             If InspectionParamsList(0).AlignmentPending = True AndAlso My.Forms.InspectionForm.Visible = False Then
-                My.Forms.InspectionForm.subExecMasterRegist()
+                My.Forms.InspectionForm.RunMeasurement()
                 InspectionParamsList(0).AlignmentPending = False
             End If
         End With
@@ -2465,7 +2465,7 @@ Public Class InspectionEngine
         CommonParams.nudRetry = ldrSettings.nudRetry.Value 'Add 2011.6.12
         ' The result grid is kept as text. ApplyCommonSettingsToForms pastes it back and checks
         ' its shape.
-        CommonParams.SummaryTemplate = ldrMain.GetGridText(ldrMain.Dgv_Result, 0, ldrMain.Dgv_Result.Rows.Count - 1)   'Add 2011.11.1
+        CommonParams.SummaryTemplate = My.Forms.frmStgPtsCmd.GetRowsAsText(ldrMain.Dgv_Result, 0, ldrMain.Dgv_Result.Rows.Count - 1)   'Add 2011.11.1
         CommonParams.txtled_com = ldrSettings.txtLED_ComPort.Text 'Add 2012.7.2
         CommonParams.chkVList = ldrSettings.chkVList.Checked 'Add 2013.1.18
         CommonParams.chkKurikaeshi = ldrSettings.chkKurikaeshi.Checked 'Add 2013.1.18
@@ -2572,7 +2572,7 @@ Public Class InspectionEngine
         CommonParams.em_txtsmtppasswd = My.Forms.LicenseForm.EnStr(ldrSettings.em_txt_SMTP_Password.Text)
         CommonParams.em_txtmailfrom = ldrSettings.em_txt_SMTP_Mailfrom.Text
         CommonParams.em_txtmailto = ldrSettings.em_txt_SMTP_Mail_To.Text
-        CommonParams.em_dgvsendcc = ldrMain.GetGridText(ldrSettings.em_dgvSend_cc, 0, ldrSettings.em_dgvSend_cc.Rows.Count - 1)
+        CommonParams.em_dgvsendcc = My.Forms.frmStgPtsCmd.GetRowsAsText(ldrSettings.em_dgvSend_cc, 0, ldrSettings.em_dgvSend_cc.Rows.Count - 1)
 
 
         If CommonParams.kekkagazouformat_ok_lidx = -1 Then MsgBox("kekkagazouformat_ok_lidx = -1.") : Exit Sub
@@ -2816,13 +2816,13 @@ Public Class InspectionEngine
             CommonParams.SummaryTemplate = vbTab & vbTab & Lang.LoadedSentences.VI186 & " = 0" & vbTab & Lang.LoadedSentences.VI187 & " = 0.00%"
         End If
 
-        ldrMain.PasteGridFromText(ldrMain.Dgv_Result, CommonParams.SummaryTemplate)
+        My.Forms.frmStgPtsCmd.PasteRows(ldrMain.Dgv_Result, CommonParams.SummaryTemplate, ldrMain.Dgv_Result.RowCount - 1, False)
         ' Column 2 of the last row must contain " = ". Otherwise the grid is reset to the same
         ' default.
         If ldrMain.Dgv_Result.Item(2, ldrMain.Dgv_Result.Rows.Count - 1).Value.ToString.IndexOf(" = ") < 0 Then
             ldrMain.Dgv_Result.Rows.Clear()
             CommonParams.SummaryTemplate = vbTab & vbTab & Lang.LoadedSentences.VI186 & " = 0" & vbTab & Lang.LoadedSentences.VI187 & " = 0.00%"
-            ldrMain.PasteGridFromText(ldrMain.Dgv_Result, CommonParams.SummaryTemplate)
+            My.Forms.frmStgPtsCmd.PasteRows(ldrMain.Dgv_Result, CommonParams.SummaryTemplate, ldrMain.Dgv_Result.RowCount - 1, False)
         End If
 
         'Add 2012.7.2
@@ -2934,7 +2934,7 @@ Public Class InspectionEngine
 
         ' An empty CC list leaves the grid untouched.
         If Not String.IsNullOrEmpty(CommonParams.em_dgvsendcc) Then   'Edited 2019.11.8
-            ldrMain.PasteGridFromText(ldrSettings.em_dgvSend_cc, CommonParams.em_dgvsendcc)
+            My.Forms.frmStgPtsCmd.PasteRows(ldrSettings.em_dgvSend_cc, CommonParams.em_dgvsendcc, ldrSettings.em_dgvSend_cc.RowCount - 1, False)
         End If
 
     End Sub

@@ -15,6 +15,16 @@ Partial Public Class FrmMain
     Private LastSampleMiddle As Byte
     Private LastSampleLast As Byte
     Private LampName As String
+    ''' <summary>
+    ''' Start folders of the master, mask, open, new and save dialogs (taken from txtWakuFolder)
+    ''' and of the table CSV dialog (AppRootDir until set); each becomes the folder chosen.
+    ''' </summary>
+    Private ProfileName, MasterName, OcrFontName, OcrResultText, DutName, GaugeName As String
+    ''' <summary>
+    ''' USB-IO port 2 input of this tick (MaskFlags) and of the last idle tick (ExtraFlags), so
+    ''' that tmr_IOChk sees a falling edge.
+    ''' </summary>
+    Private MaskFlags, ExtraFlags As Byte
 #End Region
 
 #Region "Directshow"

@@ -386,7 +386,7 @@ Partial Public Class FrmMain
             If Not IO.File.Exists(My.Forms.FrmSettings.txtKekkaFilePath.Text) Then My.Forms.FrmSettings.txtKekkaFilePath.Text = System.Environment.GetFolderPath(System.Environment.SpecialFolder.MyDocuments) & "\EasyInspector_Default.csv"
             Dim saveFileName As String = StdUtilities.DelExt(My.Forms.FrmSettings.txtKekkaFilePath.Text) & "_table.csv"
 
-            Dim s As String = GetGridText(Dgv_Result, 0, Dgv_Result.Rows.Count - 1)
+            Dim s As String = My.Forms.frmStgPtsCmd.GetRowsAsText(Dgv_Result, 0, Dgv_Result.Rows.Count - 1)
             s = Replace(s, vbTab, ",")
             System.IO.File.WriteAllText(saveFileName, s, System.Text.Encoding.UTF8)
 
@@ -419,7 +419,7 @@ TryAgain:
     Private Sub ResetResultGrid()
 
         Dgv_Result.Rows.Clear()
-        PasteGridFromText(Dgv_Result, vbTab & vbTab & Lang.LoadedSentences.VI186 & " = 0" & vbTab & Lang.LoadedSentences.VI187 & " = 0.00%")
+        My.Forms.frmStgPtsCmd.PasteRows(Dgv_Result, vbTab & vbTab & Lang.LoadedSentences.VI186 & " = 0" & vbTab & Lang.LoadedSentences.VI187 & " = 0.00%", -1, False)
 
     End Sub
 
@@ -636,17 +636,17 @@ TryAgain:
             Try
                 Dim int As Integer = USBIO.uio_inp_retry(byt, 1, 0)
                 If int = 0 Then
-                    ' This is a one-shot trigger. A high input arms IsFirstRunHandled, a low input
+                    ' This is a one-shot trigger. A high input arms IsFlagSeventeenSet, a low input
                     ' captures once and disarms it, and the input must go high again before the
                     ' next capture. A nonzero return from uio_inp_retry leaves the state
                     ' unchanged.
                     If (byt And 1) = 0 Then '開始信号がLo
-                        If IsFirstRunHandled Then '開始信号がON
+                        If IsFlagSeventeenSet Then '開始信号がON
                             CaptureImage(0, 0)
-                            IsFirstRunHandled = False '次のタイミングまで保留
+                            IsFlagSeventeenSet = False '次のタイミングまで保留
                         End If
                     Else
-                        IsFirstRunHandled = True '開始可能
+                        IsFlagSeventeenSet = True '開始可能
                     End If
                 End If
             Catch

@@ -54,7 +54,7 @@ Public Class frmStgPtsCmd
                         '
                         System.Threading.Thread.Sleep(CInt(FrmRobo.txtDelay_ms.Text))
                         '
-                        Return FrmMain.DoTestCmd(0)
+                        Return FrmMain.RunInspection(0)
                     '
                     '-------------------------------- Master --------------------------------
                     '
