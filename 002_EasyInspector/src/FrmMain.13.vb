@@ -184,6 +184,45 @@ SkipFlag1:
 
     End Function
 
+    ''' <summary>
+    ''' Finds where the template MstPat(x1..x2-1, y1..y2-1) lies in BufImgPat. Every shift up to
+    ''' range pixels each way, in steps of stp and always including 0, is scored by the sum of
+    ''' absolute differences of all three bytes of each pixel; shifts that would leave the image are
+    ''' skipped. dx and dy get the lowest score, the smaller shift on a tie, so (0, 0) stays when
+    ''' nothing matches better. Both buffers are packed 24-bit pixels with imagex pixels per row.
+    ''' </summary>
+    Private Sub MatchTemplate(ByRef MstPat() As Byte, ByRef BufImgPat() As Byte, ByVal imagex As Integer, _
+                              ByVal range As Integer, ByVal stp As Integer, _
+                              ByVal x1 As Integer, ByVal y1 As Integer, ByVal x2 As Integer, ByVal y2 As Integer, _
+                              ByRef dx As Integer, ByRef dy As Integer)
+        Dim imagey As Integer = BufImgPat.Length \ (imagex * 3)
+        Dim Dift_min As Long = Long.MaxValue
+        Dim dif As Long
+        Dim sx, sy, ky, kx, m, b As Integer
+        dx = 0 : dy = 0
+        For sy = -(range \ stp) * stp To range Step stp
+            If y1 + sy < 0 Or y2 + sy > imagey Then Continue For
+            For sx = -(range \ stp) * stp To range Step stp
+                If x1 + sx < 0 Or x2 + sx > imagex Then Continue For
+                dif = 0
+                For ky = y1 To y2 - 1
+                    m = (ky * imagex + x1) * 3
+                    b = ((ky + sy) * imagex + x1 + sx) * 3
+                    For kx = 0 To (x2 - x1) * 3 - 1
+                        dif += System.Math.Abs(CInt(MstPat(m + kx)) - BufImgPat(b + kx))
+                    Next
+                    ' A partial sum already above the best cannot win, so the rest is skipped.
+                    If dif > Dift_min Then Exit For
+                Next
+                If dif < Dift_min Or (dif = Dift_min And System.Math.Abs(sx) + System.Math.Abs(sy) < System.Math.Abs(dx) + System.Math.Abs(dy)) Then
+                    Dift_min = dif
+                    dx = sx
+                    dy = sy
+                End If
+            Next
+        Next
+    End Sub
+
 
     Private Sub gau_Btn_MasterRefresh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn_MasterRefresh.Click, da_Btn_MasterRefresh.Click, pr_Btn_MasterRefresh.Click, kb_Btn_MasterRefresh.Click, cr_Btn_MasterRefresh.Click, Btn_MasterRefresh2.Click, cust1_Btn_MasterRefresh.Click, ocr_Btn_MasterRefresh.Click, gau_Btn_MasterRefresh.Click
         CaptureMasterImage()
@@ -445,7 +484,7 @@ SkipFlag1:
             InspectionEngine.PatternBitmap = ImageProcessor.CreateBitmapFromBytes(InspectionEngine.PatternImageBytes, InspectionEngine.ImageSize.Width, InspectionEngine.ImageSize.Height, PixelFormat.Format24bppRgb)
 
 
-            InspectionEngine.MouseRectangle.method_0(InspectionEngine.PatternBitmap)
+            InspectionEngine.MouseRectangle.SetImage(InspectionEngine.PatternBitmap)
             ' Disposed before buffer is freed, since this bitmap may still point into buffer.
             capturedBitmap.Dispose()
 
@@ -513,7 +552,7 @@ SkipFlag1:
         End If
 
         InspectionEngine.PatternBitmap = ImageProcessor.CreateBitmapFromBytes(InspectionEngine.PatternImageBytes, InspectionEngine.ImageSize.Width, InspectionEngine.ImageSize.Height, PixelFormat.Format24bppRgb)
-        InspectionEngine.MouseRectangle.method_0(InspectionEngine.PatternBitmap)
+        InspectionEngine.MouseRectangle.SetImage(InspectionEngine.PatternBitmap)
 
         ProfileName = StdUtilities.DeleteStrAfterCharX(fname, "\")
 

@@ -76,7 +76,7 @@ Partial Public Class FrmMain
         End If
         InspectionEngine.PatternBitmap = ImageProcessor.CreateBitmapFromBytes(InspectionEngine.PatternImageBytes, InspectionEngine.ImageSize.Width, InspectionEngine.ImageSize.Height, System.Drawing.Imaging.PixelFormat.Format24bppRgb)
         'deskew用にoriginal imageを記録する
-        InspectionEngine.MouseRectangle.InitializeOriginalImage(InspectionEngine.PatternBitmap)
+        InspectionEngine.MouseRectangle.SetImage(InspectionEngine.PatternBitmap)
 
         'マスクWK表示
         Dim maskWidth As Integer
@@ -558,7 +558,7 @@ Partial Public Class FrmMain
         If Rdo_ViewChange_Mst.Checked = False Then
             ShowMasterView()
         End If
-        InspectionEngine.MouseRectangle.BeginDrawing()
+        InspectionEngine.MouseRectangle.ResetRect()
         LastResultCode = 1
         SetLblStatus(Lang.LoadedSentences.VI154, Color.Blue)
     End Sub
@@ -575,15 +575,15 @@ Partial Public Class FrmMain
         For i As Integer = 0 To InspectionEngine.InspectionParamsList.Length - 1
             If includeCurrent Or i <> currentIndex Then
                 If drawAllOthers = True Then
-                    InspectionEngine.MouseRectangle.SetPen(sb_internal.Color, CInt(FrmSettings.nudWakuWidth_Others.Value))
-                    InspectionEngine.MouseRectangle.SetLabelBrush(sb_internal, CInt(FrmSettings.nudFontSize.Value))
+                    InspectionEngine.MouseRectangle.SetRectPen(sb_internal.Color, CInt(FrmSettings.nudWakuWidth_Others.Value))
+                    InspectionEngine.MouseRectangle.SetLabelStyle(sb_internal, CInt(FrmSettings.nudFontSize.Value))
                 Else
                     If selectedFlags(i) = False Then
-                        InspectionEngine.MouseRectangle.SetPen(sb_internal.Color, CInt(FrmSettings.nudWakuWidth_Others.Value))
-                        InspectionEngine.MouseRectangle.SetLabelBrush(sb_internal, CInt(FrmSettings.nudFontSize.Value))
+                        InspectionEngine.MouseRectangle.SetRectPen(sb_internal.Color, CInt(FrmSettings.nudWakuWidth_Others.Value))
+                        InspectionEngine.MouseRectangle.SetLabelStyle(sb_internal, CInt(FrmSettings.nudFontSize.Value))
                     Else
-                        InspectionEngine.MouseRectangle.SetPen(sb_selectedWaku.Color, CInt(FrmSettings.nudWakuWidth_Others.Value))
-                        InspectionEngine.MouseRectangle.SetLabelBrush(sb_selectedWaku, CInt(FrmSettings.nudFontSize.Value))
+                        InspectionEngine.MouseRectangle.SetRectPen(sb_selectedWaku.Color, CInt(FrmSettings.nudWakuWidth_Others.Value))
+                        InspectionEngine.MouseRectangle.SetLabelStyle(sb_selectedWaku, CInt(FrmSettings.nudFontSize.Value))
                     End If
                 End If
                 ' The label shows the 1-based frame number padded to three digits, for example
@@ -591,7 +591,7 @@ Partial Public Class FrmMain
                 InspectionEngine.MouseRectangle.SetLabelText("[" & Format((i + 1), "000") & "] " & InspectionEngine.InspectionParamsList(i).kensamei)
                 With InspectionEngine.InspectionParamsList(i)
                     Dim rc As New Rectangle(.waku_left, .waku_top, .waku_right - .waku_left, .waku_bottom - .waku_top)
-                    InspectionEngine.MouseRectangle.AddRectangle(rc, False, False, False, 0.0F, Nothing)
+                    InspectionEngine.MouseRectangle.DrawMeterOverlay(rc, False, False, False, 0.0F, Nothing)
                 End With
             End If
         Next i

@@ -9,12 +9,12 @@ Partial Public Class FrmMain
     ''' </summary>
     Private Sub DrawItemLabel(ByVal itemIndex As Integer)
         ' 枠とフォント設定
-        InspectionEngine.MouseRectangle.SetFrameStyle(My.Forms.FrmSettings.pctWakuColor_Now.BackColor, Convert.ToInt32(My.Forms.FrmSettings.nudWakuWidth_Now.Value))
+        InspectionEngine.MouseRectangle.SetRectPen(My.Forms.FrmSettings.pctWakuColor_Now.BackColor, Convert.ToInt32(My.Forms.FrmSettings.nudWakuWidth_Now.Value))
         ' 枠ラベルセット
-        InspectionEngine.MouseRectangle.SetCaption("[" + Format(itemIndex + 1, "000") + "] " + InspectionEngine.InspectionParamsList(itemIndex).kensamei)
+        InspectionEngine.MouseRectangle.SetLabelText("[" + Format(itemIndex + 1, "000") + "] " + InspectionEngine.InspectionParamsList(itemIndex).kensamei)
         ' フォント設定
         Dim solidBrush As New SolidBrush(My.Forms.FrmSettings.pctWakuColor_Now.BackColor)
-        InspectionEngine.MouseRectangle.SetCaptionFont(solidBrush, Convert.ToInt32(My.Forms.FrmSettings.nudFontSize.Value))
+        InspectionEngine.MouseRectangle.SetLabelStyle(solidBrush, Convert.ToInt32(My.Forms.FrmSettings.nudFontSize.Value))
         solidBrush.Dispose()
 
     End Sub
@@ -29,7 +29,7 @@ Partial Public Class FrmMain
 
 #Region "検査設定"
         ' This stays Nothing except on the gauges tab with its first sub-tab selected, and
-        ' DrawMeasureGuides then gets Nothing.
+        ' DrawMeterOverlay then gets Nothing.
         Dim gau_ana_disp As AnaMeter_Disp = Nothing
 #End Region
 
@@ -88,9 +88,9 @@ Partial Public Class FrmMain
             ellipse_perc = nudEllipsePerc.Value
         End If
 
-        ' Reset comes before drawing so that mrect, read on the next line, is the reset rectangle.
-        If resetRect Then InspectionEngine.MouseRectangle.ResetRect()
-        InspectionEngine.MouseRectangle.DrawMeasureGuides(InspectionEngine.MouseRectangle.mrect, check_edCP, check_bgCP, check_ellipse, ellipse_perc, gau_ana_disp)
+        ' The saved frame is copied back first, which erases every earlier overlay; mrect is kept.
+        If resetRect Then InspectionEngine.MouseRectangle.RestoreOriginal()
+        InspectionEngine.MouseRectangle.DrawMeterOverlay(InspectionEngine.MouseRectangle.mrect, check_edCP, check_bgCP, check_ellipse, ellipse_perc, gau_ana_disp)
 
     End Sub
 

@@ -334,6 +334,36 @@ Partial Public Class FrmMain
     End Function
 
     ''' <summary>
+    ''' Edge alignment of frame wakuIdx. The red strip (rect0, 20 px high) gives the x shift and
+    ''' the aqua strip (rect1, 20 px wide) the y shift of the image against the master, each found
+    ''' by FindBestMatchOffset. With rotation, the blue strip (rect2) gives a second y shift, and
+    ''' the slope between the two strips gives the angle. The shifts and angle are left in
+    ''' CurrentIndex, AlignShiftY and RotationAngle, and the corrected copy of srcBitmap is
+    ''' returned with the uncovered area in blue.
+    ''' </summary>
+    Private Function AlignBitmapByFrames(ByVal srcBitmap As Bitmap, ByRef srcBytes() As Byte, ByVal wakuIdx As Integer, _
+                ByVal imgWidth As Integer, ByVal imgHeight As Integer) As Bitmap
+        Dim shiftY1, shiftY2 As Integer
+        CurrentIndex = 0
+        AlignShiftY = 0
+        RotationAngle = 0
+        With InspectionEngine.InspectionParamsList(wakuIdx)
+            shiftY1 = FindBestMatchOffset(InspectionEngine.PatternImageBytes, srcBytes, imgWidth, imgHeight, .rect1_l, .rect1_t, .rect1_r - .rect1_l, .rect1_b - .rect1_t, 2)
+            If .ichiawase_shift Then
+                CurrentIndex = FindBestMatchOffset(InspectionEngine.PatternImageBytes, srcBytes, imgWidth, imgHeight, .rect0_l, .rect0_t, .rect0_r - .rect0_l, .rect0_b - .rect0_t, 0)
+                AlignShiftY = shiftY1
+            End If
+            ' Strips one above the other give no slope, and the angle then stays 0.
+            If .ichiawase_rot And .rect2_l <> .rect1_l Then
+                shiftY2 = FindBestMatchOffset(InspectionEngine.PatternImageBytes, srcBytes, imgWidth, imgHeight, .rect2_l, .rect2_t, .rect2_r - .rect2_l, .rect2_b - .rect2_t, 2)
+                ' Taught slope minus found slope, as in the pattern alignment.
+                RotationAngle = -(Math.Atan((.rect2_t + shiftY2 - .rect1_t - shiftY1) / (.rect2_l - .rect1_l)) - Math.Atan((.rect2_t - .rect1_t) / (.rect2_l - .rect1_l))) * 180 / Math.PI
+            End If
+            Return ImageProcessor.RotateBitmapAroundCenter(srcBitmap, CurrentIndex, AlignShiftY, RotationAngle, .rect1_l, .rect1_t, Color.Blue)
+        End With
+    End Function
+
+    ''' <summary>
     ''' Keeps every 2^shift-th pixel in each direction of a one-byte-per-pixel image, without
     ''' averaging. Example: 640 x 480 with shift 1 gives 320 x 240, and output pixel (x, y) is
     ''' source pixel (2x, 2y).

@@ -320,6 +320,29 @@ Partial Public Class FrmMain
 
     End Sub
 
+    ''' <summary>
+    ''' Maps a point between a picture box of w x h and the image shown in it at the cboZoom
+    ''' level: toImage True turns box pixels into image pixels, False turns image pixels into box
+    ''' pixels, both rounded to the nearest pixel so that a frame converted there and back keeps its
+    ''' place. At 200 %, box (100, 50) is image (50, 25) and image (50, 25) is box (100, 50).
+    ''' </summary>
+    Friend Function ToPictureLocation(ByVal w As Integer, ByVal h As Integer, ByVal x As Integer, ByVal y As Integer, ByVal toImage As Boolean) As Point
+        Dim scale As Double = GetZoomScale(w, h, toImage)
+        Return New Point(CInt(x * scale), CInt(y * scale))
+    End Function
+
+    ''' <summary>
+    ''' Box pixels per image pixel at the cboZoom level (Fit, 100 %, 200 %, 400 %, 800 %), or image
+    ''' pixels per box pixel when toImage is True. Fit takes the scale at which the image fits into
+    ''' w x h, as ApplyZoomLevel sizes the boxes.
+    ''' </summary>
+    Friend Function GetZoomScale(ByVal w As Integer, ByVal h As Integer, ByVal toImage As Boolean) As Double
+        Dim scale As Double = Math.Min(w / InspectionEngine.ImageSize.Width, h / InspectionEngine.ImageSize.Height)
+        If cboZoom.SelectedIndex > 0 Then scale = 2 ^ (cboZoom.SelectedIndex - 1)
+        If toImage Then Return 1 / scale
+        Return scale
+    End Function
+
     Private Sub OnZoomIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Pnl_Pic.ClientSizeChanged
         ApplyZoomLevel(cboZoom.SelectedIndex)
     End Sub

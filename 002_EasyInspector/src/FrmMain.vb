@@ -295,6 +295,10 @@ Partial Public Class FrmMain
 
 #Region "枠ドラッグ中"
     Public wakudrag As Boolean
+    ''' <summary>
+    ''' 1 stops MouseRect from following the mouse on Pic_Master; 0 lets it.
+    ''' </summary>
+    Public MouseMoveLock As Integer
 #End Region
 
 #Region "Resizing Stuff"

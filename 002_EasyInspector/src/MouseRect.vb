@@ -255,7 +255,7 @@ Public Class MouseRect
             ptOrg.X = e.X
             ptOrg.Y = e.Y
         Else
-            ptOrg = My.Forms.FrmMain.ConvPt_GraphicBox2Image(dstpbx.Width, dstpbx.Height, e.X, e.Y, True)
+            ptOrg = My.Forms.FrmMain.ToPictureLocation(dstpbx.Width, dstpbx.Height, e.X, e.Y, True)
         End If
         ' New-rectangle mode anchors at the click. Otherwise the anchor is the current rectangle
         ' corner.
@@ -288,7 +288,7 @@ Public Class MouseRect
             ptSht.X = e.X
             ptSht.Y = e.Y
         Else
-            ptSht = My.Forms.FrmMain.ConvPt_GraphicBox2Image(dstpbx.Width, dstpbx.Height, e.X, e.Y, True)
+            ptSht = My.Forms.FrmMain.ToPictureLocation(dstpbx.Width, dstpbx.Height, e.X, e.Y, True)
         End If
         ' Points on or past the image border are ignored.
         If 0 < ptSht.X And ptSht.X < image.Width And 0 < ptSht.Y And ptSht.Y < image.Height Then
@@ -374,9 +374,9 @@ Public Class MouseRect
                     End If
                 End If
                 ' Redraws every detection area on TAB2 and flags that a drag has taken place.
-                Call My.Forms.FrmMain.refreshalldetectarea(True)
+                Call My.Forms.FrmMain.UpdateMeasureOverlay(True)
                 If My.Forms.FrmMain.chkDispAllWaku.Checked Then
-                    Call My.Forms.FrmMain.CoverHokan_refwakus(True, Nothing, False, True)
+                    Call My.Forms.FrmMain.DrawWakuRectangles(True, Nothing, False, True)
                 End If
                 My.Forms.FrmMain.wakudrag = True
             Else
@@ -426,7 +426,7 @@ Public Class MouseRect
                     If bmouseMode Then
                         dstpbx.Cursor = Cursors.Cross
                     Else
-                        If My.Forms.FrmMain.bLButtonDown Then dstpbx.Cursor = Cursors.Default
+                        If My.Forms.FrmMain.mdown Then dstpbx.Cursor = Cursors.Default
                         outofrect = True
                     End If
                 End If

@@ -44,7 +44,7 @@ Public Class ShiftRot
         Next
 
         ' nudKensaWakuBangou counts from 1, while the list counts from 0.
-        Dim ret() As Byte = My.Forms.FrmMain.ComposeMaskImage(InspectionEngine.PatternImageBytes, shiftedMask, InspectionEngine.InspectionParamsList(CInt(My.Forms.FrmMain.nudKensaWakuBangou.Value) - 1).masklayer)
+        Dim ret() As Byte = My.Forms.FrmMain.BuildMaskedImage(InspectionEngine.PatternImageBytes, shiftedMask, InspectionEngine.InspectionParamsList(CInt(My.Forms.FrmMain.nudKensaWakuBangou.Value) - 1).masklayer)
 
         bmp1 = ImageProcessor.CreateBitmapFromBytes(ret, InspectionEngine.ImageSize.Width, InspectionEngine.ImageSize.Height, Imaging.PixelFormat.Format24bppRgb)
         bmp2.Dispose()
@@ -75,7 +75,7 @@ Public Class ShiftRot
 
     Private Sub Btn_Cancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn_Cancel.Click
         ' Redraws from the unchanged MaskImageBytes, which discards the preview.
-        Dim ret() As Byte = My.Forms.FrmMain.ComposeMaskImage(InspectionEngine.PatternImageBytes, InspectionEngine.MaskImageBytes, InspectionEngine.InspectionParamsList(CInt(My.Forms.FrmMain.nudKensaWakuBangou.Value) - 1).masklayer)
+        Dim ret() As Byte = My.Forms.FrmMain.BuildMaskedImage(InspectionEngine.PatternImageBytes, InspectionEngine.MaskImageBytes, InspectionEngine.InspectionParamsList(CInt(My.Forms.FrmMain.nudKensaWakuBangou.Value) - 1).masklayer)
         Dim bmp1 As Bitmap = ImageProcessor.CreateBitmapFromBytes(ret, InspectionEngine.ImageSize.Width, InspectionEngine.ImageSize.Height, Imaging.PixelFormat.Format24bppRgb)
         My.Forms.FrmMain.Pic_Mask.Image.Dispose()
         My.Forms.FrmMain.Pic_Mask.Image = bmp1

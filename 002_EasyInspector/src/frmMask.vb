@@ -191,7 +191,7 @@ Public Class frmMask
         Dim bmpMask As Bitmap
 
         If layer < 3 Then
-            Dim bmp24bit As Byte() = FrmMain.ByteArrayOr(PatternImageBytes, arrmask, layer)
+            Dim bmp24bit As Byte() = FrmMain.BuildMaskedImage(PatternImageBytes, arrmask, layer)
             bmpMask = CreateBitmapFromBytes(bmp24bit, ImageSize.Width, ImageSize.Height, Imaging.PixelFormat.Format24bppRgb)
         Else    'マスク非表示の場合
             bmpMask = CType(MaskBitmap.Clone, Bitmap)
