@@ -148,7 +148,7 @@ Public Class frmMask
 
         For i As Integer = 0 To InspectionParamsList.Length - 1
             Call BuildInspectionMask(i, MaskImageBytes)
-            InspectionParamsList(i).bool_0 = False
+            InspectionParamsList(i).AlignmentEnabled = False
         Next
 
         FrmMain.PanelsEnable(True)
