@@ -681,6 +681,403 @@ Partial Public Class FrmMain
     End Function
 
     ''' <summary>
+    ''' Profile frame (inspmode 2). pr_tab_idx chooses what is measured. 0 (counting): FitLine finds
+    ''' the bright or dark lines along the scan of pr_method, values 0 count, 1 mean pitch, 2 the
+    ''' pr_cboBaratsuki variation index, 3 and 4 the darkest and brightest profile level. 1 (beam
+    ''' profile): AnalyzeProfile measures the spot, values 0 width X, 1 width Y, 2 peak level, 3
+    ''' area, 4 summed level above the threshold. 2 (focus): value 0 is the focus index. Lengths are
+    ''' multiplied by da_lencalib when it is above 0 (0 means no unit conversion is set). Pixels the
+    ''' mask or the ellipse leave out of AlignmentIndices count as 0. Like the other frame routines
+    ''' it always returns 0; the outcome is in passfail and ngCount.
+    ''' </summary>
+    Private Function InspectPatternFrame(ByVal frameIndex As Integer, ByVal reserved1 As Integer, ByVal reserved2 As Integer, ByVal reserved3 As Integer, ByRef ngCount As Integer, ByRef outputImage() As Byte, ByRef sourceBytes() As Byte, ByRef alignedBytes() As Byte, ByVal imageWidth As Integer, ByVal imageHeight As Integer, ByVal sourceBitmap As Bitmap, ByRef alignedBitmap As Bitmap, ByVal copyToOutput As Boolean) As Integer
+
+        Dim par As KensaPar = InspectionEngine.InspectionParamsList(frameIndex)
+        Dim workImage() As Byte = SelectAlignedImage(frameIndex, sourceBytes, alignedBytes, imageWidth, imageHeight, sourceBitmap, alignedBitmap)
+        If copyToOutput Then Array.Copy(workImage, outputImage, outputImage.Length)
+
+        If IsNothing(InspectionEngine.InspectionResults(frameIndex)) Then InspectionEngine.InspectionResults(frameIndex) = New KensaResult
+        Dim result As KensaResult = InspectionEngine.InspectionResults(frameIndex)
+        Dim i, x, y As Integer
+        For i = 0 To result.values.Length - 1
+            result.values(i) = 0
+        Next
+
+        ' Frame edges are inclusive and are kept inside the image.
+        Dim waku_left As Integer = Max(par.waku_left, 0)
+        Dim waku_top As Integer = Max(par.waku_top, 0)
+        Dim waku_right As Integer = Min(par.waku_right, imageWidth - 1)
+        Dim waku_bottom As Integer = Min(par.waku_bottom, imageHeight - 1)
+        Dim frameWidth As Integer = waku_right - waku_left + 1
+        Dim frameHeight As Integer = waku_bottom - waku_top + 1
+        If frameWidth < 3 Or frameHeight < 3 Then
+            SetLblStatus("Frame " & Format(frameIndex + 1, "000") & ": the frame is too small for a profile (3 x 3 pixels at least).", Color.Red)
+            result.passfail = 1
+            ngCount += 1
+            Return 0
+        End If
+
+        Dim lenCalib As Single = par.da_lencalib
+        If lenCalib <= 0 Then lenCalib = 1
+
+        ' Counting works on B + G + R (0 to 765), the unit FitLine expects. The beam profile and
+        ' the focus index work on their mean (0 to 255).
+        Dim levelSum As Boolean = (par.pr_tab_idx = 0)
+        Dim levels(frameWidth * frameHeight - 1) As Integer
+        Dim pos As Integer
+        If IsNothing(par.AlignmentIndices) Then
+            For y = 0 To frameHeight - 1
+                For x = 0 To frameWidth - 1
+                    pos = ((waku_top + y) * imageWidth + waku_left + x) * 3
+                    levels(y * frameWidth + x) = PixelLevel(workImage, pos, levelSum)
+                Next
+            Next
+        Else
+            For Each pos In par.AlignmentIndices
+                x = (pos \ 3) Mod imageWidth - waku_left
+                y = (pos \ 3) \ imageWidth - waku_top
+                If x >= 0 And x < frameWidth And y >= 0 And y < frameHeight Then
+                    levels(y * frameWidth + x) = PixelLevel(workImage, pos, levelSum)
+                End If
+            Next
+        End If
+
+        Dim isNg As Boolean = False
+        Dim plotAlongX() As Integer = Nothing
+        Dim plotAlongY() As Integer = Nothing
+        Dim plotFullScale As Integer = 255
+        Dim marks() As Point = Nothing
+
+        Select Case par.pr_tab_idx
+            Case 0
+                ' pr_method is FitLine's search type: 0 and 2 scan along X, 1 and 3 along Y; 0 and
+                ' 1 look for bright lines, 2 and 3 for dark ones (the H_/V_ Lt/Dk images of
+                ' frmMethod_pr).
+                Dim method As Integer = par.pr_method
+                If method < 0 Or method > 3 Then method = 0
+                Dim profileType As Integer = 0
+                If par.pr_rdoprof_max Then
+                    profileType = 1
+                ElseIf par.pr_rdoprof_min Then
+                    profileType = 2
+                End If
+                ' Without the auto threshold a line must rise and fall by the pr_cboKando share
+                ' (10 % to 100 %) of the full level range; item 2 (30 %) gives 77 of 255.
+                Dim levelStep As Integer = CInt(255 * (par.pr_cboKando + 1) / 10)
+                Dim lineCount As Integer = 0
+                Dim meanPitch As Double = 0
+                Dim pitchDeviation As Double = 0
+                Dim levelMin, levelMax As Integer
+                Dim segments() As Integer = Nothing
+                Dim profX() As Integer = Nothing
+                Dim profY() As Integer = Nothing
+                Dim centerX, centerY As Integer
+                FitLine(levels, method, frameWidth, frameHeight, profileType, levelStep, par.pr_chkKandoAuto, lineCount, _
+                        meanPitch, pitchDeviation, levelMin, levelMax, segments, profX, profY, centerX, centerY, 0)
+
+                Dim profile() As Integer
+                If method = 0 Or method = 2 Then profile = profX Else profile = profY
+
+                result.values(0) = lineCount
+                result.values(1) = CSng(meanPitch * lenCalib)
+                If par.pr_chkBaratsuki Then
+                    result.values(2) = CSng(CalcVariationIndex(par.pr_cboBaratsuki, profile, segments, lineCount, method >= 2, lenCalib))
+                End If
+                result.values(3) = levelMin
+                result.values(4) = levelMax
+
+                If par.pr_chkCounts AndAlso (lineCount < par.pr_txtCountL Or lineCount > par.pr_txtCountH) Then isNg = True
+                If par.pr_chkPitch AndAlso (result.values(1) < par.pr_txtPitchL Or result.values(1) > par.pr_txtPitchH) Then isNg = True
+
+                ' The plot shows the profile and a dashed line through each line centre.
+                plotFullScale = 765
+                ReDim marks(lineCount - 1)
+                For i = 0 To lineCount - 1
+                    If method = 0 Or method = 2 Then
+                        marks(i) = New Point(segments(i * 3 + 2), -1)
+                    Else
+                        marks(i) = New Point(-1, segments(i * 3 + 2))
+                    End If
+                Next
+                If method = 0 Or method = 2 Then plotAlongX = profile Else plotAlongY = profile
+
+            Case 1
+                ' Threshold type: 0 half the peak, 1 peak / e, 2 peak / e², 3 pr_txtT_perc % of the
+                ' peak, 4 the fixed level pr_txtT_fixedcount.
+                Dim thresholdType As Integer = 0
+                Dim thresholdValue As Double = 0
+                If par.pr_rdoT_e Then
+                    thresholdType = 1
+                ElseIf par.pr_rdoT_e2 Then
+                    thresholdType = 2
+                ElseIf par.pr_rdoT_perc Then
+                    thresholdType = 3
+                    thresholdValue = par.pr_txtT_perc
+                ElseIf par.pr_rdoT_fixedcount Then
+                    thresholdType = 4
+                    thresholdValue = par.pr_txtT_fixedcount
+                End If
+                ' Centre for the widths: 0 frame centre, 1 brightest pixel, 2 centroid, 3 the whole
+                ' projections.
+                Dim centreType As Integer = 0
+                If par.pr_rdoP_peak Then
+                    centreType = 1
+                ElseIf par.pr_rdoP_gravity Then
+                    centreType = 2
+                ElseIf par.pr_rdoP_xysum Then
+                    centreType = 3
+                End If
+                Dim widthX, widthY, peakLevel, overCount As Integer
+                Dim overSum As Long
+                Dim crossings() As Integer = Nothing
+                Dim profAlongX() As Integer = Nothing
+                Dim profAlongY() As Integer = Nothing
+                Dim cgX, cgY As Integer
+                If AnalyzeProfile(levels, frameWidth, frameHeight, thresholdType, thresholdValue, centreType, widthX, widthY, peakLevel, _
+                                  overCount, overSum, crossings, profAlongX, profAlongY, cgX, cgY, 0) <> 0 Then
+                    isNg = True
+                End If
+
+                result.values(0) = widthX * lenCalib
+                result.values(1) = widthY * lenCalib
+                result.values(2) = peakLevel
+                result.values(3) = overCount * lenCalib * lenCalib
+                result.values(4) = overSum
+
+                If result.values(0) < par.pr_txtL_widthxL Or result.values(0) > par.pr_txtL_widthxU Then isNg = True
+                If result.values(1) < par.pr_txtL_widthyL Or result.values(1) > par.pr_txtL_widthyU Then isNg = True
+                If peakLevel < par.pr_txtL_peakcntL Or peakLevel > par.pr_txtL_peakcntU Then isNg = True
+                If result.values(3) < par.pr_txtL_areaL Or result.values(3) > par.pr_txtL_areaU Then isNg = True
+                If overSum < par.pr_txtL_cntsumL Or overSum > par.pr_txtL_cntsumU Then isNg = True
+
+                plotAlongX = profAlongX
+                plotAlongY = profAlongY
+                marks = New Point() {New Point(cgX, cgY)}
+
+            Case 2
+                result.values(0) = CSng(CalcFocusIndex(levels, frameWidth, frameHeight, par))
+                If par.pr_chkfocusidx AndAlso (result.values(0) < par.pr_txtfocusmin Or result.values(0) > par.pr_txtfocusmax) Then isNg = True
+        End Select
+
+        If par.pr_chkProfDisp And par.pr_tab_idx <> 2 Then
+            DrawProfilePlot(outputImage, imageWidth, imageHeight, New Rectangle(waku_left, waku_top, frameWidth, frameHeight), _
+                            plotAlongX, plotAlongY, plotFullScale, marks, par)
+        End If
+
+        If isNg Then
+            result.passfail = 1
+            ngCount += 1
+        Else
+            result.passfail = 0
+        End If
+
+        If frameIndex = SelectedFrameIndex Then
+            Select Case par.pr_tab_idx
+                Case 0
+                    pr_lblM_Counts.Text = Format(result.values(0), "0")
+                    pr_lblM_Pitch.Text = Format(result.values(1), "0.00")
+                    pr_lblM_Baratsuki.Text = Format(result.values(2), "0.00")
+                    pr_lblKidoMin.Text = result.values(3).ToString
+                    pr_lblKidoMax.Text = result.values(4).ToString
+                    ApplyLimitColors(0)
+                Case 1
+                    pr_lblM_widthX.Text = Format(result.values(0), "0.00")
+                    pr_lblM_widthY.Text = Format(result.values(1), "0.00")
+                    pr_lblM_peakcnt.Text = Format(result.values(2), "0")
+                    pr_lblM_area.Text = Format(result.values(3), "0.00")
+                    pr_lblM_countsum.Text = Format(result.values(4), "0")
+                    ApplyLimitColors(1)
+                Case 2
+                    pr_lblFocusIdx.Text = Format(result.values(0), "0.00")
+            End Select
+        End If
+
+        Return 0
+
+    End Function
+
+    ''' <summary>
+    ''' The level of the pixel at byte offset pos (B, G, R order): their sum, or their mean rounded
+    ''' to Integer.
+    ''' </summary>
+    Private Shared Function PixelLevel(ByVal image() As Byte, ByVal pos As Integer, ByVal asSum As Boolean) As Integer
+        Dim total As Integer = CInt(image(pos)) + image(pos + 1) + image(pos + 2)
+        If asSum Then Return total
+        Return CInt(total / 3)
+    End Function
+
+    ''' <summary>
+    ''' The variation index chosen in pr_cboBaratsuki over the lines FitLine found. Items 0 to 11
+    ''' describe the line levels (the profile's brightest point of each bright line, or darkest of
+    ''' each dark line, 0 to 255): 0 range, 1 standard deviation, 2 two sigma, 3 three sigma, 4 max,
+    ''' 5 min, 6 average, 7 max - average, 8 average - min, 9 range / average %, 10 sigma / average
+    ''' %, 11 largest deviation from the average %. Items 12 and 13 are the range and the standard
+    ''' deviation of the pitches between line centres, in da_lencalib units. segments holds rise,
+    ''' fall and centre index of each line. With no line (no pitch for 12 and 13) the index is 0.
+    ''' </summary>
+    Private Function CalcVariationIndex(ByVal kind As Integer, ByVal profile() As Integer, ByVal segments() As Integer, ByVal lineCount As Integer, _
+                                        ByVal darkLines As Boolean, ByVal lenCalib As Single) As Double
+        Dim samples As New List(Of Double)
+        Dim i, j As Integer
+        If kind >= 12 Then
+            For i = 0 To lineCount - 2
+                samples.Add((segments(i * 3 + 5) - segments(i * 3 + 2)) * lenCalib)
+            Next
+        Else
+            For i = 0 To lineCount - 1
+                Dim peak As Integer = profile(Min(segments(i * 3), profile.Length - 1))
+                For j = segments(i * 3) To Min(segments(i * 3 + 1), profile.Length - 1)
+                    If darkLines Then
+                        peak = Min(peak, profile(j))
+                    Else
+                        peak = Max(peak, profile(j))
+                    End If
+                Next
+                samples.Add(peak / 3.0)
+            Next
+        End If
+        If samples.Count = 0 Then Return 0
+
+        Dim average As Double = samples.Average()
+        Dim sigma As Double = Sqrt(samples.Sum(Function(v) (v - average) ^ 2) / samples.Count)
+        Dim largest As Double = samples.Max()
+        Dim smallest As Double = samples.Min()
+        Select Case kind
+            Case 0, 12
+                Return largest - smallest
+            Case 1, 13
+                Return sigma
+            Case 2
+                Return 2 * sigma
+            Case 3
+                Return 3 * sigma
+            Case 4
+                Return largest
+            Case 5
+                Return smallest
+            Case 6
+                Return average
+            Case 7
+                Return largest - average
+            Case 8
+                Return average - smallest
+        End Select
+        ' The percentages need an average above 0.
+        If average = 0 Then Return 0
+        Select Case kind
+            Case 9
+                Return (largest - smallest) / average * 100
+            Case 10
+                Return sigma / average * 100
+            Case 11
+                Return Max(largest - average, average - smallest) / average * 100
+        End Select
+        Return 0
+    End Function
+
+    ''' <summary>
+    ''' Focus index of the frame levels (0 to 255). The edge strength of a pixel is |L(x+d) -
+    ''' L(x-d)| + |L(y+d) - L(y-d)|, with d = 1 for the sharpest pr_cboEdgeSurudosa item up to 9 for
+    ''' the softest. Strengths at or below pr_nudNoiseElim are dropped as noise. The index is the
+    ''' largest strength (pr_rdoFocusMax), the mean of the top 1 % (pr_rdoFocusTop1PerSum) or the
+    ''' mean over all pixels (pr_rdoFocusSum), so it does not grow with the frame size.
+    ''' </summary>
+    Private Function CalcFocusIndex(ByVal levels() As Integer, ByVal width As Integer, ByVal height As Integer, ByVal par As KensaPar) As Double
+        Dim d As Integer = Max(par.pr_cboedgesurudosa, 0) + 1
+        If width <= 2 * d Or height <= 2 * d Then Return 0
+        Dim strengths As New List(Of Integer)
+        Dim x, y, strength As Integer
+        For y = d To height - 1 - d
+            For x = d To width - 1 - d
+                strength = Abs(levels(y * width + x + d) - levels(y * width + x - d)) + Abs(levels((y + d) * width + x) - levels((y - d) * width + x))
+                If strength <= par.pr_nudnoiseelim Then strength = 0
+                strengths.Add(strength)
+            Next
+        Next
+        If par.pr_rdofocusmax Then Return strengths.Max()
+        If par.pr_rdofocustop1sum Then
+            strengths.Sort()
+            Dim topCount As Integer = Max(1, strengths.Count \ 100)
+            Return strengths.Skip(strengths.Count - topCount).Average()
+        End If
+        Return strengths.Average()
+    End Function
+
+    ''' <summary>
+    ''' Draws the profile plot of a frame on the result image with pr_pctplotcolor and
+    ''' pr_nudplotwidth: alongX from the frame's bottom edge upwards, alongY from its left edge to
+    ''' the right, both scaled so fullScale reaches the opposite edge. A mark with X below 0 is a
+    ''' horizontal position only and is drawn as a vertical line, Y below 0 likewise; a full mark is
+    ''' a cross. Positions are relative to the frame.
+    ''' </summary>
+    Private Sub DrawProfilePlot(ByRef outputImage() As Byte, ByVal imageWidth As Integer, ByVal imageHeight As Integer, ByVal frame As Rectangle, _
+                                ByVal alongX() As Integer, ByVal alongY() As Integer, ByVal fullScale As Integer, ByVal marks() As Point, ByVal par As KensaPar)
+        Dim plotBitmap As Bitmap = ImageProcessor.CreateBitmapFromBytes(outputImage, imageWidth, imageHeight, Imaging.PixelFormat.Format24bppRgb)
+        Dim g As Graphics = Graphics.FromImage(plotBitmap)
+        ' A stored colour of 0 (a new frame) is transparent; the plot is always drawn opaque.
+        Dim plotPen As New Pen(Color.FromArgb(255, Color.FromArgb(par.pr_pctplotcolor)), Max(par.pr_nudplotwidth, 1))
+        Dim i As Integer
+        If Not IsNothing(alongX) AndAlso alongX.Length > 1 Then
+            Dim pts(alongX.Length - 1) As Point
+            For i = 0 To alongX.Length - 1
+                pts(i) = New Point(frame.Left + i, frame.Bottom - 1 - CInt(alongX(i) * (frame.Height - 1) / fullScale))
+            Next
+            g.DrawLines(plotPen, pts)
+        End If
+        If Not IsNothing(alongY) AndAlso alongY.Length > 1 Then
+            Dim pts(alongY.Length - 1) As Point
+            For i = 0 To alongY.Length - 1
+                pts(i) = New Point(frame.Left + CInt(alongY(i) * (frame.Width - 1) / fullScale), frame.Top + i)
+            Next
+            g.DrawLines(plotPen, pts)
+        End If
+        If Not IsNothing(marks) Then
+            plotPen.Width = 1
+            plotPen.DashStyle = Drawing2D.DashStyle.Dash
+            For Each mark As Point In marks
+                If mark.X >= 0 Then g.DrawLine(plotPen, frame.Left + mark.X, frame.Top, frame.Left + mark.X, frame.Bottom - 1)
+                If mark.Y >= 0 Then g.DrawLine(plotPen, frame.Left, frame.Top + mark.Y, frame.Right - 1, frame.Top + mark.Y)
+            Next
+        End If
+        plotPen.Dispose()
+        g.Dispose()
+        ImageProcessor.CopyBitmap24ToByteArray(plotBitmap, outputImage)
+        plotBitmap.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' Colours the limit boxes of the profile sub-tab tabIndex (0 counting, 1 beam profile) pink
+    ''' where the shown frame's result lies outside them, as UpdateRangeColors does for the
+    ''' dimension tab. Limits that are off or not numeric leave their boxes white.
+    ''' </summary>
+    Friend Sub ApplyLimitColors(ByVal tabIndex As Integer)
+        If Not Visible Then Exit Sub
+        Dim index As Integer = CInt(nudKensaWakuBangou.Value) - 1
+        If IsNothing(InspectionEngine.InspectionResults) OrElse index > UBound(InspectionEngine.InspectionResults) OrElse _
+            IsNothing(InspectionEngine.InspectionResults(index)) Then Exit Sub
+        Dim values() As Single = InspectionEngine.InspectionResults(index).values
+        If tabIndex = 0 Then
+            ColorLimitPair(values(0), pr_chkCounts.Checked, pr_txtCountsL, pr_txtCountsH)
+            ColorLimitPair(values(1), pr_chkPitch.Checked, pr_txtPitchL, pr_txtPitchH)
+        ElseIf tabIndex = 1 Then
+            ColorLimitPair(values(0), True, pr_txtL_widthxL, pr_txtL_widthxU)
+            ColorLimitPair(values(1), True, pr_txtL_widthyL, pr_txtL_widthyU)
+            ColorLimitPair(values(2), True, pr_txtL_peakcntL, pr_txtL_peakcntU)
+            ColorLimitPair(values(3), True, pr_txtL_areaL, pr_txtL_areaU)
+            ColorLimitPair(values(4), True, pr_txtL_countsumL, pr_txtL_countsumU)
+        End If
+    End Sub
+
+    Private Sub ColorLimitPair(ByVal value As Single, ByVal judged As Boolean, ByVal lowBox As TextBox, ByVal highBox As TextBox)
+        Dim back As Color = SystemColors.Window
+        If judged AndAlso IsNumeric(lowBox.Text) AndAlso IsNumeric(highBox.Text) Then
+            If value < CSng(lowBox.Text) Or value > CSng(highBox.Text) Then back = Color.Pink
+        End If
+        lowBox.BackColor = back
+        highBox.BackColor = back
+    End Sub
+
+    ''' <summary>
     ''' Only the first parameter set is read. Returns True when extal_chkenable is set or the edge
     ''' frame mode is chosen. The pattern frame path returns False, and every other path reaches End
     ''' Function and returns the default False.

@@ -546,6 +546,107 @@ Partial Public Class FrmMain
 
     End Sub
 
+#Region "Profile settings"
+    ''' <summary>
+    ''' The method button and a double-click on its picture open the choice of scan direction and
+    ''' line brightness (frmMethod_pr); the picture and the centre guide follow the choice.
+    ''' </summary>
+    Private Sub pr_btnMethod_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pr_btnMethod.Click, pr_pctMethod.DoubleClick
+        My.Forms.frmMethod_pr.Initform()
+        My.Forms.frmMethod_pr.ShowDialog()
+        ' selected_method is also the image index in IL.
+        pr_pctMethod.Image = My.Forms.frmMethod_pr.IL.Images(My.Forms.frmMethod_pr.selected_method)
+        Dim par As KensaPar = EditedFramePar()
+        If Not IsNothing(par) Then par.pr_method = My.Forms.frmMethod_pr.selected_method
+        UpdateMeasureOverlay(True)
+    End Sub
+
+    Private Sub pr_btnPlotColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pr_btnPlotColor.Click
+        Dim newColor As Color
+        ' ColorPicker returns False when a colour was chosen.
+        If StdUtilities.ColorPicker(pr_pctPlotColor.BackColor, newColor) = False Then
+            pr_pctPlotColor.BackColor = newColor
+            Dim par As KensaPar = EditedFramePar()
+            If Not IsNothing(par) Then par.pr_pctplotcolor = newColor.ToArgb
+        End If
+    End Sub
+
+    Private Sub pr_cboBaratsuki_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles pr_cboBaratsuki.Validated
+        Dim par As KensaPar = EditedFramePar()
+        If Not IsNothing(par) AndAlso pr_cboBaratsuki.SelectedIndex >= 0 Then par.pr_cboBaratsuki = pr_cboBaratsuki.SelectedIndex
+    End Sub
+
+    Private Sub pr_chkBaratsuki_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles pr_chkBaratsuki.CheckedChanged
+        pr_cboBaratsuki.Enabled = pr_chkBaratsuki.Checked
+        Dim par As KensaPar = EditedFramePar()
+        If Not IsNothing(par) Then par.pr_chkBaratsuki = pr_chkBaratsuki.Checked
+    End Sub
+
+    Private Sub pr_chkCounts_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles pr_chkCounts.CheckedChanged
+        pr_txtCountsL.Enabled = pr_chkCounts.Checked
+        pr_txtCountsH.Enabled = pr_chkCounts.Checked
+        Dim par As KensaPar = EditedFramePar()
+        If Not IsNothing(par) Then par.pr_chkCounts = pr_chkCounts.Checked
+        ApplyLimitColors(0)
+    End Sub
+
+    Private Sub pr_chkPitch_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles pr_chkPitch.CheckedChanged
+        pr_txtPitchL.Enabled = pr_chkPitch.Checked
+        pr_txtPitchH.Enabled = pr_chkPitch.Checked
+        Dim par As KensaPar = EditedFramePar()
+        If Not IsNothing(par) Then par.pr_chkPitch = pr_chkPitch.Checked
+        ApplyLimitColors(0)
+    End Sub
+
+    ''' <summary>
+    ''' The auto threshold (20 % of the profile's range) replaces the chosen threshold level.
+    ''' </summary>
+    Private Sub pr_chkKandoAuto_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles pr_chkKandoAuto.CheckedChanged
+        pr_cboKando.Enabled = Not pr_chkKandoAuto.Checked
+        Dim par As KensaPar = EditedFramePar()
+        If Not IsNothing(par) Then par.pr_chkKandoAuto = pr_chkKandoAuto.Checked
+    End Sub
+
+    ''' <summary>
+    ''' The profile limits must be numbers of 0 or more. Counts, peak levels and level sums are whole
+    ''' numbers within their field's type, and the threshold percentage lies from 0 to 100. A refused
+    ''' entry keeps the focus in its box; an accepted one recolours the limits.
+    ''' </summary>
+    Private Sub pr_txtLimits_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles _
+        pr_txtCountsL.Validating, pr_txtCountsH.Validating, pr_txtPitchL.Validating, pr_txtPitchH.Validating, _
+        pr_txtL_widthxL.Validating, pr_txtL_widthxU.Validating, pr_txtL_widthyL.Validating, pr_txtL_widthyU.Validating, _
+        pr_txtL_peakcntL.Validating, pr_txtL_peakcntU.Validating, pr_txtL_areaL.Validating, pr_txtL_areaU.Validating, _
+        pr_txtL_countsumL.Validating, pr_txtL_countsumU.Validating, pr_txtT_FixedCount.Validating, pr_txtT_perc.Validating
+
+        Dim box As TextBox = DirectCast(sender, TextBox)
+        Dim message As String = ""
+        If Not IsNumeric(box.Text) Then
+            message = Lang.LoadedSentences.VI167
+        Else
+            Dim value As Double = CDbl(box.Text)
+            If box Is pr_txtT_perc Then
+                If value < 0 Or value > 100 Then message = "Enter a value from 0 to 100."
+            ElseIf box Is pr_txtCountsL Or box Is pr_txtCountsH Or box Is pr_txtL_peakcntL Or box Is pr_txtL_peakcntU Then
+                If value < 0 Or value > Integer.MaxValue Or value <> Math.Floor(value) Then message = "Enter a whole number of 0 or more."
+            ElseIf box Is pr_txtL_countsumL Or box Is pr_txtL_countsumU Or box Is pr_txtT_FixedCount Then
+                If value < 0 Or value > Long.MaxValue Or value <> Math.Floor(value) Then message = "Enter a whole number of 0 or more."
+            ElseIf value < 0 Or value > Single.MaxValue Then
+                message = "Enter a value of 0 or more."
+            End If
+        End If
+
+        If message <> "" Then
+            MsgBox(message, MsgBoxStyle.Information)
+            box.SelectionStart = 0
+            box.SelectionLength = box.Text.Length
+            e.Cancel = True
+            Exit Sub
+        End If
+
+        ApplyLimitColors(pr_tabProfItemSelect.SelectedIndex)
+    End Sub
+#End Region
+
 
     Private Function InvokeBaslerCallback() As Integer
 
