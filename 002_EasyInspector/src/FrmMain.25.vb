@@ -643,7 +643,11 @@ Partial Public Class FrmMain
             Exit Sub
         End If
 
-        ApplyLimitColors(pr_tabProfItemSelect.SelectedIndex)
+        If pr_tabProfItemSelect.SelectedTab Is pr_tabpage_Keisuu Then
+            ApplyLimitColors(0)
+        ElseIf pr_tabProfItemSelect.SelectedTab Is pr_tabpage_beamProf Then
+            ApplyLimitColors(1)
+        End If
     End Sub
 #End Region
 
