@@ -214,35 +214,6 @@ Partial Public Class FrmMain
             txtJudgBlobCnt.BackColor = Color.SkyBlue
         End If
     End Sub
-    ''' <summary>
-    ''' Like UpdateRangeColors for the profile results shown: a limit pair turns pink when the shown
-    ''' value lies outside it. tabIdx 0 checks count and pitch where their boxes are checked, tabIdx
-    ''' 1 the five beam profile values. A non-numeric box leaves the colours as they were.
-    ''' </summary>
-    Friend Sub ApplyLimitColors(ByVal tabIdx As Integer)
-        Dim shown() As Label = {pr_lblM_widthX, pr_lblM_widthY, pr_lblM_peakcnt, pr_lblM_area, pr_lblM_countsum}
-        Dim lows() As TextBox = {pr_txtL_widthxL, pr_txtL_widthyL, pr_txtL_peakcntL, pr_txtL_areaL, pr_txtL_countsumL}
-        Dim highs() As TextBox = {pr_txtL_widthxU, pr_txtL_widthyU, pr_txtL_peakcntU, pr_txtL_areaU, pr_txtL_countsumU}
-        Dim used() As Boolean = {True, True, True, True, True}
-        If tabIdx = 0 Then
-            shown = {pr_lblM_Counts, pr_lblM_Pitch}
-            lows = {pr_txtCountsL, pr_txtPitchL}
-            highs = {pr_txtCountsH, pr_txtPitchH}
-            used = {pr_chkCounts.Checked, pr_chkPitch.Checked}
-        End If
-        Try
-            For i As Integer = 0 To shown.Length - 1
-                If used(i) AndAlso (CSng(shown(i).Text) < CSng(lows(i).Text) Or CSng(shown(i).Text) > CSng(highs(i).Text)) Then
-                    lows(i).BackColor = Color.Pink
-                    highs(i).BackColor = Color.Pink
-                Else
-                    lows(i).BackColor = SystemColors.Window
-                    highs(i).BackColor = SystemColors.Window
-                End If
-            Next
-        Catch ex As Exception
-        End Try
-    End Sub
     Private Sub ValidateNumericInput(ByVal sender As Object, ByVal e As CancelEventArgs) Handles da_txtRangeYH.Validating, da_txtRangeYL.Validating, da_txtRangeXH.Validating, da_txtRangeXL.Validating, da_txtRangeAL.Validating, da_txtRangeAH.Validating
         If Not IsNumeric(DirectCast(sender, TextBox).Text) Then
             MsgBox("Invalid input", MsgBoxStyle.Exclamation)
