@@ -20,6 +20,10 @@ Partial Module CameraController
     Private error_AP As Integer = 0
     Private cam_AP As BGAPI.Camera = Nothing
     Private acquisition_AP As Boolean = False
+    ''' <summary>
+    ''' True while the camera waits for its trigger; FrmMain.callback then takes each frame.
+    ''' </summary>
+    Private trigger_AP As Boolean = False
 
 
     ''' <summary>
@@ -100,8 +104,50 @@ Partial Module CameraController
     End Function
 
 
+    ''' <summary>
+    ''' Frames come by image polling: a background thread takes each one with getImage and hands it
+    ''' to FrmMain.InvokeBaumerImage, which shows or inspects it on the UI thread and queues the
+    ''' image again. The main form is taken here, on the UI thread, since My.Forms is per thread.
+    ''' </summary>
+    Private Sub setup_graphic_stuff_i()
+        Dim main_AP As FrmMain = My.Forms.FrmMain
+        Dim thread_AP As New Threading.Thread(Sub() poll_images_AP(main_AP))
+        thread_AP.IsBackground = True
+        thread_AP.Start()
+    End Sub
+
+    Private Sub poll_images_AP(ByVal main_AP As FrmMain)
+        Dim pimage_AP As BGAPI.Image = Nothing
+        Do
+            ' In trigger mode the frames are left to CaptureFrame.
+            If acquisition_AP AndAlso Not trigger_AP AndAlso cam_AP.getImage(pimage_AP, 1000) = 1 Then
+                Try
+                    main_AP.Invoke(New MethodInvoker(Sub() deliver_image_AP(main_AP, pimage_AP)))
+                Catch
+                    ' The main form is gone.
+                    Exit Do
+                End Try
+            Else
+                Threading.Thread.Sleep(100)
+            End If
+        Loop
+    End Sub
+
+    ''' <summary>
+    ''' Runs on the UI thread, after whatever ran there meanwhile: a frame taken before acquisition
+    ''' stopped or the trigger was set is only queued again.
+    ''' </summary>
+    Private Sub deliver_image_AP(ByVal main_AP As FrmMain, ByVal pimage_AP As BGAPI.Image)
+        If acquisition_AP AndAlso Not trigger_AP Then
+            main_AP.InvokeBaumerImage(cam_AP, pimage_AP)
+        Else
+            cam_AP.setImage(pimage_AP)
+        End If
+    End Sub
+
     '---- Public functions that do basic cam functions ------
     Friend Function SetTriggerMode(ByVal mode_AP As Boolean) As Integer
+        trigger_AP = mode_AP
         If mode_AP Then
 
             error_AP = cam_AP.setTrigger(True)

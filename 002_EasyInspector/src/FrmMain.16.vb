@@ -682,7 +682,7 @@ Partial Public Class FrmMain
         End Try
 
         If InspectionEngine.CommonParams.comm_rdo_remoting Then '通信：リモーティング
-            My.Forms.RemotingServerForm.SendResponse(ExecuteCommand)
+            My.Forms.RemotingServerForm.SendMessage(ExecuteCommand)
         ElseIf InspectionEngine.CommonParams.comm_rdo_txt Then 'txt通信
             WriteResponseFile(ExecuteCommand)
         ElseIf InspectionEngine.CommonParams.comm_rdo_socket Then 'ソケット通信

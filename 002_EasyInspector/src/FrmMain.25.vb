@@ -205,6 +205,24 @@ Partial Public Class FrmMain
         Return 0
     End Function
 
+    ''' <summary>
+    ''' Input 1 of the SNIPER I/O board (frmDIO_C): the trigger. During a triggered run (btnStop
+    ''' shown) the frame the camera took on it is inspected, as OnBaumerImageReceived does.
+    ''' </summary>
+    Friend Function callback(ByVal mode As Integer) As Integer
+        If Not btnStop.Visible Then Return -1
+        Dim img As IntPtr = CameraController.CaptureFrame()
+        If img = IntPtr.Zero Then Return -1
+        Return CaptureImage(mode, img)
+    End Function
+
+    ''' <summary>
+    ''' Input 2 of the SNIPER I/O board: the twin of the NG reset button.
+    ''' </summary>
+    Friend Sub FutagoBtn()
+        If btnNGReset.Visible Then btnNGReset.PerformClick()
+    End Sub
+
     Private Sub UpdateTitleWithMasterName(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtMasterGazou.TextChanged
         If Not Visible Then Exit Sub
         Dim dlgHeadTxt() As String = Split(Text, " --- ")

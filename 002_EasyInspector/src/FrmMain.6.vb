@@ -536,7 +536,7 @@ Partial Public Class FrmMain
         If InspectionEngine.CommonParams.comm_rdo_remoting Then
             My.Forms.RemotingServerForm.WindowState = FormWindowState.Minimized
             My.Forms.RemotingServerForm.Show()
-            My.Forms.RemotingServerForm.method_0()
+            My.Forms.RemotingServerForm.StartServer()
             tmrRemotingCheck.Enabled = True
         ElseIf InspectionEngine.CommonParams.comm_rdo_txt Then
             tmrRemotingCheck.Enabled = True
@@ -570,7 +570,7 @@ Partial Public Class FrmMain
 
         If InspectionEngine.AlignmentState = 3 Then
             My.Forms.LedControlForm.SPLED.NewLine = vbCrLf
-            My.Forms.LedControlForm.method_2("COM" & My.Forms.FrmSettings.txtLED_ComPort.Text)
+            My.Forms.LedControlForm.OpenPort("COM" & My.Forms.FrmSettings.txtLED_ComPort.Text)
         End If
 
         Dim bkColor As String

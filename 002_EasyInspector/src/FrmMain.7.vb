@@ -506,11 +506,11 @@ Partial Public Class FrmMain
             If IsFlagTwentyOneSet Then Exit Do
             Application.DoEvents()
             Thread.Sleep(HitMove)
-            ' With CameraInterface 2, each poll reads the Arduino inputs. A clear bit value 2
-            ' resets the live state, and a busy USB device is reconnected instead.
+            ' With CameraInterface 2, each poll reads the USB-HID board's inputs. A clear bit value
+            ' 2 resets the live state; after a failed exchange (IsBusy) the board is reconnected.
             If CameraInterface = 2 Then
                 If Not IsBusy Then
-                    If (My.Forms.frmArduino.ReadInputs() And 2) = 0 Then ResetLiveState()
+                    If (My.Forms.frmUsbio.ReadPort2Input() And 2) = 0 Then ResetLiveState()
                 Else
                     ReconnectUsbDevice()
                 End If

@@ -63,6 +63,23 @@ Public Class ICubeApi
     Public Const MODE_3840x2748 As Integer = 9
     Public Const MODE_1920x1200 As Integer = 10
 
+    ''' <summary>
+    ''' The same mode identifiers as an enumeration, as GetMode reports them.
+    ''' </summary>
+    Enum DCAM_767_MODE
+        DCAM_767_MODE_320_240 = MODE_320x240
+        DCAM_767_MODE_640_480 = MODE_640x480
+        DCAM_767_MODE_752_480 = MODE_752x480
+        DCAM_767_MODE_800_600 = MODE_800x600
+        DCAM_767_MODE_1024_768 = MODE_1024x768
+        DCAM_767_MODE_1280_1024 = MODE_1280x1024
+        DCAM_767_MODE_1600_1200 = MODE_1600x1200
+        DCAM_767_MODE_2048_1536 = MODE_2048x1536
+        DCAM_767_MODE_2592_1944 = MODE_2592x1944
+        DCAM_767_MODE_3840_2748 = MODE_3840x2748
+        DCAM_767_MODE_1920_1200 = MODE_1920x1200
+    End Enum
+
     'CMOS
     Public Const MODE_SKIP As Integer = 0
     ''' <summary>
@@ -210,6 +227,14 @@ Public Class ICubeApi
 
 
 #Region " Param Values "
+    ''' <summary>
+    ''' The Type argument of Set/GetCamParameter and GetCamParameterRange: the register identifiers
+    ''' above.
+    ''' </summary>
+    Enum NewCamParameter
+        CAM_PARAM_GAIN = REG_GAIN
+    End Enum
+
     Public Const DEFAULT_GAMMA As Integer = 64
 #End Region
 

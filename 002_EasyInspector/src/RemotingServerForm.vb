@@ -113,6 +113,16 @@ Public Class RemotingServerForm
     Friend Sub Connect()
         StartRemotingClient_2()
     End Sub
+    ''' <summary>
+    ''' Closes the link on exit: the server channel is unregistered and the client channel let go.
+    ''' </summary>
+    Friend Sub Terminate()
+        Try
+            ChannelServices.UnregisterChannel(chanel)
+        Catch
+        End Try
+        DisconnectClient()
+    End Sub
     Friend Sub DisconnectClient()
         Try
             ChannelServices.UnregisterChannel(tcp_c)

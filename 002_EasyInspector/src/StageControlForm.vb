@@ -22,6 +22,11 @@ Public Class StageControlForm
     ''' = X only, 1 = X and Y, 2 = all three.
     ''' </summary>
     Private inivals As InitSMan = New InitSMan
+    ''' <summary>
+    ''' What GetServoStatus reports: bit n is set while the servo of axis n is on (SetServoSwitch),
+    ''' bit n + 3 while its closed loop is on (SetClosedLoop), each after the board accepted it.
+    ''' </summary>
+    Private servoStatus As Integer
 
     Sub New()
         Me.InitializeComponent()
@@ -84,7 +89,7 @@ Public Class StageControlForm
             Call PulseAxisCommand(ZAxisIndex)
         End If
         If inivals.noaxes = ZAxisIndex Then
-            My.Forms.FrmMain.SetClosedLoop(2, 1, 30)
+            SetClosedLoop(2, 1, 30)
         End If
         If inivals.noaxes >= XAxisIndex Then
             Call PulseAxisCommand(XAxisIndex)
@@ -94,10 +99,10 @@ Public Class StageControlForm
         End If
 
         If inivals.noaxes >= XAxisIndex Then
-            My.Forms.FrmMain.SetClosedLoop(0, 1, 30)
+            SetClosedLoop(0, 1, 30)
         End If
         If inivals.noaxes >= YAxisIndex Then
-            My.Forms.FrmMain.SetClosedLoop(1, 1, 30)
+            SetClosedLoop(1, 1, 30)
         End If
 
         ' 全軸の現在値を取得する
@@ -116,7 +121,7 @@ Public Class StageControlForm
     Friend Function CheckAxesReady() As Integer
         ' Each axis n in use needs both bit n and bit n+3 set. Example: noaxes = 1 gives mask 9 Or
         ' 18 = 27. Any missing bit shows the HOME message and returns -1.
-        Dim statusData As Short = CShort(My.Forms.FrmMain.GetServoStatus())
+        Dim statusData As Short = CShort(GetServoStatus())
 
         Dim stmask As Short = 0
         If inivals.noaxes >= XAxisIndex Then
@@ -271,10 +276,10 @@ Public Class StageControlForm
             End Select
 
             ' サーボをOFFにする
-            My.Forms.FrmMain.SetServoSwitch(axisno, 0)
+            SetServoSwitch(axisno, 0)
             Thread.Sleep(100)
             ' サーボをONにする
-            My.Forms.FrmMain.SetServoSwitch(axisno, 1)
+            SetServoSwitch(axisno, 1)
         End If
     End Function
 
@@ -290,6 +295,43 @@ Public Class StageControlForm
         If retInt <> 0 Then
             MsgBox("エラーが発生しました!" & vbCrLf & "戻り値：" & Hex(retInt), MsgBoxStyle.OkOnly, "")
         End If
+    End Function
+
+    ' 指定された軸のサーボをON/OFFする
+    Friend Function SetServoSwitch(ByVal axisnum As Integer, ByVal flgonoff As Integer) As Integer
+        Dim retInt As Integer
+        If flgonoff = 1 Then
+            retInt = DeviceApi.ServoOn(DeviceInitializer.DeviceHandle, CShort(2 ^ axisnum))
+        Else
+            retInt = DeviceApi.ServoOff(DeviceInitializer.DeviceHandle, CShort(2 ^ axisnum))
+        End If
+        If retInt <> 0 Then
+            MsgBox("エラーが発生しました!" & vbCrLf & "戻り値：" & Hex(retInt), MsgBoxStyle.OkOnly, "")
+        ElseIf flgonoff = 1 Then
+            servoStatus = servoStatus Or CInt(2 ^ axisnum)
+        Else
+            servoStatus = servoStatus And Not CInt(2 ^ axisnum)
+        End If
+        Return retInt
+    End Function
+
+    ' 指定された軸のクローズドループ(補正)をON/OFFする
+    Friend Function SetClosedLoop(ByVal axisnum As Integer, ByVal flgonoff As Integer, ByVal amount As Integer) As Integer
+        ' The board's correction is the closed loop: flgonoff 1 corrects up to amount pulses.
+        Dim retInt As Integer = DeviceApi.SetCorrection(DeviceInitializer.DeviceHandle, CShort(axisnum), CShort(flgonoff), amount)
+        If retInt <> 0 Then
+            MsgBox("エラーが発生しました!" & vbCrLf & "戻り値：" & Hex(retInt), MsgBoxStyle.OkOnly, "")
+        ElseIf flgonoff = 1 Then
+            servoStatus = servoStatus Or CInt(2 ^ (axisnum + 3))
+        Else
+            servoStatus = servoStatus And Not CInt(2 ^ (axisnum + 3))
+        End If
+        Return retInt
+    End Function
+
+    ' サーボの状態を返す
+    Friend Function GetServoStatus() As Integer
+        Return servoStatus
     End Function
 
     ' 全軸を減速停止する

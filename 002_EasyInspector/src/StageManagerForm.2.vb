@@ -250,6 +250,35 @@ Partial Public Class StageManagerForm
         Return 0
     End Function
 
+    ''' <summary>
+    ''' Shows the position of the axis in its label until the controller reports it idle, then once
+    ''' more where it stopped. DoEvents lets a jog button's release stop the axis meanwhile.
+    ''' </summary>
+    Friend Sub RefreshAxisPosition(ByVal axis As Integer)
+        Do
+            CType(_bufferList11(axis), Label).Text = SendCommand("Q" & _axisNames(axis))
+            Application.DoEvents()
+        Loop While GetAxisBusyStatus(axis, False) = "1"
+        CType(_bufferList11(axis), Label).Text = SendCommand("Q" & _axisNames(axis))
+    End Sub
+
+    'Wait until every axis in use has stopped
+    '
+    Friend Sub Position_move_wait()
+        For axis As Integer = 0 To cboNoAxes.SelectedIndex
+            RefreshAxisPosition(axis)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' After homing: the positions once the axes have stopped, and the inputs and outputs.
+    ''' </summary>
+    Friend Sub RefreshControllerState()
+        Position_move_wait()
+        btnInputGet_Click(btnInputGet, EventArgs.Empty)
+        btnOutputGet_Click(btnOutputGet, EventArgs.Empty)
+    End Sub
+
     Friend Function SetOutputByte(ByVal value As Integer) As Integer
         ' The value is sent as uppercase hex padded to at least two digits: 10 is sent as "O0A"
         ' and 255 as "OFF". Values above 255 produce three or more digits.

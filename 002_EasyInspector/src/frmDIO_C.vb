@@ -17,7 +17,7 @@ Public Class frmDIO_C
 
         ' Only message 4864 is acted on, and only while the main form is visible; every message,
         ' handled or not, still goes on to MyBase.WndProc.
-        If message.Msg = 4864 AndAlso MyServiceProviders.GetForms().GetMainForm().Visible Then
+        If message.Msg = 4864 AndAlso My.Forms.FrmMain.Visible Then
             ' The low 16 bits of LParam pick the action, e.g. LParam &H00010002 gives nLow 2.
             Dim nLow As Integer = message.LParam.ToInt32 And 65535
             Dim nHigh As Integer = message.LParam.ToInt32 >> 16
@@ -34,9 +34,9 @@ Public Class frmDIO_C
                     Threading.Thread.Sleep(CInt(My.Forms.FrmSettings.nudS_EjectTime.Value))
                     Call SetOutputBit(0, 0)
                 Case 1
-                    MyServiceProviders.GetForms().GetMainForm().callback(0)
+                    My.Forms.FrmMain.callback(0)
                 Case 2
-                    MyServiceProviders.GetForms().GetMainForm().FutagoBtn()
+                    My.Forms.FrmMain.FutagoBtn()
                 Case 3
                     Dim MyByte(7) As Byte
                     MyByte(0) = 0

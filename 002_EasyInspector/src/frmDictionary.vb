@@ -54,17 +54,17 @@ Public Class frmDictionary
             'read successfully
 
             ''Load data into the form
-            progressStatus.SetDgvDatas(dgvToN, cd.dgvstrN, 0, True)
+            My.Forms.frmStgPtsCmd.PasteRows(dgvToN, cd.dgvstrN, 0, True)
             dgvToN.CurrentCell = dgvToN.Item(0, 0)
-            progressStatus.SetDgvDatas(dgvToA, cd.dgvstrA, 0, True)
+            My.Forms.frmStgPtsCmd.PasteRows(dgvToA, cd.dgvstrA, 0, True)
             dgvToA.CurrentCell = dgvToA.Item(0, 0)
 
         End If
     End Sub
 
     Private Function SaveDictionary(ByVal filePath As String) As Integer
-        cd.dgvstrN = progressStatus.GetDgvDatas(dgvToN, 0, dgvToN.RowCount - 1)
-        cd.dgvstrA = progressStatus.GetDgvDatas(dgvToA, 0, dgvToA.RowCount - 1)
+        cd.dgvstrN = My.Forms.frmStgPtsCmd.GetRowsAsText(dgvToN, 0, dgvToN.RowCount - 1)
+        cd.dgvstrA = My.Forms.frmStgPtsCmd.GetRowsAsText(dgvToA, 0, dgvToA.RowCount - 1)
 
         Try
             Dim ser As New XmlSerializer(GetType(ConversionDictionary))

@@ -62,7 +62,7 @@ Public Class frmHotPixel
                 InspectionEngine.InspectionParamsList(0).waku_top = 1
                 InspectionEngine.InspectionParamsList(0).waku_right = InspectionEngine.ImageSize.Width - 2
                 InspectionEngine.InspectionParamsList(0).waku_bottom = InspectionEngine.ImageSize.Height - 2
-                My.Forms.FrmMain.SelectedAreaIndex = 0
+                My.Forms.FrmMain.SelectedFrameIndex = 0
                 InspectionEngine.ApplyParamsToForm(My.Forms.FrmMain, 0)
                 My.Forms.FrmMain.al_rdoNoAlgn.Checked = True
 
@@ -114,7 +114,7 @@ Public Class frmHotPixel
 
                 ' Overwrites any existing file at DefectFileName.
                 My.Forms.FrmMain.Pic_DUT.Image.Save(DefectFileName, System.Drawing.Imaging.ImageFormat.Bmp)
-                My.Forms.FrmMain.LoadDefectImage(DefectFileName)
+                My.Forms.FrmMain.LoadDefectFile(DefectFileName)
                 lblDirection.Text = Lang.LoadedSentences.HP006
                 lblStep.Text = "-"
 

@@ -659,6 +659,30 @@ TryAgain:
         tmr_IOChk.Enabled = True
     End Sub
 
+    ''' <summary>
+    ''' I/O type 4 (Arduino): called with the input levels (bit n = pin n, 0 while ON) when they
+    ''' change. As tmr_IOChk does for the USB-HID board, bit 0 falling starts an inspection and bit 1
+    ''' falling resets NG and switches busy, OK and NG (pins 18, 19, 20) off.
+    ''' </summary>
+    Private Sub ArduinoIOCallback(ByVal inputs As Integer)
+        Static lastInputs As Integer = -1
+        Dim prevInputs As Integer = lastInputs
+        ' Kept before acting: an inspection lets events run, and a change seen then is a new one.
+        lastInputs = inputs
+
+        If ((prevInputs And 1) > 0) And ((inputs And 1) = 0) Then
+            RunInspection(0)
+        End If
+        If ((prevInputs And 2) > 0) And ((inputs And 2) = 0) Then
+            If InspectionEngine.CommonParams.chkkeepngstat Then
+                ExecuteCommand("TR")
+            End If
+            ArduinoForm.Output(18, 0)
+            ArduinoForm.Output(19, 0)
+            ArduinoForm.Output(HitResize, 0)
+        End If
+    End Sub
+
     Private Sub btnColorPicker_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnColorPicker.Click
 
         '検出方式を指定色にし、マスター表示とする

@@ -42,7 +42,7 @@ Public Class frmUSBChange
                 ' always passes.
                 dt = Now
                 If LicenseChecker.IsAuto() Then
-                    frmMain.IsUsbChanged = True
+                    frmMain.HaspCheckEnabled = True
                     If frmMain.Text.Substring(0, 1) <> "*" Then
                         frmMain.Text = "*" & frmMain.Text
                     End If

@@ -307,7 +307,7 @@ Partial Public Class frmUsbio
     ''' <remarks></remarks>
     Friend Function SendAndReceiveReport(ByRef byteSend As Byte()) As Byte()
         ' Static keeps the count across calls for this form instance. The count is shown on
-        ' FormStartCheck.
+        ' FrmMain (lblErrCnt).
         Static nErrCnt As Integer = 0
         Dim bytesRead As Integer
         Dim bytesWritten As Integer
@@ -332,14 +332,14 @@ Partial Public Class frmUsbio
             If (nRetry > 99) Then
                 ' The counter rises only when the flag goes from clear to set. A run of failed
                 ' exchanges counts once until a good exchange clears the flag again.
-                If FormStartCheck.bCommErrFlg = False Then
+                If My.Forms.FrmMain.IsBusy = False Then
                     nErrCnt += 1
-                    FormStartCheck.lblErrCnt.Text = nErrCnt.ToString
+                    My.Forms.FrmMain.lblErrCnt.Text = nErrCnt.ToString
                 End If
-                FormStartCheck.bCommErrFlg = True
+                My.Forms.FrmMain.IsBusy = True
             Else
                 ' A matched reply clears the flag, so the next failure is counted again.
-                FormStartCheck.bCommErrFlg = False
+                My.Forms.FrmMain.IsBusy = False
             End If
             SendAndReceiveReport = byteRecv
         Catch ex As Exception
@@ -499,7 +499,7 @@ ErrHandler:
         Catch
             bNow = False
             ' An exception here sets the error flag but does not touch the error counter.
-            FormStartCheck.bCommErrFlg = True
+            My.Forms.FrmMain.IsBusy = True
         End Try
     End Function
 
@@ -532,7 +532,7 @@ ErrHandler:
             ' If an exception occurs, the function returns 0 after flagging the error.
             ReadPort2Input = byteRcv(3)
         Catch
-            FormStartCheck.bCommErrFlg = True
+            My.Forms.FrmMain.IsBusy = True
         End Try
     End Function
 #End Region
