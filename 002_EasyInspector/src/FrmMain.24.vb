@@ -760,6 +760,16 @@ Partial Public Class FrmMain
         InspectionEngine.UpdateAlignmentVisibility(Me, My.Forms.frmExtAlignment)
     End Sub
 
+    ''' <summary>
+    ''' The alignment mode (auto tab: automatic, none, previous frame; manual tab: pattern, edge)
+    ''' enables the search range and, in master view, shows the alignment boxes the mode uses.
+    ''' </summary>
+    Private Sub al_TabAlgnMode_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _
+        al_TabAlgnMode.SelectedIndexChanged, al_rdoOmakase.CheckedChanged, al_rdoNoAlgn.CheckedChanged, _
+        al_rdoMaewakuTekiyou.CheckedChanged, al_rdoPattern.CheckedChanged, al_rdoEdge.CheckedChanged
+        InspectionEngine.UpdateAlignmentVisibility(Me, My.Forms.frmExtAlignment)
+    End Sub
+
 #End Region
 
     Private Sub tabMeasMode_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles _

@@ -323,6 +323,34 @@ Partial Public Class FrmMain
     Private Sub OnZoomIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Pnl_Pic.ClientSizeChanged
         ApplyZoomLevel(cboZoom.SelectedIndex)
     End Sub
+
+    ''' <summary>
+    ''' The alignment boxes sit on Pic_Master in its own pixels, so after a zoom change they are
+    ''' placed again from the selected frame's rectangles, as ApplyParamsToForm places them (rect2
+    ''' from frame 1 with external alignment). Nothing is done while the form is hidden; loading
+    ''' places them itself.
+    ''' </summary>
+    Private Sub Pic_Master_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Pic_Master.SizeChanged
+        If Not Visible OrElse IsNothing(InspectionEngine.InspectionParamsList) Then Exit Sub
+        If SelectedFrameIndex > UBound(InspectionEngine.InspectionParamsList) Then Exit Sub
+
+        Dim par As KensaPar = InspectionEngine.InspectionParamsList(SelectedFrameIndex)
+        Dim par2 As KensaPar = par
+        If chkExtAlgnEnable.Checked Then par2 = InspectionEngine.InspectionParamsList(0)
+        Dim lt, rb As Point
+
+        lt = ToPictureLocation(Pic_Master.Width, Pic_Master.Height, par.rect0_l, par.rect0_t, False)
+        rb = ToPictureLocation(Pic_Master.Width, Pic_Master.Height, par.rect0_r, par.rect0_b, False)
+        Pct_Rect_OUT0.SetBounds(lt.X, lt.Y, rb.X - lt.X, rb.Y - lt.Y)
+
+        lt = ToPictureLocation(Pic_Master.Width, Pic_Master.Height, par.rect1_l, par.rect1_t, False)
+        rb = ToPictureLocation(Pic_Master.Width, Pic_Master.Height, par.rect1_r, par.rect1_b, False)
+        Pct_Rect_OUT1.SetBounds(lt.X, lt.Y, rb.X - lt.X, rb.Y - lt.Y)
+
+        lt = ToPictureLocation(Pic_Master.Width, Pic_Master.Height, par2.rect2_l, par2.rect2_t, False)
+        rb = ToPictureLocation(Pic_Master.Width, Pic_Master.Height, par2.rect2_r, par2.rect2_b, False)
+        Pct_Rect_OUT2.SetBounds(lt.X, lt.Y, rb.X - lt.X, rb.Y - lt.Y)
+    End Sub
     Private Sub ApplyExposureGainOnMouse(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles nudExposure.MouseUp, nudGain.MouseUp
 
         If IsDirty Or IsFlagTwelveSet Then

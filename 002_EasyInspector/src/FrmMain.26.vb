@@ -164,6 +164,45 @@ Partial Public Class FrmMain
 
         End Sub
 
+    ''' <summary>
+    ''' The size of the character last clicked on the master (ocr_lblCharRectSize_W/H) becomes a
+    ''' size range from half to twice that size: for the characters to read, for periods and
+    ''' hyphens, or for the marks judged present, by button. Without a clicked character nothing
+    ''' changes.
+    ''' </summary>
+    Private Sub ocr_btnAutoReadChar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _
+        ocr_btnAutoReadChar.Click, ocr_btnAutoPeriod.Click, ocr_btnAutoArinashi.Click
+
+        If Not IsNumeric(ocr_lblCharRectSize_W.Text) Or Not IsNumeric(ocr_lblCharRectSize_H.Text) Then Exit Sub
+        Dim w As Integer = CInt(ocr_lblCharRectSize_W.Text)
+        Dim h As Integer = CInt(ocr_lblCharRectSize_H.Text)
+
+        If sender Is ocr_btnAutoReadChar Then
+            ocr_txtMinWidth.Text = (w \ 2).ToString
+            ocr_txtMaxWidth.Text = (w * 2).ToString
+            ocr_txtMinHeight.Text = (h \ 2).ToString
+            ocr_txtMaxHeight.Text = (h * 2).ToString
+        ElseIf sender Is ocr_btnAutoPeriod Then
+            ocr_txtPeriodMinW.Text = (w \ 2).ToString
+            ocr_txtPeriodMaxW.Text = (w * 2).ToString
+            ocr_txtPeriodMinH.Text = (h \ 2).ToString
+            ocr_txtPeriodMaxH.Text = (h * 2).ToString
+        Else
+            ocr_txtAriNashiMinW.Text = (w \ 2).ToString
+            ocr_txtAriNashiMaxW.Text = (w * 2).ToString
+            ocr_txtAriNashiMinH.Text = (h \ 2).ToString
+            ocr_txtAriNashiMaxH.Text = (h * 2).ToString
+        End If
+
+    End Sub
+
+    Private Sub ocr_lblCharRectSize_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ocr_lblCharRectSize.TextChanged
+        ' The auto buttons work from the size of a clicked character, shown here once there is one.
+        ocr_btnAutoReadChar.Enabled = ocr_lblCharRectSize.Text <> ""
+        ocr_btnAutoPeriod.Enabled = ocr_lblCharRectSize.Text <> ""
+        ocr_btnAutoArinashi.Enabled = ocr_lblCharRectSize.Text <> ""
+    End Sub
+
     'OCR機能 フォント名コンボボックスの値が変更された時
     Private Sub HandleEmptyEvent(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ocr_cboFonts.SelectedIndexChanged
     End Sub
@@ -559,6 +598,14 @@ Partial Public Class FrmMain
 
     End Sub
 
+    ''' <summary>
+    ''' Opens the setup guide. It stays modeless, because its steps press buttons and set options
+    ''' on this form while the user works on it.
+    ''' </summary>
+    Private Sub btnConcierge_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnConcierge.Click
+        If Not My.Forms.frmConci.Visible Then My.Forms.frmConci.Show(Me)
+    End Sub
+
     Private Sub chkExtAlgnEnable_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkExtAlgnEnable.CheckedChanged
 
         btnExtAlgn.Enabled = chkExtAlgnEnable.Checked
@@ -592,9 +639,105 @@ Partial Public Class FrmMain
         nudExtAlNumberMax.Enabled = chkExtAlNumber.Checked
     End Sub
 
+    ''' <summary>
+    ''' The LED switches and brightness belong to frame 1's settings: ApplyParamsToForm reads them
+    ''' from there and CaptureFormToParams leaves them out, so each box stores its own value here.
+    ''' In the LED edition (AlignmentState 3) the box also moves its control on the LED controller
+    ''' window, whose handler sends the command while the port is open.
+    ''' </summary>
+    Private Sub chkLED1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkLED1.CheckedChanged, chkLED2.CheckedChanged
+        If sender Is chkLED1 Then
+            InspectionEngine.InspectionParamsList(0).chkled1 = chkLED1.Checked
+            If InspectionEngine.AlignmentState = 3 Then My.Forms.LedControlForm.chkLED1.Checked = chkLED1.Checked
+        Else
+            InspectionEngine.InspectionParamsList(0).chkled2 = chkLED2.Checked
+            If InspectionEngine.AlignmentState = 3 Then My.Forms.LedControlForm.chkLED2.Checked = chkLED2.Checked
+        End If
+    End Sub
+
+    Private Sub nudLED1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles nudLED1.ValueChanged, nudLED2.ValueChanged
+        If sender Is nudLED1 Then
+            InspectionEngine.InspectionParamsList(0).nudled1 = CInt(nudLED1.Value)
+            If InspectionEngine.AlignmentState = 3 Then My.Forms.LedControlForm.trkLED1.Value = CInt(nudLED1.Value)
+        Else
+            InspectionEngine.InspectionParamsList(0).nudled2 = CInt(nudLED2.Value)
+            If InspectionEngine.AlignmentState = 3 Then My.Forms.LedControlForm.trkLED2.Value = CInt(nudLED2.Value)
+        End If
+    End Sub
+
     Private Sub cr_txtIncludeString_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cr_txtIncludeString.Validated
 
         cr_txtIncludeString.Text = StripControlChars(cr_txtIncludeString.Text, True)
+
+    End Sub
+
+    ''' <summary>
+    ''' InspectCodeFrame uses only one of the include string, the other frame's text and the number
+    ''' range, so a box the user checks clears the other two (loading a frame sets them as stored,
+    ''' the boxes then have no focus). Each box enables the settings it uses: the frame number and
+    ''' the part of its text for the other frame, the limits for the number.
+    ''' </summary>
+    Private Sub cr_chkIncludeString_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _
+        cr_chkIncludeString.CheckedChanged, cr_chkCompWithOtherFrame.CheckedChanged, cr_chkSubstring.CheckedChanged, cr_chkNumJudge.CheckedChanged
+
+        Dim chk As CheckBox = DirectCast(sender, CheckBox)
+        If chk.Checked And chk.Focused And Not chk Is cr_chkSubstring Then
+            If Not chk Is cr_chkIncludeString Then cr_chkIncludeString.Checked = False
+            If Not chk Is cr_chkCompWithOtherFrame Then cr_chkCompWithOtherFrame.Checked = False
+            If Not chk Is cr_chkNumJudge Then cr_chkNumJudge.Checked = False
+        End If
+
+        cr_NudCompFrame.Enabled = cr_chkCompWithOtherFrame.Checked
+        cr_chkSubstring.Enabled = cr_chkCompWithOtherFrame.Checked
+        cr_nudSubStringStart.Enabled = cr_chkCompWithOtherFrame.Checked And cr_chkSubstring.Checked
+        cr_nudSubStringEnd.Enabled = cr_chkCompWithOtherFrame.Checked And cr_chkSubstring.Checked
+        cr_nudNumJudgeH.Enabled = cr_chkNumJudge.Checked
+        cr_nudNumJudgeL.Enabled = cr_chkNumJudge.Checked
+
+    End Sub
+
+    ''' <summary>
+    ''' The same for the OCR tab: InspectOcrFrame judges by the number range or else by the
+    ''' expected text, which the other frame's text replaces.
+    ''' </summary>
+    Private Sub ocr_chkIncludeString_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _
+        ocr_chkIncludeString.CheckedChanged, ocr_chkCompWithOtherFrame.CheckedChanged, ocr_chkSubstring.CheckedChanged, ocr_chkNumJudge.CheckedChanged
+
+        Dim chk As CheckBox = DirectCast(sender, CheckBox)
+        If chk.Checked And chk.Focused And Not chk Is ocr_chkSubstring Then
+            If Not chk Is ocr_chkIncludeString Then ocr_chkIncludeString.Checked = False
+            If Not chk Is ocr_chkCompWithOtherFrame Then ocr_chkCompWithOtherFrame.Checked = False
+            If Not chk Is ocr_chkNumJudge Then ocr_chkNumJudge.Checked = False
+        End If
+
+        ocr_NudCompFrame.Enabled = ocr_chkCompWithOtherFrame.Checked
+        ocr_chkSubstring.Enabled = ocr_chkCompWithOtherFrame.Checked
+        ocr_nudSubStringStart.Enabled = ocr_chkCompWithOtherFrame.Checked And ocr_chkSubstring.Checked
+        ocr_nudSubStringEnd.Enabled = ocr_chkCompWithOtherFrame.Checked And ocr_chkSubstring.Checked
+        ocr_nudNumJudgeH.Enabled = ocr_chkNumJudge.Checked
+        ocr_nudNumJudgeL.Enabled = ocr_chkNumJudge.Checked
+
+    End Sub
+
+    ''' <summary>
+    ''' The first character of the part cannot pass the last one: a box the user changes limits
+    ''' the other, the tie ApplyParamsToForm sets up itself after loading both values (a box
+    ''' without focus is left alone, so loading is not disturbed).
+    ''' </summary>
+    Private Sub cr_nudSubStringStart_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _
+        cr_nudSubStringStart.ValueChanged, cr_nudSubStringEnd.ValueChanged, ocr_nudSubStringStart.ValueChanged, ocr_nudSubStringEnd.ValueChanged
+
+        If Not DirectCast(sender, NumericUpDown).ContainsFocus Then Exit Sub
+
+        If sender Is cr_nudSubStringStart Then
+            cr_nudSubStringEnd.Minimum = cr_nudSubStringStart.Value
+        ElseIf sender Is cr_nudSubStringEnd Then
+            cr_nudSubStringStart.Maximum = cr_nudSubStringEnd.Value
+        ElseIf sender Is ocr_nudSubStringStart Then
+            ocr_nudSubStringEnd.Minimum = ocr_nudSubStringStart.Value
+        Else
+            ocr_nudSubStringStart.Maximum = ocr_nudSubStringEnd.Value
+        End If
 
     End Sub
 
@@ -629,6 +772,28 @@ Partial Public Class FrmMain
             MessageBox.Show(Lang.LoadedSentences.VI219)
         End If
         pnlCountMode.Enabled = chkCountMode.Checked
+    End Sub
+
+    ''' <summary>
+    ''' The size and count limits of the blob judgement, and its count mode, apply only while the
+    ''' judgement is on. The count shown from the last run is judged again (UpdateJudgBlobColor).
+    ''' </summary>
+    Private Sub chkJudgBlobEnable_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkJudgBlobEnable.CheckedChanged
+        nudJudgBlobSzMin.Enabled = chkJudgBlobEnable.Checked
+        nudJudgBlobSzMax.Enabled = chkJudgBlobEnable.Checked
+        nudOkCountMin.Enabled = chkJudgBlobEnable.Checked
+        nudOkCountMax.Enabled = chkJudgBlobEnable.Checked
+        chkCountMode.Enabled = chkJudgBlobEnable.Checked
+        ' Before the first run there is no count to colour.
+        If IsNothing(InspectionEngine.InspectionResults) = False Then UpdateJudgBlobColor()
+    End Sub
+
+    ''' <summary>
+    ''' New OK count limits judge the blob count shown from the last run again, as the limit boxes
+    ''' of the dimension tab do (UpdateRangeColors).
+    ''' </summary>
+    Private Sub nudOkCountMin_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles nudOkCountMin.ValueChanged, nudOkCountMax.ValueChanged
+        If IsNothing(InspectionEngine.InspectionResults) = False Then UpdateJudgBlobColor()
     End Sub
 
     'Liveピクチャーボックスコントロールパネル内でスクロールした時

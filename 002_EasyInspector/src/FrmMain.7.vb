@@ -238,6 +238,17 @@ Partial Public Class FrmMain
         RunInspection(0)
     End Sub
 
+    ''' <summary>
+    ''' Releases the NG latch that RunInspection sets with keep-NG-state (chkkeepngstat): the
+    ''' button hides, Snap works again and the "NG is held" message goes. Shift+F5, the remote TR
+    ''' command and input bit 1 press this button too.
+    ''' </summary>
+    Private Sub btnNGReset_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnNGReset.Click
+        btnNGReset.Visible = False
+        Btn_Snap.Enabled = True
+        SetLblStatus("", Color.Black)
+    End Sub
+
 
     Friend Function RunInspection(ByVal mode As Integer) As Integer
         Dim retryCount As Integer

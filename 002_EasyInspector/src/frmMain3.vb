@@ -114,6 +114,38 @@ Partial Public Class FrmMain
     End Sub
 
     ''' <summary>
+    ''' The reverse of Trk_R_ValueChanged: a value typed into a box moves its bar, and the bar's
+    ''' handler moves the linked bars. A bar set to the value it already has raises no event, so
+    ''' the exchange stops there. A value outside the bar's range is not passed on; that happens
+    ''' while the designer code sets the boxes before the bars get their Maximum.
+    ''' </summary>
+    Private Sub nudTrk_r_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _
+        nudTrk_r.ValueChanged, nudTrk_g.ValueChanged, nudTrk_b.ValueChanged
+
+        Dim nud As NumericUpDown = DirectCast(sender, NumericUpDown)
+        Dim trk As TrackBar
+        If sender Is nudTrk_r Then
+            trk = Trk_R
+        ElseIf sender Is nudTrk_g Then
+            trk = Trk_G
+        Else
+            trk = Trk_B
+        End If
+
+        If nud.Value >= trk.Minimum And nud.Value <= trk.Maximum Then trk.Value = CInt(nud.Value)
+
+    End Sub
+
+    Private Sub SelectTrkValue(ByVal sender As Object, ByVal e As System.EventArgs) Handles _
+        nudTrk_r.Enter, nudTrk_r.Click, nudTrk_g.Enter, nudTrk_g.Click, nudTrk_b.Enter, nudTrk_b.Click
+
+        ' The whole number is selected, so typing replaces it.
+        Dim nud As NumericUpDown = DirectCast(sender, NumericUpDown)
+        nud.Select(0, nud.Text.Length)
+
+    End Sub
+
+    ''' <summary>
     ''' Each image is copied to a new Bitmap before MakeTransparent, and magenta pixels become
     ''' transparent.
     ''' </summary>
@@ -281,6 +313,35 @@ Partial Public Class FrmMain
 
     End Sub
 
+    Private Sub SelectToleranceText(ByVal sender As Object, ByVal e As System.EventArgs) _
+        Handles Txt_ToleU.Click, Txt_ToleL.Click, txtNGStrL.Click, txtNGStrU.Click
+
+        ' A click selects the whole entry, so typing replaces it.
+        DirectCast(sender, TextBox).SelectAll()
+
+    End Sub
+
+    ''' <summary>
+    ''' The detected amount in txtOKNG turns sky blue inside the limits and pink outside them, the
+    ''' colours txtJudgBlobCnt gets after a run. Like ValidateTolerance it serves all five boxes and
+    ''' reads the limits whichever box changed. While a box holds no number ("---" before a run, a
+    ''' limit being typed) txtOKNG keeps its plain colour.
+    ''' </summary>
+    Private Sub UpdateOKNGColor(ByVal sender As Object, ByVal e As System.EventArgs) _
+        Handles Txt_ToleU.TextChanged, Txt_ToleL.TextChanged, txtOKNG.TextChanged, txtNGStrL.TextChanged, txtNGStrU.TextChanged
+
+        If IsNumeric(txtOKNG.Text) And IsNumeric(Txt_ToleL.Text) And IsNumeric(Txt_ToleU.Text) Then
+            If CDbl(txtOKNG.Text) < CDbl(Txt_ToleL.Text) Or CDbl(txtOKNG.Text) > CDbl(Txt_ToleU.Text) Then
+                txtOKNG.BackColor = Color.Pink
+            Else
+                txtOKNG.BackColor = Color.SkyBlue
+            End If
+        Else
+            txtOKNG.BackColor = SystemColors.ControlLightLight
+        End If
+
+    End Sub
+
     Private Sub FrmMain_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         Select Case e.KeyCode
             Case Keys.F1
@@ -349,6 +410,27 @@ Partial Public Class FrmMain
             My.Forms.LedControlForm.Hide()
         End If
 
+    End Sub
+
+    ''' <summary>
+    ''' The window position and size go to the common settings, from which
+    ''' ApplyCommonSettingsToForms restores them at the next start. As in frmVList, only moves and
+    ''' resizes made with the left mouse button are stored, not those made by code. A width stored
+    ''' while the settings panel is open is put right by CloseSettingsPanel, which stores the
+    ''' narrowed size again.
+    ''' </summary>
+    Private Sub FrmMain_LocationChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.LocationChanged
+        If (System.Windows.Forms.Control.MouseButtons And Windows.Forms.MouseButtons.Left) = Windows.Forms.MouseButtons.Left Then
+            InspectionEngine.CommonParams.frmposx = Me.Left
+            InspectionEngine.CommonParams.frmposy = Me.Top
+        End If
+    End Sub
+
+    Private Sub FrmMain_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.SizeChanged
+        If (System.Windows.Forms.Control.MouseButtons And Windows.Forms.MouseButtons.Left) = Windows.Forms.MouseButtons.Left Then
+            InspectionEngine.CommonParams.frmwidth = Me.Width
+            InspectionEngine.CommonParams.frmheight = Me.Height
+        End If
     End Sub
 
     Private Sub Btn_TableMax_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
@@ -697,6 +779,35 @@ TryAgain:
 
     End Sub
 
+    ''' <summary>
+    ''' The three boxes give the specified colour (pctColorPicker) by number.
+    ''' </summary>
+    Private Sub nudColorSpecify_Red_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _
+        nudColorSpecify_Red.ValueChanged, nudColorSpecify_Green.ValueChanged, nudColorSpecify_Blue.ValueChanged
+
+        pctColorPicker.BackColor = Color.FromArgb(CInt(nudColorSpecify_Red.Value), CInt(nudColorSpecify_Green.Value), CInt(nudColorSpecify_Blue.Value))
+
+    End Sub
+
+    ''' <summary>
+    ''' Picking with the mouse and loading a frame change only the swatch, so the boxes take its
+    ''' colour when one of them is entered or clicked, and its number is selected so that typing
+    ''' replaces it. The colour is read once first, because setting Red already moves the swatch.
+    ''' </summary>
+    Private Sub nudColorSpecify_Red_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _
+        nudColorSpecify_Red.Enter, nudColorSpecify_Red.Click, nudColorSpecify_Green.Enter, nudColorSpecify_Green.Click, _
+        nudColorSpecify_Blue.Enter, nudColorSpecify_Blue.Click
+
+        Dim swatch As Color = pctColorPicker.BackColor
+        nudColorSpecify_Red.Value = swatch.R
+        nudColorSpecify_Green.Value = swatch.G
+        nudColorSpecify_Blue.Value = swatch.B
+
+        Dim nud As NumericUpDown = DirectCast(sender, NumericUpDown)
+        nud.Select(0, nud.Text.Length)
+
+    End Sub
+
     Private Sub tabMasterMask_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tabMasterMask.SelectedIndexChanged
 
         Select Case tabMasterMask.SelectedTab.Name
@@ -794,6 +905,25 @@ TryAgain:
             End If
         End If
 
+
+    End Sub
+
+    ''' <summary>
+    ''' A frame number committed in any other way (typed and left with Tab, for example) selects
+    ''' that frame as well. Callers that set Value call SetCurrentWaku themselves, so nothing
+    ''' happens when the number is already the selected frame. Loading a setting file lowers the
+    ''' Maximum, which can pull Value down while SelectedFrameIndex still points past the new
+    ''' list; that case is skipped, so the old screen is not stored into the new frames.
+    ''' </summary>
+    Private Sub nudKensaWakuBangou_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) _
+        Handles nudKensaWakuBangou.ValueChanged
+
+        If IsNothing(InspectionEngine.InspectionParamsList) Then Exit Sub
+        Dim index As Integer = Convert.ToInt32(nudKensaWakuBangou.Value) - 1
+        If index = SelectedFrameIndex Or index < 0 Or index > UBound(InspectionEngine.InspectionParamsList) Or _
+            SelectedFrameIndex > UBound(InspectionEngine.InspectionParamsList) Then Exit Sub
+
+        SetCurrentWaku(index)
 
     End Sub
 
