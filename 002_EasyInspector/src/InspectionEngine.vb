@@ -135,7 +135,7 @@ Public Class InspectionEngine
     Friend Shared InspectionParamsList() As KensaPar
     Friend Shared CommonParams As KensaPar_Com
     Friend Shared InspectionResults() As KensaResult
-    Friend Shared MouseRectangle As MouseRect
+    Friend Shared MouseRectangle As New MouseRect
     Friend Shared IsEditing As Boolean
     Friend Shared AppRootDir As String
     Friend Shared LastLoadedPath As String
