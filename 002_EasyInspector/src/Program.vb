@@ -2,17 +2,23 @@
 ''' The start that runs before FrmMain_Load: the program folder, the instance number (the first
 ''' command-line argument; none gives the single instance, -1), the edition, the common settings
 ''' (SetupFiles\init_com.xml, or init_com_NN.xml for instance NN, the files FrmMain saves on
-''' closing) and the language they hold. FrmMain is the default instance, as My.Forms.FrmMain.
+''' closing) and the language they hold, and the backup folder beside the program folder.
+''' FrmMain is the default instance, as My.Forms.FrmMain.
 ''' </summary>
 Module Program
 
     Sub Main(ByVal args As String())
         Application.EnableVisualStyles()
         Application.SetCompatibleTextRenderingDefault(False)
+        Start(Application.StartupPath, args)
+        Application.Run(My.Forms.FrmMain)
+    End Sub
 
-        InspectionEngine.AppRootDir = Application.StartupPath
+    Friend Sub Start(ByVal rootDir As String, ByVal args As String())
+        InspectionEngine.AppRootDir = rootDir
         InspectionEngine.InstanceNumber = If(args.Length > 0, CInt(args(0)), -1)
         InspectionEngine.AlignmentState = 0
+        InspectionEngine.LastSavedPath = InspectionEngine.AppRootDir & "_Backup"
 
         If InspectionEngine.InstanceNumber < 0 Then
             InspectionEngine.InitCommonSettings(InspectionEngine.AppRootDir & "\SetupFiles\init_com.xml")
@@ -20,8 +26,6 @@ Module Program
             InspectionEngine.InitCommonSettings(InspectionEngine.AppRootDir & "\SetupFiles\init_com_" & Format(InspectionEngine.InstanceNumber, "00") & ".xml")
         End If
         Lang.LoadLanguage(My.Forms.FrmSettings.cboLang.Items(InspectionEngine.CommonParams.cboLang).ToString)
-
-        Application.Run(My.Forms.FrmMain)
     End Sub
 
 End Module
