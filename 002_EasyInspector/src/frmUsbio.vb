@@ -19,8 +19,8 @@ Partial Public Class frmUsbio
     Public Declare Function SetupDiCreateDeviceInfoList Lib "setupapi.dll" (ByRef ClassGuid As GUID, ByVal hwndParent As Integer) As Integer
     Public Declare Function SetupDiDestroyDeviceInfoList Lib "setupapi.dll" (ByVal DeviceInfoSet As Integer) As Integer
     Public Declare Function SetupDiEnumDeviceInterfaces Lib "setupapi.dll" (ByVal DeviceInfoSet As Integer, ByVal DeviceInfoData As Integer, ByRef InterfaceClassGuid As GUID, ByVal MemberIndex As Integer, ByRef DeviceInterfaceData As SP_DEVICE_INTERFACE_DATA) As Integer
-    Public Declare Function SetupDiGetClassDevsA Lib "setupapi.dll" (ByRef ClassGuid As GUID, ByVal Enumerator As String, ByVal hwndParent As Integer, ByVal Flags As Integer) As Integer
-    Public Declare Function SetupDiGetDeviceInterfaceDetailA Lib "setupapi.dll" (ByVal DeviceInfoSet As Integer, ByRef DeviceInterfaceData As SP_DEVICE_INTERFACE_DATA, ByVal DeviceInterfaceDetailData As Integer, ByVal DeviceInterfaceDetailDataSize As Integer, ByRef RequiredSize As Integer, ByVal DeviceInfoData As Integer) As Integer
+    Public Declare Function SetupDiGetClassDevsA Lib "setupapi.dll" (ByRef ClassGuid As GUID, <MarshalAs(UnmanagedType.LPStr)> ByVal Enumerator As String, ByVal hwndParent As Integer, ByVal Flags As Integer) As Integer
+    Public Declare Function SetupDiGetDeviceInterfaceDetailA Lib "setupapi.dll" (ByVal DeviceInfoSet As Integer, ByRef DeviceInterfaceData As SP_DEVICE_INTERFACE_DATA, ByVal DeviceInterfaceDetailData As IntPtr, ByVal DeviceInterfaceDetailDataSize As Integer, ByRef RequiredSize As Integer, ByVal DeviceInfoData As Integer) As Integer
     Public Declare Function WriteFile Lib "kernel32" (ByVal hFile As Integer, ByRef lpBuffer As Byte, ByVal nNumberOfBytesToWrite As Integer, ByRef lpNumberOfBytesWritten As Integer, ByVal lpOverlapped As Integer) As Integer
 
     Public Const DIGCF_PRESENT As Integer = 2
@@ -211,9 +211,10 @@ Partial Public Class frmUsbio
                 ' Get details about the device - specifically, the DevicePath 
                 ' Note: There are 2 calls to this API. The first gets the size,
                 ' the second gets the info.
-                Dim detailDataBuffPtrINT32 As Int32 = detailDataBuffPtr.ToInt32()
+                ' The pointer goes as it is: cut to 32 bits it would miss the buffer on a 64-bit
+                ' process.
                 Result = SetupDiGetDeviceInterfaceDetailA(DevInfo, DeviceInterfaceData, _
-                                                          detailDataBuffPtrINT32, _
+                                                          detailDataBuffPtr, _
                                                           DeviceInterfaceDetailDataSize, _
                                                           RequiredSize, 0)
 
