@@ -120,6 +120,7 @@ Partial Public Class FrmMain
         If Not InspectionEngine.RefreshPending Then
             Select Case MasterImagePath
                 Case "EI ROBO - F"
+                    StageControlForm.SaveSettings()
                     StageControlForm.StopAllAxes()
                     StageControlForm.Close()
 

@@ -565,6 +565,8 @@ Partial Public Class FrmMain
         If InspectionEngine.InstanceNumber < 0 Then 'non-multiline system
             InitUsbDevice()
         End If
+        ' The USB device-change watch: marks the title when the licence key is gone (frmUSBChange).
+        My.Forms.frmUSBChange.StartWatch()
 
         '############### end--communication to remote pc ##############
 

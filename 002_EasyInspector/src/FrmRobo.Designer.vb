@@ -30,6 +30,8 @@ Partial Class FrmRobo
         Me.txtDelay_ms = New System.Windows.Forms.TextBox()
         Me.btnRun = New System.Windows.Forms.Button()
         Me.btnStop = New System.Windows.Forms.Button()
+        Me.btnStage = New System.Windows.Forms.Button()
+        Me.btnIO = New System.Windows.Forms.Button()
         CType(Me.dgvPos, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
@@ -130,10 +132,30 @@ Partial Class FrmRobo
         Me.btnStop.UseVisualStyleBackColor = True
         Me.btnStop.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         '
+        'btnStage
+        '
+        Me.btnStage.Location = New System.Drawing.Point(228, 348)
+        Me.btnStage.Name = "btnStage"
+        Me.btnStage.Size = New System.Drawing.Size(70, 23)
+        Me.btnStage.Text = "Stage..."
+        Me.btnStage.UseVisualStyleBackColor = True
+        Me.btnStage.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        '
+        'btnIO
+        '
+        Me.btnIO.Location = New System.Drawing.Point(302, 348)
+        Me.btnIO.Name = "btnIO"
+        Me.btnIO.Size = New System.Drawing.Size(70, 23)
+        Me.btnIO.Text = "I/O..."
+        Me.btnIO.UseVisualStyleBackColor = True
+        Me.btnIO.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        '
         'FrmRobo
         '
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
         Me.ClientSize = New System.Drawing.Size(544, 382)
+        Me.Controls.Add(Me.btnIO)
+        Me.Controls.Add(Me.btnStage)
         Me.Controls.Add(Me.btnStop)
         Me.Controls.Add(Me.btnRun)
         Me.Controls.Add(Me.txtDelay_ms)
@@ -163,4 +185,6 @@ Partial Class FrmRobo
     Friend WithEvents txtDelay_ms As System.Windows.Forms.TextBox
     Friend WithEvents btnRun As System.Windows.Forms.Button
     Friend WithEvents btnStop As System.Windows.Forms.Button
+    Friend WithEvents btnStage As System.Windows.Forms.Button
+    Friend WithEvents btnIO As System.Windows.Forms.Button
 End Class

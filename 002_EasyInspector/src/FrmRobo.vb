@@ -171,6 +171,30 @@ Public Class FrmRobo
     End Sub
 
     ''' <summary>
+    ''' The stage of the edition: StageControlForm (tgt_robo 0) or StageManagerForm (1), whose own
+    ''' Close hides it again.
+    ''' </summary>
+    Private Sub btnStage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStage.Click
+        If tgt_robo = 0 Then
+            My.Forms.StageControlForm.Show(Me)
+        ElseIf tgt_robo = 1 Then
+            My.Forms.StageManagerForm.Show(Me)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The digital I/O of the edition: the HUSB-DIO464 board window (frmDIO_H) for EI ROBO - F; EI
+    ''' ROBO - O has its I/O on the stage controller's window.
+    ''' </summary>
+    Private Sub btnIO_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnIO.Click
+        If tgt_robo = 0 Then
+            My.Forms.frmDIO_H.Show(Me)
+        ElseIf tgt_robo = 1 Then
+            My.Forms.StageManagerForm.Show(Me)
+        End If
+    End Sub
+
+    ''' <summary>
     ''' The list stays available for F12 and the next showing; closing only hides it.
     ''' </summary>
     Private Sub FrmRobo_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing

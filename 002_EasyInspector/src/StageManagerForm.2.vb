@@ -331,6 +331,15 @@ Partial Public Class StageManagerForm
     End Function
 
     ''' <summary>
+    ''' Close keeps the window and its port for the point list: what the controls show goes to the
+    ''' settings (SaveSettings2) that SaveSettings writes when the program ends, and the window hides.
+    ''' </summary>
+    Private Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click
+        SaveSettings2()
+        Me.Hide()
+    End Sub
+
+    ''' <summary>
     ''' Closing the window always releases the serial port.
     ''' </summary>
     Private Sub frmStgMan_O_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing

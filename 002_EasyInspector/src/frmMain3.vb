@@ -724,7 +724,7 @@ TryAgain:
                     ' unchanged.
                     If (byt And 1) = 0 Then '開始信号がLo
                         If IsFlagSeventeenSet Then '開始信号がON
-                            CaptureImage(0, 0)
+                            RunInspection(0)
                             IsFlagSeventeenSet = False '次のタイミングまで保留
                         End If
                     Else

@@ -6,6 +6,8 @@
 ' the counter then runs to its target at the axis' maximum speed in pulses per second, the drive
 ' status having bit 1 set until it is there, StopAll stops it where it is, and an axis whose servo
 ' is off does not start. Start speed and acceleration are checked but the moves have no ramps.
+' A servo that is switched on from off returns its axis to the origin (the servo driver's origin
+' return): the counter runs back to 0 at the maximum speed, as a move; switching it off stops a move.
 ' GetStatus: bit 0 the CW limit input, bit 1 the axis output (SetAxisOutput/ResetAxisOutput,
 ' DeviceApi.OutputBits), bit 11 the CCW limit input. Inputs: DeviceApi.InputBits (or the
 ' STUB_IO_INPUTS file, see StubInputs.vb), bit n = CW limit of axis n ON, bit 8 + n = CCW limit of
@@ -286,7 +288,21 @@ Public Module DeviceApi
     Private Function SetServo(ByVal handle As Integer, ByVal axisMask As Short, ByVal switchOn As Boolean) As Integer
         If Not IsValid(handle) Then Return ErrHandle
         For n As Integer = 0 To AxisCount - 1
-            If (axisMask And (1 << n)) <> 0 Then axes(n).ServoOn = switchOn
+            If (axisMask And (1 << n)) <> 0 Then
+                UpdateAxis(n)
+                With axes(n)
+                    If Not switchOn Then
+                        .Moving = False
+                    ElseIf Not .ServoOn AndAlso .Counter <> 0 AndAlso .MaxSpeed >= 1 Then
+                        .MoveFrom = .Counter
+                        .MoveBy = -.Counter
+                        .MoveSpeed = .MaxSpeed
+                        .MoveStart = DateTime.UtcNow
+                        .Moving = True
+                    End If
+                    .ServoOn = switchOn
+                End With
+            End If
         Next
         Return 0
     End Function
