@@ -61,7 +61,8 @@ Public Class StdUtilities
 
             lastfiltindex = .FilterIndex
             If res = DialogResult.OK Then
-                GetFName = .FileName
+                ' Mono's dialogs give "/" paths; the program splits paths at "\".
+                GetFName = .FileName.Replace("/", "\")
             Else
                 GetFName = ""
             End If
@@ -96,7 +97,7 @@ Public Class StdUtilities
             .RestoreDirectory = True
 
             If .ShowDialog() = DialogResult.OK Then
-                MakeFName = .FileName
+                MakeFName = .FileName.Replace("/", "\")
             Else
                 MakeFName = ""
             End If
@@ -111,7 +112,7 @@ Public Class StdUtilities
             .RootFolder = Environment.SpecialFolder.MyComputer
             .SelectedPath = initPath
             If .ShowDialog = DialogResult.OK Then
-                GetFolderName = .SelectedPath
+                GetFolderName = .SelectedPath.Replace("/", "\")
             Else
                 GetFolderName = ""
             End If
@@ -355,7 +356,7 @@ Public Class StdUtilities
         fbd.ShowNewFolderButton = True
 
         If fbd.ShowDialog(ownerform) = DialogResult.OK Then
-            Return fbd.SelectedPath
+            Return fbd.SelectedPath.Replace("/", "\")
         Else
             Return ""
         End If
