@@ -120,8 +120,30 @@ but_end:
                 MsgBox(Lang.LoadedSentences.VI163 & SP.PortName & Lang.LoadedSentences.VI164)
             End If
             SP.Open()
+            ' Mono's SerialPort never raises DataReceived; there a worker waits for the input.
+            If Type.GetType("Mono.Runtime") IsNot Nothing Then
+                Dim poller As New Threading.Thread(AddressOf PollSerialPort)
+                poller.IsBackground = True
+                poller.Start()
+            End If
         Catch ex As Exception
             MsgBox(ex.Message)
+        End Try
+    End Sub
+    ''' <summary>
+    ''' Stands in for DataReceived where the runtime never raises it: while the port is open, each
+    ''' line that arrives is handed to SP_DataReceived.
+    ''' </summary>
+    Private Sub PollSerialPort()
+        Try
+            Do While SP.IsOpen
+                If SP.BytesToRead > 0 Then
+                    SP_DataReceived(SP, Nothing)
+                Else
+                    Threading.Thread.Sleep(20)
+                End If
+            Loop
+        Catch
         End Try
     End Sub
     Private Sub CloseSerialPort()

@@ -144,9 +144,9 @@ Public Class InspectionEngine
     Friend Shared CurrentWakuName As String
     Friend Shared StatusMessage As String
     Friend Shared RefreshPending As Boolean
-    Friend Shared CrLfSplitChars() As Char
+    Friend Shared CrLfSplitChars() As Char = {ControlChars.Cr, ControlChars.Lf}
     Friend Shared SocketNewline As String
-    Friend Shared TrimChars() As Char
+    Friend Shared TrimChars() As Char = {"\"c, "/"c, ":"c, "*"c, "?"c, """"c, "<"c, ">"c, "|"c}
     Friend Shared ScratchGrid(,) As Integer
     Friend Const SpareDimension As Integer = 2
 
