@@ -26,19 +26,16 @@ Friend Module RemoteSupport
     End Sub
 
     ''' <summary>
-    ''' root\masters\strict.JPG: the shipped sample with its frame compared in RGB and a narrow pass
-    ''' range, so that the shipped sample under test fails and the sample itself passes. Its OCR
-    ''' number boxes hold numbers: on Mono, closing validates every box on the form, and an empty
-    ''' one (as the shipped sample has them) refuses the close.
+    ''' root\masters\strict.JPG: the shipped sample with a narrow pass range, so that the shipped
+    ''' sample under test fails and the sample itself passes.
     ''' </summary>
     Friend Function MakeStrictMaster(ByVal root As String) As String
         Dim dir As String = Path.Combine(root, "masters")
         Directory.CreateDirectory(dir)
         File.Copy(Path.Combine(root, "SetupFiles", "Defaults", "sample.JPG"), Path.Combine(dir, "strict.JPG"))
         Dim setup As String = File.ReadAllText(Path.Combine(root, "SetupFiles", "Defaults", "sample_s.xml"))
-        Dim strict As String = setup.Replace("<compmode_rgb>false</compmode_rgb>", "<compmode_rgb>true</compmode_rgb>").Replace("<txtToleU>100000</txtToleU>", "<txtToleU>10</txtToleU>")
+        Dim strict As String = setup.Replace("<txtToleU>50000</txtToleU>", "<txtToleU>10</txtToleU>")
         Assert.NotEqual(setup, strict)
-        strict = Text.RegularExpressions.Regex.Replace(strict, "<(ocr_txt(thbinary|binflex\w+|m\w+|period\w+|arinashi\w+)) />", "<$1>1</$1>")
         File.WriteAllText(Path.Combine(dir, "strict_s.xml"), strict)
         Return WinPath(root, "masters\strict.JPG")
     End Function
