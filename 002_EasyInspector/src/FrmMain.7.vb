@@ -274,10 +274,12 @@ Partial Public Class FrmMain
                 Dim folderPath As String = My.Forms.FrmSettings.txtFolderInspection.Text
                 If Not Directory.Exists(folderPath) Then
                     MessageBox.Show("Watch path does not exist.", "Folder selection error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    Btn_Snap.Enabled = True
                     Return -1
                 End If
                 If folderPath = My.Forms.FrmSettings.txtKekkaGazouPathNg.Text Or folderPath = My.Forms.FrmSettings.txtKekkaGazouPathOk.Text Then
                     MessageBox.Show("The folder you selected for inspection is the same as the folder to save the inspection result image files." & vbCrLf & "Please select other folder.", "Folder selection error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    Btn_Snap.Enabled = True
                     Return -1
                 End If
                 IsFlagTwentyOneSet = False
@@ -298,14 +300,17 @@ Partial Public Class FrmMain
             Else
                 If (My.Forms.FrmNoCamMode.txtNCMaster.Text = "") And (InspectionEngine.InstanceNumber <> 101) Then
                     MessageBox.Show(Lang.LoadedSentences.VI099, "", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    Btn_Snap.Enabled = True
                     Return False
                 End If
                 If My.Forms.FrmNoCamMode.txtNCDUT.Text = "" Then
                     MessageBox.Show(Lang.LoadedSentences.VI100, "", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    Btn_Snap.Enabled = True
                     Return False
                 End If
                 If File.Exists(My.Forms.FrmNoCamMode.txtNCDUT.Text) = False Then
                     MessageBox.Show(Lang.LoadedSentences.VI217, "", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    Btn_Snap.Enabled = True
                     Return False
                 End If
                 result = InspectImageFile(My.Forms.FrmNoCamMode.txtNCDUT.Text, mode)
@@ -549,7 +554,8 @@ Partial Public Class FrmMain
         files = fileList.ToArray
 
         For i = 0 To files.Length - 1
-            inspectResult = InspectImageFile(files(i), 0)
+            ' InspectImageFile splits the name at "\", the separator of the program's paths.
+            inspectResult = InspectImageFile(files(i).Replace(Path.DirectorySeparatorChar, "\"c), 0)
             ' A negative result stops the batch and leaves that file in place, so the next pass
             ' over the folder reads it again.
             If inspectResult < 0 Then Exit For

@@ -45,10 +45,10 @@ Partial Public Class FrmMain
                 Next
                 positions(row) = FindEdgePosition(lineData, direction, threshold, edgeParam1, edgeParam2)
                 If positions(row) >= 0 Then
-                    ' Direction 1 positions are mirrored as width - position; e.g. width 200
-                    ' and a found 30 give 170, so they compare on the same axis as direction
-                    ' 0.
-                    If direction = 1 Then positions(row) = width - positions(row)
+                    ' Direction 1 positions are counted from the last pixel (width - 1) and are
+                    ' mirrored back; e.g. width 200 and a found 30 give 169, so they compare on
+                    ' the same axis as direction 0.
+                    If direction = 1 Then positions(row) = width - 1 - positions(row)
                     foundCount = foundCount + 1
                 End If
             Next
@@ -63,7 +63,7 @@ Partial Public Class FrmMain
                 ' receives 0 or 1.
                 positions(col) = FindEdgePosition(lineData, direction Mod 2, threshold, edgeParam1, edgeParam2)
                 If positions(col) >= 0 Then
-                    If direction = 3 Then positions(col) = height - positions(col)
+                    If direction = 3 Then positions(col) = height - 1 - positions(col)
                     foundCount = foundCount + 1
                 End If
             Next
@@ -340,7 +340,7 @@ Partial Public Class FrmMain
                     If direction = 0 Then
                         edgePoints(col).X = positions(row)
                     ElseIf direction = 1 Then
-                        edgePoints(col).X = width - positions(row)
+                        edgePoints(col).X = width - 1 - positions(row)
                     End If
                     col = col + 1
                 End If
@@ -352,7 +352,7 @@ Partial Public Class FrmMain
                     If direction = 2 Then
                         edgePoints(col).Y = positions(index)
                     Else
-                        edgePoints(col).Y = height - positions(index)
+                        edgePoints(col).Y = height - 1 - positions(index)
                     End If
                     col = col + 1
                 End If

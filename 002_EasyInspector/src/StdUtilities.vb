@@ -61,7 +61,8 @@ Public Class StdUtilities
 
             lastfiltindex = .FilterIndex
             If res = DialogResult.OK Then
-                GetFName = .FileName
+                ' The callers split the path at "\", the separator of the program's paths.
+                GetFName = .FileName.Replace(IO.Path.DirectorySeparatorChar, "\"c)
             Else
                 GetFName = ""
             End If
