@@ -671,7 +671,9 @@ Partial Public Class FrmMain
         Dim intercept As Double
 
 
-        If Abs(angle) = 90 Then
+        ' A line fit gives a vertical edge as e.g. 89.999999999999972 degrees; such a line is
+        ' vertical too, as its slope would overflow the Int32 ends below.
+        If Abs(Cos(angle * PI / 180)) < 0.000001 Then
             startX = pointX
             startY = minY
             endX = pointX

@@ -270,21 +270,37 @@ Public Class MethodTests
     End Sub
 
     <Fact>
-    Public Sub DimensionMeasuresTheWidthOfTheSquareAndFailsWithoutAnEdge()
+    Public Sub DimensionMeasuresWidthAngleAndRadiusAndFailsWithoutAnEdge()
         TestApp.Ui(Sub()
+                       Dim common As Action(Of KensaPar) = Sub(p)
+                                                               p.inspmode = 1
+                                                               p.da_cbo_edgekando = 3 : p.da_cbo_edgesurudosa = 0 : p.da_rdo_calcwidth = True : p.da_lencalib = 1
+                                                           End Sub
                        OpenMaster(Sub(p)
-                                      p.inspmode = 1 : p.da_itemname = "pxfhb"   ' X width between a left and a right edge
+                                      common(p) : p.da_itemname = "pxfhb"   ' X width between a left and a right edge
                                       p.waku_left = 60 : p.waku_right = 340 : p.waku_top = 200 : p.waku_bottom = 240
-                                      p.da_cbo_edgekando = 3 : p.da_cbo_edgesurudosa = 0 : p.da_rdo_calcwidth = True : p.da_lencalib = 1
                                       p.da_chk_jud_x = True : p.da_txt_range_xl = "199" : p.da_txt_range_xh = "201"
+                                  End Sub,
+                                  Sub(p)
+                                      common(p) : p.da_itemname = "a-alb"   ' angle of a left edge, a fitted line
+                                      p.waku_left = 60 : p.waku_right = 160 : p.waku_top = 160 : p.waku_bottom = 280
+                                      p.da_chk_jud_a = True : p.da_txt_range_al = "89" : p.da_txt_range_ah = "91"
+                                  End Sub,
+                                  Sub(p)
+                                      common(p) : p.da_itemname = "rx---"   ' circle: radius and centre
+                                      p.waku_left = 400 : p.waku_top = 170 : p.waku_right = 540 : p.waku_bottom = 310
+                                      p.da_chk_jud_x = True : p.da_txt_range_xl = "49" : p.da_txt_range_xh = "51"
                                   End Sub)
                        Assert.Equal(0, Snap(Picture(0, 0)))
                        Assert.Equal(200, Result().values(0))
                        Assert.Equal(200, Result().values(3))   ' the centre
-                       Assert.Equal("(200.00, -)", Main.da_lblResult2.Text)
+                       Assert.InRange(Result(1).values(2), 89.5, 90.5)
+                       Assert.Equal(50, Result(2).values(0))
+                       Assert.Equal(470, Result(2).values(3))
                        ' The range decides.
                        Par().da_txt_range_xh = "199.5"
                        Assert.Equal(1, Snap(Picture(0, 0)))
+                       Assert.Equal(1, Result().passfail)
                        ' No edge in the frame: measurement error, NG.
                        Par().da_txt_range_xh = "201"
                        Assert.Equal(1, Snap(New Bitmap(640, 480, PixelFormat.Format24bppRgb)))
