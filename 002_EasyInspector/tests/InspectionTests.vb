@@ -7,7 +7,8 @@ Imports Xunit
 
 ''' <summary>
 ''' The program started once per test class in no-camera mode. Without a licence key it nags
-''' from the tenth inspection of a run on, so a class inspects fewer than ten pictures.
+''' (a dialog of 5 s or more) from the eleventh inspection on, so a class inspects at most ten
+''' pictures.
 ''' </summary>
 Public Class InspectionProgram
     Implements IDisposable
@@ -349,9 +350,13 @@ Public Class FlawAndAlignmentTests
                        Assert.Equal(3, Main.AlignShiftY)
                        ' A shift beyond the 5 px search range is not found.
                        Assert.Equal(1, Snap(Picture(8, 0)))
-                       Par().algn_schrange = 1   ' 10 px
-                       Assert.Equal(0, Snap(Picture(8, 0)))
+                       ' A 10 px range finds it; here as the offsets-only run (remote P,0), which
+                       ' aligns by frame 1 and judges no frame.
+                       Par().algn_schrange = 1
+                       EasyInspector.My.MyProject.Forms.FrmNoCamMode.txtNCDUT.Text = SavePicture("dut.bmp", Picture(8, 0))
+                       Assert.Equal(0, Main.RunInspection(2))
                        Assert.Equal(8, Main.CurrentIndex)
+                       Assert.Equal(0, Main.AlignShiftY)
                    End Sub)
     End Sub
 
