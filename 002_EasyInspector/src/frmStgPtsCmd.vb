@@ -363,6 +363,9 @@ Public Class frmStgPtsCmd
             '
             Case "ORG"
                 Text = "Go Origin"
+                chkOrgX.Checked = txtComment.Text.IndexOf("X") >= 0
+                chkOrgY.Checked = txtComment.Text.IndexOf("Y") >= 0
+                chkOrgZ.Checked = txtComment.Text.IndexOf("Z") >= 0
             '
             Case Else
                 MessageBox.Show("Command:" & words(0) & " is not defined.")
@@ -462,6 +465,15 @@ Public Class frmStgPtsCmd
         bitLabels(10) = Port1Bit2Label : bitLabels(11) = Port1Bit3Label
         bitLabels(12) = Port1Bit4Label : bitLabels(13) = Port1Bit5Label
         bitLabels(14) = Port1Bit6Label : bitLabels(15) = Port1Bit7Label
+    End Sub
+    '
+    '----------------------------------------------------------------------------------------------
+    '	The caption is the command: its settings group (axes, output bits or origin axes) is shown
+    '----------------------------------------------------------------------------------------------
+    Private Sub frmStgPtsCmd_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.TextChanged
+        grbAxes.Visible = (Text = "Move Axes" Or Text = "Test")
+        OutputBitsGroup.Visible = (Text = "Digital output")
+        grbOrg.Visible = (Text = "Go Origin")
     End Sub
     '
     '----------------------------------------------------------------------------------------------

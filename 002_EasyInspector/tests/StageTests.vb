@@ -214,21 +214,26 @@ Public Class StageTests
         TestApp.Ui(Sub()
                        Dim editor As frmStgPtsCmd = EasyInspector.My.MyProject.Forms.frmStgPtsCmd
                        editor.InitializeBitLabels()
+                       editor.Show()
                        For Each row As String In New String() {
                                "MOV" & vbTab & vbTab & "1" & vbTab & "-2" & vbTab & "3" & vbTab,
                                "TES" & vbTab & vbTab & "10" & vbTab & "20" & vbTab & "30" & vbTab,
                                "WAI" & vbTab & vbTab & vbTab & vbTab & vbTab & "500",
                                "MES" & vbTab & vbTab & vbTab & vbTab & vbTab & "Put the next part",
-                               "D/O" & vbTab & vbTab & vbTab & vbTab & vbTab & "10-------------0"}
+                               "D/O" & vbTab & vbTab & vbTab & vbTab & vbTab & "10-------------0",
+                               "ORG" & vbTab & vbTab & vbTab & vbTab & vbTab & "XZ"}
                            editor.LoadRowIntoForm(row)
                            Assert.Equal(row, editor.BuildRowString())
                        Next
-                       editor.LoadRowIntoForm("ORG" & vbTab & vbTab & vbTab & vbTab & vbTab & "XZ")
-                       Assert.Equal("Go Origin", editor.Text)
-                       editor.chkOrgX.Checked = True
-                       editor.chkOrgY.Checked = False
-                       editor.chkOrgZ.Checked = True
-                       Assert.Equal("ORG" & vbTab & vbTab & vbTab & vbTab & vbTab & "XZ", editor.BuildRowString())
+                       ' The editor shows the settings of its command.
+                       Assert.True(editor.grbOrg.Visible)
+                       Assert.False(editor.grbAxes.Visible)
+                       editor.LoadRowIntoForm("TES" & vbTab & vbTab & "1" & vbTab & "2" & vbTab & "3" & vbTab)
+                       Assert.True(editor.grbAxes.Visible)
+                       Assert.False(editor.OutputBitsGroup.Visible)
+                       editor.LoadRowIntoForm("D/O" & vbTab & vbTab & vbTab & vbTab & vbTab & "0000000000000000")
+                       Assert.True(editor.OutputBitsGroup.Visible)
+                       Assert.False(editor.grbOrg.Visible)
 
                        ' A Wait row waits its milliseconds; END stops nothing by itself.
                        Dim started As DateTime = Now
