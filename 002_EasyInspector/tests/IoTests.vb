@@ -28,6 +28,7 @@ Public Class IoTests
                        ' The HID board was found: its status has the "*".
                        Assert.StartsWith("*", main.lblStatus.Text)
                        Dim runs As Integer = main.Dgv_Result.Rows.Count
+                       NextResult(True)
 
                        ' Start (port 2 bit 0) pressed: one inspection, then busy off and OK on.
                        StubHid_SetInputBits(1)
@@ -41,7 +42,7 @@ Public Class IoTests
                        Assert.Equal(runs + 1, main.Dgv_Result.Rows.Count)
 
                        ' The next press fails: NG on, OK off, and the NG is held.
-                       InspectionEngine.InspectionParamsList(0).txtToleL = 100000
+                       NextResult(False)
                        StubHid_SetInputBits(1)
                        TestApp.Pump(500)
                        Assert.Equal(runs + 2, main.Dgv_Result.Rows.Count)
@@ -77,6 +78,7 @@ Public Class IoTests
                        End Try
                        Assert.False(main.lblStatus.Text.StartsWith("*"))
                        Dim runs As Integer = main.Dgv_Result.Rows.Count
+                       NextResult(True)
                        TestApp.Pump(300)
 
                        ' Port 1 pin 0 pulled low: one inspection. Pins 0 and 1 stay high (inputs),
@@ -88,7 +90,7 @@ Public Class IoTests
                        TestApp.Pump(300)
                        Assert.Equal(runs + 1, main.Dgv_Result.Rows.Count)
 
-                       InspectionEngine.InspectionParamsList(0).txtToleL = 100000
+                       NextResult(False)
                        USBIO.InputBits = 0
                        TestApp.Pump(300)
                        USBIO.InputBits = &H100
@@ -106,6 +108,7 @@ Public Class IoTests
                        LattePanda.Firmata.frmArduino.InputBits = 0
                        Dim main As FrmMain = TestApp.StartProgram(NewRootKeepingNg("<chk_use_iotype4>true</chk_use_iotype4><cbo_commport_type4>COM4</cbo_commport_type4>"))
                        Dim runs As Integer = main.Dgv_Result.Rows.Count
+                       NextResult(True)
 
                        ' Pin 0 pulled low: one inspection, then pin 19 (OK) high and 18 (busy) low.
                        LattePanda.Firmata.frmArduino.InputBits = 1
@@ -113,7 +116,7 @@ Public Class IoTests
                        Assert.Equal(runs + 1, main.Dgv_Result.Rows.Count)
                        Assert.Equal(1 << 19, LattePanda.Firmata.frmArduino.OutputBits)
 
-                       InspectionEngine.InspectionParamsList(0).txtToleL = 100000
+                       NextResult(False)
                        LattePanda.Firmata.frmArduino.InputBits = 0
                        LattePanda.Firmata.frmArduino.InputBits = 1
                        TestApp.Pump(300)
@@ -140,7 +143,7 @@ Public Class IoTests
                        EasyInspector.My.MyProject.Forms.frmDIO_C.InitializeBoard()
                        Assert.Equal(0, DioDriver.OutputBits)
 
-                       InspectionEngine.InspectionParamsList(0).txtToleL = 100000
+                       NextResult(False)
                        main.Btn_Snap.PerformClick()
                        Assert.True(main.btnNGReset.Visible)
                        ' Input 2 rising: the twin of the NG reset button.
@@ -192,7 +195,7 @@ Public Class IoTests
 
     <Fact>
     Public Sub LedControllerGetsSwitchAndBrightnessCommandsOnItsSerialPort()
-        If Not SerialTry.PtyModemLoaded("EasyInspector.Tests.IoTests.LedControllerGetsSwitchAndBrightnessCommandsOnItsSerialPort") Then Return
+        If Not SerialTry.PtySerialLoaded("EasyInspector.Tests.IoTests.LedControllerGetsSwitchAndBrightnessCommandsOnItsSerialPort") Then Return
         TestApp.Ui(Sub()
                        Dim root As String = TestApp.NewAppRoot(TestApp.NoCameraSettings().Replace("</KensaPar_Com>", "<txtled_com>7</txtled_com></KensaPar_Com>"))
                        Dim cwd As String = Environment.CurrentDirectory
@@ -256,6 +259,15 @@ Public Class IoTests
         GetType(Control).GetMethod("WndProc", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(target, New Object() {m})
     End Sub
 
+    ''' <summary>
+    ''' The pass range of frame 1 (percent, stored times 100000): wide open for a pass, below 0 for a
+    ''' fail, whatever the picture shows.
+    ''' </summary>
+    Friend Shared Sub NextResult(ByVal pass As Boolean)
+        InspectionEngine.InspectionParamsList(0).txtToleL = 0
+        InspectionEngine.InspectionParamsList(0).txtToleU = If(pass, 1.0E+12F, -100000.0F)
+    End Sub
+
     ''' <summary>A program folder whose settings keep an NG result until it is reset.</summary>
     Private Shared Function NewRootKeepingNg(Optional ByVal more As String = "") As String
         Return TestApp.NewAppRoot(TestApp.NoCameraSettings().Replace("</KensaPar_Com>", "<chkkeepngstat>true</chkkeepngstat>" & more & "</KensaPar_Com>"))
@@ -269,23 +281,31 @@ End Class
 Friend Module SerialTry
 
     ''' <summary>
-    ''' Mono's SerialPort opens a pseudo-terminal only with the modem-line stand-in
-    ''' (libptymodem.so) preloaded. True when it is; otherwise the named test runs again in a runner
-    ''' that preloads it, this asserts that it passed, and the result is False.
+    ''' Mono's SerialPort opens a pseudo-terminal only with the modem-line stand-in stubs/ptyserial
+    ''' preloaded (LD_PRELOAD). True when it is; otherwise the stand-in is built, the named test runs
+    ''' again in a runner that preloads it, this asserts that it passed, and the result is False.
     ''' </summary>
-    Friend Function PtyModemLoaded(ByVal testName As String) As Boolean
+    Friend Function PtySerialLoaded(ByVal testName As String) As Boolean
+        If (Environment.GetEnvironmentVariable("LD_PRELOAD") & "").Contains("ptyserial") Then Return True
         Dim tests As String = GetType(SerialTry).Assembly.Location
-        Dim shim As String = Path.Combine(Path.GetDirectoryName(tests), "libptymodem.so")
-        If (Environment.GetEnvironmentVariable("LD_PRELOAD") & "").Contains(shim) Then Return True
+        Dim source As String = Path.GetFullPath(Path.Combine(Path.GetDirectoryName(tests), "..", "..", "..", "..", "..", "stubs", "ptyserial", "ptyserial.c"))
+        Dim shim As String = Path.Combine(Path.GetTempPath(), "ei_" & Guid.NewGuid().ToString("N") & "_ptyserial.so")
+        Dim gcc As Process = Process.Start("gcc", "-shared -fPIC -o """ & shim & """ """ & source & """ -ldl")
+        gcc.WaitForExit()
+        Assert.Equal(0, gcc.ExitCode)
         Dim psi As New ProcessStartInfo("mono", """" & Environment.GetCommandLineArgs()(0) & """ """ & tests & """ -noshadow -method " & testName)
         psi.UseShellExecute = False
         psi.RedirectStandardOutput = True
         psi.EnvironmentVariables("LD_PRELOAD") = shim
-        Using runner As Process = Process.Start(psi)
-            Dim output As String = runner.StandardOutput.ReadToEnd()
-            runner.WaitForExit()
-            Assert.True(runner.ExitCode = 0 AndAlso output.Contains("Total: 1, Errors: 0, Failed: 0"), output)
-        End Using
+        Try
+            Using runner As Process = Process.Start(psi)
+                Dim output As String = runner.StandardOutput.ReadToEnd()
+                runner.WaitForExit()
+                Assert.True(runner.ExitCode = 0 AndAlso output.Contains("Total: 1, Errors: 0, Failed: 0"), output)
+            End Using
+        Finally
+            File.Delete(shim)
+        End Try
         Return False
     End Function
 

@@ -71,6 +71,7 @@ Public Class StageTests
                                                 "TES" & vbTab & vbTab & "5" & vbTab & "5" & vbTab & vbTab
                            f.frmStgPtsCmd.PasteRows(f.FrmRobo.dgvPos, rows, -1, False)
                            Dim runs As Integer = main.Dgv_Result.Rows.Count
+                           IoTests.NextResult(True)
                            main.Activate()
                            PressKey(main, Keys.F12)
                            Assert.Equal(runs + 2, main.Dgv_Result.Rows.Count)
@@ -98,7 +99,7 @@ Public Class StageTests
 
     <Fact>
     Public Sub SerialStageControllerAnswersTheFormAndRunsThePointList()
-        If Not SerialTry.PtyModemLoaded("EasyInspector.Tests.StageTests.SerialStageControllerAnswersTheFormAndRunsThePointList") Then Return
+        If Not SerialTry.PtySerialLoaded("EasyInspector.Tests.StageTests.SerialStageControllerAnswersTheFormAndRunsThePointList") Then Return
         TestApp.Ui(Sub()
                        Dim root As String = TestApp.NewAppRoot(TestApp.NoCameraSettings())
                        Dim bin As String = Path.GetDirectoryName(GetType(StageTests).Assembly.Location)
@@ -183,6 +184,7 @@ Public Class StageTests
                            ' The point list: absolute moves ("AX+3000"), waits, an inspection per
                            ' Test row, until END.
                            Dim runs As Integer = main.Dgv_Result.Rows.Count
+                           IoTests.NextResult(True)
                            Assert.Equal(0, f.frmStgPtsCmd.ExecuteRowCommand("MOV" & vbTab & vbTab & "3000" & vbTab & "-400" & vbTab & vbTab))
                            Assert.Equal(3000, stage.QueryAxisValue(stage.AxisXIndex))
                            Assert.Equal(-400, stage.QueryAxisValue(stage.AxisYIndex))
