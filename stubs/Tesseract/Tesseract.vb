@@ -1,15 +1,18 @@
 ' Stands in for the Tesseract OCR command line (tesseract.exe) that the program runs from its ocr
 ' folder (TesseractRunner). It hands every argument on to the Tesseract installed on this machine
 ' (Debian's tesseract-ocr, /usr/bin/tesseract) and returns its exit code. On the way it turns the
-' program's Windows paths (backslashes) into this machine's, and the old option -psm into --psm,
-' which Tesseract 4 and later take instead.
+' old option -psm into --psm, which Tesseract 4 and later take instead, and the program's Windows
+' paths into this machine's ("/" for "\"). Only the picture (the first argument) may stay as written:
+' GDI+ saves it under the name with its backslashes, where the name with "/" finds no file.
 Module Tesseract
 
     Function Main(ByVal args() As String) As Integer
         Dim line As String = ""
-        For Each a As String In args
+        For i As Integer = 0 To args.Length - 1
+            Dim a As String = args(i)
             If a = "-psm" Then a = "--psm"
-            line &= " """ & a.Replace("\", "/") & """"
+            If i > 0 OrElse System.IO.File.Exists(a.Replace("\", "/")) Then a = a.Replace("\", "/")
+            line &= " """ & a & """"
         Next
 
         Dim pi As New System.Diagnostics.ProcessStartInfo("/usr/bin/tesseract", line)
