@@ -9,6 +9,15 @@ Partial Public Class FrmMain
 #End Region '>> chk_code_str_rec <<
 
 #Region " >> OCR Dictionary << "
+    ''' <summary>
+    ''' Opens the conversion dictionary (frmDictionary). Its tables are read from dictionary.xml the
+    ''' first time; its close button saves and hides it, so later openings show them as left.
+    ''' </summary>
+    Private Sub ocr_btnDictionary_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ocr_btnDictionary.Click
+        If My.Forms.frmDictionary.dgvToN.RowCount = 0 Then My.Forms.frmDictionary.PopulateGrids()
+        My.Forms.frmDictionary.Show()
+        My.Forms.frmDictionary.Activate()
+    End Sub
 
 #End Region ' OCR Dictionary
 
@@ -539,6 +548,13 @@ Partial Public Class FrmMain
 
                     text = ocrEngines(waku).GetOCRString(filterParam, InspectionEngine.InspectionParamsList(waku).ocr_txtincludestring, HitResize)
 
+                    ' "Check format": the read is put into the format, through the dictionary's tables
+                    ' (read from dictionary.xml the first time), before it is judged.
+                    If InspectionEngine.InspectionParamsList(waku).ocr_chkfmtstring Then
+                        If My.Forms.frmDictionary.dgvToN.RowCount = 0 Then My.Forms.frmDictionary.PopulateGrids()
+                        text = FormatOcrText(text, InspectionEngine.InspectionParamsList(waku).cr_txtformatstr)
+                    End If
+
                     If InspectionEngine.InspectionParamsList(waku).ocr_chknumjudg Then
                         matched = IsNumberInRange(text, InspectionEngine.InspectionParamsList(waku).ocr_nudnumjudg_l, InspectionEngine.InspectionParamsList(waku).ocr_nudnumjudg_h)
 
@@ -824,6 +840,8 @@ ocr_result:
         txtRecognitionName1.Text = ""
         txtRecognitionName2.Text = ""
         picBoundary.Image = Nothing
+        ' The binary picture of the last clicked character is the engine's, which OpenFonts disposed.
+        picBinary.Image = Nothing
         lblRecogPts0.Text = ""
         lblRecogPts1.Text = ""
         lblRecogPts2.Text = ""

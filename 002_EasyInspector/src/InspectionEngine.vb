@@ -144,7 +144,8 @@ Public Class InspectionEngine
     Friend Shared CurrentWakuName As String
     Friend Shared StatusMessage As String
     Friend Shared RefreshPending As Boolean
-    Friend Shared CrLfSplitChars() As Char
+    ' The line-break characters that received commands and read strings are split or trimmed at.
+    Friend Shared CrLfSplitChars() As Char = {ControlChars.Cr, ControlChars.Lf}
     Friend Shared SocketNewline As String
     Friend Shared TrimChars() As Char
     Friend Shared ScratchGrid(,) As Integer
