@@ -1004,7 +1004,9 @@ Public Class ImageProcessor
             Using g As Graphics = Graphics.FromImage(rotBmp)
                 Dim offsetMtx As New Matrix()
                 offsetMtx.Translate(CSng(rotBmp.Width / 2), CSng(rotBmp.Height / 2), MatrixOrder.Append)
-                g.Transform = offsetMtx
+                ' The offset moves the corner points themselves: Mono's GDI+ draws an image into a
+                ' parallelogram without the Graphics transform.
+                offsetMtx.TransformPoints(pts)
                 g.DrawImage(bmp, pts)
                 Return rotBmp
             End Using

@@ -4,6 +4,8 @@
 ' old option -psm into --psm, which Tesseract 4 and later take instead, and the program's Windows
 ' paths into this machine's ("/" for "\"). Only the picture (the first argument) may stay as written:
 ' GDI+ saves it under the name with its backslashes, where the name with "/" finds no file.
+' Tesseract runs on one thread (OMP_THREAD_LIMIT=1): its OpenMP threads slow one small picture
+' down many times over on a busy machine.
 Module Tesseract
 
     Function Main(ByVal args() As String) As Integer
@@ -17,6 +19,7 @@ Module Tesseract
 
         Dim pi As New System.Diagnostics.ProcessStartInfo("/usr/bin/tesseract", line)
         pi.UseShellExecute = False
+        pi.EnvironmentVariables("OMP_THREAD_LIMIT") = "1"
         Dim p As System.Diagnostics.Process = System.Diagnostics.Process.Start(pi)
         p.WaitForExit()
         Return p.ExitCode
