@@ -353,7 +353,7 @@ Partial Public Class FrmMain
                     result = result.Substring(substringStart - 1, substringEnd - substringStart + 1)
 
                 Else
-                    SetLblStatus("The length of " & result & " is less than " & InspectionEngine.InspectionParamsList(waku).cr_nudsubstring_end.ToString(), Color.Red)
+                    SetLblStatus("The length of " & result & " is less than " & substringEnd.ToString(), Color.Red)
 
                     Return Chr(0)
                 End If
@@ -524,7 +524,7 @@ Partial Public Class FrmMain
             ' When the other frame cannot supply a string, the frame fails at once. Drawing is
             ' skipped and text stays as it was.
             If InspectionEngine.InspectionParamsList(waku).ocr_chkcompwithotherframe Then
-                otherString = GetOtherFrameString(waku, Convert.ToInt32(InspectionEngine.InspectionParamsList(waku).ocr_nudcompframe) - 1, InspectionEngine.InspectionParamsList(waku).ocr_chksubstring, Convert.ToInt32(InspectionEngine.InspectionParamsList(waku).ocr_nudsubstring_start), Convert.ToInt32(InspectionEngine.InspectionParamsList(waku).cr_nudsubstring_end), True)
+                otherString = GetOtherFrameString(waku, Convert.ToInt32(InspectionEngine.InspectionParamsList(waku).ocr_nudcompframe) - 1, InspectionEngine.InspectionParamsList(waku).ocr_chksubstring, Convert.ToInt32(InspectionEngine.InspectionParamsList(waku).ocr_nudsubstring_start), Convert.ToInt32(InspectionEngine.InspectionParamsList(waku).ocr_nudsubstring_end), True)
 
                 If otherString = Chr(0) Then
                     ngFlag = 1

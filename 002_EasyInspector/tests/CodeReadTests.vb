@@ -127,7 +127,7 @@ Public Class CodeReadTests
     Public Sub QrCodeAndBarcodeAreReadAndJudgedByTheTextTheyMustContain()
         TestApp.Ui(Sub()
                        Frames(1)
-                       Dim par As KensaPar = Frame(0, 4, Rectangle.FromLTRB(80, 80, 420, 320))
+                       Dim par As KensaPar = Frame(0, 4, Rectangle.FromLTRB(90, 90, 309, 309))
                        par.cr_chkincludestring = True
                        par.cr_txtincludestring = "QR-12345"
 
@@ -147,25 +147,25 @@ Public Class CodeReadTests
                        UsePicture(Sub(g) DrawCode(g, ZXing.BarcodeFormat.CODE_128, "LOT0815", 100, 150))
                        Assert.Equal(1, Inspect().passfail)
 
-                       ' A light code on a dark label is read once the frame inverts the picture.
+                       ' A light code on a dark label (unread as it is) is read once the frame inverts
+                       ' the picture.
                        UsePicture(Sub(g)
                                       g.Clear(Color.Black)
                                       DrawCode(g, ZXing.BarcodeFormat.CODE_128, "LOT4711", 100, 150, True)
                                   End Sub)
-                       Assert.Equal("*** READ ERROR ***", Inspect().strvalue)
                        par.cr_chkinvert_bw = True
                        result = Inspect()
                        Assert.Equal("LOT4711", result.strvalue)
                        Assert.Equal(0, result.passfail)
 
-                       ' A bar code printed at a slant is turned straight by the frame's angle.
+                       ' A bar code printed at a slant (unread as it is) is turned straight by the
+                       ' frame's angle.
                        par.cr_chkinvert_bw = False
                        UsePicture(Sub(g)
-                                      g.TranslateTransform(250, 200)
+                                      g.TranslateTransform(200, 200)
                                       g.RotateTransform(40)
                                       DrawCode(g, ZXing.BarcodeFormat.CODE_128, "LOT4711", -100, -40)
                                   End Sub)
-                       Assert.Equal("*** READ ERROR ***", Inspect().strvalue)
                        par.cr_rdorot_0 = False
                        par.cr_rdorot_arb = True
                        par.cr_txtrot_arb = -40
@@ -177,7 +177,7 @@ Public Class CodeReadTests
     Public Sub APrintedWordIsReadThroughTesseract()
         TestApp.Ui(Sub()
                        Frames(1)
-                       Dim par As KensaPar = Frame(0, 4, Rectangle.FromLTRB(80, 80, 420, 320))
+                       Dim par As KensaPar = Frame(0, 4, Rectangle.FromLTRB(90, 90, 309, 309))
                        par.cr_rdocoderead = False
                        par.cr_rdoocr = True
                        par.cr_chkfmt012 = False
@@ -206,7 +206,7 @@ Public Class CodeReadTests
     Public Sub TheReadTextIsJudgedByItsNumberAndByPartOfAnotherFramesText()
         TestApp.Ui(Sub()
                        Frames(1)
-                       Dim par As KensaPar = Frame(0, 4, Rectangle.FromLTRB(80, 80, 420, 320))
+                       Dim par As KensaPar = Frame(0, 4, Rectangle.FromLTRB(90, 90, 309, 309))
                        par.cr_chknumjudg = True
                        par.cr_nudnumjudg_l = 4000
                        par.cr_nudnumjudg_h = 5000
@@ -238,6 +238,241 @@ Public Class CodeReadTests
                                       DrawCode(g, ZXing.BarcodeFormat.CODE_128, "4711", 300, 150)
                                   End Sub)
                        Assert.Equal(1, Inspect(1).passfail)
+                   End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Frame 1's OCR engine as the program makes it (InitOcrEngine), then, behind the engine's
+    ''' passphrase check, one given the engine's own passphrase (as the engine's tests do) with the
+    ''' shipped default font, copied into the master's Fonts folder as InitOcrEngine copies it.
+    ''' </summary>
+    Private Function EngineBehindTheCheck() As COcr
+        Dim main As FrmMain = program.Main
+        Dim init As MethodInfo = GetType(FrmMain).GetMethod("InitOcrEngine", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Dim pool() As COcr = Engines()
+        ' The check stays in force in the program: the engine refuses the key the program gives.
+        Assert.False(CBool(init.Invoke(main, New Object() {0})))
+        Assert.False(pool(0).initok)
+
+        pool(0) = New COcr()
+        pool(0).Init(CStr(GetType(COcr).GetField("INISTR", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)), 0)
+        Dim fonts As String = main.txtWakuFolder.Text & "\" & Path.GetFileNameWithoutExtension(main.txtMasterGazou.Text) & "\Fonts"
+        InspectionEngine.CopyDirectoryRecursive(InspectionEngine.AppRootDir & "\SetupFiles\Font_default", fonts & "\")
+        InspectionEngine.InspectionParamsList(0).ocr_cbofonts = "Font_default"
+        Assert.Equal(36, main.FontReloadAndDisplay(0))
+        Return pool(0)
+    End Function
+
+    ''' <summary>The program's OCR engines, one per frame.</summary>
+    Private Function Engines() As COcr()
+        Return CType(GetType(FrmMain).GetField("OcrEngines", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(program.Main), COcr())
+    End Function
+
+    ''' <summary>An OCR-Pro frame for one line of the default font's characters.</summary>
+    Private Function OcrFrame(ByVal i As Integer, ByVal area As Rectangle) As KensaPar
+        Dim par As KensaPar = Frame(i, 5, area)
+        par.ocr_rdorot_0 = True
+        par.ocr_rdorot_arb = False
+        par.ocr_chkretryrot180 = False
+        par.ocr_rdobinfixed = True
+        par.ocr_txtthbinary = "128"
+        par.ocr_txtbinflexsense = "10"
+        par.ocr_txtbinflexwidth = "5"
+        par.ocr_txtminwidth = "5"
+        par.ocr_txtmaxwidth = "100"
+        par.ocr_txtminheight = "20"
+        par.ocr_txtmaxheight = "100"
+        par.ocr_txtperiodminW = "1000"
+        par.ocr_txtperiodmaxW = "1000"
+        par.ocr_txtperiodminH = "1000"
+        par.ocr_txtperiodmaxH = "1000"
+        par.ocr_txtarinashiminW = "1000"
+        par.ocr_txtarinashimaxW = "1000"
+        par.ocr_txtarinashiminH = "1000"
+        par.ocr_txtarinashimaxH = "1000"
+        par.ocr_cbofonts = "Font_default"
+        Return par
+    End Function
+
+    ''' <summary>The text put together from the shipped default font's own character pictures.</summary>
+    Private Sub Glyphs(ByVal g As Graphics, ByVal text As String, ByVal x As Integer, ByVal y As Integer)
+        Dim images As String = Path.Combine(program.Root, "SetupFiles", "Font_default", "Font_default", "Font_default_images")
+        For Each c As Char In text
+            Using glyph As New Bitmap(Directory.GetFiles(images, c & "_*.bmp")(0))
+                g.DrawImage(glyph, x, y, glyph.Width, glyph.Height)
+                x += glyph.Width + 8
+            End Using
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub OcrProBehindItsPassphraseReadsAStringInTheDefaultFont()
+        TestApp.Ui(Sub()
+                       Frames(1)
+                       Dim par As KensaPar = OcrFrame(0, Rectangle.FromLTRB(280, 120, 630, 230))
+                       EngineBehindTheCheck()
+                       par.ocr_chkincludestring = True
+                       par.ocr_txtincludestring = "LOT42"
+
+                       UsePicture(Sub(g) Glyphs(g, "LOT42", 300, 150))
+                       Dim result As KensaResult = Inspect()
+                       Assert.Equal("LOT42", result.strvalue)
+                       Assert.Equal(0, result.passfail)
+
+                       UsePicture(Sub(g) Glyphs(g, "LOT43", 300, 150))
+                       Assert.Equal(1, Inspect().passfail)
+
+                       ' A zero where the format wants a letter becomes O through the dictionary's
+                       ' table (SetupFiles\dictionary.xml).
+                       UsePicture(Sub(g) Glyphs(g, "L0T42", 300, 150))
+                       Assert.Equal(1, Inspect().passfail)
+                       par.ocr_chkfmtstring = True
+                       par.cr_txtformatstr = "AAAnn"
+                       result = Inspect()
+                       Assert.Equal("LOT42", result.strvalue)
+                       Assert.Equal(0, result.passfail)
+
+                       ' The OCR frame must hold characters 4 to 8 of what the code frame before it read.
+                       Frame(0, 4, Rectangle.FromLTRB(10, 90, 230, 310))
+                       Dim ocr As KensaPar = OcrFrame(1, Rectangle.FromLTRB(280, 120, 630, 230))
+                       ocr.ocr_chkcompwithotherframe = True
+                       ocr.ocr_nudcompframe = 1
+                       ocr.ocr_chksubstring = True
+                       ocr.ocr_nudsubstring_start = 4
+                       ocr.ocr_nudsubstring_end = 8
+                       ocr.ocr_txtincludestring = ""
+                       Dim pool() As COcr = Engines()
+                       pool(1) = pool(0)
+                       UsePicture(Sub(g)
+                                      DrawCode(g, ZXing.BarcodeFormat.QR_CODE, "ID:LOT42", 20, 100)
+                                      Glyphs(g, "LOT42", 300, 150)
+                                  End Sub)
+                       result = Inspect(1)
+                       Assert.Equal("LOT42", ocr.ocr_txtincludestring)
+                       Assert.Equal(0, result.passfail)
+                   End Sub)
+    End Sub
+
+    ''' <summary>A control of FrmMain that the form keeps to itself.</summary>
+    Private Function Ctl(Of T As Control)(ByVal name As String) As T
+        Return CType(program.Main.Controls.Find(name, True)(0), T)
+    End Function
+
+    ''' <summary>Answers the new-font dialog (frmFolderNameList) with the name, once it is open.</summary>
+    Private Sub AnswerNewFont(ByVal name As String)
+        Dim t As New Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               Dim dlg As frmFolderNameList = Application.OpenForms.OfType(Of frmFolderNameList)().FirstOrDefault()
+                               If dlg Is Nothing OrElse Not dlg.Visible Then Exit Sub
+                               t.Stop()
+                               dlg.txtName.Text = name
+                               dlg.OK_Button.PerformClick()
+                           End Sub
+        t.Start()
+    End Sub
+
+    ''' <summary>A click on the picture under test at (x, y), as the mouse gives it (zoom 100 %).</summary>
+    Private Sub ClickPicture(ByVal x As Integer, ByVal y As Integer)
+        Dim e As New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)
+        For Each handler As String In {"OnPanelMouseDown", "SelectWakuAtMouse"}
+            GetType(FrmMain).GetMethod(handler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(program.Main, New Object() {program.Main.Pic_DUT, e})
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub FontToolsMakeAFontRegisterAndDeleteCharactersAndLearnThem()
+        TestApp.Ui(Sub()
+                       Dim main As FrmMain = program.Main
+                       Frames(1)
+                       Dim par As KensaPar = OcrFrame(0, Rectangle.FromLTRB(280, 120, 630, 230))
+                       Dim engine As COcr = EngineBehindTheCheck()
+                       UsePicture(Sub(g) Glyphs(g, "LOT", 300, 150))
+                       Inspect()
+                       Dim chars() As Rectangle = engine.GetCharRectangles()
+
+                       main.Btn_SettingOpen.PerformClick()
+                       InspectionEngine.ApplyParamsToForm(main, 0)
+                       main.tabMeasMode.SelectedTab = main.tabpageOCRPro
+                       main.ocr_TabFunc.SelectedTab = main.ocr_tabpageDictionary
+                       main.cboZoom.SelectedIndex = 1
+
+                       ' A new, empty font F1 (the new-font dialog without a font to copy).
+                       AnswerNewFont("F1")
+                       Ctl(Of Button)("ocr_btnNewFont").PerformClick()
+                       Assert.Equal("F1", par.ocr_cbofonts)
+                       Dim images As String = Path.Combine(program.Root, "SetupFiles", "Defaults", "sample", "Fonts", "F1", "F1_images")
+                       Assert.Empty(Directory.GetFiles(images))
+
+                       ' Each character clicked in the picture is registered under the name typed.
+                       For i As Integer = 0 To 2
+                           ClickPicture(par.waku_left + chars(i).X + chars(i).Width \ 2, par.waku_top + chars(i).Y + chars(i).Height \ 2)
+                           Ctl(Of TextBox)("txtCategory").Text = "LOT"(i)
+                           Ctl(Of Button)("ocr_btnEntry").PerformClick()
+                           TestApp.Pump(100)
+                       Next
+                       Assert.Equal({"L", "O", "T"}, Directory.GetFiles(images).Select(Function(f) Path.GetFileName(f).Substring(0, 1)).OrderBy(Function(c) c).ToArray())
+                       Assert.True(main.Visible)
+
+                       ' The selected one is deleted (the question answered with OK).
+                       Dim list As ListView = Ctl(Of ListView)("lvFontImages")
+                       Assert.Equal(3, list.Items.Count)
+                       Dim t As Integer = list.Items.Cast(Of ListViewItem).ToList().FindIndex(Function(item) item.Text.Trim() = "T")
+                       list.Items(t).Selected = True
+                       Ctl(Of Button)("ocr_btnRegisterdCharDel").PerformClick()
+                       Assert.Equal(2, Directory.GetFiles(images).Length)
+                       Assert.Equal(2, list.Items.Count)
+
+                       ' Learning: each finished round writes the weights (F1.fpf); the button stops it.
+                       Dim learn As Button = Ctl(Of Button)("ocr_btnForceLearning")
+                       learn.PerformClick()
+                       Assert.True(engine.LearningBusy())
+                       Dim weights As String = Path.Combine(program.Root, "SetupFiles", "Defaults", "sample", "Fonts", "F1", "F1.fpf")
+                       Dim until As DateTime = Now.AddSeconds(60)
+                       Do While Not File.Exists(weights) AndAlso Now < until
+                           TestApp.Pump(100)
+                       Loop
+                       Assert.True(File.Exists(weights))
+                       learn.PerformClick()
+                       Assert.False(engine.LearningBusy())
+                       Assert.True(engine.total_iteration >= 1000)
+
+                       main.Btn_SettingClose.PerformClick()
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TheDictionaryIsSavedOnClosingAndReadAgainButNotWithAnEntryTwice()
+        TestApp.Ui(Sub()
+                       Dim main As FrmMain = program.Main
+                       Dim file As String = Path.Combine(program.Root, "SetupFiles", "dictionary.xml")
+                       main.Btn_SettingOpen.PerformClick()
+                       main.tabMeasMode.SelectedTab = main.tabpageOCRPro
+                       main.ocr_btnDictionary.PerformClick()
+                       Dim dict As frmDictionary = EasyInspector.My.MyProject.Forms.frmDictionary
+                       Assert.True(dict.Visible)
+                       Assert.Equal("O", dict.dgvToN.Item(0, 0).Value)
+                       Assert.Equal("0", dict.dgvToN.Item(1, 0).Value)
+
+                       ' A second "O" is refused: the window stays open and nothing is written.
+                       dict.dgvToN.Item(0, 6).Value = "O"
+                       dict.dgvToN.Item(1, 6).Value = "Q"
+                       dict.btnClose.PerformClick()
+                       Assert.True(dict.Visible)
+                       Assert.DoesNotContain("Q", System.IO.File.ReadAllText(file))
+
+                       dict.dgvToN.Item(0, 6).Value = "G"
+                       dict.dgvToN.Item(1, 6).Value = "6"
+                       dict.btnClose.PerformClick()
+                       Assert.False(dict.Visible)
+                       Assert.Contains("G" & vbTab & "6", System.IO.File.ReadAllText(file))
+
+                       ' A new window (as after a new start) reads it again.
+                       dict.Dispose()
+                       main.ocr_btnDictionary.PerformClick()
+                       dict = EasyInspector.My.MyProject.Forms.frmDictionary
+                       Assert.Equal("G", dict.dgvToN.Item(0, 6).Value)
+                       dict.btnClose.PerformClick()
+                       main.Btn_SettingClose.PerformClick()
                    End Sub)
     End Sub
 

@@ -1640,7 +1640,10 @@ public class COcr
     {
         lblInfo.Text = "Frame " + (waku + 1).ToString() 
             + " learning.. " + percentage.ToString() + "%";
-        Application.DoEvents();
+        // Only the label is repainted: pumping messages here would run the next progress report
+        // (and the next round) inside this one, deeper each time, until the stack overflows when
+        // a small font learns fast.
+        lblInfo.Refresh();
     }
 
     // delegateで処理
