@@ -281,224 +281,9 @@ Partial Public Class FrmMain
         End If
 
 
-        If WarningCount = 0 Then
-            Dim pro As String = Process.GetCurrentProcess.ProcessName
-            If Process.GetProcessesByName(pro).Length > 1 Then
-                MsgBox(Lang.LoadedSentences.VI002, MsgBoxStyle.Information)
-                End
-            End If
+        LoadEditionFunctions()
 
-            Dim fn As String
-            fn = InspectionEngine.AppRootDir & "\fnc.ini"
-            ' Reads the function set as an integer from the first line. A missing or empty line or
-            ' non-numeric text makes CInt throw, and nothing in this method catches it.
-            If File.Exists(fn) Then
-                Dim rtxt As New StreamReader(fn, System.Text.Encoding.UTF8)
-                Dim ln As String
-                ln = rtxt.ReadLine
-                rtxt.Close()
-                rtxt.Dispose()
-                licensefunc = CInt(ln)
-            Else
-                ' First run with no file: the dialog's choice is saved so later starts read it at
-                ' 251 instead of asking again.
-                My.Forms.dlgEIFunc.ShowDialog()
-                licensefunc = dlgEIFunc.int_0
-                File.WriteAllText(fn, licensefunc.ToString())
-            End If
-        ElseIf WarningCount = 1 Then
-            licensefunc = LicenseFlag1 Or LicenseFlag2
-        ElseIf WarningCount = 2 Then
-            ' These three flags with LicenseFlag4 left unset send the tab cascade at 1049 into its
-            ' last branch. There PrimaryText chooses the visible tabs.
-            licensefunc = LicenseFlag1 Or LicenseFlag2 Or LicenseFlag16
-            Dim fn As String
-            fn = InspectionEngine.AppRootDir & "\fnc310.ini"
-            ' With no file, PrimaryText keeps its prior value and no prompt is shown.
-            If File.Exists(fn) Then
-                Dim rtxt As New StreamReader(fn, System.Text.Encoding.UTF8)
-                PrimaryText = rtxt.ReadLine
-                rtxt.Close()
-                rtxt.Dispose()
-                ' ReadLine returns Nothing for an empty file, and VB treats Nothing = "" as True,
-                ' so an empty file also prompts.
-                If PrimaryText = "" Then
-                    My.Forms.Ei310FunctionDialog.cboFunction.Items.Clear()
-                    My.Forms.Ei310FunctionDialog.cboFunction.Items.Add("OCR/BCR")
-                    My.Forms.Ei310FunctionDialog.ShowDialog()
-                    ' Whatever the dialog returns is saved. At 1080 only "" or "OCR/BCR" are
-                    ' accepted; any other text ends the program.
-                    PrimaryText = Ei310FunctionDialog.string_0
-                    File.WriteAllText(fn, PrimaryText)
-                End If
-            End If
-        ElseIf WarningCount = 3 Then
-            licensefunc = LicenseFlag1 Or LicenseFlag2 Or LicenseFlag16 Or LicenseFlag4
-            'EI710
-            Dim fn As String
-            fn = InspectionEngine.AppRootDir & "\fnc710.ini"
-            If File.Exists(fn) Then
-                Dim rtxt As New StreamReader(fn, System.Text.Encoding.UTF8)
-                ' MasterImagePath holds the edition string chosen for this count, not an image
-                ' path. It drives 301 and 333.
-                MasterImagePath = rtxt.ReadLine
-                rtxt.Close()
-                rtxt.Dispose()
-                If MasterImagePath = "" Then
-                    My.Forms.Ei310FunctionDialog.cboFunction.Items.Clear()
-                    My.Forms.Ei310FunctionDialog.cboFunction.Items.Add("EI ROBO - F")
-                    My.Forms.Ei310FunctionDialog.cboFunction.Items.Add("EI ROBO - O")
-                    My.Forms.Ei310FunctionDialog.cboFunction.Items.Add("EI SNIPER")
-                    My.Forms.Ei310FunctionDialog.cboFunction.Items.Add("EI SNIPER2")
-                    My.Forms.Ei310FunctionDialog.ShowDialog()
-                    MasterImagePath = Ei310FunctionDialog.string_0
-                    File.WriteAllText(fn, MasterImagePath)
-                End If
-            End If
-
-            ' The edition writes cam.ini here before 563 reads it, so two of these editions fix
-            ' the camera type on every start.
-            Select Case MasterImagePath
-                Case "EI ROBO - F", "EI ROBO - O"
-                    My.Forms.FrmSettings.chkIncludeAxisAddressToFilename.Visible = True
-                    My.Forms.FrmRoboAxis.method_9()
-                    My.Forms.FrmRobo.method_2()
-                    If MasterImagePath = "EI ROBO - F" Then
-                        ' Only a 0 result from method_2 continues setup on this path. Any other
-                        ' result only shows the failure text.
-                        If My.Forms.frmDIO_H.InitializeBoards() = 0 Then
-                            My.Forms.StageControlForm.InitializeAxes()
-                            My.Forms.frmStgPtsCmd.InitializeBitLabels()
-                            My.Forms.FrmRobo.tgt_robo = 0
-                        Else
-                            MessageBox.Show("Failed to Initialize DIO_H.")
-                        End If
-                    ElseIf MasterImagePath = "EI ROBO - O" Then
-                        My.Forms.StageManagerForm.InitializeForm()
-                        My.Forms.frmStgPtsCmd.InitializeBitLabels()
-                        My.Forms.FrmRobo.tgt_robo = 1
-                    End If
-                    My.Forms.FrmRobo.Show(Me)
-
-                Case "EI SNIPER"
-                    'EI710
-                    My.Forms.frmDIO_C.InitializeBoard()
-
-                    File.WriteAllText(InspectionEngine.AppRootDir & "\cam.ini", "TXG_TRIG")
-                Case "EI SNIPER2"
-
-                    File.WriteAllText(InspectionEngine.AppRootDir & "\cam.ini", "BASLER_HW")
-                Case ""
-
-            End Select
-        End If
-        ' The SNiPER settings tab stays only for WarningCount 3 or more with one of the two SNIPER
-        ' edition strings. WarningCount -1 also removes it.
-        If WarningCount < 3 Or (MasterImagePath <> "EI SNIPER" And MasterImagePath <> "EI SNIPER2") Then
-            My.Forms.FrmSettings.tabSettings.TabPages.Remove(My.Forms.FrmSettings.tpSNiPER)
-        End If
-
-        Dim li, lx As Integer
-        ' Without LicenseFlag16 the resolution list is capped: four entries, or ten when
-        ' WarningCount is 1.
-        If (licensefunc And LicenseFlag16) = 0 Then
-            With My.Forms.FrmSettings.cboCamResol.Items
-                .Clear()
-                .Add("0.1M   (320x 240)")
-                .Add("0.3M   (640x 480)")
-                .Add("0.36M  (752x 480)")
-                .Add("0.5M   (800x 600)")
-                If WarningCount = 1 Then
-                    .Add("0.8M  (1024x 768)")
-                    .Add("720p  (1280x 720)")
-                    .Add("1.2M  (1280x 960)")
-                    .Add("1.2M  (1292x 960)")
-                    .Add("1.25M (1296x 966)")
-                    .Add("1.3M  (1280x1024)")
-                End If
-                ' Clamps the stored index to the last list entry, 3 for the four-entry list and 9
-                ' otherwise, so an index saved under a larger list still selects an entry.
-                If WarningCount = 0 Then
-                    If InspectionEngine.CommonParams.camresolution_idx > 3 Then
-                        InspectionEngine.CommonParams.camresolution_idx = 3
-                    End If
-                Else
-                    If InspectionEngine.CommonParams.camresolution_idx > 9 Then
-                        InspectionEngine.CommonParams.camresolution_idx = 9
-                    End If
-                End If
-
-            End With
-            Try
-                li = CInt(InspectionEngine.CommonParams.txtresolw)
-                lx = CInt(InspectionEngine.CommonParams.txtresolh)
-                ' li*lx is Integer arithmetic with overflow checking on. For example, 50000 x
-                ' 50000 = 2.5e9 exceeds 2147483647 and throws, and the Catch at 382 resets the
-                ' size to 640x480.
-                If Not IsSizeAllowed(li * lx) Then
-                    MessageBox.Show(InspectionEngine.CommonParams.txtresolw.ToString & " x " & InspectionEngine.CommonParams.txtresolh.ToString & " exceeds the image size limitation.")
-                    ' Only WarningCount 0 and 1 get a replacement size. For other counts the
-                    ' rejected values are written back unchanged.
-                    If WarningCount = 0 Then
-                        li = 640
-                        lx = 480
-                    ElseIf WarningCount = 1 Then
-                        li = 1280
-                        lx = 1024
-                    End If
-                    InspectionEngine.CommonParams.txtresolw = li.ToString
-                    InspectionEngine.CommonParams.txtresolh = lx.ToString
-                    My.Forms.FrmSettings.txtResolW.Text = li.ToString
-                    My.Forms.FrmSettings.txtResolH.Text = lx.ToString
-                End If
-
-            Catch exc As Exception
-                SetLblStatus("resolw x resolh: " & exc.Message, Color.Red)
-                InspectionEngine.CommonParams.txtresolw = "640"
-                InspectionEngine.CommonParams.txtresolh = "480"
-                My.Forms.FrmSettings.txtResolW.Text = "640"
-                My.Forms.FrmSettings.txtResolH.Text = "480"
-                InspectionEngine.CommonParams.chkresolarb = False
-                My.Forms.FrmSettings.chkResolArb.Checked = False
-
-            End Try
-        Else
-            ' The first ten entries repeat the capped list in the same order, so a stored
-            ' camresolution_idx up to 9 names the same entry in either list. This list has 26
-            ' entries (indices 0-25).
-            With My.Forms.FrmSettings.cboCamResol.Items
-                .Clear()
-                .Add("0.1M   (320x 240)")
-                .Add("0.3M   (640x 480)")
-                .Add("0.36M  (752x 480)")
-                .Add("0.5M   (800x 600)")
-                .Add("0.8M  (1024x 768)")
-                .Add("720p  (1280x 720)")
-                .Add("1.2M  (1280x 960)")
-                .Add("1.2M  (1292x 960)")
-                .Add("1.25M (1296x 966)")
-                .Add("1.3M  (1280x1024)")
-                .Add("1.45M (1392x1040)")
-                .Add("2M    (1600x1200)")
-                .Add("2M    (1628x1236)")
-                .Add("1080p (1920x1080)")
-
-                .Add("3M    (2048x1536)")
-                .Add("4M    (2304x1728)")
-                .Add("5M    (2560x1920)")
-                .Add("5M    (2592x1942)")
-                .Add("5M    (2592x1944)")
-
-                .Add("6M    (3000x2208)")
-                .Add("8M    (3200x2400)")
-                .Add("9M    (3488x2616)")
-                .Add("10M   (3840x2768)")
-                .Add("10M   (3856x2764)")
-                .Add("14M   (4384x3288)")
-                .Add("14M   (4608x3288)")
-            End With
-
-        End If
+        LimitResolutions()
 
         MakeButtonImagesTransparent()
         Pnl_Settings.Visible = False 'On start
@@ -724,8 +509,8 @@ goIOTypeCheck:
             Dim actcaminit As Boolean 'device successfully initialized
             Dim bw, bh As Integer
 
-            ' AlignmentState 3 opens no camera here. ImageSize keeps its earlier value and the 956
-            ' swap still applies.
+            ' AlignmentState 3 opens no camera here; its picture takes the size of the resolution
+            ' setting, as in no-camera mode, and the 956 swap still applies.
             If InspectionEngine.AlignmentState <> 3 Then
                 LiveDisplay.target = Pic_DShow
                 If IsFlagFiveSet Then
@@ -1074,6 +859,14 @@ goIOTypeCheck:
                     My.Forms.FrmSettings.chkShowResult.Checked = True
                 End If
 
+            Else
+                If InspectionEngine.CommonParams.chkresolarb = False Then
+                    InspectionEngine.ImageSize.Width = ResolutionWidths(InspectionEngine.CommonParams.camresolution_idx)
+                    InspectionEngine.ImageSize.Height = ResolutionHeights(InspectionEngine.CommonParams.camresolution_idx)
+                Else
+                    InspectionEngine.ImageSize.Width = CInt(InspectionEngine.CommonParams.txtresolw)
+                    InspectionEngine.ImageSize.Height = CInt(InspectionEngine.CommonParams.txtresolh)
+                End If
             End If
 
             ' Modes 1 and 2 swap width and height, e.g. 1280x1024 becomes 1024x1280. This runs for
@@ -1185,68 +978,7 @@ goIOTypeCheck:
             chkShowInVList.Enabled = True
         End If
 
-        ' ElseIf makes the first missing flag, in the order 1, 2, 16, 4, set which tabs are
-        ' removed. Only one branch runs. WarningCount 1 (flags 1 and 2) lands in the LicenseFlag16
-        ' branch; WarningCount 2 (1, 2, 16) lands in the LicenseFlag4 branch.
-        If ((licensefunc And LicenseFlag1) = 0) Then
-            tabMeasMode.TabPages.Remove(tabpageColorCompare)
-            tabMeasMode.TabPages.Remove(tabpageProfile)
-            tabMeasMode.TabPages.Remove(tabpageKizuButsu)
-            tabMeasMode.TabPages.Remove(tabpageBCR)
-            tabMeasMode.TabPages.Remove(tabpageOCRPro)
-            tabMeasMode.TabPages.Remove(tabpageGauges)
-            My.Forms.FrmSettings.grpKenshuturitsuKeisan.Visible = False
-        ElseIf ((licensefunc And LicenseFlag2) = 0) Then
-            tabMeasMode.TabPages.Remove(tabpageDimAngle)
-            tabMeasMode.TabPages.Remove(tabpageProfile)
-            tabMeasMode.TabPages.Remove(tabpageKizuButsu)
-            tabMeasMode.TabPages.Remove(tabpageBCR)
-            tabMeasMode.TabPages.Remove(tabpageOCRPro)
-            tabMeasMode.TabPages.Remove(tabpageGauges)
-            My.Forms.FrmSettings.da_chkDispLine.Visible = False
-        ElseIf ((licensefunc And LicenseFlag16) = 0) Then
-            'EI310
-            If InspectionEngine.AlignmentState <> 6 Then
-                tabMeasMode.TabPages.Remove(tabpageProfile)
-            End If
-
-            tabMeasMode.TabPages.Remove(tabpageKizuButsu)
-            tabMeasMode.TabPages.Remove(tabpageBCR)
-            tabMeasMode.TabPages.Remove(tabpageOCRPro)
-
-            tabMeasMode.TabPages.Remove(tabpageGauges)
-
-
-        ElseIf ((licensefunc And LicenseFlag4) = 0) Then
-            'Limit EI310 inspection functions
-            If PrimaryText = "" Then
-                tabMeasMode.TabPages.Remove(tabpageBCR)
-                tabMeasMode.TabPages.Remove(tabpageOCRPro)
-                tabMeasMode.TabPages.Remove(tabpageGauges)
-            ElseIf PrimaryText = "OCR/BCR" Then
-                tabMeasMode.TabPages.Remove(tabpageColorCompare)
-                tabMeasMode.TabPages.Remove(tabpageDimAngle)
-                tabMeasMode.TabPages.Remove(tabpageProfile)
-                tabMeasMode.TabPages.Remove(tabpageKizuButsu)
-
-            Else
-                MsgBox("Wrong fnc310 function string: " & PrimaryText)
-                End
-            End If
-        End If
-
-        ' -1 enables blob judgement and keeps the notice label. 0 and 1 disable it. 2 and above
-        ' enable it without the label.
-        If WarningCount = -1 Then
-            tabpJudgBlob.Enabled = True
-            lblValid310orUpper.Visible = True
-        ElseIf WarningCount < 2 Then
-            tabpJudgBlob.Enabled = False
-            lblValid310orUpper.Visible = True
-        Else
-            tabpJudgBlob.Enabled = True
-            lblValid310orUpper.Visible = False
-        End If
+        RemoveUnlicensedTabs()
 
         Select Case InspectionEngine.AlignmentState
             ' The Custom tab is kept only for AlignmentState 9.
@@ -1818,6 +1550,307 @@ goIOTypeCheck:
         ' Clears the two bits set at 15. Any exception that leaves Load before this line keeps
         ' them set.
         CurrentState = CurrentState And Not 1US And Not 2US
+    End Sub
+
+    ''' <summary>
+    ''' The functions of the edition that the licence key gave in WarningCount (FrmMain_Load, after
+    ''' the key check): the basic key's function mask from fnc.ini, asked through dlgEIFunc on the
+    ''' first run; EI310's function string from fnc310.ini; EI710's edition string from fnc710.ini
+    ''' and the robot or SNIPER set-up it starts.
+    ''' </summary>
+    Friend Sub LoadEditionFunctions()
+        If WarningCount = 0 Then
+            Dim pro As String = Process.GetCurrentProcess.ProcessName
+            If Process.GetProcessesByName(pro).Length > 1 Then
+                MsgBox(Lang.LoadedSentences.VI002, MsgBoxStyle.Information)
+                End
+            End If
+
+            Dim fn As String
+            fn = InspectionEngine.AppRootDir & "\fnc.ini"
+            ' Reads the function set as an integer from the first line. A missing or empty line or
+            ' non-numeric text makes CInt throw, and nothing in this method catches it.
+            If File.Exists(fn) Then
+                Dim rtxt As New StreamReader(fn, System.Text.Encoding.UTF8)
+                Dim ln As String
+                ln = rtxt.ReadLine
+                rtxt.Close()
+                rtxt.Dispose()
+                licensefunc = CInt(ln)
+            Else
+                ' First run with no file: the dialog's choice is saved so later starts read it at
+                ' 251 instead of asking again.
+                My.Forms.dlgEIFunc.ShowDialog()
+                licensefunc = dlgEIFunc.int_0
+                File.WriteAllText(fn, licensefunc.ToString())
+            End If
+        ElseIf WarningCount = 1 Then
+            licensefunc = LicenseFlag1 Or LicenseFlag2
+        ElseIf WarningCount = 2 Then
+            ' These three flags with LicenseFlag4 left unset send the tab cascade at 1049 into its
+            ' last branch. There PrimaryText chooses the visible tabs.
+            licensefunc = LicenseFlag1 Or LicenseFlag2 Or LicenseFlag16
+            Dim fn As String
+            fn = InspectionEngine.AppRootDir & "\fnc310.ini"
+            ' With no file, PrimaryText keeps its prior value and no prompt is shown.
+            If File.Exists(fn) Then
+                Dim rtxt As New StreamReader(fn, System.Text.Encoding.UTF8)
+                PrimaryText = rtxt.ReadLine
+                rtxt.Close()
+                rtxt.Dispose()
+                ' ReadLine returns Nothing for an empty file, and VB treats Nothing = "" as True,
+                ' so an empty file also prompts.
+                If PrimaryText = "" Then
+                    My.Forms.Ei310FunctionDialog.cboFunction.Items.Clear()
+                    My.Forms.Ei310FunctionDialog.cboFunction.Items.Add("OCR/BCR")
+                    My.Forms.Ei310FunctionDialog.ShowDialog()
+                    ' Whatever the dialog returns is saved. At 1080 only "" or "OCR/BCR" are
+                    ' accepted; any other text ends the program.
+                    PrimaryText = Ei310FunctionDialog.string_0
+                    File.WriteAllText(fn, PrimaryText)
+                End If
+            End If
+        ElseIf WarningCount = 3 Then
+            licensefunc = LicenseFlag1 Or LicenseFlag2 Or LicenseFlag16 Or LicenseFlag4
+            'EI710
+            Dim fn As String
+            fn = InspectionEngine.AppRootDir & "\fnc710.ini"
+            If File.Exists(fn) Then
+                Dim rtxt As New StreamReader(fn, System.Text.Encoding.UTF8)
+                ' MasterImagePath holds the edition string chosen for this count, not an image
+                ' path. It drives 301 and 333.
+                MasterImagePath = rtxt.ReadLine
+                rtxt.Close()
+                rtxt.Dispose()
+                If MasterImagePath = "" Then
+                    My.Forms.Ei310FunctionDialog.cboFunction.Items.Clear()
+                    My.Forms.Ei310FunctionDialog.cboFunction.Items.Add("EI ROBO - F")
+                    My.Forms.Ei310FunctionDialog.cboFunction.Items.Add("EI ROBO - O")
+                    My.Forms.Ei310FunctionDialog.cboFunction.Items.Add("EI SNIPER")
+                    My.Forms.Ei310FunctionDialog.cboFunction.Items.Add("EI SNIPER2")
+                    My.Forms.Ei310FunctionDialog.ShowDialog()
+                    MasterImagePath = Ei310FunctionDialog.string_0
+                    File.WriteAllText(fn, MasterImagePath)
+                End If
+            End If
+
+            ' The edition writes cam.ini here before 563 reads it, so two of these editions fix
+            ' the camera type on every start.
+            Select Case MasterImagePath
+                Case "EI ROBO - F", "EI ROBO - O"
+                    My.Forms.FrmSettings.chkIncludeAxisAddressToFilename.Visible = True
+                    My.Forms.FrmRoboAxis.method_9()
+                    My.Forms.FrmRobo.method_2()
+                    If MasterImagePath = "EI ROBO - F" Then
+                        ' Only a 0 result from method_2 continues setup on this path. Any other
+                        ' result only shows the failure text.
+                        If My.Forms.frmDIO_H.InitializeBoards() = 0 Then
+                            My.Forms.StageControlForm.InitializeAxes()
+                            My.Forms.frmStgPtsCmd.InitializeBitLabels()
+                            My.Forms.FrmRobo.tgt_robo = 0
+                        Else
+                            MessageBox.Show("Failed to Initialize DIO_H.")
+                        End If
+                    ElseIf MasterImagePath = "EI ROBO - O" Then
+                        My.Forms.StageManagerForm.InitializeForm()
+                        My.Forms.frmStgPtsCmd.InitializeBitLabels()
+                        My.Forms.FrmRobo.tgt_robo = 1
+                    End If
+                    My.Forms.FrmRobo.Show(Me)
+
+                Case "EI SNIPER"
+                    'EI710
+                    My.Forms.frmDIO_C.InitializeBoard()
+
+                    File.WriteAllText(InspectionEngine.AppRootDir & "\cam.ini", "TXG_TRIG")
+                Case "EI SNIPER2"
+
+                    File.WriteAllText(InspectionEngine.AppRootDir & "\cam.ini", "BASLER_HW")
+                Case ""
+
+            End Select
+        End If
+        ' The SNiPER settings tab stays only for WarningCount 3 or more with one of the two SNIPER
+        ' edition strings. WarningCount -1 also removes it.
+        If WarningCount < 3 Or (MasterImagePath <> "EI SNIPER" And MasterImagePath <> "EI SNIPER2") Then
+            My.Forms.FrmSettings.tabSettings.TabPages.Remove(My.Forms.FrmSettings.tpSNiPER)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The camera resolutions that licensefunc allows: the Settings list and the arbitrary size.
+    ''' </summary>
+    Friend Sub LimitResolutions()
+        Dim li, lx As Integer
+        ' Without LicenseFlag16 the resolution list is capped: four entries, or ten when
+        ' WarningCount is 1.
+        If (licensefunc And LicenseFlag16) = 0 Then
+            With My.Forms.FrmSettings.cboCamResol.Items
+                .Clear()
+                .Add("0.1M   (320x 240)")
+                .Add("0.3M   (640x 480)")
+                .Add("0.36M  (752x 480)")
+                .Add("0.5M   (800x 600)")
+                If WarningCount = 1 Then
+                    .Add("0.8M  (1024x 768)")
+                    .Add("720p  (1280x 720)")
+                    .Add("1.2M  (1280x 960)")
+                    .Add("1.2M  (1292x 960)")
+                    .Add("1.25M (1296x 966)")
+                    .Add("1.3M  (1280x1024)")
+                End If
+                ' Clamps the stored index to the last list entry, 3 for the four-entry list and 9
+                ' otherwise, so an index saved under a larger list still selects an entry.
+                If WarningCount = 0 Then
+                    If InspectionEngine.CommonParams.camresolution_idx > 3 Then
+                        InspectionEngine.CommonParams.camresolution_idx = 3
+                    End If
+                Else
+                    If InspectionEngine.CommonParams.camresolution_idx > 9 Then
+                        InspectionEngine.CommonParams.camresolution_idx = 9
+                    End If
+                End If
+
+            End With
+            Try
+                li = CInt(InspectionEngine.CommonParams.txtresolw)
+                lx = CInt(InspectionEngine.CommonParams.txtresolh)
+                ' li*lx is Integer arithmetic with overflow checking on. For example, 50000 x
+                ' 50000 = 2.5e9 exceeds 2147483647 and throws, and the Catch at 382 resets the
+                ' size to 640x480.
+                If Not IsSizeAllowed(li * lx) Then
+                    MessageBox.Show(InspectionEngine.CommonParams.txtresolw.ToString & " x " & InspectionEngine.CommonParams.txtresolh.ToString & " exceeds the image size limitation.")
+                    ' Only WarningCount 0 and 1 get a replacement size. For other counts the
+                    ' rejected values are written back unchanged.
+                    If WarningCount = 0 Then
+                        li = 640
+                        lx = 480
+                    ElseIf WarningCount = 1 Then
+                        li = 1280
+                        lx = 1024
+                    End If
+                    InspectionEngine.CommonParams.txtresolw = li.ToString
+                    InspectionEngine.CommonParams.txtresolh = lx.ToString
+                    My.Forms.FrmSettings.txtResolW.Text = li.ToString
+                    My.Forms.FrmSettings.txtResolH.Text = lx.ToString
+                End If
+
+            Catch exc As Exception
+                SetLblStatus("resolw x resolh: " & exc.Message, Color.Red)
+                InspectionEngine.CommonParams.txtresolw = "640"
+                InspectionEngine.CommonParams.txtresolh = "480"
+                My.Forms.FrmSettings.txtResolW.Text = "640"
+                My.Forms.FrmSettings.txtResolH.Text = "480"
+                InspectionEngine.CommonParams.chkresolarb = False
+                My.Forms.FrmSettings.chkResolArb.Checked = False
+
+            End Try
+        Else
+            ' The first ten entries repeat the capped list in the same order, so a stored
+            ' camresolution_idx up to 9 names the same entry in either list. This list has 26
+            ' entries (indices 0-25).
+            With My.Forms.FrmSettings.cboCamResol.Items
+                .Clear()
+                .Add("0.1M   (320x 240)")
+                .Add("0.3M   (640x 480)")
+                .Add("0.36M  (752x 480)")
+                .Add("0.5M   (800x 600)")
+                .Add("0.8M  (1024x 768)")
+                .Add("720p  (1280x 720)")
+                .Add("1.2M  (1280x 960)")
+                .Add("1.2M  (1292x 960)")
+                .Add("1.25M (1296x 966)")
+                .Add("1.3M  (1280x1024)")
+                .Add("1.45M (1392x1040)")
+                .Add("2M    (1600x1200)")
+                .Add("2M    (1628x1236)")
+                .Add("1080p (1920x1080)")
+
+                .Add("3M    (2048x1536)")
+                .Add("4M    (2304x1728)")
+                .Add("5M    (2560x1920)")
+                .Add("5M    (2592x1942)")
+                .Add("5M    (2592x1944)")
+
+                .Add("6M    (3000x2208)")
+                .Add("8M    (3200x2400)")
+                .Add("9M    (3488x2616)")
+                .Add("10M   (3840x2768)")
+                .Add("10M   (3856x2764)")
+                .Add("14M   (4384x3288)")
+                .Add("14M   (4608x3288)")
+            End With
+
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Removes the inspection tabs that licensefunc and the EI310 function string leave out, and
+    ''' enables blob judgement by edition.
+    ''' </summary>
+    Friend Sub RemoveUnlicensedTabs()
+        ' ElseIf makes the first missing flag, in the order 1, 2, 16, 4, set which tabs are
+        ' removed. Only one branch runs. WarningCount 1 (flags 1 and 2) lands in the LicenseFlag16
+        ' branch; WarningCount 2 (1, 2, 16) lands in the LicenseFlag4 branch.
+        If ((licensefunc And LicenseFlag1) = 0) Then
+            tabMeasMode.TabPages.Remove(tabpageColorCompare)
+            tabMeasMode.TabPages.Remove(tabpageProfile)
+            tabMeasMode.TabPages.Remove(tabpageKizuButsu)
+            tabMeasMode.TabPages.Remove(tabpageBCR)
+            tabMeasMode.TabPages.Remove(tabpageOCRPro)
+            tabMeasMode.TabPages.Remove(tabpageGauges)
+            My.Forms.FrmSettings.grpKenshuturitsuKeisan.Visible = False
+        ElseIf ((licensefunc And LicenseFlag2) = 0) Then
+            tabMeasMode.TabPages.Remove(tabpageDimAngle)
+            tabMeasMode.TabPages.Remove(tabpageProfile)
+            tabMeasMode.TabPages.Remove(tabpageKizuButsu)
+            tabMeasMode.TabPages.Remove(tabpageBCR)
+            tabMeasMode.TabPages.Remove(tabpageOCRPro)
+            tabMeasMode.TabPages.Remove(tabpageGauges)
+            My.Forms.FrmSettings.da_chkDispLine.Visible = False
+        ElseIf ((licensefunc And LicenseFlag16) = 0) Then
+            'EI310
+            If InspectionEngine.AlignmentState <> 6 Then
+                tabMeasMode.TabPages.Remove(tabpageProfile)
+            End If
+
+            tabMeasMode.TabPages.Remove(tabpageKizuButsu)
+            tabMeasMode.TabPages.Remove(tabpageBCR)
+            tabMeasMode.TabPages.Remove(tabpageOCRPro)
+
+            tabMeasMode.TabPages.Remove(tabpageGauges)
+
+
+        ElseIf ((licensefunc And LicenseFlag4) = 0) Then
+            'Limit EI310 inspection functions
+            If PrimaryText = "" Then
+                tabMeasMode.TabPages.Remove(tabpageBCR)
+                tabMeasMode.TabPages.Remove(tabpageOCRPro)
+                tabMeasMode.TabPages.Remove(tabpageGauges)
+            ElseIf PrimaryText = "OCR/BCR" Then
+                tabMeasMode.TabPages.Remove(tabpageColorCompare)
+                tabMeasMode.TabPages.Remove(tabpageDimAngle)
+                tabMeasMode.TabPages.Remove(tabpageProfile)
+                tabMeasMode.TabPages.Remove(tabpageKizuButsu)
+
+            Else
+                MsgBox("Wrong fnc310 function string: " & PrimaryText)
+                End
+            End If
+        End If
+
+        ' -1 enables blob judgement and keeps the notice label. 0 and 1 disable it. 2 and above
+        ' enable it without the label.
+        If WarningCount = -1 Then
+            tabpJudgBlob.Enabled = True
+            lblValid310orUpper.Visible = True
+        ElseIf WarningCount < 2 Then
+            tabpJudgBlob.Enabled = False
+            lblValid310orUpper.Visible = True
+        Else
+            tabpJudgBlob.Enabled = True
+            lblValid310orUpper.Visible = False
+        End If
     End Sub
 
 End Class

@@ -382,7 +382,7 @@ Partial Public Class FrmMain
     Friend SelectedFrameIndex As Integer
     Friend HaspCheckEnabled As Boolean
     Dim ErrorStreak As Integer
-    Dim WarningCount As Integer
+    Friend WarningCount As Integer
 
 #End Region
 
