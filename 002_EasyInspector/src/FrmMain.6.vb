@@ -509,8 +509,8 @@ goIOTypeCheck:
             Dim actcaminit As Boolean 'device successfully initialized
             Dim bw, bh As Integer
 
-            ' AlignmentState 3 opens no camera here; its picture takes the size of the resolution
-            ' setting, as in no-camera mode, and the 956 swap still applies.
+            ' AlignmentState 3 opens no camera here: it runs in no-camera mode, its picture the size
+            ' of the resolution setting, and the 956 swap still applies.
             If InspectionEngine.AlignmentState <> 3 Then
                 LiveDisplay.target = Pic_DShow
                 If IsFlagFiveSet Then
@@ -867,6 +867,7 @@ goIOTypeCheck:
                     InspectionEngine.ImageSize.Width = CInt(InspectionEngine.CommonParams.txtresolw)
                     InspectionEngine.ImageSize.Height = CInt(InspectionEngine.CommonParams.txtresolh)
                 End If
+                IsFlagThreeSet = True
             End If
 
             ' Modes 1 and 2 swap width and height, e.g. 1280x1024 becomes 1024x1280. This runs for

@@ -211,6 +211,8 @@ Public Class EditionTests
                                Dim values As String() = row
                                robo.cboCommand.SelectedItem = values(0)
                                WhenShown(Of frmStgPtsCmd)(Sub(d)
+                                                               Assert.True(d.grbAxes.Visible)
+                                                               Assert.False(d.grbOrg.Visible Or d.OutputBitsGroup.Visible)
                                                                d.txtAddrX.Text = values(1)
                                                                d.txtAddrY.Text = values(2)
                                                                d.txtAddrZ.Text = values(3)
@@ -295,6 +297,9 @@ Public Class EditionTests
                            Assert.True(main.nudLED1.Visible)
                            Assert.True(main.chkLED2.Visible)
                            Assert.Contains("MS-11 ", main.Text)
+                           ' No camera is opened: the picture files are inspected at the size of the resolution setting.
+                           Assert.True(main.Btn_Snap.Enabled)
+                           Assert.Equal(New Drawing.Size(640, 480), InspectionEngine.ImageSize)
                            Assert.True(ShownInSettings(main, Function(d) d.txtLED_ComPort))
                            Assert.False(ShownInSettings(main, Function(d) d.cboCamResol))
                        Finally
