@@ -78,17 +78,12 @@ Public Class FrmRobo
     End Sub
 
     ''' <summary>
-    ''' The editor's caption is its command; the comment label says what the comment holds. The
-    ''' editor's axis addresses, output bits and origin axes lie in one place: only the command's
-    ''' own group shows.
+    ''' The editor's caption is its command; the comment label says what the comment holds.
     ''' </summary>
     Private Sub PrepareEditor(ByVal command As String)
         With My.Forms.frmStgPtsCmd
             .InitializeBitLabels()
             .Text = command
-            .grbAxes.Visible = (command = "Move Axes" Or command = "Test")
-            .OutputBitsGroup.Visible = (command = "Digital output")
-            .grbOrg.Visible = (command = "Go Origin")
             Select Case command
                 Case "Master" : .lblComment.Text = "Master image"
                 Case "Wait" : .lblComment.Text = "Wait [ms]"
