@@ -4,7 +4,7 @@
 ''' </summary>
 Public Class KensaPar
     ''' <summary>
-    ''' Nothing until assigned, like every String field in this record.
+    ''' Nothing until assigned, like the String fields in this record without an initialiser.
     ''' </summary>
     Public kensamei As String
     ''' <summary>
@@ -99,20 +99,20 @@ Public Class KensaPar
     Public nudjudgblob_cntmax As Decimal                                    '基本検査：画素数上
     Public chkcountmode As Boolean                                          '基本検査：カウントモード有効
     Public chkcountszmin As Boolean                                         '基本検査：分割小
-    Public nudcountszmin_perc As Decimal                                    '基本検査：分割小
+    Public nudcountszmin_perc As Decimal = 1                                '基本検査：分割小
     Public chkcountszmax As Boolean                                         '基本検査：分割大
-    Public nudcountszmax_perc As Decimal                                    '基本検査：分割大
+    Public nudcountszmax_perc As Decimal = 1                                '基本検査：分割大
     Public inspmode As Integer
     Public da_chk_seifuhanten As Boolean                                    '寸法検査：正負反転
-    Public da_itemname As String                                            '寸法検査：測定項目名称
+    Public da_itemname As String = "pxalb.bmp"                              '寸法検査：測定項目名称
     Public da_cbo_edgekando As Integer                                      '寸法検査：エッジ検出レベル
     Public da_cbo_edgesurudosa As Integer                                   '寸法検査：エッジの鋭さ
     Public da_rdo_calcwidth As Boolean                                      '寸法検査：幅の定義
     Public da_rdo_calccenter As Boolean                                     '寸法検査：中心位置の定義
     Public da_chk_calcdiff As Boolean                                       '寸法検査：平行なエッジペアの中心位置間隔も測長
     Public da_chk_calccross As Boolean                                      '寸法検査：直交エッジ間の垂直距離を測長
-    Public da_nud_minus As Integer                                          '寸法検査：マイナス用水平ライン　−ピクセル
-    Public da_nud_crossline As Integer                                      '寸法検査：直交するエッジ検出ライン（角度）
+    Public da_nud_minus As Integer = 1                                      '寸法検査：マイナス用水平ライン　−ピクセル
+    Public da_nud_crossline As Integer = 1                                  '寸法検査：直交するエッジ検出ライン（角度）
     Public da_chk_jud_a As Boolean                                          '寸法検査：判定対象Ａ
     Public da_chk_jud_x As Boolean                                          '寸法検査：判定対象Ｘ
     Public da_chk_jud_y As Boolean                                          '寸法検査：判定対象Ｙ
@@ -123,12 +123,12 @@ Public Class KensaPar
     ''' All six range bounds are text and are not parsed here; Nothing or non-numeric text passes
     ''' through unchanged to whatever reads them.
     ''' </summary>
-    Public da_txt_range_xl As String                                        '寸法検出：正常範囲下限
-    Public da_txt_range_xh As String                                        '寸法検出：正常範囲上限
-    Public da_txt_range_yl As String                                        '寸法検出：正常範囲下限
-    Public da_txt_range_yh As String                                        '寸法検出：正常範囲上限
-    Public da_txt_range_al As String                                        '寸法検出：正常範囲下限
-    Public da_txt_range_ah As String                                        '寸法検出：正常範囲上限
+    Public da_txt_range_xl As String = "0"                                  '寸法検出：正常範囲下限
+    Public da_txt_range_xh As String = "9999"                               '寸法検出：正常範囲上限
+    Public da_txt_range_yl As String = "0"                                  '寸法検出：正常範囲下限
+    Public da_txt_range_yh As String = "9999"                               '寸法検出：正常範囲上限
+    Public da_txt_range_al As String = "-180"                               '寸法検出：正常範囲下限
+    Public da_txt_range_ah As String = "180"                                '寸法検出：正常範囲上限
     ''' <summary>
     ''' Single mm per pixel, so a pixel length times this value gives millimetres: 200 px at 0.05 is
     ''' 10 mm. A value of 0 turns every converted length into 0.
@@ -164,7 +164,7 @@ Public Class KensaPar
     Public al360_chk_redtgt As Boolean                                      '位置合わせ：２６０度計算：赤色を対象
     Public al360_cbocoincidence As Integer                                  '位置合わせ：２６０度計算：パーセント一致下限エリア
     Public al360_chkkosuu As Boolean                                        '位置合わせ：２６０度計算：有効フラグ
-    Public al360_nudkosuu As Integer                                        '位置合わせ：２６０度計算：個数
+    Public al360_nudkosuu As Integer = 1                                    '位置合わせ：２６０度計算：個数
     ''' <summary>
     ''' Nothing until assigned, as with the other Friend arrays.
     ''' </summary>
@@ -180,11 +180,11 @@ Public Class KensaPar
     Public al2d_cboaccu As Integer                                  '位置合わせ：２次元／マージン
     Public al2d_cbofineness As Integer                              '位置合わせ：２次元／精度
     Public al2d_chkkosuu As Boolean                                 '位置合わせ：２次元／自動計算：有効フラグ
-    Public al2d_nudkosuu As Integer                                 '位置合わせ：２次元／自動計算：個数
+    Public al2d_nudkosuu As Integer = 100                           '位置合わせ：２次元／自動計算：個数
     Public al2d_chkmanual As Boolean                                '位置合わせ：２次元／手動設定
     Public al2d_chkshadingcorr As Boolean                           '位置合わせ：　シェーディング補正を行う（２次元テンプレートマッチング時利用可）
     Public pr_tab_idx As Integer                                    '分布：プロファイルタブインデックス（立上・立下計算の基準）
-    Public pr_nudplotwidth As Integer                               '分布：プロット幅
+    Public pr_nudplotwidth As Integer = 1                           '分布：プロット幅
     Public pr_pctplotcolor As Integer                               '分布：プロット色
     Public pr_rdoT_FWHM As Boolean                                  '分布：閾値・立上計算：１／２幅
     Public pr_rdoT_e As Boolean                                     '分布：閾値・立上計算：１／ｅ幅
@@ -249,9 +249,9 @@ Public Class KensaPar
     Public kb_nuddetectszmax As Decimal                             'カラー構成点：検出面積上
     Public kb_nudokcntmax As Decimal                                'カラー構成点：ＯＫ点数上
     Public kb_nudokcntmin As Decimal                                'カラー構成点：ＯＫ点数下
-    Public kb_kidosa As Decimal                                     'カラー構成点：輝度差
-    Public kb_haba As Decimal                                       'カラー構成点：幅
-    Public kb_noisejokyo As Decimal                                 '取込設定：ノイズ除去上下
+    Public kb_kidosa As Decimal = 1                                 'カラー構成点：輝度差
+    Public kb_haba As Decimal = 2                                   'カラー構成点：幅
+    Public kb_noisejokyo As Decimal = 1                             '取込設定：ノイズ除去上下
     Public kb_bgstripe As Integer                                   '輪郭抽出：背景
     Public kb_chklimitwidth As Boolean                              '輪郭抽出：志向輪郭幅
     Public kb_chkinvokng As Boolean                                 '輪郭抽出：外側ＮＧ
@@ -268,10 +268,10 @@ Public Class KensaPar
     Public cr_chkincludestring As Boolean                           '文字列：個別設定：文字列チェックOK
     Public cr_txtincludestring As String                            '文字列：個別設定：文字列
     Public cr_chkcompwithotherframe As Boolean                      '文字列：個別設定：他の検査枠に対する相対位置
-    Public cr_nudcompframe As Decimal                               '文字列：個別設定：他検査枠　相対指定値
+    Public cr_nudcompframe As Decimal = 1                           '文字列：個別設定：他検査枠　相対指定値
     Public cr_chksubstring As Boolean                               '文字列：個別設定：部分文字列
-    Public cr_nudsubstring_start As Decimal                         '文字列：個別設定：部分文字列　開始
-    Public cr_nudsubstring_end As Decimal                           '文字列：個別設定：部分文字列　終端
+    Public cr_nudsubstring_start As Decimal = 1                     '文字列：個別設定：部分文字列　開始
+    Public cr_nudsubstring_end As Decimal = 10                      '文字列：個別設定：部分文字列　終端
     Public cr_chknumjudg As Boolean                                 '文字列：個別設定：読取候補数量チェック
     Public cr_nudnumjudg_h As Decimal                               '文字列：個別設定：読取候補数値　上
     Public cr_nudnumjudg_l As Decimal                               '文字列：個別設定：読取候補数値　下
@@ -302,7 +302,7 @@ Public Class KensaPar
     Public ocr_chkretryrot180 As Boolean                            'ＯＣＲ：読取失敗時に１８０度回転してリトライ
     Public ocr_chkfmtstring As Boolean                              'ＯＣＲ：フォーマット指定OK
     Public ocr_chkincludestring As Boolean                          'ＯＣＲ基本情報：含む文字列OK
-    Public ocr_txtincludestring As String                           'ＯＣＲ基本情報：含む文字列
+    Public ocr_txtincludestring As String = ""                      'ＯＣＲ基本情報：含む文字列
     Public ocr_nudgoukakuten As Integer                             'ＯＣＲ②-->SubID2へ置き換える OCR：OCR合格点
     Public ocr_chkinvert_bw As Boolean                              'ＯＣＲ：白黒反転ＯＣＲ
     Public ocr_chkredchar As Boolean                                'ＯＣＲ：赤文字ＯＣＲ
@@ -315,15 +315,14 @@ Public Class KensaPar
     Public ocr_txtbinflexsense As String                            'OCR①：感度
     Public ocr_txtbinflexwidth As String                            'OCR①：幅
     ''' <summary>
-    ''' Nothing in a freshly created record, so check for Nothing before looping over the
-    ''' preprocessing list.
+    ''' Ten entries, as the editor's ten preprocessing boxes read and write them.
     ''' </summary>
-    Public ocr_cbopreproc() As Integer                              'OCR①②：前処理
+    Public ocr_cbopreproc() As Integer = New Integer(9) {}          'OCR①②：前処理
     Public ocr_chkmultippp As Boolean                               '輪郭抽出：複数分離
     ''' <summary>
-    ''' The retry threshold list is also Nothing until assigned, and its entries are text.
+    ''' Six retry thresholds, as text, one per editor box.
     ''' </summary>
-    Public ocr_txtthretry() As String                               'ＯＣＲ①：しきい値候補リスト
+    Public ocr_txtthretry() As String = New String(5) {}            'ＯＣＲ①：しきい値候補リスト
     Public ocr_txtminwidth As String                                'OCR①：ブレードパターン幅下
     Public ocr_txtmaxwidth As String                                'OCR①：ブレードパターン幅上
     Public ocr_txtminheight As String                               'OCR①：ブレードパターン高下
@@ -339,10 +338,10 @@ Public Class KensaPar
     Public ocr_chksearchchar As Boolean                             '文字列：個別設定：文字列長さのみチェック
     Public ocr_chkperiodhyphen As Boolean                           '文字列：個別設定：ピリオドハイフン補正
     Public ocr_chkcompwithotherframe As Boolean                     '文字列：個別設定：他の検査枠に対する相対位置
-    Public ocr_nudcompframe As Decimal                              '文字列：個別設定：他検査枠　相対指定値
+    Public ocr_nudcompframe As Decimal = 1                          '文字列：個別設定：他検査枠　相対指定値
     Public ocr_chksubstring As Boolean                              '文字列：個別設定：部分文字列
-    Public ocr_nudsubstring_start As Decimal                        '文字列：個別設定：部分文字列　開始
-    Public ocr_nudsubstring_end As Decimal                          '文字列：個別設定：部分文字列　終端
+    Public ocr_nudsubstring_start As Decimal = 1                    '文字列：個別設定：部分文字列　開始
+    Public ocr_nudsubstring_end As Decimal = 10                     '文字列：個別設定：部分文字列　終端
     Public ocr_chknumjudg As Boolean                                '文字列：個別設定：読取候補数量チェック
     Public ocr_nudnumjudg_h As Decimal                              '文字列：個別設定：読取候補数値　上
     Public ocr_nudnumjudg_l As Decimal                              '文字列：個別設定：読取候補数値　下
@@ -352,16 +351,16 @@ Public Class KensaPar
     ''' Minimum, range and maximum are stored separately; nothing here keeps them consistent with
     ''' each other.
     ''' </summary>
-    Public kb_nudgainadj_min As Integer                             '　ｕｐｄulオートゲイン下限
+    Public kb_nudgainadj_min As Integer = 1                         '　ｕｐｄulオートゲイン下限
     Public kb_nudgainadj_range As Integer                           '　ｕｐｄulオートゲイン範囲
-    Public kb_nudgainadj_max As Integer                             '　ｕｐｄulオートゲイン上限
+    Public kb_nudgainadj_max As Integer = 64                        '　ｕｐｄulオートゲイン上限
     Public kb_rdocalcperipheral As Boolean                          '掃引：粒径計算：外周にて計算
     Public kb_rdocalcmaxwidth As Boolean                            '掃引：粒径計算：内部最大幅を粒径とする
     Public kb_chkcountmode As Boolean                               '掃引：粒径計算：内部最大幅を粒径とする
     Public kb_chksizemin As Boolean                                 'カラー構成点：検出面積下
     Public kb_chksizemax As Boolean                                 'カラー構成点：検出面積上
-    Public kb_nudsizemin_perc As Decimal                            'カラー構成点：検出面積下
-    Public kb_nudsizemax_perc As Decimal                            'カラー構成点：検出面積上
+    Public kb_nudsizemin_perc As Decimal = 1                        'カラー構成点：検出面積下
+    Public kb_nudsizemax_perc As Decimal = 1                        'カラー構成点：検出面積上
     Public gau_tabidx As Integer                                    'アナログ計器読取：調整タブインデックス（待避使用）
     Public gau_pctptrcolor As Integer                               'アナログ計器読取：指針色
     Public gau_nudcoltole_anamtr As Decimal                         'アナログ計器読取：指針　カラートレランス

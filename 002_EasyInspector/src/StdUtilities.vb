@@ -61,7 +61,8 @@ Public Class StdUtilities
 
             lastfiltindex = .FilterIndex
             If res = DialogResult.OK Then
-                GetFName = .FileName
+                ' Callers split the path at "\"; a dialog on another system gives its own separator.
+                GetFName = .FileName.Replace(Path.DirectorySeparatorChar, "\"c)
             Else
                 GetFName = ""
             End If
@@ -96,7 +97,7 @@ Public Class StdUtilities
             .RestoreDirectory = True
 
             If .ShowDialog() = DialogResult.OK Then
-                MakeFName = .FileName
+                MakeFName = .FileName.Replace(Path.DirectorySeparatorChar, "\"c)
             Else
                 MakeFName = ""
             End If
