@@ -107,17 +107,21 @@ Public Class frmMethod
         ItemName = LV.SelectedItems(0).Name
         ' Hiding instead of closing keeps the filled list and ItemName for the caller and the next
         ' Initform.
+        ' A dialog result ends ShowDialog with the main window enabled again; hiding alone does not under Mono.
+        Me.DialogResult = DialogResult.OK
         Me.Hide()
         My.Forms.FrmMain.Activate()
     End Sub
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         ItemName = LV.SelectedItems(0).Name
+        Me.DialogResult = DialogResult.OK
         Me.Hide()
         My.Forms.FrmMain.Activate()
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         ' Cancel leaves ItemName at its previous value.
+        Me.DialogResult = DialogResult.Cancel
         Me.Hide()
         My.Forms.FrmMain.Activate()
     End Sub

@@ -31,17 +31,21 @@ Public Class frmMethod_pr
 
     Private Sub LV_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles LV.DoubleClick
         selected_method = LV.SelectedItems(0).Index
+        ' A dialog result ends ShowDialog with the main window enabled again; hiding alone does not under Mono.
+        Me.DialogResult = DialogResult.OK
         Me.Hide()
         My.Forms.FrmMain.Activate()
     End Sub
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         selected_method = LV.SelectedItems(0).Index
+        Me.DialogResult = DialogResult.OK
         Me.Hide()
         My.Forms.FrmMain.Activate()
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         ' Cancel keeps the previous selected_method.
+        Me.DialogResult = DialogResult.Cancel
         Me.Hide()
         My.Forms.FrmMain.Activate()
     End Sub

@@ -69,6 +69,8 @@ Public Class frmSunpouHenkan
         End If
 
         ' Hide keeps the form and its entered values for the next showing.
+        ' A dialog result ends ShowDialog with the main window enabled again; hiding alone does not under Mono.
+        Me.DialogResult = DialogResult.OK
         Me.Hide()
         frmMain.Activate()
     End Sub
@@ -125,6 +127,7 @@ Public Class frmSunpouHenkan
     End Sub
 
     Private Sub da_btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles da_btnCancel.Click
+        Me.DialogResult = DialogResult.Cancel
         Me.Hide()
         frmMain.Activate()
     End Sub
