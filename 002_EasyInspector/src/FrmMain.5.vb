@@ -55,6 +55,9 @@ Partial Public Class FrmMain
 
     Private Sub FrmMain_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Dim i As Integer
+        ' Mono cancels the close when any child control fails validation, .NET only when the active
+        ' one does (an OCR box left empty on a hidden tab must not keep the program open).
+        If e.Cancel AndAlso Validate() Then e.Cancel = False
         ' While btnStop is shown, the close is cancelled with a message and nothing below runs, so
         ' no link, board or camera is shut down.
         If btnStop.Visible Then
