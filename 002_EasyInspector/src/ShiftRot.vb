@@ -69,7 +69,11 @@ Public Class ShiftRot
     Private shiftedMask() As Byte
 
     Private Sub Btn_OK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn_OK.Click
-        System.Array.Copy(shiftedMask, InspectionEngine.MaskImageBytes, UBound(InspectionEngine.MaskImageBytes))
+        ' With no shift or rotation previewed there is nothing to take over.
+        If Not IsNothing(shiftedMask) Then System.Array.Copy(shiftedMask, InspectionEngine.MaskImageBytes, UBound(InspectionEngine.MaskImageBytes))
+        ' The dialog result ends ShowDialog with the main window enabled again (Mono leaves it
+        ' disabled when the dialog is only disposed).
+        DialogResult = DialogResult.OK
         Dispose()
     End Sub
 
@@ -79,6 +83,7 @@ Public Class ShiftRot
         Dim bmp1 As Bitmap = ImageProcessor.CreateBitmapFromBytes(ret, InspectionEngine.ImageSize.Width, InspectionEngine.ImageSize.Height, Imaging.PixelFormat.Format24bppRgb)
         My.Forms.FrmMain.Pic_Mask.Image.Dispose()
         My.Forms.FrmMain.Pic_Mask.Image = bmp1
+        DialogResult = DialogResult.Cancel
         Dispose()
     End Sub
 End Class
