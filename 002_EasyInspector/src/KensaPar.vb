@@ -133,7 +133,7 @@ Public Class KensaPar
     ''' Single mm per pixel, so a pixel length times this value gives millimetres: 200 px at 0.05 is
     ''' 10 mm. A value of 0 turns every converted length into 0.
     ''' </summary>
-    Public da_lencalib As Single                                            '寸法検検：測長キャリブレーション(ミリmm/Pix)
+    Public da_lencalib As Single = 1                                        '寸法検検：測長キャリブレーション(ミリmm/Pix)
     Public compmode_rgb As Boolean                                          '位置合わせ：比較モード：RGB
     Public compmode_hsv As Boolean                                          '位置合わせ：比較モード：HSV
     Public algn_omakase As Boolean                                          '位置合わせ：テンプレートマッチングで微調整

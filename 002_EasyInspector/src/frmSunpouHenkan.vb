@@ -107,6 +107,7 @@ Public Class frmSunpouHenkan
             If Not IsNumeric(label_0.Text) Then
                 Return -99999
             End If
+            Return CSng(label_0.Text)
         End If
     End Function
 
