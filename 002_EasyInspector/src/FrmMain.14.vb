@@ -31,6 +31,7 @@ Partial Public Class FrmMain
     '-2-stByouga-----------------------------------------------------------------------
     Private Sub SaveMaskAndOverlay(ByVal filePath As String)
         Dim hasMask As Boolean
+        Dim baseName As String = StdUtilities.DelExt(filePath)
         ImageProcessor.SaveBytesAsImage(InspectionEngine.PatternImageBytes, filePath, InspectionEngine.ImageSize.Width, InspectionEngine.ImageSize.Height, 100)
         ' The mask buffer is 3 bytes per pixel, so W * H * 3 entries. One nonzero byte is enough
         ' to count as a mask.
@@ -40,9 +41,9 @@ Partial Public Class FrmMain
                 Exit For
             End If
         Next
-        ' The mask and overlay names come from the folder and master name text boxes, not from the
-        ' filePath argument.
-        filePath = StdUtilities.DelExt(txtWakuFolder.Text & "\" & txtMasterGazou.Text) & "_mask.png"
+        ' The mask and overlay are named after the master file written, so Save as gives the new
+        ' master its own.
+        filePath = baseName & "_mask.png"
         If hasMask Then
             ImageProcessor.SaveBytesAsImage(InspectionEngine.MaskImageBytes, filePath, InspectionEngine.ImageSize.Width, InspectionEngine.ImageSize.Height, 100)
         Else
@@ -57,7 +58,7 @@ Partial Public Class FrmMain
         End If
         'ovl
         Try
-            filePath = StdUtilities.DelExt(txtWakuFolder.Text & "\" & txtMasterGazou.Text) & "_ovl.png"
+            filePath = baseName & "_ovl.png"
             If Not IsNothing(InspectionEngine.ThumbnailBitmap) Then
                 InspectionEngine.ThumbnailBitmap.Save(filePath.Replace("\"c, Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Png)
             End If
