@@ -403,9 +403,11 @@ Partial Public Class FrmMain
         gau_nudScaleMiddle2.Enabled = gau_chkMiddlePoint2.Checked
         gau_btnSetpos_ScaleMiddle2.Enabled = gau_chkMiddlePoint2.Checked
         Dim par As KensaPar = EditedFramePar()
+        ' Only the box that changed is stored: while a frame is put on the form, the other box
+        ' still shows the previous frame.
         If Not IsNothing(par) Then
-            par.gau_chkscalemid1 = gau_chkMiddlePoint1.Checked
-            par.gau_chkscalemid2 = gau_chkMiddlePoint2.Checked
+            If sender Is gau_chkMiddlePoint1 Then par.gau_chkscalemid1 = gau_chkMiddlePoint1.Checked
+            If sender Is gau_chkMiddlePoint2 Then par.gau_chkscalemid2 = gau_chkMiddlePoint2.Checked
         End If
         RefreshGaugeOverlay()
     End Sub
@@ -414,11 +416,11 @@ Partial Public Class FrmMain
         gau_nudScaleMax.ValueChanged, gau_nudScaleMiddle1.ValueChanged, gau_nudScaleMiddle2.ValueChanged, gau_nudJudgMin.ValueChanged, gau_nudJudgMax.ValueChanged
         Dim par As KensaPar = EditedFramePar()
         If Not IsNothing(par) Then
-            par.gau_nudscalemax = gau_nudScaleMax.Value
-            par.gau_nudscalemid1 = gau_nudScaleMiddle1.Value
-            par.gau_nudscalemid2 = gau_nudScaleMiddle2.Value
-            par.gau_nudjudgmin = gau_nudJudgMin.Value
-            par.gau_nudjudgmax = gau_nudJudgMax.Value
+            If sender Is gau_nudScaleMax Then par.gau_nudscalemax = gau_nudScaleMax.Value
+            If sender Is gau_nudScaleMiddle1 Then par.gau_nudscalemid1 = gau_nudScaleMiddle1.Value
+            If sender Is gau_nudScaleMiddle2 Then par.gau_nudscalemid2 = gau_nudScaleMiddle2.Value
+            If sender Is gau_nudJudgMin Then par.gau_nudjudgmin = gau_nudJudgMin.Value
+            If sender Is gau_nudJudgMax Then par.gau_nudjudgmax = gau_nudJudgMax.Value
         End If
         RefreshGaugeOverlay()
         ShowGaugeReadingJudge()
@@ -434,9 +436,9 @@ Partial Public Class FrmMain
     Private Sub gau_rdoDetectionMeansFail_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles gau_rdoDetectionMeansFail.CheckedChanged, gau_rdoDetectionMeansPass.CheckedChanged, gau_nudTolerance_Lamp.ValueChanged
         Dim par As KensaPar = EditedFramePar()
         If Not IsNothing(par) Then
-            par.gau_rdo_detect_is_fail = gau_rdoDetectionMeansFail.Checked
-            par.gau_rdo_detect_is_pass = gau_rdoDetectionMeansPass.Checked
-            par.gau_nudtole_lamp = gau_nudTolerance_Lamp.Value
+            If sender Is gau_rdoDetectionMeansFail Then par.gau_rdo_detect_is_fail = gau_rdoDetectionMeansFail.Checked
+            If sender Is gau_rdoDetectionMeansPass Then par.gau_rdo_detect_is_pass = gau_rdoDetectionMeansPass.Checked
+            If sender Is gau_nudTolerance_Lamp Then par.gau_nudtole_lamp = gau_nudTolerance_Lamp.Value
         End If
         ShowLampJudge()
     End Sub
