@@ -278,6 +278,8 @@ Public Class MasterTests
                                              dialog.da_rdoCorrectDim.Checked = True
                                              dialog.da_txtCorrectDim.Text = "65"
                                              dialog.da_btnOK.PerformClick()
+                                             ' A refused length leaves the dialog open.
+                                             If dialog.Visible Then dialog.da_btnCancel.PerformClick()
                                          End Sub)
                        Main.da_btnSunpouHenkan.PerformClick()
                        Assert.Equal(0.5F, InspectionEngine.InspectionParamsList(0).da_lencalib)
@@ -290,6 +292,8 @@ Public Class MasterTests
                                              dialog.da_rdoCorrectDim.Checked = True
                                              dialog.da_txtCorrectDim.Text = "50"
                                              dialog.da_btnOK.PerformClick()
+                                             ' A refused length leaves the dialog open.
+                                             If dialog.Visible Then dialog.da_btnCancel.PerformClick()
                                          End Sub)
                        Main.pr_btnSunpouHenkan.PerformClick()
                        Assert.Equal(0.125F, InspectionEngine.InspectionParamsList(0).da_lencalib)
