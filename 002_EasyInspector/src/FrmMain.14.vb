@@ -59,7 +59,7 @@ Partial Public Class FrmMain
         Try
             filePath = StdUtilities.DelExt(txtWakuFolder.Text & "\" & txtMasterGazou.Text) & "_ovl.png"
             If Not IsNothing(InspectionEngine.ThumbnailBitmap) Then
-                InspectionEngine.ThumbnailBitmap.Save(filePath, System.Drawing.Imaging.ImageFormat.Png)
+                InspectionEngine.ThumbnailBitmap.Save(filePath.Replace("\"c, Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Png)
             End If
         Catch
         End Try

@@ -1108,9 +1108,9 @@ Public Class ImageProcessor
             If UCase(Right(filename, 3)) = "JPG" Then
                 SaveJpegImageWithQuality(bmp24, filename, jpgQuality)
             ElseIf UCase(Right(filename, 3)) = "BMP" Then
-                bmp24.Save(filename, ImageFormat.Bmp)
+                bmp24.Save(filename.Replace("\"c, Path.DirectorySeparatorChar), ImageFormat.Bmp)
             ElseIf UCase(Right(filename, 3)) = "PNG" Then
-                bmp24.Save(filename, ImageFormat.Png)
+                bmp24.Save(filename.Replace("\"c, Path.DirectorySeparatorChar), ImageFormat.Png)
             End If
             Marshal.FreeHGlobal(ptrDataMaster)
             bmp24.Dispose()
@@ -1140,7 +1140,8 @@ Public Class ImageProcessor
         ext = Path.GetExtension(ext).ToLower
         fileFullPath = Path.ChangeExtension(fileName, ext)
 
-        bmp24.Save(fileFullPath, info, eparams)
+        ' GDI+ opens the file itself, so the path gets this system's separator first.
+        bmp24.Save(fileFullPath.Replace("\"c, Path.DirectorySeparatorChar), info, eparams)
         bmp24.Dispose()
         eparams.Dispose()
     End Sub
