@@ -1095,16 +1095,15 @@ Public Class ImageProcessor
     End Function
 
     ''' <summary>
-    ''' Wraps the bytes in a bitmap with stride Width × 3. GDI+ requires that stride to be a
-    ''' multiple of 4, so Width must be a multiple of 4. Only names ending in JPG, BMP or PNG,
+    ''' Copies the bytes into a 24bpp bitmap as rows of Width × 3 with no padding, so Width must be
+    ''' a multiple of 4. Only names ending in JPG, BMP or PNG,
     ''' in any case, are written; "a.jpeg" ends in "PEG", so nothing is saved. Errors show a
     ''' message box instead of propagating.
     ''' </summary>
     Friend Shared Sub SaveBytesAsImage(ByRef bufferrgb() As Byte, ByVal filename As String, ByVal Width As Integer, ByVal Height As Integer, ByVal jpgQuality As Integer)
         Try
-            Dim ptrDataMaster As IntPtr = Marshal.AllocHGlobal(Width * Height * 3)
-            Marshal.Copy(bufferrgb, 0, ptrDataMaster, Width * Height * 3)
-            Dim bmp24 As New Bitmap(Width, Height, Width * 3, PixelFormat.Format24bppRgb, ptrDataMaster)
+            ' A bitmap made over the buffer's own memory saves scrambled under libgdiplus.
+            Dim bmp24 As Bitmap = CreateBitmapFromBytes(bufferrgb, Width, Height, PixelFormat.Format24bppRgb)
             If UCase(Right(filename, 3)) = "JPG" Then
                 SaveJpegImageWithQuality(bmp24, filename, jpgQuality)
             ElseIf UCase(Right(filename, 3)) = "BMP" Then
@@ -1112,7 +1111,6 @@ Public Class ImageProcessor
             ElseIf UCase(Right(filename, 3)) = "PNG" Then
                 bmp24.Save(filename.Replace("\"c, Path.DirectorySeparatorChar), ImageFormat.Png)
             End If
-            Marshal.FreeHGlobal(ptrDataMaster)
             bmp24.Dispose()
         Catch ex As Exception
             MsgBox(ex.Message & " : File name = " & filename, MsgBoxStyle.Exclamation)
