@@ -146,7 +146,10 @@ Public Class InspectionEngine
     Friend Shared RefreshPending As Boolean
     Friend Shared CrLfSplitChars() As Char
     Friend Shared SocketNewline As String
-    Friend Shared TrimChars() As Char
+    ''' <summary>
+    ''' Characters a file name cannot hold; an ID with one of them is kept out of saved image names.
+    ''' </summary>
+    Friend Shared TrimChars() As Char = System.IO.Path.GetInvalidFileNameChars()
     Friend Shared ScratchGrid(,) As Integer
     Friend Const SpareDimension As Integer = 2
 
