@@ -1,0 +1,180 @@
+Imports System.Drawing
+Imports System.Drawing.Imaging
+Imports System.IO
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports EasyInspector
+Imports Xunit
+
+''' <summary>
+''' Pictures and a setup made here: a grey 640 x 480 scene with 100 x 100 blue squares, the
+''' master holding one at (100, 120), and one colour frame 10 pixels around it (90, 110)-(210, 230)
+''' that fails on a 40 x 40 black spot. The program is driven through its own members.
+''' </summary>
+Friend Module ResultScenes
+
+    Friend ReadOnly Property Settings As FrmSettings
+        Get
+            Return EasyInspector.My.MyProject.Forms.FrmSettings
+        End Get
+    End Property
+
+    ''' <summary>The program's own form of a path: backslashes.</summary>
+    Friend Function ProgramPath(ByVal ParamArray parts() As String) As String
+        Return Path.Combine(parts).Replace("/", "\")
+    End Function
+
+    ''' <summary>Squares at the given corners; a spot in the first square when spotted.</summary>
+    Friend Function Scene(ByVal spotted As Boolean, ByVal ParamArray corners() As Point) As Bitmap
+        Dim bmp As New Bitmap(640, 480, PixelFormat.Format24bppRgb)
+        Using g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.FromArgb(200, 200, 200))
+            For Each c As Point In corners
+                g.FillRectangle(New SolidBrush(Color.FromArgb(30, 60, 180)), c.X, c.Y, 100, 100)
+            Next
+            If spotted Then g.FillRectangle(Brushes.Black, corners(0).X + 30, corners(0).Y + 30, 40, 40)
+        End Using
+        Return bmp
+    End Function
+
+    Friend ReadOnly MasterCorner As New Point(100, 120)
+
+    Friend Function SavePicture(ByVal root As String, ByVal name As String, ByVal bmp As Bitmap) As String
+        bmp.Save(Path.Combine(root, name), ImageFormat.Bmp)
+        bmp.Dispose()
+        Return ProgramPath(root, name)
+    End Function
+
+    ''' <summary>
+    ''' The master and its setup (the shipped sample's frame, compared in RGB, no alignment, NG
+    ''' text "spot" above the range), opened as Open master opens them. edit changes frame 1.
+    ''' </summary>
+    Friend Sub OpenMaster(ByVal main As FrmMain, ByVal root As String, Optional ByVal edit As Action(Of KensaPar) = Nothing)
+        Dim sample As New KensaParFile
+        StdUtilities.OpenInit(Path.Combine(root, "SetupFiles", "Defaults", "sample_s.xml"), sample)
+        Dim p As KensaPar = sample.arrKPar(0)
+        p.waku_left = 90 : p.waku_top = 110 : p.waku_right = 210 : p.waku_bottom = 230
+        p.compmode_rgb = True
+        p.algn_omakase = False : p.algn_none = True
+        p.txtNGStrU = "spot"
+        If edit IsNot Nothing Then edit(p)
+        ReDim Preserve sample.arrKPar(0)
+        StdUtilities.SaveInit(Path.Combine(root, "master_s.xml"), sample)
+        main.OpenMasterAndSettings(SavePicture(root, "master.bmp", Scene(False, MasterCorner)))
+    End Sub
+
+    ''' <summary>Snap (F5) in no-camera mode on the picture: the no-camera window's test image.</summary>
+    Friend Function Snap(ByVal main As FrmMain, ByVal file As String) As Integer
+        EasyInspector.My.MyProject.Forms.FrmNoCamMode.txtNCDUT.Text = file
+        Return main.RunInspection(0)
+    End Function
+
+    Friend Function Row(ByVal main As FrmMain, ByVal index As Integer) As String
+        Dim cells As New List(Of String)
+        For c As Integer = 0 To main.Dgv_Result.ColumnCount - 1
+            cells.Add(Convert.ToString(main.Dgv_Result(c, index).Value))
+        Next
+        Return String.Join("|", cells)
+    End Function
+
+    ''' <summary>A private member of the program's main form, run as the form runs it.</summary>
+    Friend Function CallMain(ByVal main As FrmMain, ByVal name As String, ByVal ParamArray args() As Object) As Object
+        Return GetType(FrmMain).GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(main, args)
+    End Function
+
+    ''' <summary>Common settings as Settings writes them: no camera, plus the given elements.</summary>
+    Friend Function CommonSettings(ByVal elements As String) As String
+        Return TestApp.NoCameraSettings().Replace("</KensaPar_Com>", elements & "</KensaPar_Com>")
+    End Function
+End Module
+
+''' <summary>The program started once in no-camera mode with the master of ResultScenes.</summary>
+Public Class ResultProgram
+    Implements IDisposable
+
+    Public Root As String
+    Public Main As FrmMain
+
+    Public Sub New()
+        TestApp.Ui(Sub()
+                       Root = TestApp.NewAppRoot(TestApp.NoCameraSettings())
+                       Main = TestApp.StartProgram(Root)
+                       ResultScenes.OpenMaster(Main, Root)
+                   End Sub)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        TestApp.Ui(Sub() TestApp.CloseProgram())
+    End Sub
+End Class
+
+''' <summary>
+''' What an inspection leaves: the result table, the result CSV log, saved OK / NG pictures, the
+''' value list and the operator's visual check. Fewer than ten inspections, as without a licence
+''' key the program nags from the tenth on.
+''' </summary>
+Public Class ResultTests
+    Implements IClassFixture(Of ResultProgram)
+
+    Private ReadOnly prog As ResultProgram
+
+    Public Sub New(ByVal program As ResultProgram)
+        prog = program
+    End Sub
+
+    Private Function Dir(ByVal name As String) As String
+        Dim full As String = Path.Combine(prog.Root, name)
+        If Directory.Exists(full) Then Directory.Delete(full, True)
+        Directory.CreateDirectory(full)
+        Return full
+    End Function
+
+    Private Shared Function Files(ByVal folder As String) As String()
+        Return Directory.GetFiles(folder, "*", SearchOption.AllDirectories).Select(Function(f) f.Substring(folder.Length + 1).Replace("\", "/")).OrderBy(Function(f) f).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub InspectionsFillTableLogAndSavedPictures()
+        TestApp.Ui(Sub()
+                       Dim main As FrmMain = prog.Main
+                       Dim okDir As String = Dir("ok1")
+                       Dim ngDir As String = Dir("ng1")
+                       Settings.Chk_HozonOK.Checked = True
+                       Settings.Chk_HozonNG.Checked = True
+                       Settings.txtKekkaGazouPathOk.Text = ProgramPath(okDir)
+                       Settings.txtKekkaGazouPathNg.Text = ProgramPath(ngDir)
+                       Settings.cboSaveImgItem.SelectedIndex = 0
+                       Settings.chkCreateDateFolder.Checked = False
+                       Settings.chkLogSave.Checked = True
+                       Settings.chkCSVDaily.Checked = False
+                       Settings.rdoCsvFormatH.Checked = True
+                       Settings.txtKekkaFilePath.Text = ProgramPath(prog.Root, "log1", "result.csv")
+                       Directory.CreateDirectory(Path.Combine(prog.Root, "log1"))
+                       main.Btn_TableClear.PerformClick()
+                       main.txtID.Text = ""
+
+                       Assert.Equal(0, Snap(main, SavePicture(prog.Root, "ok.bmp", Scene(False, MasterCorner))))
+                       Assert.True(main.Pic_ShowOK.Visible)
+                       main.txtID.Text = "LOT7"
+                       Assert.Equal(1, Snap(main, SavePicture(prog.Root, "ng.bmp", Scene(True, MasterCorner))))
+                       Assert.True(main.Pic_ShowNG.Visible)
+
+                       Dim okFiles() As String = Files(okDir)
+                       Dim ngFiles() As String = Files(ngDir)
+                       Assert.Single(okFiles)
+                       Assert.Matches("^\d{12}_00001_res\.jpg$", okFiles(0))
+                       Assert.Single(ngFiles)
+                       Assert.Matches("^\d{12}_00002_LOT7_res\.jpg$", ngFiles(0))
+
+                       Assert.Equal("1|OK||" & okFiles(0).Replace("_res.jpg", ""), Row(main, 0))
+                       Assert.Equal("2|NG|1 |" & ngFiles(0).Replace("_res.jpg", ""), Row(main, 1))
+                       Assert.Equal("||" & Lang.LoadedSentences.VI186 & " = 1|" & Lang.LoadedSentences.VI187 & " = 50.00%", Row(main, 2))
+
+                       Dim log() As String = File.ReadAllLines(Path.Combine(prog.Root, "log1", "result.csv"))
+                       Assert.Equal(2, log.Length)
+                       Assert.Matches("^[^,]+,OK,1,," & okFiles(0).Replace("_res.jpg", "") & ",\*001,0\.00000,-?\d+,OK,,$", log(0))
+                       Assert.Matches("^[^,]+,NG,2,LOT7," & ngFiles(0).Replace("_res.jpg", "") & ",\*001,\d+\.\d{5},-?\d+,NG,spot,$", log(1))
+                   End Sub)
+    End Sub
+
+End Class
