@@ -177,4 +177,143 @@ Public Class ResultTests
                    End Sub)
     End Sub
 
+    <Fact>
+    Public Sub SavedPictureNamesFollowItemFormatDateFolderAndId()
+        TestApp.Ui(Sub()
+                       Dim main As FrmMain = prog.Main
+                       Dim okDir As String = Dir("ok2")
+                       Dim ngDir As String = Dir("ng2")
+                       Settings.chkLogSave.Checked = False
+                       Settings.Chk_HozonOK.Checked = True
+                       Settings.Chk_HozonNG.Checked = False
+                       Settings.txtKekkaGazouPathOk.Text = ProgramPath(okDir)
+                       Settings.txtKekkaGazouPathNg.Text = ProgramPath(ngDir)
+                       Settings.cboSaveImgItem.SelectedIndex = 2
+                       Settings.cboKekkaGazouFmt_OK.SelectedIndex = 2
+                       Settings.cboKekkaGazouFmt_NG.SelectedIndex = 1
+                       Settings.chkCreateDateFolder.Checked = True
+                       main.txtID.Text = ""
+                       Dim day As String = Format(Now, "yy-MM-dd")
+
+                       Assert.Equal(0, Snap(main, SavePicture(prog.Root, "ok.bmp", Scene(False, MasterCorner))))
+                       Dim okFiles() As String = Files(okDir)
+                       Assert.Equal(2, okFiles.Length)
+                       Assert.Matches("^" & day & "/\d{12}_\d{5}\.bmp$", okFiles(0))
+                       Assert.Equal(okFiles(0).Replace(".bmp", "_res.bmp"), okFiles(1))
+                       Assert.Equal(ImageFormat.Bmp.Guid, Image.FromFile(Path.Combine(okDir, okFiles(0))).RawFormat.Guid)
+
+                       ' A frame test ("Test this frame", RunInspection(1)) saves only by the manual
+                       ' box, which clears itself; an ID a
+                       ' file name cannot hold is left out.
+                       main.chkSaveImg.Checked = True
+                       main.txtID.Text = "A/B"
+                       EasyInspector.My.MyProject.Forms.FrmNoCamMode.txtNCDUT.Text = SavePicture(prog.Root, "ng.bmp", Scene(True, MasterCorner))
+                       Assert.Equal(1, main.RunInspection(1))
+                       Assert.False(main.chkSaveImg.Checked)
+                       Dim ngFiles() As String = Files(ngDir)
+                       Assert.Equal(2, ngFiles.Length)
+                       Assert.Matches("^" & day & "/\d{12}_\d{5}\.png$", ngFiles(0))
+                       Assert.Equal(ngFiles(0).Replace(".png", "_res.png"), ngFiles(1))
+                       Assert.Equal(ImageFormat.Png.Guid, Image.FromFile(Path.Combine(ngDir, ngFiles(1))).RawFormat.Guid)
+                       main.txtID.Text = ""
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ResultLogOneRowPerFrameInADailyFile()
+        TestApp.Ui(Sub()
+                       Dim main As FrmMain = prog.Main
+                       Dim logDir As String = Dir("log3")
+                       Settings.Chk_HozonOK.Checked = False
+                       Settings.Chk_HozonNG.Checked = False
+                       Settings.chkLogSave.Checked = True
+                       Settings.chkCSVDaily.Checked = True
+                       Settings.rdoCsvFormatV.Checked = True
+                       Settings.txtKekkaFilePath.Text = ProgramPath(logDir, "result.csv")
+                       main.txtID.Text = "V1"
+
+                       Assert.Equal(1, Snap(main, SavePicture(prog.Root, "ng.bmp", Scene(True, MasterCorner))))
+                       Assert.Equal(New String() {"result_" & Format(Now, "yyMMdd") & ".csv"}, Files(logDir))
+                       Dim log() As String = File.ReadAllLines(Directory.GetFiles(logDir)(0))
+                       Assert.Equal(2, log.Length)
+                       Assert.Matches("^[^,]+,NG,\d+,V1,$", log(0))
+                       Assert.Matches("^\*001,\d+\.\d{5},-?\d+,NG,spot$", log(1))
+
+                       Settings.rdoCsvFormatH.Checked = True
+                       Settings.chkCSVDaily.Checked = False
+                       Settings.chkLogSave.Checked = False
+                       main.txtID.Text = ""
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ValueListShowsTheListedFramesWithValueAndJudgement()
+        TestApp.Ui(Sub()
+                       Dim main As FrmMain = prog.Main
+                       Dim vlist As frmVList = EasyInspector.My.MyProject.Forms.frmVList
+                       Settings.chkVList.Checked = True
+                       Assert.True(vlist.Visible)
+                       InspectionEngine.InspectionParamsList(0).chk_showinvlist = True
+                       InspectionEngine.InspectionParamsList(0).kensamei = "square"
+
+                       Assert.Equal(1, Snap(main, SavePicture(prog.Root, "ng.bmp", Scene(True, MasterCorner))))
+                       Assert.Equal(1, vlist.dgvList.Rows.Count)
+                       Dim cells() As String = vlist.dgvList.Rows(0).Cells.Cast(Of DataGridViewCell).Select(Function(c) Convert.ToString(c.Value)).ToArray()
+                       Assert.Equal("001", cells(0))
+                       Assert.Equal("square", cells(1))
+                       Assert.Equal(Format(InspectionEngine.InspectionResults(0).values(0), "0.00"), cells(2))
+                       Assert.Equal(main.lblFail.Text, cells(3))
+                       Assert.Equal(Color.LightPink, vlist.dgvList.Rows(0).DefaultCellStyle.BackColor)
+
+                       Settings.chkVList.Checked = False
+                       InspectionEngine.InspectionParamsList(0).chk_showinvlist = False
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub VisualCheckRecordsTheOperatorsPassAndFail()
+        TestApp.Ui(Sub()
+                       Dim main As FrmMain = prog.Main
+                       Dim compare As frmCompare = EasyInspector.My.MyProject.Forms.frmCompare
+                       Dim answer As Action = Nothing
+                       Dim operatorAtScreen As New Timer With {.Interval = 100}
+                       AddHandler operatorAtScreen.Tick, Sub()
+                                                             If compare.Visible AndAlso answer IsNot Nothing Then
+                                                                 Dim a As Action = answer
+                                                                 answer = Nothing
+                                                                 a()
+                                                             End If
+                                                         End Sub
+                       operatorAtScreen.Start()
+                       Settings.chkVisualCheck.Checked = True
+                       Settings.chkLogSave.Checked = False
+                       Settings.Chk_HozonOK.Checked = False
+                       Settings.Chk_HozonNG.Checked = False
+                       Try
+                           Dim ng As String = SavePicture(prog.Root, "ng.bmp", Scene(True, MasterCorner))
+
+                           ' The operator passes the failed frame: the run passes.
+                           answer = Sub() compare.btnPass.PerformClick()
+                           Assert.Equal(0, Snap(main, ng))
+                           Assert.Null(answer)
+                           Assert.False(compare.Visible)
+                           Assert.Equal(0, InspectionEngine.InspectionResults(0).passfail)
+                           Assert.True(main.Pic_ShowOK.Visible)
+                           Assert.Matches("^\d+\|OK\|", Row(main, main.Dgv_Result.Rows.Count - 2))
+
+                           ' The remote VC command answers for the operator: 1 fails the frame.
+                           Dim reply As String = Nothing
+                           answer = Sub() reply = CStr(CallMain(main, "ExecuteCommand", "VC,1"))
+                           Assert.Equal(1, Snap(main, ng))
+                           Assert.Equal("1", reply)
+                           Assert.NotEqual(0, InspectionEngine.InspectionResults(0).passfail)
+                           Assert.True(main.Pic_ShowNG.Visible)
+                           Assert.Matches("^\d+\|NG\|1 \|", Row(main, main.Dgv_Result.Rows.Count - 2))
+                       Finally
+                           operatorAtScreen.Stop()
+                           Settings.chkVisualCheck.Checked = False
+                       End Try
+                   End Sub)
+    End Sub
+
 End Class
