@@ -1706,7 +1706,8 @@ goIOTypeCheck:
                 ' Age uses last write time in fractional days. With a 30-day limit, a file last
                 ' written 30.5 days ago goes to the Recycle Bin.
                 If (ts.TotalDays > InspectionEngine.CommonParams.nudfaillog_expiration) Then
-                    My.Computer.FileSystem.DeleteFile(stries, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.SendToRecycleBin)
+                    ' FileIO.FileSystem itself: Mono's My.Computer.FileSystem.DeleteFile deletes a directory.
+                    FileIO.FileSystem.DeleteFile(stries, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.SendToRecycleBin)
                 End If
 
             Next

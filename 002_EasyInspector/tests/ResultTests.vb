@@ -317,3 +317,83 @@ Public Class ResultTests
     End Sub
 
 End Class
+
+''' <summary>
+''' Settings that take effect at the start: the fail log (written on closing, old months removed
+''' at the start) and the kept NG state, each tried in a program of its own.
+''' </summary>
+Public Class FailLogAndLatchTests
+
+    <Fact>
+    Public Sub FailLogIsWrittenOnClosingAndExpiredMonthsGoAtTheStart()
+        TestApp.Ui(Sub()
+                       Dim root As String = TestApp.NewAppRoot(CommonSettings("<chkfaillog>true</chkfaillog><nudfaillog_expiration>30</nudfaillog_expiration>"))
+                       Dim logDir As String = Path.Combine(root, "LOG")
+                       Directory.CreateDirectory(logDir)
+                       File.WriteAllText(Path.Combine(logDir, "EILOG_2401.csv"), "old")
+                       File.SetLastWriteTime(Path.Combine(logDir, "EILOG_2401.csv"), Now.AddDays(-31))
+                       File.WriteAllText(Path.Combine(logDir, "EILOG_2402.csv"), "kept")
+                       File.SetLastWriteTime(Path.Combine(logDir, "EILOG_2402.csv"), Now.AddDays(-29))
+                       Dim main As FrmMain = TestApp.StartProgram(root)
+                       Assert.False(File.Exists(Path.Combine(logDir, "EILOG_2401.csv")))
+                       Assert.True(File.Exists(Path.Combine(logDir, "EILOG_2402.csv")))
+
+                       OpenMaster(main, root)
+                       Dim ng As String = SavePicture(root, "ng.bmp", Scene(True, MasterCorner))
+                       Dim first As DateTime = Now
+                       Assert.Equal(1, Snap(main, ng))
+                       Assert.Equal(0, Snap(main, SavePicture(root, "ok.bmp", Scene(False, MasterCorner))))
+                       Assert.Equal(1, Snap(main, ng))
+                       Assert.Equal(1, Snap(main, ng))
+                       TestApp.CloseProgram()
+
+                       ' One line per failed frame of the three failed runs, after the header.
+                       Dim log() As String = File.ReadAllLines(Path.Combine(logDir, "EILOG_" & Format(first, "yyMM") & ".csv"))
+                       Assert.Equal(4, log.Length)
+                       Assert.Equal("Date,Time,Frame No.,X,Y,W,H", log(0))
+                       For i As Integer = 1 To 3
+                           Assert.Matches("^\d\d/\d\d/\d\d,\d\d:\d\d:\d\d,001,90,110,120,120$", log(i))
+                       Next
+                       Assert.Equal(Format(first, "yy/MM/dd"), log(1).Substring(0, 8))
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub KeptNGStateBlocksTheNextRunUntilReset()
+        TestApp.Ui(Sub()
+                       Dim root As String = TestApp.NewAppRoot(CommonSettings("<chkkeepngstat>true</chkkeepngstat>"))
+                       Dim main As FrmMain = TestApp.StartProgram(root)
+                       OpenMaster(main, root)
+                       Dim ng As String = SavePicture(root, "ng.bmp", Scene(True, MasterCorner))
+                       Dim ok As String = SavePicture(root, "ok.bmp", Scene(False, MasterCorner))
+
+                       Assert.Equal(0, Snap(main, ok))
+                       Assert.False(main.btnNGReset.Visible)
+                       Assert.Equal(1, Snap(main, ng))
+                       Assert.True(main.btnNGReset.Visible)
+                       Assert.False(main.Btn_Snap.Enabled)
+                       Dim rows As Integer = main.Dgv_Result.Rows.Count
+
+                       ' Latched: neither Snap nor the remote T0 inspects.
+                       Assert.Equal(-1, Snap(main, ok))
+                       Assert.Equal("-1", CallMain(main, "ExecuteCommand", "T0"))
+                       Assert.Equal(Lang.LoadedSentences.VI271, main.lblStatus.Text)
+                       Assert.Equal(rows, main.Dgv_Result.Rows.Count)
+
+                       ' Shift+F5 resets; the next run inspects again.
+                       CallMain(main, "OnKeyDown", New KeyEventArgs(Keys.F5 Or Keys.Shift))
+                       Assert.False(main.btnNGReset.Visible)
+                       Assert.True(main.Btn_Snap.Enabled)
+                       Assert.Equal(0, Snap(main, ok))
+                       Assert.Equal(rows + 1, main.Dgv_Result.Rows.Count)
+
+                       ' The remote TR presses the reset button too.
+                       Assert.Equal(1, Snap(main, ng))
+                       Assert.Equal("0", CallMain(main, "ExecuteCommand", "TR"))
+                       Assert.False(main.btnNGReset.Visible)
+                       Assert.Equal(0, Snap(main, ok))
+                       TestApp.CloseProgram()
+                   End Sub)
+    End Sub
+
+End Class
