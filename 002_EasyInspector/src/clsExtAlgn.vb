@@ -61,6 +61,9 @@ Public Class clsExtAlgn
                 Else
                     count = 0
                 End If
+                ' rect2 is set from the frames (or, set by hand, made to enclose them) as the 360
+                ' teaching sets it, before it serves as the template.
+                My.Forms.InspectionForm.UpdateOutputRectangle()
                 Dim template As Rectangle = Rectangle.FromLTRB(.rect2_l, .rect2_t, .rect2_r, .rect2_b)
                 If template.Width <= 0 OrElse template.Height <= 0 Then Return False
                 found = ImageProcessor.PatternSearch_2D(template, srcBytes, InspectionEngine.PatternImageBytes, InspectionEngine.ImageSize,

@@ -397,3 +397,78 @@ Public Class FailLogAndLatchTests
     End Sub
 
 End Class
+
+''' <summary>
+''' External-shape alignment, tried only where option bit 0 of LicenseForm is set (without it the
+''' tab is removed). Pictures with the master's square at three places, one of them spotted.
+''' </summary>
+Public Class ExtAlignmentTests
+    Implements IClassFixture(Of ResultProgram)
+
+    Private ReadOnly prog As ResultProgram
+
+    Public Sub New(ByVal program As ResultProgram)
+        prog = program
+    End Sub
+
+    Private Shared ReadOnly Places() As Point = {New Point(240, 300), New Point(100, 120), New Point(360, 100)}
+
+    Private Function Licensed() As Boolean
+        Dim bit0 As Boolean = (EasyInspector.My.MyProject.Forms.LicenseForm.GetFlags() And 1UL) <> 0
+        Assert.Equal(bit0, prog.Main.tabWakuCommon.TabPages.Contains(prog.Main.tabpWakuCommon_ExtAlgn))
+        Return bit0
+    End Function
+
+    ''' <summary>Frame 1 set up for the method (0 single 360, 1 plural 360, 2 single 2D, 3 plural 2D).</summary>
+    Private Sub Method(ByVal select2d360 As Integer)
+        OpenMaster(prog.Main, prog.Root, Sub(p)
+                                             p.extal_chkenable = True
+                                             p.extal_rdo2d360_select = select2d360
+                                             p.al360_chkkosuu = True : p.al360_nudkosuu = 3
+                                             p.al2d_chkkosuu = True : p.al2d_nudkosuu = 3
+                                             p.al2d_cbofineness = 4 : p.al2d_cboaccu = 8
+                                         End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub EachPlaceFoundIsInspectedWithTheFramesWhereTaught()
+        TestApp.Ui(Sub()
+                       If Not Licensed() Then Return
+                       Dim main As FrmMain = prog.Main
+                       Method(3)
+                       main.Btn_TableClear.PerformClick()
+                       Assert.Equal(1, Snap(main, SavePicture(prog.Root, "three.bmp", Scene(True, Places))))
+                       Assert.Equal("1|OK||", Row(main, 0))
+                       Assert.Equal("2|OK||", Row(main, 1))
+                       Assert.Equal("3|NG|1 |", Row(main, 2))
+                       Assert.True(main.Pic_ShowNG.Visible)
+                       Dim p As KensaPar = InspectionEngine.InspectionParamsList(0)
+                       Assert.Equal(New Integer() {90, 110, 210, 230}, {p.waku_left, p.waku_top, p.waku_right, p.waku_bottom})
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub PlacesAreTheRect2CornersIn2DAndTheObjectCentresIn360()
+        TestApp.Ui(Sub()
+                       If Not Licensed() Then Return
+                       Dim bmp As Bitmap = Scene(False, Places)
+                       Dim bytes(640 * 480 * 3 - 1) As Byte
+                       ImageProcessor.CopyBitmap24ToByteArray(bmp, bytes)
+                       Dim found As Func(Of Integer, String) = Function(select2d360)
+                                                                   Method(select2d360)
+                                                                   Dim align As New clsExtAlgn
+                                                                   Dim target As Bitmap = ImageProcessor.CopyBMP24toBMP24(bmp)
+                                                                   Dim targetBytes(bytes.Length - 1) As Byte
+                                                                   Assert.True(align.Align(target, bmp, bytes, targetBytes))
+                                                                   Return String.Join(" ", align.Positions.OrderBy(Function(q) q.X).Select(Function(q) q.X & "," & q.Y))
+                                                               End Function
+                       ' 2D: frame 1 (90, 110)-(210, 230) is the template, 10 pixels around each square.
+                       Assert.Equal("90,110 230,290 350,90", found(3))
+                       Assert.Contains(found(2), found(3).Split(" "c))
+                       ' 360: the centres of the squares.
+                       Assert.Equal("150,170 290,350 410,150", found(1))
+                       Assert.Contains(found(0), found(1).Split(" "c))
+                   End Sub)
+    End Sub
+
+End Class
