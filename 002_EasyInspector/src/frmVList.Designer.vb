@@ -49,7 +49,7 @@ Partial Class frmVList
         resources.ApplyResources(Me.dgvList, "dgvList")
         Me.dgvList.Name = "dgvList"
         Me.dgvList.ReadOnly = True
-        Me.dgvList.RowTemplate.Height = 21
+        Me.dgvList.RowTemplate.Height = 24
         '
         'wakuno
         '
