@@ -144,13 +144,14 @@ Public Class ResultTests
                        Settings.txtKekkaGazouPathOk.Text = ProgramPath(okDir)
                        Settings.txtKekkaGazouPathNg.Text = ProgramPath(ngDir)
                        Settings.cboSaveImgItem.SelectedIndex = 0
+                       Settings.cboKekkaGazouFmt_OK.SelectedIndex = 0
+                       Settings.cboKekkaGazouFmt_NG.SelectedIndex = 0
                        Settings.chkCreateDateFolder.Checked = False
                        Settings.chkLogSave.Checked = True
                        Settings.chkCSVDaily.Checked = False
                        Settings.rdoCsvFormatH.Checked = True
-                       Settings.txtKekkaFilePath.Text = ProgramPath(prog.Root, "log1", "result.csv")
-                       Directory.CreateDirectory(Path.Combine(prog.Root, "log1"))
-                       main.Btn_TableClear.PerformClick()
+                       Settings.txtKekkaFilePath.Text = ProgramPath(Dir("log1"), "result.csv")
+                       CallMain(main, "ResetResultGrid") ' what Clear table does once its question is answered OK
                        main.txtID.Text = ""
 
                        Assert.Equal(0, Snap(main, SavePicture(prog.Root, "ok.bmp", Scene(False, MasterCorner))))
@@ -203,8 +204,7 @@ Public Class ResultTests
                        Assert.Equal(ImageFormat.Bmp.Guid, Image.FromFile(Path.Combine(okDir, okFiles(0))).RawFormat.Guid)
 
                        ' A frame test ("Test this frame", RunInspection(1)) saves only by the manual
-                       ' box, which clears itself; an ID a
-                       ' file name cannot hold is left out.
+                       ' box, which clears itself; an ID a file name cannot hold is left out.
                        main.chkSaveImg.Checked = True
                        main.txtID.Text = "A/B"
                        EasyInspector.My.MyProject.Forms.FrmNoCamMode.txtNCDUT.Text = SavePicture(prog.Root, "ng.bmp", Scene(True, MasterCorner))
@@ -276,12 +276,17 @@ Public Class ResultTests
                        Dim main As FrmMain = prog.Main
                        Dim compare As frmCompare = EasyInspector.My.MyProject.Forms.frmCompare
                        Dim answer As Action = Nothing
+                       Dim ticks As Integer = 0
                        Dim operatorAtScreen As New Timer With {.Interval = 100}
                        AddHandler operatorAtScreen.Tick, Sub()
+                                                             ticks += 1
                                                              If compare.Visible AndAlso answer IsNot Nothing Then
                                                                  Dim a As Action = answer
                                                                  answer = Nothing
                                                                  a()
+                                                             ElseIf ticks > 100 Then
+                                                                 ' Never shown: end the wait, so the test fails instead of hanging.
+                                                                 compare.MapResultToCode(2)
                                                              End If
                                                          End Sub
                        operatorAtScreen.Start()
@@ -294,6 +299,7 @@ Public Class ResultTests
 
                            ' The operator passes the failed frame: the run passes.
                            answer = Sub() compare.btnPass.PerformClick()
+                           ticks = 0
                            Assert.Equal(0, Snap(main, ng))
                            Assert.Null(answer)
                            Assert.False(compare.Visible)
@@ -304,6 +310,7 @@ Public Class ResultTests
                            ' The remote VC command answers for the operator: 1 fails the frame.
                            Dim reply As String = Nothing
                            answer = Sub() reply = CStr(CallMain(main, "ExecuteCommand", "VC,1"))
+                           ticks = 0
                            Assert.Equal(1, Snap(main, ng))
                            Assert.Equal("1", reply)
                            Assert.NotEqual(0, InspectionEngine.InspectionResults(0).passfail)
@@ -436,7 +443,7 @@ Public Class ExtAlignmentTests
                        If Not Licensed() Then Return
                        Dim main As FrmMain = prog.Main
                        Method(3)
-                       main.Btn_TableClear.PerformClick()
+                       CallMain(main, "ResetResultGrid") ' what Clear table does once its question is answered OK
                        Assert.Equal(1, Snap(main, SavePicture(prog.Root, "three.bmp", Scene(True, Places))))
                        Assert.Equal("1|OK||", Row(main, 0))
                        Assert.Equal("2|OK||", Row(main, 1))
