@@ -82,9 +82,12 @@ Friend Module ResultScenes
         Return GetType(FrmMain).GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(main, args)
     End Function
 
-    ''' <summary>Common settings as Settings writes them: no camera, plus the given elements.</summary>
+    ''' <summary>
+    ''' Common settings as Settings writes them: no camera, no OK / NG sound (Mono's player spins
+    ''' without a sound device), plus the given elements.
+    ''' </summary>
     Friend Function CommonSettings(ByVal elements As String) As String
-        Return TestApp.NoCameraSettings().Replace("</KensaPar_Com>", elements & "</KensaPar_Com>")
+        Return TestApp.NoCameraSettings().Replace("</KensaPar_Com>", "<sound_on_ok>false</sound_on_ok><sound_on_ng>false</sound_on_ng>" & elements & "</KensaPar_Com>")
     End Function
 End Module
 
@@ -97,7 +100,7 @@ Public Class ResultProgram
 
     Public Sub New()
         TestApp.Ui(Sub()
-                       Root = TestApp.NewAppRoot(TestApp.NoCameraSettings())
+                       Root = TestApp.NewAppRoot(CommonSettings(""))
                        Main = TestApp.StartProgram(Root)
                        ResultScenes.OpenMaster(Main, Root)
                    End Sub)
