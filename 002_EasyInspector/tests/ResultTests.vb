@@ -11,21 +11,21 @@ Imports Xunit
 ''' master holding one at (100, 120), and one colour frame 10 pixels around it (90, 110)-(210, 230)
 ''' that fails on a 40 x 40 black spot. The program is driven through its own members.
 ''' </summary>
-Friend Module ResultScenes
+Public MustInherit Class ResultScenes
 
-    Friend ReadOnly Property Settings As FrmSettings
+    Friend Shared ReadOnly Property Settings As FrmSettings
         Get
             Return EasyInspector.My.MyProject.Forms.FrmSettings
         End Get
     End Property
 
     ''' <summary>The program's own form of a path: backslashes.</summary>
-    Friend Function ProgramPath(ByVal ParamArray parts() As String) As String
+    Friend Shared Function ProgramPath(ByVal ParamArray parts() As String) As String
         Return Path.Combine(parts).Replace("/", "\")
     End Function
 
     ''' <summary>Squares at the given corners; a spot in the first square when spotted.</summary>
-    Friend Function Scene(ByVal spotted As Boolean, ByVal ParamArray corners() As Point) As Bitmap
+    Friend Shared Function Scene(ByVal spotted As Boolean, ByVal ParamArray corners() As Point) As Bitmap
         Dim bmp As New Bitmap(640, 480, PixelFormat.Format24bppRgb)
         Using g As Graphics = Graphics.FromImage(bmp)
             g.Clear(Color.FromArgb(200, 200, 200))
@@ -37,9 +37,9 @@ Friend Module ResultScenes
         Return bmp
     End Function
 
-    Friend ReadOnly MasterCorner As New Point(100, 120)
+    Friend Shared ReadOnly MasterCorner As New Point(100, 120)
 
-    Friend Function SavePicture(ByVal root As String, ByVal name As String, ByVal bmp As Bitmap) As String
+    Friend Shared Function SavePicture(ByVal root As String, ByVal name As String, ByVal bmp As Bitmap) As String
         bmp.Save(Path.Combine(root, name), ImageFormat.Bmp)
         bmp.Dispose()
         Return ProgramPath(root, name)
@@ -49,7 +49,7 @@ Friend Module ResultScenes
     ''' The master and its setup (the shipped sample's frame, compared in RGB, no alignment, NG
     ''' text "spot" above the range), opened as Open master opens them. edit changes frame 1.
     ''' </summary>
-    Friend Sub OpenMaster(ByVal main As FrmMain, ByVal root As String, Optional ByVal edit As Action(Of KensaPar) = Nothing)
+    Friend Shared Sub OpenMaster(ByVal main As FrmMain, ByVal root As String, Optional ByVal edit As Action(Of KensaPar) = Nothing)
         Dim sample As New KensaParFile
         StdUtilities.OpenInit(Path.Combine(root, "SetupFiles", "Defaults", "sample_s.xml"), sample)
         Dim p As KensaPar = sample.arrKPar(0)
@@ -64,12 +64,12 @@ Friend Module ResultScenes
     End Sub
 
     ''' <summary>Snap (F5) in no-camera mode on the picture: the no-camera window's test image.</summary>
-    Friend Function Snap(ByVal main As FrmMain, ByVal file As String) As Integer
+    Friend Shared Function Snap(ByVal main As FrmMain, ByVal file As String) As Integer
         EasyInspector.My.MyProject.Forms.FrmNoCamMode.txtNCDUT.Text = file
         Return main.RunInspection(0)
     End Function
 
-    Friend Function Row(ByVal main As FrmMain, ByVal index As Integer) As String
+    Friend Shared Function Row(ByVal main As FrmMain, ByVal index As Integer) As String
         Dim cells As New List(Of String)
         For c As Integer = 0 To main.Dgv_Result.ColumnCount - 1
             cells.Add(Convert.ToString(main.Dgv_Result(c, index).Value))
@@ -78,7 +78,7 @@ Friend Module ResultScenes
     End Function
 
     ''' <summary>A private member of the program's main form, run as the form runs it.</summary>
-    Friend Function CallMain(ByVal main As FrmMain, ByVal name As String, ByVal ParamArray args() As Object) As Object
+    Friend Shared Function CallMain(ByVal main As FrmMain, ByVal name As String, ByVal ParamArray args() As Object) As Object
         Return GetType(FrmMain).GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(main, args)
     End Function
 
@@ -86,10 +86,10 @@ Friend Module ResultScenes
     ''' Common settings as Settings writes them: no camera, no OK / NG sound (Mono's player spins
     ''' without a sound device), plus the given elements.
     ''' </summary>
-    Friend Function CommonSettings(ByVal elements As String) As String
+    Friend Shared Function CommonSettings(ByVal elements As String) As String
         Return TestApp.NoCameraSettings().Replace("</KensaPar_Com>", "<sound_on_ok>false</sound_on_ok><sound_on_ng>false</sound_on_ng>" & elements & "</KensaPar_Com>")
     End Function
-End Module
+End Class
 
 ''' <summary>The program started once in no-camera mode with the master of ResultScenes.</summary>
 Public Class ResultProgram
@@ -100,7 +100,7 @@ Public Class ResultProgram
 
     Public Sub New()
         TestApp.Ui(Sub()
-                       Root = TestApp.NewAppRoot(CommonSettings(""))
+                       Root = TestApp.NewAppRoot(ResultScenes.CommonSettings(""))
                        Main = TestApp.StartProgram(Root)
                        ResultScenes.OpenMaster(Main, Root)
                    End Sub)
@@ -117,6 +117,7 @@ End Class
 ''' key the program nags from the tenth on.
 ''' </summary>
 Public Class ResultTests
+    Inherits ResultScenes
     Implements IClassFixture(Of ResultProgram)
 
     Private ReadOnly prog As ResultProgram
@@ -333,6 +334,7 @@ End Class
 ''' at the start) and the kept NG state, each tried in a program of its own.
 ''' </summary>
 Public Class FailLogAndLatchTests
+    Inherits ResultScenes
 
     <Fact>
     Public Sub FailLogIsWrittenOnClosingAndExpiredMonthsGoAtTheStart()
@@ -413,6 +415,7 @@ End Class
 ''' tab is removed). Pictures with the master's square at three places, one of them spotted.
 ''' </summary>
 Public Class ExtAlignmentTests
+    Inherits ResultScenes
     Implements IClassFixture(Of ResultProgram)
 
     Private ReadOnly prog As ResultProgram
