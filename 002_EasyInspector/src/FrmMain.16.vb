@@ -357,11 +357,11 @@ Partial Public Class FrmMain
                         Try 'F,ファイル名
                             Select Case UCase(Strings.Right(aryItem(1), 3))
                                 Case "JPG"
-                                    Pic_DUT.Image.Save(aryItem(1), Imaging.ImageFormat.Jpeg)
+                                    Pic_DUT.Image.Save(aryItem(1).Replace("\"c, IO.Path.DirectorySeparatorChar), Imaging.ImageFormat.Jpeg)
                                 Case "BMP"
-                                    Pic_DUT.Image.Save(aryItem(1), Imaging.ImageFormat.Bmp)
+                                    Pic_DUT.Image.Save(aryItem(1).Replace("\"c, IO.Path.DirectorySeparatorChar), Imaging.ImageFormat.Bmp)
                                 Case "PNG"
-                                    Pic_DUT.Image.Save(aryItem(1), Imaging.ImageFormat.Png)
+                                    Pic_DUT.Image.Save(aryItem(1).Replace("\"c, IO.Path.DirectorySeparatorChar), Imaging.ImageFormat.Png)
                                 Case Else
                                     SetLblStatus(strCmd & ": Invalid extension.", Color.Red)
                                     ExecuteCommand = "-1"

@@ -279,7 +279,7 @@ Partial Public Class FrmMain
             ' attempt fails, nothing is reported and the steps below still run.
             For i As Integer = 0 To 100
                 Try
-                    picBinary.Image.Save(fname, System.Drawing.Imaging.ImageFormat.Bmp)
+                    picBinary.Image.Save(fname.Replace("\"c, IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Bmp)
                 Catch ex As Exception
                     Application.DoEvents()
                     Threading.Thread.Sleep(1)
