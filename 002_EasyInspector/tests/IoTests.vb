@@ -282,30 +282,22 @@ Friend Module SerialTry
 
     ''' <summary>
     ''' Mono's SerialPort opens a pseudo-terminal only with the modem-line stand-in stubs/ptyserial
-    ''' preloaded (LD_PRELOAD). True when it is; otherwise the stand-in is built, the named test runs
+    ''' preloaded (LD_PRELOAD). True when it is; otherwise the named test runs
     ''' again in a runner that preloads it, this asserts that it passed, and the result is False.
     ''' </summary>
     Friend Function PtySerialLoaded(ByVal testName As String) As Boolean
         If (Environment.GetEnvironmentVariable("LD_PRELOAD") & "").Contains("ptyserial") Then Return True
         Dim tests As String = GetType(SerialTry).Assembly.Location
-        Dim source As String = Path.GetFullPath(Path.Combine(Path.GetDirectoryName(tests), "..", "..", "..", "..", "..", "stubs", "ptyserial", "ptyserial.c"))
-        Dim shim As String = Path.Combine(Path.GetTempPath(), "ei_" & Guid.NewGuid().ToString("N") & "_ptyserial.so")
-        Dim gcc As Process = Process.Start("gcc", "-shared -fPIC -o """ & shim & """ """ & source & """ -ldl")
-        gcc.WaitForExit()
-        Assert.Equal(0, gcc.ExitCode)
+        Dim shim As String = Path.Combine(Path.GetDirectoryName(tests), "ptyserial.so")
         Dim psi As New ProcessStartInfo("mono", """" & Environment.GetCommandLineArgs()(0) & """ """ & tests & """ -noshadow -method " & testName)
         psi.UseShellExecute = False
         psi.RedirectStandardOutput = True
         psi.EnvironmentVariables("LD_PRELOAD") = shim
-        Try
-            Using runner As Process = Process.Start(psi)
-                Dim output As String = runner.StandardOutput.ReadToEnd()
-                runner.WaitForExit()
-                Assert.True(runner.ExitCode = 0 AndAlso output.Contains("Total: 1, Errors: 0, Failed: 0"), output)
-            End Using
-        Finally
-            File.Delete(shim)
-        End Try
+        Using runner As Process = Process.Start(psi)
+            Dim output As String = runner.StandardOutput.ReadToEnd()
+            runner.WaitForExit()
+            Assert.True(runner.ExitCode = 0 AndAlso output.Contains("Total: 1, Errors: 0, Failed: 0"), output)
+        End Using
         Return False
     End Function
 

@@ -365,11 +365,7 @@ Public Class SerialLinkTests
         Next
         WriteSettings(root, 96, "<comm_rdo_232c>true</comm_rdo_232c><comm_232c_commport>" & link & "</comm_232c_commport>")
         Dim master As String = MakeStrictMaster(root)
-        Dim shim As String = Path.Combine(root, "ptyserial.so")
-        Dim source As String = Path.GetFullPath(Path.Combine(bin, "..", "..", "..", "..", "..", "stubs", "ptyserial", "ptyserial.c"))
-        Dim gcc As Process = Process.Start("gcc", "-shared -fPIC -o """ & shim & """ """ & source & """ -ldl")
-        gcc.WaitForExit()
-        Assert.Equal(0, gcc.ExitCode)
+        Dim shim As String = Path.Combine(bin, "ptyserial.so")
 
         If File.Exists(link) Then File.Delete(link)
         Dim peer As New ProcessStartInfo("socat", "pty,raw,echo=0,link=" & link & " STDIO")
