@@ -249,6 +249,11 @@ Partial Public Class FrmMain
             If info_code = 0 Then
                 IsFlagFourSet = True
                 MailSender = New EMailFunctions
+                ' The alert mail's attachments: the window screenshot (SendAlertMail) and the
+                ' last captured frame (CaptureImage), written there on every run. GDI+ writes them,
+                ' so the path is joined with the system's own separator.
+                InspectionEngine.CurrentMasterName = Path.Combine(InspectionEngine.AppRootDir, "EMScreenshot.png")
+                InspectionEngine.CurrentWakuName = Path.Combine(InspectionEngine.AppRootDir, "EMImage.jpg")
 
                 Dim pro As String = Process.GetCurrentProcess.ProcessName
                 ' The process list includes this process, so a count above 1 means another copy

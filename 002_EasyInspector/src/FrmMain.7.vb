@@ -165,7 +165,8 @@ Partial Public Class FrmMain
     End Sub
 
     Friend Sub LoadDefectFile(ByVal filePath As String)
-        Dim bmp As New Bitmap(filePath)
+        ' Read through a file stream, which takes the program's backslash paths everywhere.
+        Dim bmp As Bitmap = ImageProcessor.LoadBitmapFromFile(filePath)
         Dim pixels() As Byte
         Dim count As Integer
         Dim x As Integer

@@ -46,7 +46,9 @@ Partial Public Class FrmSettings
         End If
 
         ' Hide rather than Close, so this form instance and the values in its controls stay
-        ' available.
+        ' available. The dialog result ends ShowDialog as well, which gives the main window back
+        ' its input also where hiding alone would leave it disabled (Mono).
+        Me.DialogResult = DialogResult.OK
         Me.Hide()
         frmMain.Activate()
     End Sub

@@ -65,10 +65,11 @@ Partial Public Class FrmSettings
             End If
             If withScreenshots Then
                 Dim bitmap As Bitmap
-                ' Get mainform image
+                ' Get mainform image (GDI+ opens the files itself, so the paths get this system's
+                ' separator first)
                 bitmap = New Bitmap(My.Forms.FrmMain.Width, My.Forms.FrmMain.Height)
                 My.Forms.FrmMain.DrawToBitmap(bitmap, New Rectangle(0, 0, My.Forms.FrmMain.Width, My.Forms.FrmMain.Height))
-                bitmap.Save(outputDir + "\mainform.png", Imaging.ImageFormat.Png)
+                bitmap.Save((outputDir + "\mainform.png").Replace("\"c, Path.DirectorySeparatorChar), Imaging.ImageFormat.Png)
                 bitmap.Dispose()
                 ' Get settings form images
                 bitmap = New Bitmap(Me.Width, Me.Height)
@@ -80,7 +81,7 @@ Partial Public Class FrmSettings
                     ' on the last tab.
                     Me.tabSettings.SelectedIndex = index
                     Me.DrawToBitmap(bitmap, New Rectangle(0, 0, Me.Width, Me.Height))
-                    bitmap.Save(outputDir + "\settings" + index.ToString + ".png", Imaging.ImageFormat.Png)
+                    bitmap.Save((outputDir + "\settings" + index.ToString + ".png").Replace("\"c, Path.DirectorySeparatorChar), Imaging.ImageFormat.Png)
                 Next index
                 bitmap.Dispose()
                 Me.Enabled = False

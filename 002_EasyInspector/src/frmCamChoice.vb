@@ -19,6 +19,9 @@ Public Class frmCamChoice
             File.Delete(file_path)
         End If
 
+        ' The dialog result ends ShowDialog, so the Settings window gets its input back (Mono
+        ' leaves the owner disabled when a dialog is only hidden).
+        Me.DialogResult = DialogResult.OK
         Me.Hide()
 
     End Sub

@@ -20,11 +20,13 @@ Public Class frmHotPixel
 
         lblDirection.Text = Lang.LoadedSentences.HP000
 
-        ' A negative instance number gives Defect.bmp; instance 3 gives Defect_03.bmp.
+        ' The name that FrmMain_Load loads at the next start: a negative instance number gives
+        ' defect.bmp, instance 3 gives defect3.bmp. GDI+ writes the file, so the path is joined
+        ' with the system's own separator.
         If InspectionEngine.InstanceNumber < 0 Then
-            DefectFileName = InspectionEngine.AppRootDir & "\SetupFiles\Defect.bmp"
+            DefectFileName = IO.Path.Combine(InspectionEngine.AppRootDir, "SetupFiles", "defect.bmp")
         Else
-            DefectFileName = InspectionEngine.AppRootDir & "\SetupFiles\Defect_" & Format(InspectionEngine.InstanceNumber, "00") & ".bmp"
+            DefectFileName = IO.Path.Combine(InspectionEngine.AppRootDir, "SetupFiles", "defect" & InspectionEngine.InstanceNumber.ToString & ".bmp")
         End If
 
         flg_ShowResult = My.Forms.FrmSettings.chkShowResult.Checked
@@ -49,8 +51,9 @@ Public Class frmHotPixel
                 My.Forms.FrmSettings.Pic_NGColor.BackColor = Color.Red
 
                 ' Clicked before the folder and file boxes are redirected below, while they still
-                ' hold the values captured for restore.
-                My.Forms.FrmMain.Btn_MasterSave.PerformClick()
+                ' hold the values captured for restore: the master and its frames are written over
+                ' the file that RestoreSavedSettings opens again.
+                My.Forms.FrmMain.btnMasterSave.PerformClick()
                 My.Forms.FrmMain.txtWakuFolder.Text = Environment.GetFolderPath(System.Environment.SpecialFolder.DesktopDirectory)
                 My.Forms.FrmMain.txtMasterGazou.Text = "tmp.jpg"
 

@@ -158,7 +158,8 @@ Public Class frmMaskEditFree
 
     Private Sub btnColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnColor.Click
         Dim newColor As Color
-        If StdUtilities.ColorPicker(penColor, newColor) Then
+        ' ColorPicker returns False when a colour was chosen.
+        If Not StdUtilities.ColorPicker(penColor, newColor) Then
             ' Pure white would be invisible in the overlay.
             If newColor.ToArgb() = Color.White.ToArgb() Then newColor = Color.FromArgb(254, 254, 254)
             penColor = newColor
@@ -182,7 +183,8 @@ Public Class frmMaskEditFree
         If Not IsNothing(InspectionEngine.ThumbnailBitmap) Then InspectionEngine.ThumbnailBitmap.Dispose()
         InspectionEngine.ThumbnailBitmap = ImageProcessor.CopyBMP24toBMP24(overlayBitmap)
         Try
-            overlayBitmap.Save(OverlayPath(), ImageFormat.Png)
+            ' GDI+ opens the file itself, so the path gets this system's separator first.
+            overlayBitmap.Save(OverlayPath().Replace("\"c, Path.DirectorySeparatorChar), ImageFormat.Png)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
