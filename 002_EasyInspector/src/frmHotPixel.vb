@@ -4,7 +4,7 @@
 ''' </summary>
 Public Class frmHotPixel
     Dim flg_ShowResult As Boolean
-    Dim NGColor As Color
+    Dim FoundColor As Color
     Dim Waku As String
     Dim Master As String
     Dim DefectFileName As String
@@ -30,7 +30,7 @@ Public Class frmHotPixel
         End If
 
         flg_ShowResult = My.Forms.FrmSettings.chkShowResult.Checked
-        NGColor = My.Forms.FrmSettings.Pic_NGColor.BackColor
+        FoundColor = My.Forms.FrmSettings.Pic_FoundColor.BackColor
         Waku = My.Forms.FrmMain.txtWakuFolder.Text
         Master = My.Forms.FrmMain.txtMasterGazou.Text
 
@@ -38,7 +38,7 @@ Public Class frmHotPixel
 
     Friend Sub RestoreSavedSettings()
         My.Forms.FrmSettings.chkShowResult.Checked = flg_ShowResult
-        My.Forms.FrmSettings.Pic_NGColor.BackColor = NGColor
+        My.Forms.FrmSettings.Pic_FoundColor.BackColor = FoundColor
 
         My.Forms.FrmMain.OpenMasterAndSettings(Waku & "\" & Master)
     End Sub
@@ -48,7 +48,9 @@ Public Class frmHotPixel
         Select Case lblStep.Text
             Case "Step 0"
                 My.Forms.FrmSettings.chkShowResult.Checked = True
-                My.Forms.FrmSettings.Pic_NGColor.BackColor = Color.Red
+                ' The specified-colour inspection below paints what it finds in the found colour;
+                ' LoadDefectFile takes pure red as a defect.
+                My.Forms.FrmSettings.Pic_FoundColor.BackColor = Color.Red
 
                 ' Clicked before the folder and file boxes are redirected below, while they still
                 ' hold the values captured for restore: the master and its frames are written over
@@ -67,9 +69,13 @@ Public Class frmHotPixel
                 InspectionEngine.InspectionParamsList(0).waku_bottom = InspectionEngine.ImageSize.Height - 2
                 My.Forms.FrmMain.SelectedFrameIndex = 0
                 InspectionEngine.ApplyParamsToForm(My.Forms.FrmMain, 0)
+                ' No alignment is a choice of the automatic tab; the tab decides which one runs.
+                My.Forms.FrmMain.al_TabAlgnMode.SelectedTab = My.Forms.FrmMain.al_tabpageJidou
                 My.Forms.FrmMain.al_rdoNoAlgn.Checked = True
 
                 My.Forms.FrmMain.rdoKenshutuhoushiki_shiteishoku.Checked = True
+                ' The tolerances below are RGB tolerances; a new frame has no compare mode set.
+                My.Forms.FrmMain.rdoRGB.Checked = True
                 My.Forms.FrmMain.Trk_B.Value = 60
                 My.Forms.FrmMain.Trk_G.Value = 60
                 My.Forms.FrmMain.Trk_R.Value = 60
