@@ -911,7 +911,11 @@ Partial Public Class FrmMain
                     Dim imageAttributes1 As New System.Drawing.Imaging.ImageAttributes 'なんで必要か不明
                     ' White pixels of the saved overlay are not drawn.
                     imageAttributes1.SetColorKey(Color.White, Color.White)
-                    displayedImage.DrawImage(InspectionEngine.ThumbnailBitmap, New Rectangle(New Point, InspectionEngine.ThumbnailBitmap.Size), 0, 0, InspectionEngine.ThumbnailBitmap.Width, InspectionEngine.ThumbnailBitmap.Height, GraphicsUnit.Pixel, imageAttributes1)
+                    ' Drawn from a 32-bit copy: libgdiplus applies colour keys and alpha only to
+                    ' 32-bit ARGB sources.
+                    Using ovl As New Bitmap(InspectionEngine.ThumbnailBitmap)
+                        displayedImage.DrawImage(ovl, New Rectangle(New Point, ovl.Size), 0, 0, ovl.Width, ovl.Height, GraphicsUnit.Pixel, imageAttributes1)
+                    End Using
                     displayedImage.Dispose()
                     done = True
                 Else
@@ -935,7 +939,9 @@ Partial Public Class FrmMain
                 Dim imageAttributes1 As New System.Drawing.Imaging.ImageAttributes 'なんで必要か不明
                 imageAttributes1.SetColorMatrix(mx)
 
-                displayedImage.DrawImage(InspectionEngine.PatternBitmap, New Rectangle(0, 0, InspectionEngine.PatternBitmap.Width, InspectionEngine.PatternBitmap.Height), 0, 0, InspectionEngine.PatternBitmap.Width, InspectionEngine.PatternBitmap.Height, GraphicsUnit.Pixel, imageAttributes1)
+                Using ovl As New Bitmap(InspectionEngine.PatternBitmap)
+                    displayedImage.DrawImage(ovl, New Rectangle(0, 0, ovl.Width, ovl.Height), 0, 0, ovl.Width, ovl.Height, GraphicsUnit.Pixel, imageAttributes1)
+                End Using
 
                 displayedImage.Dispose()
 

@@ -88,20 +88,23 @@ Public Class frmMaskEditFree
     End Sub
 
     ''' <summary>
-    ''' Shows the overlay over the master (white left out), or the overlay alone.
+    ''' Shows the overlay over the master (white left out), or the overlay alone. The view is a
+    ''' 32-bit copy, which Mono's PictureBox paints (it leaves 24-bit images out).
     ''' </summary>
     Private Sub ShowComposed()
         If IsNothing(overlayBitmap) Then Exit Sub
         Dim view As Bitmap
         If rdoMaster.Checked AndAlso Not IsNothing(MasterBitmap) Then
-            view = ImageProcessor.CopyBMP24toBMP24(MasterBitmap)
-            Using g As Graphics = Graphics.FromImage(view)
+            view = New Bitmap(MasterBitmap)
+            ' The colour key is applied to a 32-bit copy: libgdiplus keys out only 32-bit ARGB
+            ' sources.
+            Using g As Graphics = Graphics.FromImage(view), ovl As New Bitmap(overlayBitmap)
                 Dim attr As New ImageAttributes
                 attr.SetColorKey(Color.White, Color.White)
-                g.DrawImage(overlayBitmap, New Rectangle(0, 0, overlayBitmap.Width, overlayBitmap.Height), 0, 0, overlayBitmap.Width, overlayBitmap.Height, GraphicsUnit.Pixel, attr)
+                g.DrawImage(ovl, New Rectangle(0, 0, ovl.Width, ovl.Height), 0, 0, ovl.Width, ovl.Height, GraphicsUnit.Pixel, attr)
             End Using
         Else
-            view = ImageProcessor.CopyBMP24toBMP24(overlayBitmap)
+            view = New Bitmap(overlayBitmap)
         End If
         ' MasterBitmap itself may be the shown image (set by the caller), so only an earlier
         ' composed view is disposed.
