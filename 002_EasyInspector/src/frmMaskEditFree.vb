@@ -89,7 +89,7 @@ Public Class frmMaskEditFree
 
     ''' <summary>
     ''' Shows the overlay over the master (white left out), or the overlay alone. The view is a
-    ''' 32-bit copy, which Mono's PictureBox paints (it leaves 24-bit images out).
+    ''' 32-bit copy: under Mono this unscaled PictureBox stayed blank with a 24-bit one.
     ''' </summary>
     Private Sub ShowComposed()
         If IsNothing(overlayBitmap) Then Exit Sub
