@@ -236,16 +236,22 @@ Partial Public Class FrmSettings
 
     Private Function GetAdminGroupStatus() As String
         Try
-            ' determine whether the user is a member of the Administrators group
-            Using context As New PrincipalContext(ContextType.Machine)
-                Dim user As UserPrincipal = UserPrincipal.Current
-                ' S-1-5-32-544 is the well-known SID of the built-in Administrators group, so the
-                ' lookup does not depend on the localized group name. The result is "True",
-                ' "False" or "Error".
-                Dim group As GroupPrincipal = GroupPrincipal.FindByIdentity(context, "S-1-5-32-544")
-                Dim isMember As Boolean = user.IsMemberOf(group)
-                Return isMember.ToString
-            End Using
+            ' determine whether the user is a member of the Administrators group. The lookup is a
+            ' lambda, compiled only when it is called here: a missing account-management assembly
+            ' (Mono has none) then fails inside this Try rather than in the caller.
+            Dim lookup As Func(Of String) =
+                Function()
+                    Using context As New PrincipalContext(ContextType.Machine)
+                        Dim user As UserPrincipal = UserPrincipal.Current
+                        ' S-1-5-32-544 is the well-known SID of the built-in Administrators group, so
+                        ' the lookup does not depend on the localized group name. The result is
+                        ' "True", "False" or "Error".
+                        Dim group As GroupPrincipal = GroupPrincipal.FindByIdentity(context, "S-1-5-32-544")
+                        Dim isMember As Boolean = user.IsMemberOf(group)
+                        Return isMember.ToString
+                    End Using
+                End Function
+            Return lookup()
         Catch
             Return "Error"
         End Try
