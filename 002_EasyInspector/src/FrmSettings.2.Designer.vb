@@ -1721,7 +1721,7 @@ Partial Class FrmSettings
         'em_nudFailRetries
         '
         resources.ApplyResources(Me.em_nudFailRetries, "em_nudFailRetries")
-        Me.em_nudFailRetries.Maximum = New Decimal(New Integer() {999, 0, 0, 0})
+        Me.em_nudFailRetries.Maximum = New Decimal(New Integer() {10, 0, 0, 0})
         Me.em_nudFailRetries.Name = "em_nudFailRetries"
         '
         'em_nudFailInterval
