@@ -28,9 +28,24 @@ Public Class SettingsTests
         t.Start()
     End Sub
 
+    ''' <summary>
+    ''' TestApp.StartProgram with new forms, as a new process has them: the forms that the program
+    ''' only hides would otherwise keep what an earlier start did to them.
+    ''' </summary>
+    Friend Shared Function Start(ByVal root As String, ParamArray args() As String) As FrmMain
+        With EasyInspector.My.MyProject.Forms
+            .FrmSettings = Nothing
+            .frmHotPixel = Nothing
+            .frmConci = Nothing
+            .LicenseForm = Nothing
+            .frmCamChoice = Nothing
+        End With
+        Return TestApp.StartProgram(root, args)
+    End Function
+
     ''' <summary>Opens the frame settings panel, where Settings..., Concierge and Save master are.</summary>
     Friend Shared Function StartWithPanel(ByVal root As String, ParamArray args() As String) As FrmMain
-        Dim main As FrmMain = TestApp.StartProgram(root, args)
+        Dim main As FrmMain = Start(root, args)
         main.Btn_SettingOpen.PerformClick()
         Return main
     End Function
@@ -79,7 +94,7 @@ Public Class SettingsTests
                        Using fs As New FileStream(Path.Combine(root, "Japanese.xml"), FileMode.Open)
                            japanese = CType(New Xml.Serialization.XmlSerializer(GetType(Sentences)).Deserialize(fs), Sentences)
                        End Using
-                       main = TestApp.StartProgram(root)
+                       main = Start(root)
                        With Settings()
                            Assert.True(.chkDispCrossLine.Checked)
                            Assert.Equal(321D, .nudTableMax.Value)
@@ -139,8 +154,10 @@ Public Class SettingsTests
                        ' The restore ends the program without saving over the restored settings.
                        TestApp.Pump(1000)
                        TestApp.CloseProgram()
+                       ' A new process starts without the restore's pending flag.
+                       InspectionEngine.RefreshPending = False
                        Assert.DoesNotContain("<nudTableMax>444</nudTableMax>", File.ReadAllText(Path.Combine(root, "SetupFiles", "init_com.xml")))
-                       main = TestApp.StartProgram(root)
+                       main = Start(root)
                        Assert.Equal(100D, Settings().nudTableMax.Value)
                        TestApp.CloseProgram()
                    End Sub)
@@ -227,7 +244,7 @@ Public Class SettingsTests
                        TestApp.CloseProgram()
 
                        InspectionEngine.ScratchGrid = Nothing
-                       main = TestApp.StartProgram(root, "7")
+                       main = Start(root, "7")
                        Dim grid(,) As Integer = InspectionEngine.ScratchGrid
                        Assert.NotNull(grid)
                        Assert.Equal(hot.Length, grid.GetLength(1))
