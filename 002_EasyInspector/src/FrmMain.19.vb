@@ -9,6 +9,15 @@ Partial Public Class FrmMain
 #End Region '>> chk_code_str_rec <<
 
 #Region " >> OCR Dictionary << "
+    ''' <summary>
+    ''' Opens the conversion dictionary (frmDictionary). Its tables are read from dictionary.xml the
+    ''' first time; its close button saves and hides it, so later openings show them as left.
+    ''' </summary>
+    Private Sub ocr_btnDictionary_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ocr_btnDictionary.Click
+        If My.Forms.frmDictionary.dgvToN.RowCount = 0 Then My.Forms.frmDictionary.PopulateGrids()
+        My.Forms.frmDictionary.Show()
+        My.Forms.frmDictionary.Activate()
+    End Sub
 
 #End Region ' OCR Dictionary
 
@@ -344,7 +353,7 @@ Partial Public Class FrmMain
                     result = result.Substring(substringStart - 1, substringEnd - substringStart + 1)
 
                 Else
-                    SetLblStatus("The length of " & result & " is less than " & InspectionEngine.InspectionParamsList(waku).cr_nudsubstring_end.ToString(), Color.Red)
+                    SetLblStatus("The length of " & result & " is less than " & substringEnd.ToString(), Color.Red)
 
                     Return Chr(0)
                 End If
@@ -515,7 +524,7 @@ Partial Public Class FrmMain
             ' When the other frame cannot supply a string, the frame fails at once. Drawing is
             ' skipped and text stays as it was.
             If InspectionEngine.InspectionParamsList(waku).ocr_chkcompwithotherframe Then
-                otherString = GetOtherFrameString(waku, Convert.ToInt32(InspectionEngine.InspectionParamsList(waku).ocr_nudcompframe) - 1, InspectionEngine.InspectionParamsList(waku).ocr_chksubstring, Convert.ToInt32(InspectionEngine.InspectionParamsList(waku).ocr_nudsubstring_start), Convert.ToInt32(InspectionEngine.InspectionParamsList(waku).cr_nudsubstring_end), True)
+                otherString = GetOtherFrameString(waku, Convert.ToInt32(InspectionEngine.InspectionParamsList(waku).ocr_nudcompframe) - 1, InspectionEngine.InspectionParamsList(waku).ocr_chksubstring, Convert.ToInt32(InspectionEngine.InspectionParamsList(waku).ocr_nudsubstring_start), Convert.ToInt32(InspectionEngine.InspectionParamsList(waku).ocr_nudsubstring_end), True)
 
                 If otherString = Chr(0) Then
                     ngFlag = 1
@@ -538,6 +547,13 @@ Partial Public Class FrmMain
                     ocrEngines(waku).PreProcess(New Rectangle(rect2.Location, frameBitmap.Size), preParam, k, 0)
 
                     text = ocrEngines(waku).GetOCRString(filterParam, InspectionEngine.InspectionParamsList(waku).ocr_txtincludestring, HitResize)
+
+                    ' "Check format": the read is put into the format, through the dictionary's tables
+                    ' (read from dictionary.xml the first time), before it is judged.
+                    If InspectionEngine.InspectionParamsList(waku).ocr_chkfmtstring Then
+                        If My.Forms.frmDictionary.dgvToN.RowCount = 0 Then My.Forms.frmDictionary.PopulateGrids()
+                        text = FormatOcrText(text, InspectionEngine.InspectionParamsList(waku).cr_txtformatstr)
+                    End If
 
                     If InspectionEngine.InspectionParamsList(waku).ocr_chknumjudg Then
                         matched = IsNumberInRange(text, InspectionEngine.InspectionParamsList(waku).ocr_nudnumjudg_l, InspectionEngine.InspectionParamsList(waku).ocr_nudnumjudg_h)
@@ -824,6 +840,8 @@ ocr_result:
         txtRecognitionName1.Text = ""
         txtRecognitionName2.Text = ""
         picBoundary.Image = Nothing
+        ' The binary picture of the last clicked character is the engine's, which OpenFonts disposed.
+        picBinary.Image = Nothing
         lblRecogPts0.Text = ""
         lblRecogPts1.Text = ""
         lblRecogPts2.Text = ""
