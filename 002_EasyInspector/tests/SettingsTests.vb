@@ -33,6 +33,8 @@ Public Class SettingsTests
     ''' only hides would otherwise keep what an earlier start did to them.
     ''' </summary>
     Friend Shared Function Start(ByVal root As String, ParamArray args() As String) As FrmMain
+        ' A main window that an earlier test left open would be shown again instead of loaded.
+        If Application.OpenForms.OfType(Of FrmMain).Any() Then TestApp.CloseProgram()
         With EasyInspector.My.MyProject.Forms
             .FrmSettings = Nothing
             .frmHotPixel = Nothing
