@@ -65,10 +65,11 @@ Partial Public Class FrmSettings
             End If
             If withScreenshots Then
                 Dim bitmap As Bitmap
-                ' Get mainform image
+                ' Get mainform image (GDI+ opens the files itself, so the paths get this system's
+                ' separator first)
                 bitmap = New Bitmap(My.Forms.FrmMain.Width, My.Forms.FrmMain.Height)
                 My.Forms.FrmMain.DrawToBitmap(bitmap, New Rectangle(0, 0, My.Forms.FrmMain.Width, My.Forms.FrmMain.Height))
-                bitmap.Save(outputDir + "\mainform.png", Imaging.ImageFormat.Png)
+                bitmap.Save((outputDir + "\mainform.png").Replace("\"c, Path.DirectorySeparatorChar), Imaging.ImageFormat.Png)
                 bitmap.Dispose()
                 ' Get settings form images
                 bitmap = New Bitmap(Me.Width, Me.Height)
@@ -80,7 +81,7 @@ Partial Public Class FrmSettings
                     ' on the last tab.
                     Me.tabSettings.SelectedIndex = index
                     Me.DrawToBitmap(bitmap, New Rectangle(0, 0, Me.Width, Me.Height))
-                    bitmap.Save(outputDir + "\settings" + index.ToString + ".png", Imaging.ImageFormat.Png)
+                    bitmap.Save((outputDir + "\settings" + index.ToString + ".png").Replace("\"c, Path.DirectorySeparatorChar), Imaging.ImageFormat.Png)
                 Next index
                 bitmap.Dispose()
                 Me.Enabled = False
@@ -235,16 +236,22 @@ Partial Public Class FrmSettings
 
     Private Function GetAdminGroupStatus() As String
         Try
-            ' determine whether the user is a member of the Administrators group
-            Using context As New PrincipalContext(ContextType.Machine)
-                Dim user As UserPrincipal = UserPrincipal.Current
-                ' S-1-5-32-544 is the well-known SID of the built-in Administrators group, so the
-                ' lookup does not depend on the localized group name. The result is "True",
-                ' "False" or "Error".
-                Dim group As GroupPrincipal = GroupPrincipal.FindByIdentity(context, "S-1-5-32-544")
-                Dim isMember As Boolean = user.IsMemberOf(group)
-                Return isMember.ToString
-            End Using
+            ' determine whether the user is a member of the Administrators group. The lookup is a
+            ' lambda, compiled only when it is called here: a missing account-management assembly
+            ' (Mono has none) then fails inside this Try rather than in the caller.
+            Dim lookup As Func(Of String) =
+                Function()
+                    Using context As New PrincipalContext(ContextType.Machine)
+                        Dim user As UserPrincipal = UserPrincipal.Current
+                        ' S-1-5-32-544 is the well-known SID of the built-in Administrators group, so
+                        ' the lookup does not depend on the localized group name. The result is
+                        ' "True", "False" or "Error".
+                        Dim group As GroupPrincipal = GroupPrincipal.FindByIdentity(context, "S-1-5-32-544")
+                        Dim isMember As Boolean = user.IsMemberOf(group)
+                        Return isMember.ToString
+                    End Using
+                End Function
+            Return lookup()
         Catch
             Return "Error"
         End Try

@@ -4,7 +4,7 @@
 ''' </summary>
 Public Class frmHotPixel
     Dim flg_ShowResult As Boolean
-    Dim NGColor As Color
+    Dim FoundColor As Color
     Dim Waku As String
     Dim Master As String
     Dim DefectFileName As String
@@ -20,15 +20,17 @@ Public Class frmHotPixel
 
         lblDirection.Text = Lang.LoadedSentences.HP000
 
-        ' A negative instance number gives Defect.bmp; instance 3 gives Defect_03.bmp.
+        ' The name that FrmMain_Load loads at the next start: a negative instance number gives
+        ' defect.bmp, instance 3 gives defect3.bmp. GDI+ writes the file, so the path is joined
+        ' with the system's own separator.
         If InspectionEngine.InstanceNumber < 0 Then
-            DefectFileName = InspectionEngine.AppRootDir & "\SetupFiles\Defect.bmp"
+            DefectFileName = IO.Path.Combine(InspectionEngine.AppRootDir, "SetupFiles", "defect.bmp")
         Else
-            DefectFileName = InspectionEngine.AppRootDir & "\SetupFiles\Defect_" & Format(InspectionEngine.InstanceNumber, "00") & ".bmp"
+            DefectFileName = IO.Path.Combine(InspectionEngine.AppRootDir, "SetupFiles", "defect" & InspectionEngine.InstanceNumber.ToString & ".bmp")
         End If
 
         flg_ShowResult = My.Forms.FrmSettings.chkShowResult.Checked
-        NGColor = My.Forms.FrmSettings.Pic_NGColor.BackColor
+        FoundColor = My.Forms.FrmSettings.Pic_FoundColor.BackColor
         Waku = My.Forms.FrmMain.txtWakuFolder.Text
         Master = My.Forms.FrmMain.txtMasterGazou.Text
 
@@ -36,7 +38,7 @@ Public Class frmHotPixel
 
     Friend Sub RestoreSavedSettings()
         My.Forms.FrmSettings.chkShowResult.Checked = flg_ShowResult
-        My.Forms.FrmSettings.Pic_NGColor.BackColor = NGColor
+        My.Forms.FrmSettings.Pic_FoundColor.BackColor = FoundColor
 
         My.Forms.FrmMain.OpenMasterAndSettings(Waku & "\" & Master)
     End Sub
@@ -46,11 +48,14 @@ Public Class frmHotPixel
         Select Case lblStep.Text
             Case "Step 0"
                 My.Forms.FrmSettings.chkShowResult.Checked = True
-                My.Forms.FrmSettings.Pic_NGColor.BackColor = Color.Red
+                ' The specified-colour inspection below paints what it finds in the found colour;
+                ' LoadDefectFile takes pure red as a defect.
+                My.Forms.FrmSettings.Pic_FoundColor.BackColor = Color.Red
 
                 ' Clicked before the folder and file boxes are redirected below, while they still
-                ' hold the values captured for restore.
-                My.Forms.FrmMain.Btn_MasterSave.PerformClick()
+                ' hold the values captured for restore: the master and its frames are written over
+                ' the file that RestoreSavedSettings opens again.
+                My.Forms.FrmMain.btnMasterSave.PerformClick()
                 My.Forms.FrmMain.txtWakuFolder.Text = Environment.GetFolderPath(System.Environment.SpecialFolder.DesktopDirectory)
                 My.Forms.FrmMain.txtMasterGazou.Text = "tmp.jpg"
 
@@ -64,9 +69,13 @@ Public Class frmHotPixel
                 InspectionEngine.InspectionParamsList(0).waku_bottom = InspectionEngine.ImageSize.Height - 2
                 My.Forms.FrmMain.SelectedFrameIndex = 0
                 InspectionEngine.ApplyParamsToForm(My.Forms.FrmMain, 0)
+                ' No alignment is a choice of the automatic tab; the tab decides which one runs.
+                My.Forms.FrmMain.al_TabAlgnMode.SelectedTab = My.Forms.FrmMain.al_tabpageJidou
                 My.Forms.FrmMain.al_rdoNoAlgn.Checked = True
 
                 My.Forms.FrmMain.rdoKenshutuhoushiki_shiteishoku.Checked = True
+                ' The tolerances below are RGB tolerances; a new frame has no compare mode set.
+                My.Forms.FrmMain.rdoRGB.Checked = True
                 My.Forms.FrmMain.Trk_B.Value = 60
                 My.Forms.FrmMain.Trk_G.Value = 60
                 My.Forms.FrmMain.Trk_R.Value = 60

@@ -88,20 +88,23 @@ Public Class frmMaskEditFree
     End Sub
 
     ''' <summary>
-    ''' Shows the overlay over the master (white left out), or the overlay alone.
+    ''' Shows the overlay over the master (white left out), or the overlay alone. The view is a
+    ''' 32-bit copy: under Mono this unscaled PictureBox stayed blank with a 24-bit one.
     ''' </summary>
     Private Sub ShowComposed()
         If IsNothing(overlayBitmap) Then Exit Sub
         Dim view As Bitmap
         If rdoMaster.Checked AndAlso Not IsNothing(MasterBitmap) Then
-            view = ImageProcessor.CopyBMP24toBMP24(MasterBitmap)
-            Using g As Graphics = Graphics.FromImage(view)
+            view = New Bitmap(MasterBitmap)
+            ' The colour key is applied to a 32-bit copy: libgdiplus keys out only 32-bit ARGB
+            ' sources.
+            Using g As Graphics = Graphics.FromImage(view), ovl As New Bitmap(overlayBitmap)
                 Dim attr As New ImageAttributes
                 attr.SetColorKey(Color.White, Color.White)
-                g.DrawImage(overlayBitmap, New Rectangle(0, 0, overlayBitmap.Width, overlayBitmap.Height), 0, 0, overlayBitmap.Width, overlayBitmap.Height, GraphicsUnit.Pixel, attr)
+                g.DrawImage(ovl, New Rectangle(0, 0, ovl.Width, ovl.Height), 0, 0, ovl.Width, ovl.Height, GraphicsUnit.Pixel, attr)
             End Using
         Else
-            view = ImageProcessor.CopyBMP24toBMP24(overlayBitmap)
+            view = New Bitmap(overlayBitmap)
         End If
         ' MasterBitmap itself may be the shown image (set by the caller), so only an earlier
         ' composed view is disposed.
@@ -158,7 +161,8 @@ Public Class frmMaskEditFree
 
     Private Sub btnColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnColor.Click
         Dim newColor As Color
-        If StdUtilities.ColorPicker(penColor, newColor) Then
+        ' ColorPicker returns False when a colour was chosen.
+        If Not StdUtilities.ColorPicker(penColor, newColor) Then
             ' Pure white would be invisible in the overlay.
             If newColor.ToArgb() = Color.White.ToArgb() Then newColor = Color.FromArgb(254, 254, 254)
             penColor = newColor
@@ -182,7 +186,8 @@ Public Class frmMaskEditFree
         If Not IsNothing(InspectionEngine.ThumbnailBitmap) Then InspectionEngine.ThumbnailBitmap.Dispose()
         InspectionEngine.ThumbnailBitmap = ImageProcessor.CopyBMP24toBMP24(overlayBitmap)
         Try
-            overlayBitmap.Save(OverlayPath(), ImageFormat.Png)
+            ' GDI+ opens the file itself, so the path gets this system's separator first.
+            overlayBitmap.Save(OverlayPath().Replace("\"c, Path.DirectorySeparatorChar), ImageFormat.Png)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
