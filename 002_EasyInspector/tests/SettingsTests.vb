@@ -245,7 +245,6 @@ Public Class SettingsTests
                        Assert.Equal("sample.JPG", main.txtMasterGazou.Text)
                        TestApp.CloseProgram()
 
-                       InspectionEngine.ScratchGrid = Nothing
                        main = Start(root, "7")
                        Dim grid(,) As Integer = InspectionEngine.ScratchGrid
                        Assert.NotNull(grid)

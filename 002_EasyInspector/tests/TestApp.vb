@@ -94,6 +94,7 @@ Public Module TestApp
     ''' </summary>
     Public Function StartProgram(ByVal root As String, ParamArray args() As String) As FrmMain
         InspectionEngine.CommonParams = Nothing
+        InspectionEngine.ScratchGrid = Nothing ' a hot-pixel map of an earlier start
         Program.Start(root, args)
         Dim main As FrmMain = EasyInspector.My.MyProject.Forms.FrmMain
         main.Show()

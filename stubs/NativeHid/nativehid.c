@@ -33,7 +33,7 @@
 #define VENDOR_ID 0x1352
 #define PRODUCT_ID 0x0121
 #define FIRST_HANDLE 0x100
-#define MAX_HANDLES 16
+#define MAX_HANDLES 1024 /* the program keeps its handle to its end: one per start in a test process */
 #define DEVINFO_TOKEN 0x5e7
 #define PREPARSED_TOKEN 0x9a7
 #define INVALID_HANDLE (-1)
