@@ -334,10 +334,7 @@ SkipFlag1:
                     Else
                         buffer = ImageProcessor.DemosaicPatternD(BaslerCamForm.GetByteArr(), BaslerCamForm.GetByteArr.Length, wh.Width, wh.Height)
                     End If
-                    ' This constructor does not copy the pixels, so buffer must stay allocated
-                    ' until the bitmap is disposed. The stride w * 3 must be a multiple of 4,
-                    ' which limits widths to multiples of 4.
-                    capturedBitmap = New Bitmap(wh.Width, wh.Height, wh.Width * 3, PixelFormat.Format24bppRgb, buffer)
+                    capturedBitmap = ImageProcessor.CreateBitmapFromPointer(buffer, wh.Width, wh.Height)
 
                 ElseIf CubeBayerActive Or CubeActive Then  'icubeset
                     capturedBitmap = ImageProcessor.CreateBitmapFromBytes(CubeCamera.GetByteArr(), CubeCamera.imgsz.Width, CubeCamera.imgsz.Height, PixelFormat.Format24bppRgb)
@@ -428,7 +425,8 @@ SkipFlag1:
                             MsgBox(Lang.LoadedSentences.VI127 + DirectShowUtility.GetMediaTypeName(mt.subType.ToString()), MsgBoxStyle.Information)
                         End If
 
-                        ' Same stride and lifetime rule as the Basler bitmap.
+                        ' This constructor does not copy the pixels, so buffer must stay allocated
+                        ' until the bitmap is disposed; the stride w * 3 must be a multiple of 4.
                         capturedBitmap = New Bitmap(w, h, w * 3, PixelFormat.Format24bppRgb, buffer)
 
                         ' 自動回転

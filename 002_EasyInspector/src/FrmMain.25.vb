@@ -215,7 +215,7 @@ Partial Public Class FrmMain
                 bgImage.get(img)
                 If Not IsNothing(CachedBitmap) Then CachedBitmap.Dispose()
 
-                CachedBitmap = New Bitmap(InspectionEngine.ImageSize.Width, InspectionEngine.ImageSize.Height, InspectionEngine.ImageSize.Width * 3, System.Drawing.Imaging.PixelFormat.Format24bppRgb, img)
+                CachedBitmap = ImageProcessor.CreateBitmapFromPointer(img, InspectionEngine.ImageSize.Width, InspectionEngine.ImageSize.Height)
                 Pic_View.Image = CachedBitmap
 
                 Application.DoEvents()
@@ -794,7 +794,7 @@ Partial Public Class FrmMain
                 Me.NativeHandle = ImageProcessor.DemosaicPatternD(Me.BaslerCamForm.GetByteArr, Me.BaslerCamForm.GetByteArr.Length, imageSize.Width, imageSize.Height)
             End If
 
-            Dim bmp As New Bitmap(imageSize.Width, imageSize.Height, imageSize.Width * 3, System.Drawing.Imaging.PixelFormat.Format24bppRgb, Me.NativeHandle)
+            Dim bmp As Bitmap = ImageProcessor.CreateBitmapFromPointer(Me.NativeHandle, imageSize.Width, imageSize.Height)
 
             If InspectionEngine.CommonParams.cbocamrotflip > 0 Then        '2012/03/31
 

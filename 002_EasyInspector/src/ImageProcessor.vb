@@ -723,6 +723,17 @@ Public Class ImageProcessor
     End Function
 
     ''' <summary>
+    ''' A bitmap with a copy of the width × height packed 24-bit pixels at pixels, as a camera
+    ''' frame or a demosaic result holds them. Unlike a Bitmap built on that memory (whose 24-bit
+    ''' rows Mono's GDI+ reads as 32-bit ones), it stays valid once the memory is freed.
+    ''' </summary>
+    Friend Shared Function CreateBitmapFromPointer(ByVal pixels As IntPtr, ByVal width As Integer, ByVal height As Integer) As Bitmap
+        Dim bytes(width * height * 3 - 1) As Byte
+        Marshal.Copy(pixels, bytes, 0, bytes.Length)
+        Return CreateBitmapFromBytes(bytes, width, height, PixelFormat.Format24bppRgb)
+    End Function
+
+    ''' <summary>
     ''' Returns a new bitmap in which each byte becomes 255 − value, so 30 becomes 225. The
     ''' input is unchanged.
     ''' </summary>

@@ -326,9 +326,8 @@ lb01retry:
                 FrameGrabber.ReadBuffer(buf)
                 bmp = ImageProcessor.CreateBitmapFromBytes(buf, w, h, PixelFormat.Format24bppRgb)
             ElseIf IsFlagSixSet Then
-                ' bm is taken as a pointer to 24-bit pixels with a stride of Width * 3; this
-                ' constructor requires the stride to be a multiple of 4.
-                bmp = New Bitmap(InspectionEngine.ImageSize.Width, InspectionEngine.ImageSize.Height, InspectionEngine.ImageSize.Width * 3, PixelFormat.Format24bppRgb, bm)
+                ' bm is taken as a pointer to 24-bit pixels with a stride of Width * 3.
+                bmp = ImageProcessor.CreateBitmapFromPointer(bm, InspectionEngine.ImageSize.Width, InspectionEngine.ImageSize.Height)
 
             ElseIf BaslerBayerActive Or BaslerActive Then 'Basler
                 Dim imgSize As Drawing.Size = BaslerCamForm.imgsz
@@ -348,7 +347,7 @@ lb01retry:
                     arr = BaslerCamForm.GetByteArr()
                     pBmp = ImageProcessor.DemosaicPatternD(arr, BaslerCamForm.GetByteArr().Length, imgSize.Width, imgSize.Height)
                 End If
-                bmp = New Bitmap(imgSize.Width, imgSize.Height, imgSize.Width * 3, PixelFormat.Format24bppRgb, pBmp)
+                bmp = ImageProcessor.CreateBitmapFromPointer(pBmp, imgSize.Width, imgSize.Height)
             ElseIf CubeBayerActive Or CubeActive Then
                 Dim buff() As Byte
                 buff = CubeCamera.GetByteArr
