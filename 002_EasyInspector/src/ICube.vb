@@ -20,7 +20,7 @@ Public Class ICube
     Public gSaveCallback As Boolean
 
     Private ROI As ICubeApi.ROI_PROPERTY
-    Private liveimgbuff As Byte()
+    Private liveimgbuff As Byte() = New Byte() {}
     '--- callback
     Public Delegate Function ICube_CallbackDelegate() As Integer
     Dim m_ICube_CallbackDelegate As ICube_CallbackDelegate
