@@ -124,8 +124,8 @@ Partial Module CameraController
                 Try
                     main_AP.Invoke(New MethodInvoker(Sub() deliver_image_AP(main_AP, pimage_AP)))
                 Catch
-                    ' The main form is gone.
-                    Exit Do
+                    ' Polling ends with the main form; any other failure costs only this frame.
+                    If main_AP.IsDisposed Then Exit Do
                 End Try
             Else
                 Threading.Thread.Sleep(100)

@@ -40,9 +40,7 @@ Public Class CameraProgram
         Environment.SetEnvironmentVariable("STUB_CAMERA_IMAGE", If(picture, CameraProgram.Picture(Root, True), Nothing))
         TestApp.Dialogs.Clear()
         Main = TestApp.StartProgram(Root)
-        ' The start timer gives the inspect button (and the live view) once the form is up. The
-        ' frame settings panel holds the master and camera controls.
-        WaitFor(Function() Main.Btn_Snap.Enabled)
+        ' The frame settings panel holds the master and camera controls.
         Main.Btn_SettingOpen.PerformClick()
     End Sub
 
@@ -65,6 +63,14 @@ Public Class CameraProgram
             TestApp.Pump(20)
         Loop
         Return True
+    End Function
+
+    ''' <summary>
+    ''' True once the live view shows the picture and Inspect is usable: the start timer gives
+    ''' both (a trigger camera's live view runs on the live timer) a few seconds after the start.
+    ''' </summary>
+    Public Function LiveAndReady() As Boolean
+        Return WaitFor(Function() ShowsPicture(Main.Pic_View.Image) AndAlso Main.Btn_Snap.Enabled)
     End Function
 
     ''' <summary>True when img shows the picture: red left, blue right, green in the frame.</summary>
@@ -90,11 +96,9 @@ Public Class CameraProgram
     ''' square) and the exposure and gain set through the boxes and read back from the camera.
     ''' </summary>
     Public Sub LiveMasterInspectExposure(ByVal exposure As Decimal, ByVal gain As Decimal)
-        Assert.True(WaitFor(Function() ShowsPicture(Main.Pic_View.Image)), "live view")
+        Assert.True(LiveAndReady(), "live view")
         Main.Btn_MasterRefresh.PerformClick()
         Assert.True(MasterIsPicture(), "master")
-        ' The frame compares with the master in RGB.
-        Main.rdoRGB.Checked = True
         Main.Btn_Snap.PerformClick()
         Assert.Equal(0, InspectionEngine.InspectionResults(0).passfail)
         Environment.SetEnvironmentVariable("STUB_CAMERA_IMAGE", Picture(Root, False))
@@ -135,7 +139,7 @@ Public Class BaslerCameraTests
     Public Sub RepeatedInspectionRunsUntilStop()
         TestApp.Ui(Sub()
                        Dim main As FrmMain = program.Main
-                       Assert.True(CameraProgram.WaitFor(Function() CameraProgram.ShowsPicture(main.Pic_View.Image)))
+                       Assert.True(program.LiveAndReady())
                        main.Btn_MasterRefresh.PerformClick()
                        Dim settings As FrmSettings = EasyInspector.My.MyProject.Forms.FrmSettings
                        settings.nudKurikaeshiInterval.Value = 0
@@ -234,7 +238,7 @@ Public Class CameraTypeTests
     Public Sub BaumerLiveViewAndMaster()
         Run("TXG", Sub(p)
                        Assert.Equal("BM", p.Main.GetModeCode())
-                       Assert.True(CameraProgram.WaitFor(Function() CameraProgram.ShowsPicture(p.Main.Pic_View.Image)), "live view " & If(p.Main.Pic_View.Image Is Nothing, "none", p.Main.Pic_View.Image.Size.ToString() & CType(p.Main.Pic_View.Image, Bitmap).GetPixel(100, 240).ToString()) & InspectionEngine.ImageSize.ToString() & p.Main.Rdo_ViewChange_Li.Checked)
+                       Assert.True(CameraProgram.WaitFor(Function() CameraProgram.ShowsPicture(p.Main.Pic_View.Image)), "live view")
                        p.Main.Btn_MasterRefresh.PerformClick()
                        Assert.True(CameraProgram.MasterIsPicture(), "master")
                    End Sub)
@@ -297,10 +301,9 @@ Public Class CameraTypeTests
                 "<txtNWCamURL>" & url & "</txtNWCamURL><txtNWCamID>inspector</txtNWCamID><txtNWCamPasswd>secret</txtNWCamPasswd></KensaPar_Com>"
             Run("NETWORK_CAM", Sub(p)
                                    Assert.Equal("NW", p.Main.GetModeCode())
-                                   Assert.True(CameraProgram.WaitFor(Function() CameraProgram.ShowsPicture(p.Main.Pic_View.Image)), "live view")
+                                   Assert.True(p.LiveAndReady(), "live view")
                                    p.Main.Btn_MasterRefresh.PerformClick()
                                    Assert.True(CameraProgram.MasterIsPicture(), "master")
-                                   p.Main.rdoRGB.Checked = True
                                    p.Main.Btn_Snap.PerformClick()
                                    Assert.Equal(0, InspectionEngine.InspectionResults(0).passfail)
                                    Environment.SetEnvironmentVariable("STUB_CAMERA_IMAGE", CameraProgram.Picture(p.Root, False))
