@@ -108,6 +108,8 @@ Public Module TestApp
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
             f.Dispose()
         Next
+        ' The pulse-motion board that a stage start opened, as the program's end releases it.
+        DeviceApi.CloseDevice(DeviceInitializer.DeviceHandle)
         Pump(200)
     End Sub
 End Module
