@@ -46,8 +46,9 @@ Public Class StageTests
                            stage.YCcwButton.PerformClick()
                            Assert.Equal(-2000, stage.ReadAxisPosition(stage.YAxisIndex))
                            ' Z is not in use: its buttons do nothing.
+                           Dim z As Integer = stage.ReadAxisPosition(stage.ZAxisIndex)
                            stage.ZCwButton.PerformClick()
-                           Assert.Equal(0, stage.ReadAxisPosition(stage.ZAxisIndex))
+                           Assert.Equal(z, stage.ReadAxisPosition(stage.ZAxisIndex))
 
                            ' Speeds: 5000 pulses per second make a 1000-pulse step take 0.2 s.
                            stage.XMaxSpeedTextBox.Text = "5000"

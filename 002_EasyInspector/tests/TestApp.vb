@@ -93,8 +93,13 @@ Public Module TestApp
     ''' Program.Start in root, then FrmMain shown as Application.Run shows it, its Load run through.
     ''' </summary>
     Public Function StartProgram(ByVal root As String, ParamArray args() As String) As FrmMain
+        ' As in a new process: no window, settings or hot-pixel map of an earlier start.
+        Dim forms As Object = EasyInspector.My.MyProject.Forms
+        For Each p As Reflection.PropertyInfo In forms.GetType().GetProperties()
+            If GetType(Form).IsAssignableFrom(p.PropertyType) Then p.SetValue(forms, Nothing)
+        Next
         InspectionEngine.CommonParams = Nothing
-        InspectionEngine.ScratchGrid = Nothing ' a hot-pixel map of an earlier start
+        InspectionEngine.ScratchGrid = Nothing
         Program.Start(root, args)
         Dim main As FrmMain = EasyInspector.My.MyProject.Forms.FrmMain
         main.Show()
@@ -108,8 +113,9 @@ Public Module TestApp
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
             f.Dispose()
         Next
-        ' The pulse-motion board that a stage start opened, as the program's end releases it.
+        ' The boards that an edition's start opened, as the program's end releases them.
         DeviceApi.CloseDevice(DeviceInitializer.DeviceHandle)
+        Dio464Driver.dio464_CloseDevice(1)
         Pump(200)
     End Sub
 End Module
