@@ -624,13 +624,10 @@ Partial Public Class FrmMain
 
         ShowMasterView()
 
-        ' bool_1 is set on frame 0 only when extal_rdo2d360_select is 1 or less.
+        ' AlignmentPending is set on frame 0 only when extal_rdo2d360_select is 1 or less.
         If chkExtAlgnEnable.Checked And InspectionEngine.InspectionParamsList(0).extal_rdo2d360_select <= 1 Then InspectionEngine.InspectionParamsList(0).AlignmentPending = True
 
-        Dim forms As My.MyProject.MyForms = My.Forms
-        Dim extAlignment As frmExtAlignment = forms.frmExtAlignment
-        InspectionEngine.UpdateAlignmentVisibility(Me, extAlignment)
-        forms.frmExtAlignment = extAlignment
+        InspectionEngine.UpdateAlignmentVisibility(Me, My.Forms.frmExtAlignment)
 
     End Sub
 

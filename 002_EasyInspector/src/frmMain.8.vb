@@ -555,7 +555,7 @@ lbGrabRetry:
     End Function
 
     ''' <summary>
-    ''' Output bits for interface 2 (FrmIoBoard port 1): bit 0 busy, bit 1 OK, bit 2 NG. For
+    ''' Output bits for interface 2 (frmUsbio port 1): bit 0 busy, bit 1 OK, bit 2 NG. For
     ''' interface 1 (USBIO port 1) bits 0 and 1 are always written high, bit 2 is cleared while
     ''' busy, bit 3 is set for NG. Arduino pins are 18 busy, 19 OK and 20 (HitResize) NG. Lamps are
     ''' 1 OK, 2 NG, 3 busy.

@@ -27,10 +27,7 @@ Partial Public Class FrmMain
         ShowOnlyPicture(Pic_Master)
 
         SetupPctRects()
-        Dim forms As My.MyProject.MyForms = My.Forms
-        Dim extAlignment As frmExtAlignment = forms.frmExtAlignment
-        InspectionEngine.UpdateAlignmentVisibility(Me, extAlignment)
-        forms.frmExtAlignment = extAlignment
+        InspectionEngine.UpdateAlignmentVisibility(Me, My.Forms.frmExtAlignment)
 
         lblPos_RGB.Visible = True
         lblInspTime.Visible = False
