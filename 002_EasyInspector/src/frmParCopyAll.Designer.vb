@@ -41,8 +41,6 @@ Partial Class frmParCopyAll
         Me.nudWakuSize_H = New System.Windows.Forms.NumericUpDown()
         Me.chkWakuSelect = New System.Windows.Forms.CheckBox()
         Me.lstTargets = New System.Windows.Forms.CheckedListBox()
-        Me.btnAll = New System.Windows.Forms.Button()
-        Me.btnNone = New System.Windows.Forms.Button()
         Me.btnApply = New System.Windows.Forms.Button()
         Me.btnClose = New System.Windows.Forms.Button()
         CType(Me.NudWaku_BunkatsuTaishou, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -231,22 +229,6 @@ Partial Class frmParCopyAll
         Me.lstTargets.CheckOnClick = True
         Me.lstTargets.FormattingEnabled = True
         '
-        'btnAll
-        '
-        Me.btnAll.Location = New System.Drawing.Point(12, 358)
-        Me.btnAll.Name = "btnAll"
-        Me.btnAll.Size = New System.Drawing.Size(75, 23)
-        Me.btnAll.Text = "All"
-        Me.btnAll.UseVisualStyleBackColor = True
-        '
-        'btnNone
-        '
-        Me.btnNone.Location = New System.Drawing.Point(93, 358)
-        Me.btnNone.Name = "btnNone"
-        Me.btnNone.Size = New System.Drawing.Size(75, 23)
-        Me.btnNone.Text = "None"
-        Me.btnNone.UseVisualStyleBackColor = True
-        '
         'btnApply
         '
         Me.btnApply.Location = New System.Drawing.Point(132, 392)
@@ -269,8 +251,6 @@ Partial Class frmParCopyAll
         Me.ClientSize = New System.Drawing.Size(300, 427)
         Me.Controls.Add(Me.btnClose)
         Me.Controls.Add(Me.btnApply)
-        Me.Controls.Add(Me.btnNone)
-        Me.Controls.Add(Me.btnAll)
         Me.Controls.Add(Me.lstTargets)
         Me.Controls.Add(Me.chkWakuSelect)
         Me.Controls.Add(Me.nudWakuSize_H)
@@ -326,8 +306,6 @@ Partial Class frmParCopyAll
     Friend WithEvents nudWakuSize_H As System.Windows.Forms.NumericUpDown
     Friend WithEvents chkWakuSelect As System.Windows.Forms.CheckBox
     Friend WithEvents lstTargets As System.Windows.Forms.CheckedListBox
-    Friend WithEvents btnAll As System.Windows.Forms.Button
-    Friend WithEvents btnNone As System.Windows.Forms.Button
     Friend WithEvents btnApply As System.Windows.Forms.Button
     Friend WithEvents btnClose As System.Windows.Forms.Button
 End Class

@@ -76,18 +76,6 @@ Public Class frmParCopyAll
         My.Forms.FrmMain.DrawWakuRectangles(False, flags, False, True)
     End Sub
 
-    Private Sub btnAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAll.Click
-        For i As Integer = 0 To lstTargets.Items.Count - 1
-            lstTargets.SetItemChecked(i, i <> SourceIndex())
-        Next
-    End Sub
-
-    Private Sub btnNone_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnNone.Click
-        For i As Integer = 0 To lstTargets.Items.Count - 1
-            lstTargets.SetItemChecked(i, False)
-        Next
-    End Sub
-
     ''' <summary>
     ''' Changing the source frame here selects it on the main form too, which refreshes the size
     ''' boxes through SetCurrentWaku.
