@@ -16,10 +16,7 @@ Public Class frmPasswd
     End Sub
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
-        ' The stored password may be Nothing when it was never set; it then matches an empty entry.
-        Dim stored As String = My.Forms.FrmSettings.txtPasswd.Text
-        If IsNothing(stored) Then stored = ""
-        If txtPasswd.Text = stored Then
+        If txtPasswd.Text = My.Forms.FrmSettings.txtPasswd.Text Then
             PassOK = True
             Me.DialogResult = System.Windows.Forms.DialogResult.OK
             Me.Close()
