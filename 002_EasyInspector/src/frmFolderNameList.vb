@@ -23,9 +23,6 @@ Public Class frmFolderNameList
                 lstFonts.Items.Add(Path.GetFileName(d))
             Next
         End If
-        selectedname = ""
-        copysrcname = ""
-        txtName.Text = ""
     End Sub
 
     Private Sub chkCopy_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkCopy.CheckedChanged
@@ -62,8 +59,6 @@ Public Class frmFolderNameList
     End Sub
 
     Private Sub Cancel_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel_Button.Click
-        selectedname = ""
-        copysrcname = ""
         Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.Close()
     End Sub
