@@ -74,10 +74,6 @@ Public Class frmMaskEditFree
     ''' </summary>
     Private Sub frmMaskEditFree_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.VisibleChanged
         If Not Me.Visible Then Exit Sub
-        If IsNothing(MasterBitmap) Then
-            If IsNothing(InspectionEngine.PatternBitmap) Then Exit Sub
-            MasterBitmap = ImageProcessor.CopyBMP24toBMP24(InspectionEngine.PatternBitmap)
-        End If
         If Not overlayLoaded OrElse IsNothing(overlayBitmap) OrElse overlayBitmap.Size <> MasterBitmap.Size Then
             If Not IsNothing(overlayBitmap) Then overlayBitmap.Dispose()
             overlayBitmap = NewOverlay()
