@@ -1,5 +1,6 @@
 ' Not a vendor API: the input-bit file that the board stand-ins of this project share
-' (Dio464Driver, DioDriver, USBIO, DeviceApi, LattePanda.Firmata.frmArduino).
+' (Dio464Driver, DioDriver, USBIO, DeviceApi, LattePanda.Firmata.frmArduino, and StageController,
+' which compiles this file in).
 ' Each board keeps its input bits in its Shared member InputBits, where a test sets them. For a
 ' try against the running program, the environment variable STUB_IO_INPUTS names a text file
 ' holding the input bits as one integer (decimal, or hex written 0x.. or &H..); while the file

@@ -14,8 +14,8 @@
 '   R<a> / R<a>h    acceleration 0-F (hex), get / set
 '   T<r><a> / T<r><a>n     teach point of row r (hex 0-F), get / set; -2147483648 is an empty point
 '   I               inputs, two hex digits;  O / O<hh>   outputs, get / set, two hex digits
-' Inputs: the integer (decimal, or hex written 0x.. or &H..) in the file that the environment
-' variable STUB_IO_INPUTS names, bit n = input n ON; 0 while it is unset.
+' Inputs: the STUB_IO_INPUTS file (see stubs/Devices/StubInputs.vb), bit n = input n ON; 0 while it
+' is unset.
 Imports System.IO
 
 Module StageController
@@ -190,16 +190,9 @@ Module StageController
     End Sub
 
     Private Function ReadInputs() As Integer
-        Dim path As String = Environment.GetEnvironmentVariable("STUB_IO_INPUTS")
-        If String.IsNullOrEmpty(path) OrElse Not File.Exists(path) Then Return 0
-        Dim text As String = File.ReadAllText(path).Trim()
-        Dim value As Integer
-        If text.StartsWith("0x", StringComparison.OrdinalIgnoreCase) OrElse text.StartsWith("&H", StringComparison.OrdinalIgnoreCase) Then
-            If Not Integer.TryParse(text.Substring(2), Globalization.NumberStyles.HexNumber, Nothing, value) Then Return 0
-        ElseIf Not Integer.TryParse(text, value) Then
-            Return 0
-        End If
-        Return value And &HFF
+        Dim bits As Integer = 0
+        ReadInputFile(bits)
+        Return bits And &HFF
     End Function
 
 End Module
