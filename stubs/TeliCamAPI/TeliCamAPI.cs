@@ -6,8 +6,6 @@
 using System;
 using System.Collections.Generic;
 using System.Drawing;
-using System.Drawing.Imaging;
-using System.IO;
 using System.Runtime.InteropServices;
 
 namespace Teli.TeliCamAPI.NET
@@ -158,7 +156,6 @@ namespace Teli.TeliCamAPI.NET
             { "TriggerMode", new[] { "Off", "On" } },
             { "TriggerSequence", new[] { "TriggerSequence0" } },
             { "TriggerSource", new[] { "Software", "Line0" } },
-            { "PixelFormat", new[] { "RGB8", "Mono8" } },
         };
         // Float nodes: minimum, maximum, value at power-up (exposure in microseconds, gain in dB).
         private static readonly Dictionary<string, double[]> floats = new Dictionary<string, double[]>
@@ -257,23 +254,18 @@ namespace Teli.TeliCamAPI.NET
     {
         private readonly CameraDevice dev;
         private IntPtr buffer = IntPtr.Zero;
-        private CameraPixelFormat format;
         private bool started;
 
         public event ImageAcquiredEventHandler ImageAcquired;
 
         internal CameraStream(CameraDevice device) { dev = device; }
 
-        /// <summary>The pixel format in force now is the one of every frame until Close.</summary>
         public CamApiStatus Open(ref int maxPayloadSize)
         {
             if (!dev.opened)
                 return CamApiStatus.NOT_OPENED;
             if (buffer == IntPtr.Zero)
-            {
-                format = CameraGenApi.Value("PixelFormat") == "Mono8" ? CameraPixelFormat.MONO_8 : CameraPixelFormat.RGB_8;
                 buffer = Marshal.AllocHGlobal(Payload());
-            }
             maxPayloadSize = Payload();
             return CamApiStatus.SUCCESS;
         }
@@ -303,12 +295,12 @@ namespace Teli.TeliCamAPI.NET
 
         private int Payload()
         {
-            return dev.size.Width * dev.size.Height * (format == CameraPixelFormat.MONO_8 ? 1 : 3);
+            return dev.size.Width * dev.size.Height * 3;
         }
 
         /// <summary>
         /// Takes the picture anew and raises ImageAcquired on the triggering thread before returning:
-        /// RGB8 as R,G,B bytes, Mono8 as luminance, rows without padding.
+        /// RGB8, R,G,B bytes in rows without padding.
         /// </summary>
         internal void Deliver()
         {
@@ -319,54 +311,15 @@ namespace Teli.TeliCamAPI.NET
             byte[] frame = new byte[Payload()];
             for (int i = 0; i < w * h; i++)
             {
-                byte b = bgr[3 * i], g = bgr[3 * i + 1], r = bgr[3 * i + 2];
-                if (format == CameraPixelFormat.MONO_8)
-                {
-                    frame[i] = (byte)((299 * r + 587 * g + 114 * b) / 1000);
-                }
-                else
-                {
-                    frame[3 * i] = r;
-                    frame[3 * i + 1] = g;
-                    frame[3 * i + 2] = b;
-                }
+                frame[3 * i] = bgr[3 * i + 2];
+                frame[3 * i + 1] = bgr[3 * i + 1];
+                frame[3 * i + 2] = bgr[3 * i];
             }
             Marshal.Copy(frame, 0, buffer, frame.Length);
-            CameraImageInfo info = new CameraImageInfo { PixelFormat = format, SizeX = w, SizeY = h, Size = frame.Length, BufferPointer = buffer };
+            CameraImageInfo info = new CameraImageInfo { PixelFormat = CameraPixelFormat.RGB_8, SizeX = w, SizeY = h, Size = frame.Length, BufferPointer = buffer };
             ImageAcquiredEventHandler handler = ImageAcquired;
             if (handler != null)
                 handler(this, new ImageAcquiredEventArgs(info));
-        }
-    }
-
-    /// <summary>The picture named by STUB_CAMERA_IMAGE, read anew on every use.</summary>
-    internal static class Picture
-    {
-        private static string Path { get { return Environment.GetEnvironmentVariable("STUB_CAMERA_IMAGE"); } }
-
-        internal static bool Present { get { return !String.IsNullOrEmpty(Path) && File.Exists(Path); } }
-
-        internal static Size Size()
-        {
-            using (Image pic = Image.FromFile(Path))
-                return pic.Size;
-        }
-
-        /// <summary>The picture at its pixel size in a w x h frame (cropped, or padded with black), as B,G,R rows.</summary>
-        internal static byte[] Bgr(int w, int h)
-        {
-            byte[] bgr = new byte[w * h * 3];
-            using (Image pic = Image.FromFile(Path))
-            using (Bitmap frame = new Bitmap(w, h, PixelFormat.Format24bppRgb))
-            {
-                using (Graphics g = Graphics.FromImage(frame))
-                    g.DrawImage(pic, 0, 0, pic.Width, pic.Height);
-                BitmapData data = frame.LockBits(new Rectangle(0, 0, w, h), ImageLockMode.ReadOnly, PixelFormat.Format24bppRgb);
-                for (int y = 0; y < h; y++)
-                    Marshal.Copy(data.Scan0 + y * data.Stride, bgr, y * w * 3, w * 3);
-                frame.UnlockBits(data);
-            }
-            return bgr;
         }
     }
 }
