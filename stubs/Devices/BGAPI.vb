@@ -4,9 +4,9 @@
 ' STUB_CAMERA_IMAGE names a picture file (the same variable as the Teli and pylon stand-ins); with
 ' the variable unset, or its file missing, the system counts no camera and a camera made before
 ' fails to open. Every frame is that picture, read anew, so a changed file gives the next frame.
-' A frame is packed row after row from the top, without padding, in the pixel format set:
-' BGR8 (35127317 = &H02180015, 3 bytes B, G, R per pixel, what Format24bppRgb with stride
-' width * 3 reads), RGB8 (&H02180014) or Mono8 (&H01080001, 1 byte). Frame size is the picture's.
+' A frame is packed row after row from the top, without padding, in the one pixel format the
+' caller sets: BGR8 (35127317 = &H02180015, 3 bytes B, G, R per pixel, what Format24bppRgb with
+' stride width * 3 reads). Frame size is the picture's.
 ' A trigger, when set, fires at each getImage: the stand-in has no trigger line of its own.
 ' Return codes as the callers test them: 1 success; -1 failed, -2 not open, -3 no frame (timeout),
 ' -4 already done (the image is already queued), -5 invalid parameter.
@@ -25,8 +25,6 @@ Namespace BGAPI
         Friend Const InvalidParameter As Integer = -5
 
         Friend Const PixelFormatBgr8 As Integer = &H2180015
-        Friend Const PixelFormatRgb8 As Integer = &H2180014
-        Friend Const PixelFormatMono8 As Integer = &H1080001
 
         ''' <summary>
         ''' The picture the camera delivers, or Nothing while there is no camera.
@@ -123,7 +121,6 @@ Namespace BGAPI
         Private isOpen As Boolean
         Private started As Boolean
         Private polling As Boolean
-        Private frameFormat As Integer = PixelFormatBgr8
         ' The image setImage gave for the next frame, and the one filled last.
         Private queued As Image
         Private lastFilled As Image
@@ -179,8 +176,7 @@ Namespace BGAPI
         Public Function setPixelFormat(ByVal format As Integer) As Integer
             If Not isOpen Then Return NotOpen
             If started Then Return Failed
-            If format <> PixelFormatBgr8 AndAlso format <> PixelFormatRgb8 AndAlso format <> PixelFormatMono8 Then Return InvalidParameter
-            frameFormat = format
+            If format <> PixelFormatBgr8 Then Return InvalidParameter
             Return Ok
         End Function
 
@@ -213,7 +209,7 @@ Namespace BGAPI
                 image = lastFilled
                 Return Ok
             End If
-            If Not queued.Fill(picturePath, frameFormat) Then Return Timeout
+            If Not queued.Fill(picturePath) Then Return Timeout
             image = queued
             lastFilled = queued
             queued = Nothing
@@ -239,10 +235,10 @@ Namespace BGAPI
         End Function
 
         ''' <summary>
-        ''' Reads the picture and packs it into this image in the given pixel format. False when the
-        ''' picture cannot be read.
+        ''' Reads the picture and packs it into this image as BGR8. False when the picture cannot be
+        ''' read.
         ''' </summary>
-        Friend Function Fill(ByVal path As String, ByVal format As Integer) As Boolean
+        Friend Function Fill(ByVal path As String) As Boolean
             Dim data As Byte()
             Try
                 data = File.ReadAllBytes(path)
@@ -264,30 +260,11 @@ Namespace BGAPI
                         End Using
                         Dim bd As BitmapData = frame.LockBits(New Rectangle(0, 0, w, h), ImageLockMode.ReadOnly, PixelFormat.Format24bppRgb)
                         Try
-                            Dim bytesPerPixel As Integer = If(format = PixelFormatMono8, 1, 3)
-                            Dim rowIn(w * 3 - 1) As Byte
-                            Dim rowOut(w * bytesPerPixel - 1) As Byte
-                            Allocate(w * h * bytesPerPixel)
+                            Dim row(w * 3 - 1) As Byte
+                            Allocate(w * h * 3)
                             For y As Integer = 0 To h - 1
-                                Marshal.Copy(IntPtr.Add(bd.Scan0, y * bd.Stride), rowIn, 0, rowIn.Length)
-                                For x As Integer = 0 To w - 1
-                                    Dim b As Byte = rowIn(x * 3)
-                                    Dim gr As Byte = rowIn(x * 3 + 1)
-                                    Dim r As Byte = rowIn(x * 3 + 2)
-                                    Select Case format
-                                        Case PixelFormatBgr8
-                                            rowOut(x * 3) = b
-                                            rowOut(x * 3 + 1) = gr
-                                            rowOut(x * 3 + 2) = r
-                                        Case PixelFormatRgb8
-                                            rowOut(x * 3) = r
-                                            rowOut(x * 3 + 1) = gr
-                                            rowOut(x * 3 + 2) = b
-                                        Case Else
-                                            rowOut(x) = CByte((299 * r + 587 * gr + 114 * b) \ 1000)
-                                    End Select
-                                Next
-                                Marshal.Copy(rowOut, 0, IntPtr.Add(buffer, y * rowOut.Length), rowOut.Length)
+                                Marshal.Copy(IntPtr.Add(bd.Scan0, y * bd.Stride), row, 0, row.Length)
+                                Marshal.Copy(row, 0, IntPtr.Add(buffer, y * row.Length), row.Length)
                             Next
                         Finally
                             frame.UnlockBits(bd)
