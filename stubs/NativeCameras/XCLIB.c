@@ -103,17 +103,16 @@ int pxd_goUnLive(int unitmap)
     return 0;
 }
 
-/* The area ulx..lrx-1, uly..lry-1 (-1: to the edge) in colour space "BGR" or "RGB"; returns the
- * number of values read. */
+/* The area ulx..lrx-1, uly..lry-1 (-1: to the edge) in colour space "BGR"; returns the number of
+ * values read. */
 int pxd_readuchar(int unitmap, int framebuf, int ulx, int uly, int lrx, int lry, unsigned char *data, int count, const char *colorspace)
 {
     int rc = frame(unitmap, framebuf);
-    int rgb = colorspace != NULL && strcmp(colorspace, "RGB") == 0;
     int n = 0;
 
     if (rc != 0)
         return rc;
-    if (colorspace == NULL || (!rgb && strcmp(colorspace, "BGR") != 0))
+    if (colorspace == NULL || strcmp(colorspace, "BGR") != 0)
         return PXERNOCOLOR;
     if (lrx < 0 || lrx > width) lrx = width;
     if (lry < 0 || lry > height) lry = height;
@@ -123,7 +122,7 @@ int pxd_readuchar(int unitmap, int framebuf, int ulx, int uly, int lrx, int lry,
         for (int x = ulx; x < lrx; x++) {
             const unsigned char *p = buffer + ((size_t)y * width + x) * 3;
             for (int c = 0; c < 3 && n < count; c++)
-                data[n++] = p[rgb ? 2 - c : c];
+                data[n++] = p[c];
         }
     }
     return n;
