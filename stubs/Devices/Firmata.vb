@@ -118,7 +118,7 @@ Namespace LattePanda.Firmata
         ''' <summary>
         ''' The levels of the input pins (bit n = pin n high), or 0 while the board is not open.
         ''' </summary>
-        Public Function ReadInputs() As Integer
+        Private Function ReadInputs() As Integer
             If Not isOpen Then Return 0
             Return Not InputBits And PinMask And Not outputPins
         End Function
