@@ -51,31 +51,6 @@ Public Class MasterTests
         Return dir.Replace("/", "\") & "\" & name
     End Function
 
-    ''' <summary>Runs answer once the given dialog is shown (its ShowDialog keeps the message loop going).</summary>
-    '''<summary>Runs answer on the first open form of type T (a dialog the program makes itself).</summary>
-    Private Shared Sub WhenOpen(Of T As Form)(ByVal answer As Action(Of T))
-        Dim timer As New Timer With {.Interval = 50}
-        AddHandler timer.Tick, Sub()
-                                   Dim f As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible)
-                                   If f Is Nothing Then Exit Sub
-                                   timer.Stop()
-                                   timer.Dispose()
-                                   answer(f)
-                               End Sub
-        timer.Start()
-    End Sub
-
-    Private Shared Sub WhenShown(ByVal dialog As Form, ByVal answer As Action)
-        Dim t As New Timer With {.Interval = 50}
-        AddHandler t.Tick, Sub()
-                               If Not dialog.Visible Then Exit Sub
-                               t.Stop()
-                               t.Dispose()
-                               answer()
-                           End Sub
-        t.Start()
-    End Sub
-
     <Fact>
     Public Sub SetupWithTwoFramesAndMaskIsBackAfterRestart()
         TestApp.Ui(Sub()
@@ -96,7 +71,7 @@ Public Class MasterTests
                        InspectionEngine.MouseRectangle.mrect = New System.Drawing.Rectangle(100, 120, 200, 220)
 
                        ' Frame 2 is added as a copy of frame 1, then set to dimension measurement.
-                       WhenShown(EasyInspector.My.MyProject.Forms.frmParCopy, Sub() EasyInspector.My.MyProject.Forms.frmParCopy.OK_Button.PerformClick())
+                       SettingsTests.WhenShown(Function() EasyInspector.My.MyProject.Forms.frmParCopy, Sub() EasyInspector.My.MyProject.Forms.frmParCopy.OK_Button.PerformClick())
                        Main.btnWakuTsuika.PerformClick()
                        Assert.Equal(2, InspectionEngine.InspectionParamsList.Length)
                        Main.txtKensamei.Text = "dim"
@@ -192,7 +167,7 @@ Public Class MasterTests
                        ' Frame 2 takes frame 1's settings and keeps its own place.
                        Main.nudKensaWakuBangou.Value = 2
                        Main.SetCurrentWaku(1)
-                       WhenShown(EasyInspector.My.MyProject.Forms.frmParCopy, Sub()
+                       SettingsTests.WhenShown(Function() EasyInspector.My.MyProject.Forms.frmParCopy, Sub()
                                                                                  EasyInspector.My.MyProject.Forms.frmParCopy.nudKensaWakuBangou.Value = 1
                                                                                  EasyInspector.My.MyProject.Forms.frmParCopy.OK_Button.PerformClick()
                                                                              End Sub)
@@ -228,12 +203,12 @@ Public Class MasterTests
                        InspectionEngine.MaskImageBytes(mark) = 255
 
                        ' OK with nothing previewed keeps the mask.
-                       WhenOpen(Of ShiftRot)(Sub(f) f.Btn_OK.PerformClick())
+                       EditionSupport.WhenShown(Of ShiftRot)(Sub(f) f.Btn_OK.PerformClick())
                        Main.Btn_MaskRotShift.PerformClick()
                        Assert.Equal(255, InspectionEngine.MaskImageBytes(mark))
 
                        ' Shift X moves right, shift Y moves up.
-                       WhenOpen(Of ShiftRot)(Sub(f)
+                       EditionSupport.WhenShown(Of ShiftRot)(Sub(f)
                                                  f.Nud_ShiftX.Value = 10
                                                  f.Nud_ShiftY.Value = 5
                                                  f.ApplyShift()
@@ -245,7 +220,7 @@ Public Class MasterTests
 
                        ' 90 degrees about the picture centre turns the mark (60 px right, 5 px up)
                        ' to 60 px above the centre, 5 px right.
-                       WhenOpen(Of ShiftRot)(Sub(f)
+                       EditionSupport.WhenShown(Of ShiftRot)(Sub(f)
                                                  f.Nud_Rot.Value = 90
                                                  f.ApplyShift()
                                                  f.Btn_OK.PerformClick()
@@ -273,7 +248,7 @@ Public Class MasterTests
                        ' Dimension: a width of 130 px measured, 65 mm true.
                        Main.tabMeasMode.SelectedTab = Main.tabpageDimAngle
                        Main.da_lblResult2.Text = "(-, 130.00)"
-                       WhenShown(dialog, Sub()
+                       SettingsTests.WhenShown(Function() dialog, Sub()
                                              Assert.Equal("130", dialog.da_txtCorrectDim.Text)
                                              dialog.da_rdoCorrectDim.Checked = True
                                              dialog.da_txtCorrectDim.Text = "65"
@@ -288,7 +263,7 @@ Public Class MasterTests
                        ' Profile: its width label holds a plain number.
                        Main.tabMeasMode.SelectedTab = Main.tabpageProfile
                        Main.pr_lblM_widthX.Text = "200"
-                       WhenShown(dialog, Sub()
+                       SettingsTests.WhenShown(Function() dialog, Sub()
                                              dialog.da_rdoCorrectDim.Checked = True
                                              dialog.da_txtCorrectDim.Text = "50"
                                              dialog.da_btnOK.PerformClick()

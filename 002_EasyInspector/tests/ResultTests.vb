@@ -13,12 +13,6 @@ Imports Xunit
 ''' </summary>
 Public MustInherit Class ResultScenes
 
-    Friend Shared ReadOnly Property Settings As FrmSettings
-        Get
-            Return EasyInspector.My.MyProject.Forms.FrmSettings
-        End Get
-    End Property
-
     ''' <summary>The program's own form of a path: backslashes.</summary>
     Friend Shared Function ProgramPath(ByVal ParamArray parts() As String) As String
         Return Path.Combine(parts).Replace("/", "\")

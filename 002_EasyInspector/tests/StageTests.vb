@@ -248,12 +248,6 @@ Public Class StageTests
                    End Sub)
     End Sub
 
-    ''' <summary>A key as FrmMain's KeyPreview gets it.</summary>
-    Private Shared Sub PressKey(ByVal main As FrmMain, ByVal key As Keys)
-        Dim onKeyDown = GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
-        onKeyDown.Invoke(main, New Object() {New KeyEventArgs(key)})
-    End Sub
-
     ''' <summary>
     ''' A press of the left mouse button on a button, released 300 ms later while the press is
     ''' still being handled (as the message loop delivers it).
