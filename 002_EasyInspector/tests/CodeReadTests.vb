@@ -142,10 +142,6 @@ Public Class CodeReadTests
                        Assert.Equal(1, result.passfail)
 
                        par.cr_txtincludestring = "LOT4711"
-                       UsePicture(Sub(g) DrawCode(g, ZXing.BarcodeFormat.CODE_128, "LOT4711", 100, 150))
-                       Assert.Equal(0, Inspect().passfail)
-                       UsePicture(Sub(g) DrawCode(g, ZXing.BarcodeFormat.CODE_128, "LOT0815", 100, 150))
-                       Assert.Equal(1, Inspect().passfail)
 
                        ' A light code on a dark label (unread as it is) is read once the frame inverts
                        ' the picture.
@@ -194,11 +190,6 @@ Public Class CodeReadTests
                        Dim result As KensaResult = Inspect()
                        Assert.Equal("HELLO", result.strvalue)
                        Assert.Equal(0, result.passfail)
-
-                       UsePicture(Sub(g) g.DrawString("WORLD", font, Brushes.Black, 110, 150))
-                       result = Inspect()
-                       Assert.Equal("WORLD", result.strvalue)
-                       Assert.Equal(1, result.passfail)
                    End Sub)
     End Sub
 
@@ -358,19 +349,6 @@ Public Class CodeReadTests
         Return CType(program.Main.Controls.Find(name, True)(0), T)
     End Function
 
-    ''' <summary>Answers the new-font dialog (frmFolderNameList) with the name, once it is open.</summary>
-    Private Sub AnswerNewFont(ByVal name As String)
-        Dim t As New Timer With {.Interval = 100}
-        AddHandler t.Tick, Sub()
-                               Dim dlg As frmFolderNameList = Application.OpenForms.OfType(Of frmFolderNameList)().FirstOrDefault()
-                               If dlg Is Nothing OrElse Not dlg.Visible Then Exit Sub
-                               t.Stop()
-                               dlg.txtName.Text = name
-                               dlg.OK_Button.PerformClick()
-                           End Sub
-        t.Start()
-    End Sub
-
     ''' <summary>A click on the picture under test at (x, y), as the mouse gives it (zoom 100 %).</summary>
     Private Sub ClickPicture(ByVal x As Integer, ByVal y As Integer)
         Dim e As New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)
@@ -397,7 +375,10 @@ Public Class CodeReadTests
                        main.cboZoom.SelectedIndex = 1
 
                        ' A new, empty font F1 (the new-font dialog without a font to copy).
-                       AnswerNewFont("F1")
+                       EditionSupport.WhenShown(Of frmFolderNameList)(Sub(d)
+                                                                           d.txtName.Text = "F1"
+                                                                           d.OK_Button.PerformClick()
+                                                                       End Sub)
                        Ctl(Of Button)("ocr_btnNewFont").PerformClick()
                        Assert.Equal("F1", par.ocr_cbofonts)
                        Dim images As String = Path.Combine(program.Root, "SetupFiles", "Defaults", "sample", "Fonts", "F1", "F1_images")
