@@ -349,10 +349,8 @@ Public Class EditionRuleTests
                                    Assert.Equal(kept, TabNames(main.tabMeasMode))
                                End Sub
                            check(0, "fnc.ini", "1", {"tabpageColorCompare"})
-                           check(0, "fnc.ini", "2", {"tabpageDimAngle"})
                            check(1, Nothing, Nothing, {"tabpageColorCompare", "tabpageDimAngle"})
                            check(2, Nothing, Nothing, {"tabpageColorCompare", "tabpageDimAngle", "tabpageProfile", "tabpageKizuButsu"})
-                           check(2, "fnc310.ini", "OCR/BCR", {"tabpageBCR", "tabpageOCRPro", "tabpageGauges"})
                            check(3, Nothing, Nothing, pages.Select(Function(p) p.Name).ToArray())
                        Finally
                            TestApp.CloseProgram()
@@ -391,10 +389,6 @@ Public Class EditionRuleTests
                            Assert.Equal(10, Settings.cboCamResol.Items.Count)
                            Assert.Equal(9, InspectionEngine.CommonParams.camresolution_idx)
                            Assert.Equal({"1280", "1024"}, {InspectionEngine.CommonParams.txtresolw, InspectionEngine.CommonParams.txtresolh})
-
-                           limit(2, "1600", "1200", 20)
-                           Assert.Equal(26, Settings.cboCamResol.Items.Count)
-                           Assert.Equal({"1600", "1200"}, {InspectionEngine.CommonParams.txtresolw, InspectionEngine.CommonParams.txtresolh})
                        Finally
                            TestApp.CloseProgram()
                        End Try

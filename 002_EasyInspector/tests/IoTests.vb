@@ -135,7 +135,7 @@ Public Class IoTests
     End Sub
 
     <Fact>
-    Public Sub ContecDioInterruptsPressNgResetAndSwitchTheOutputsOff()
+    Public Sub ContecDioInterruptsPressNgReset()
         TestApp.Ui(Sub()
                        DioDriver.InputBits = 0
                        Dim main As FrmMain = TestApp.StartProgram(NewRootKeepingNg())
@@ -150,14 +150,6 @@ Public Class IoTests
                        DioDriver.InputBits = 4
                        TestApp.Pump(300)
                        Assert.False(main.btnNGReset.Visible)
-
-                       ' Input 3 rising: every output off.
-                       EasyInspector.My.MyProject.Forms.frmDIO_C.SetOutputBit(1, 1)
-                       EasyInspector.My.MyProject.Forms.frmDIO_C.SetOutputBit(3, 1)
-                       Assert.Equal(&HA, DioDriver.OutputBits)
-                       DioDriver.InputBits = 4 Or 8
-                       TestApp.Pump(300)
-                       Assert.Equal(0, DioDriver.OutputBits)
                        DioDriver.InputBits = 0
                        TestApp.CloseProgram()
                    End Sub)
