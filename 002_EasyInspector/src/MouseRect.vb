@@ -173,7 +173,9 @@ Public Class MouseRect
             ' Declared Object, so the Color assignments below are late-bound.
             Dim sBrush As Object = New SolidBrush(Color.FromArgb(64, 0, 0, 0))
             Dim sss As Double = 0
-            If paramDisp.chk_judge Then
+            ' Points not set yet (pivot and tip both at 0,0) give an empty rectangle, which has no
+            ' pie to draw and which GDI+ refuses.
+            If paramDisp.BoundingRectangle.Width > 0 AndAlso paramDisp.chk_judge Then
                 ' Angles are counterclockwise with Y up, as in DrawArrow, and 360 minus degrees
                 ' turns them into GDI+ clockwise start angles. The sweep runs clockwise from min
                 ' to max, wrapped by 2π. Min at 225° and max at 315° give -90°, so the sweep is
@@ -190,7 +192,7 @@ Public Class MouseRect
                 g.FillPie(sBrush, paramDisp.BoundingRectangle, 360 - angleJmpMin * 180 / Math.PI, sss * 180 / Math.PI)
                 pen.Color = Color.Aqua
                 g.DrawPie(pen, paramDisp.BoundingRectangle, CSng(360 - angleJmpMin * 180 / Math.PI), CSng(sss * 180 / Math.PI))
-            Else
+            ElseIf paramDisp.BoundingRectangle.Width > 0 Then
                 sss = radiants - radiantl
                 If sss < 0 Then sss += 2 * Math.PI
                 sBrush.Color = Color.FromArgb(64, 0, 255, 255)

@@ -169,6 +169,19 @@ Public Class ProfileGaugeTests
     End Sub
 
     <Fact>
+    Public Sub AGaugeWithItsPointsNotSetYetLoadsAndShowsItsTab()
+        TestApp.Ui(Sub()
+                       Dim par As KensaPar = Dial()
+                       par.gau_pos_ptrrotcenter = Point.Empty
+                       par.gau_pos_ptrtip = Point.Empty
+                       par.gau_pos_scalemin = Point.Empty
+                       par.gau_pos_scalemax = Point.Empty
+                       InspectionEngine.ApplyParamsToForm(program.Main, 0)
+                       Assert.Same(program.Main.tabpageGauges, program.Main.tabMeasMode.SelectedTab)
+                   End Sub)
+    End Sub
+
+    <Fact>
     Public Sub LampDetectionMeansPassOrFailAsChosen()
         TestApp.Ui(Sub()
                        UsePicture("lamp.bmp", Sub(g) g.FillEllipse(Brushes.Red, 300, 200, 60, 60))
