@@ -65,6 +65,19 @@ Public Class EventTests
     End Sub
 
     <Fact>
+    Public Sub EachMeasuringMethodCaptionDescribesTheMethodOfItsKey()
+        TestApp.Ui(Sub()
+                       Dim methods As frmMethod = EasyInspector.My.MyProject.Forms.frmMethod
+                       methods.ItemName = "pxahb.bmp"
+                       methods.Initform()
+                       Assert.StartsWith("X width", methods.LV.Items("pxahb.bmp").Text)
+                       Assert.StartsWith("Y width", methods.LV.Items("pyavb.bmp").Text)
+                       Assert.StartsWith("Angle: left edge", methods.LV.Items("a-alb.bmp").Text)
+                       Assert.StartsWith("X position: left edge, outermost", methods.LV.Items("pxflb.bmp").Text)
+                   End Sub)
+    End Sub
+
+    <Fact>
     Public Sub FrameNumberSelectsTheFrame()
         TestApp.Ui(Sub()
                        Dim xml As New System.Xml.Serialization.XmlSerializer(GetType(KensaPar))
