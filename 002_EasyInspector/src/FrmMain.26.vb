@@ -717,14 +717,12 @@ Partial Public Class FrmMain
     End Sub
 
     ''' <summary>
-    ''' The first character of the part cannot pass the last one: a box the user changes limits
-    ''' the other, the tie ApplyParamsToForm sets up itself after loading both values (a box
-    ''' without focus is left alone, so loading is not disturbed).
+    ''' The first character of the part cannot pass the last one: a box that changes limits the
+    ''' other, the tie ApplyParamsToForm also sets up itself after loading both values (it widens
+    ''' both limits first, so loading a stored pair is not disturbed).
     ''' </summary>
     Private Sub cr_nudSubStringStart_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _
         cr_nudSubStringStart.ValueChanged, cr_nudSubStringEnd.ValueChanged, ocr_nudSubStringStart.ValueChanged, ocr_nudSubStringEnd.ValueChanged
-
-        If Not DirectCast(sender, NumericUpDown).ContainsFocus Then Exit Sub
 
         If sender Is cr_nudSubStringStart Then
             cr_nudSubStringEnd.Minimum = cr_nudSubStringStart.Value

@@ -138,7 +138,8 @@ Partial Public Class FrmMain
 
         ' The whole number is selected, so typing replaces it.
         Dim nud As NumericUpDown = DirectCast(sender, NumericUpDown)
-        nud.Select(0, nud.Text.Length)
+        ' Mono places the caret after the click handler, so the selection is made after it.
+        nud.BeginInvoke(New Action(Sub() nud.Select(0, nud.Text.Length)))
 
     End Sub
 
@@ -370,7 +371,10 @@ Partial Public Class FrmMain
 
         If My.Forms.FrmSettings.chkPasswd.Checked Then
             My.Forms.frmPasswd.ShowDialog(Me)
-            If Not My.Forms.frmPasswd.PassOK Then Exit Sub
+            ' A dialog that Close ends is not disposed; the finalizer thread would do it later.
+            Dim passOK As Boolean = My.Forms.frmPasswd.PassOK
+            My.Forms.frmPasswd.Dispose()
+            If Not passOK Then Exit Sub
         End If
 
         ' The height is saved before widening so that CloseSettingsPanel can restore it.
@@ -825,7 +829,8 @@ TryAgain:
         nudColorSpecify_Blue.Value = swatch.B
 
         Dim nud As NumericUpDown = DirectCast(sender, NumericUpDown)
-        nud.Select(0, nud.Text.Length)
+        ' Mono places the caret after the click handler, so the selection is made after it.
+        nud.BeginInvoke(New Action(Sub() nud.Select(0, nud.Text.Length)))
 
     End Sub
 

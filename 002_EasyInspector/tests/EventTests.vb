@@ -65,6 +65,16 @@ Public Class EventTests
     End Sub
 
     <Fact>
+    Public Sub SubstringFromAndToLimitEachOtherWithoutFocus()
+        TestApp.Ui(Sub()
+                       main.cr_nudSubStringStart.Value = 4
+                       main.cr_nudSubStringEnd.Value = 6
+                       Assert.Equal(4D, main.cr_nudSubStringEnd.Minimum)
+                       Assert.Equal(6D, main.cr_nudSubStringStart.Maximum)
+                   End Sub)
+    End Sub
+
+    <Fact>
     Public Sub EachMeasuringMethodCaptionDescribesTheMethodOfItsKey()
         TestApp.Ui(Sub()
                        Dim methods As frmMethod = EasyInspector.My.MyProject.Forms.frmMethod
