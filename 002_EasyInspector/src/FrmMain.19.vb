@@ -82,6 +82,11 @@ Partial Public Class FrmMain
         '-----
         Dim drawBitmap As Bitmap
         If Not InspectionEngine.InspectionParamsList(waku).cr_rdorot_0 Then
+            ' A copy is turned: libgdiplus frees the pixels of a bitmap that a Graphics has drawn
+            ' on twice when it turns that bitmap.
+            drawBitmap = cropedBitmap
+            cropedBitmap = drawBitmap.Clone(image_rectangle, drawBitmap.PixelFormat)
+            drawBitmap.Dispose()
             If InspectionEngine.InspectionParamsList(waku).cr_rdorot_180 Then
                 cropedBitmap.RotateFlip(RotateFlipType.Rotate180FlipNone)
             ElseIf InspectionEngine.InspectionParamsList(waku).cr_rdorot_l90 Then

@@ -98,6 +98,7 @@ Public Class CodeReadTests
         par.cr_rdocoderead = True
         par.cr_rdoocr = False
         par.cr_rdorot_0 = True
+        par.cr_rdorot_180 = False
         par.cr_rdorot_arb = False
         par.cr_chkinvert_bw = False
         par.cr_chkincludestring = False
@@ -190,6 +191,16 @@ Public Class CodeReadTests
                        Dim result As KensaResult = Inspect()
                        Assert.Equal("HELLO", result.strvalue)
                        Assert.Equal(0, result.passfail)
+
+                       ' Printed upside down, the word is read with the frame turned by 180.
+                       UsePicture(Sub(g)
+                                      g.TranslateTransform(400, 400)
+                                      g.RotateTransform(180)
+                                      g.DrawString("HELLO", font, Brushes.Black, 110, 150)
+                                  End Sub)
+                       par.cr_rdorot_0 = False
+                       par.cr_rdorot_180 = True
+                       Assert.Equal("HELLO", Inspect().strvalue)
                    End Sub)
     End Sub
 
