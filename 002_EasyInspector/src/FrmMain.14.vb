@@ -502,7 +502,7 @@ Partial Public Class FrmMain
                 'サブフォルダに直接に保存禁止
                 Dim tmp_workfolder As String = txtWakuFolder.Text & "\" & Path.GetFileNameWithoutExtension(txtMasterGazou.Text)
                 If Directory.Exists(tmp_workfolder) Then
-                    If Path.GetDirectoryName(filePath) = tmp_workfolder Then
+                    If Path.GetDirectoryName(filePath) = Path.GetFullPath(tmp_workfolder) Then
                         MessageBox.Show("You cannot save the master image into the folder of the same name.")
                         Return -1
                     End If
