@@ -121,6 +121,7 @@ Partial Public Class FrmMain
             If CaptureLiveFrame() = False Then
                 '-------------------------- 軸以上 BaumerSXG -----------------------
             End If
+        ElseIf IsFlagSixSet Then ' Baumer: polled frames feed the live view; FrameIndex is left to RunInspection
         ElseIf IsFlagFiveSet Then
             '-------------------------- 軸以上 -----------------------
 
@@ -195,11 +196,12 @@ Partial Public Class FrmMain
 
     Private Function OnBaumerImageReceived(ByVal cameraObject As Object, ByRef bgImage As BGAPI.Image) As Integer
         Dim img As IntPtr
-        If btnStop.Visible Then
+        If FrameIndex = ErrorFatal Then ' RunInspection waits for this frame
             img = Nothing
             bgImage.get(img)
 
-            If CaptureImage(0, img) = 1 Then
+            FrameIndex = CaptureImage(LastPositionX, img)
+            If FrameIndex = 1 Then
                 My.Forms.FrmMain.IsExternalCapture = True
             End If
 

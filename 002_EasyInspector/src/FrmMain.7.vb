@@ -338,7 +338,7 @@ Partial Public Class FrmMain
             ShowDutView()
             Me.Grb_PicSw.Enabled = False
 
-        ElseIf IsFlagTwelveSet Or BaslerActive Or CubeActive Or BitmapCopyActive Or GrabberActive Then 'Teli geni3 Or Basler Dart(Pylon) Or ICube Firefly MV Or Networkcam Or USBWebCam
+        ElseIf IsFlagTwelveSet Or BaslerActive Or CubeActive Or BitmapCopyActive Or GrabberActive Or IsFlagFiveSet Or IsFlagSixSet Then 'Teli geni3 Or Basler Dart(Pylon) Or ICube Firefly MV Or Networkcam Or USBWebCam Or EPIX Or Baumer
 
             If My.Forms.FrmSettings.chkKurikaeshi.Checked Then
                 IsFlagTwentyOneSet = False
@@ -353,7 +353,7 @@ Partial Public Class FrmMain
                 ' result of 0 ends the loop.
                 For retryCount = 0 To Convert.ToInt32(My.Forms.FrmSettings.nudRetry.Value)
 
-                    If IsFlagTwelveSet Or BaslerActive Or CubeActive Then 'Teli geni3 Or Basler Dart(Pylon)  Or ICube Firefly MV
+                    If IsFlagTwelveSet Or BaslerActive Or CubeActive Or IsFlagSixSet Then 'Teli geni3 Or Basler Dart(Pylon)  Or ICube Firefly MV Or Baumer
                         liveEnabled = False
                         tmrLive.Enabled = False
                         If IsFlagSixteenSet Then
@@ -380,7 +380,7 @@ Partial Public Class FrmMain
                             BaslerCamForm.SendSWTrigger()
                         ElseIf CubeActive Then 'ICube Firefly MV
                             CubeCamera.SendSWTrigger()
-                        End If
+                        End If ' Baumer: no trigger, OnBaumerImageReceived inspects the next polled frame
                         waitCount = 0
                         ' Allows at most 500 polls. The loop only ends with waitCount above 500 on
                         ' timeout, which is how a timeout is told apart from a delivered frame.
@@ -398,7 +398,7 @@ Partial Public Class FrmMain
                             result = FrameIndex
                         End If
 
-                    ElseIf GrabberActive Or BitmapCopyActive Then 'USBWebCam or Networkcam
+                    ElseIf GrabberActive Or BitmapCopyActive Or IsFlagFiveSet Then 'USBWebCam or Networkcam or EPIX
                         ' The live view state is saved so a single shot can restore it, while
                         ' repeat mode leaves live view off.
                         liveEnabled = tmrLive.Enabled

@@ -233,20 +233,33 @@ Public Class CameraTypeTests
                        End Sub)
     End Sub
 
-    ''' <summary>TXG: the Baumer camera's frames come by polling to the live view; the master is taken from it.</summary>
+    ''' <summary>
+    ''' TXG: the Baumer camera's frames come by polling to the live view; the master is taken from
+    ''' it, and Inspect judges the next polled frame (fails once the camera's picture has the black square).
+    ''' </summary>
     <Fact>
-    Public Sub BaumerLiveViewAndMaster()
+    Public Sub BaumerLiveViewMasterAndInspection()
         Run("TXG", Sub(p)
                        Assert.Equal("BM", p.Main.GetModeCode())
-                       Assert.True(CameraProgram.WaitFor(Function() CameraProgram.ShowsPicture(p.Main.Pic_View.Image)), "live view")
+                       Assert.True(p.LiveAndReady(), "live view")
                        p.Main.Btn_MasterRefresh.PerformClick()
                        Assert.True(CameraProgram.MasterIsPicture(), "master")
+                       p.Main.Btn_Snap.PerformClick()
+                       Assert.Equal(0, InspectionEngine.InspectionResults(0).passfail)
+                       File.Copy(CameraProgram.Picture(p.Root, False), Environment.GetEnvironmentVariable("STUB_CAMERA_IMAGE"), True)
+                       p.Main.Rdo_ViewChange_Li.Checked = True
+                       Assert.True(CameraProgram.WaitFor(Function() Not CameraProgram.ShowsPicture(p.Main.Pic_View.Image)), "changed live view")
+                       p.Main.Btn_Snap.PerformClick()
+                       Assert.NotEqual(0, InspectionEngine.InspectionResults(0).passfail)
                    End Sub)
     End Sub
 
-    ''' <summary>EPIX: the frame grabber draws the live view when the box paints; the master is read from its buffer.</summary>
+    ''' <summary>
+    ''' EPIX: the frame grabber draws the live view when the box paints; the master and the picture
+    ''' that Inspect judges are read from its buffer.
+    ''' </summary>
     <Fact>
-    Public Sub FrameGrabberLiveViewAndMaster()
+    Public Sub FrameGrabberLiveViewMasterAndInspection()
         Run("EPIX", Sub(p)
                         Assert.Equal("EP", p.Main.GetModeCode())
                         Dim view As PictureBox = p.Main.Pic_View
@@ -258,6 +271,12 @@ Public Class CameraTypeTests
                         End Using
                         p.Main.Btn_MasterRefresh.PerformClick()
                         Assert.True(CameraProgram.MasterIsPicture(), "master")
+                        Assert.True(CameraProgram.WaitFor(Function() p.Main.Btn_Snap.Enabled), "ready")
+                        p.Main.Btn_Snap.PerformClick()
+                        Assert.Equal(0, InspectionEngine.InspectionResults(0).passfail)
+                        Environment.SetEnvironmentVariable("STUB_CAMERA_IMAGE", CameraProgram.Picture(p.Root, False))
+                        p.Main.Btn_Snap.PerformClick()
+                        Assert.NotEqual(0, InspectionEngine.InspectionResults(0).passfail)
                     End Sub)
     End Sub
 
