@@ -2113,8 +2113,10 @@ Public Class InspectionEngine
 
         ''copy the files into the destination dir and overwrite the old files
         For Each f In fileList
-            ' A file named trialauth.ini is skipped at every level of the tree.
-            If System.IO.Path.GetFileName(f) <> "trialauth.ini" Then
+            ' A file named trialauth.ini, and the program's own files (.exe, .dll, .so), which a
+            ' backup of the program folder holds and the running program has open, are skipped at
+            ' every level of the tree.
+            If System.IO.Path.GetFileName(f) <> "trialauth.ini" AndAlso Not {".exe", ".dll", ".so"}.Contains(System.IO.Path.GetExtension(f).ToLower()) Then
                 System.IO.File.Copy(f, DestDir & System.IO.Path.GetFileName(f), True)
             End If
         Next

@@ -125,6 +125,8 @@ Public Class SettingsTests
                        Dim old As String = Path.Combine(backups, "2020-06-01-1200")
                        Directory.Move(first, old)
                        File.WriteAllText(Path.Combine(old, "bkinfo.txt"), "06/01/2020 12:00:00," & File.ReadAllText(Path.Combine(old, "bkinfo.txt")).Split(","c)(1))
+                       ' An older backup holds the program's own files, which the running program has open.
+                       File.WriteAllText(Path.Combine(old, "libstub.so"), "")
                        Settings().nudTableMax.Value = 444
                        TestApp.CloseProgram()
                        Assert.Contains("<nudTableMax>444</nudTableMax>", File.ReadAllText(Path.Combine(root, "SetupFiles", "init_com.xml")))
@@ -155,6 +157,7 @@ Public Class SettingsTests
                        main.btnSettings.PerformClick()
                        ' The restore ends the program without saving over the restored settings.
                        TestApp.Pump(1000)
+                       Assert.False(File.Exists(Path.Combine(root, "libstub.so")))
                        TestApp.CloseProgram()
                        ' A new process starts without the restore's pending flag.
                        InspectionEngine.RefreshPending = False
