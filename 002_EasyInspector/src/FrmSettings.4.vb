@@ -396,7 +396,8 @@ Partial Public Class FrmSettings
             System.IO.File.Delete(InspectionEngine.AppRootDir & "\bkinfo.txt")
             System.IO.Directory.Delete(InspectionEngine.AppRootDir & "\MasterImgFiles", True)
             MessageBox.Show(Lang.LoadedSentences.SE065)
-            ' close form
+            ' close form; the dialog result ends ShowDialog, so that tmrEnd can close the program (Mono)
+            Me.DialogResult = DialogResult.OK
             Me.Hide()
             InspectionEngine.RefreshPending = True
             My.Forms.FrmMain.tmrEnd.Enabled = True

@@ -157,6 +157,7 @@ Public Class SettingsTests
                        main.btnSettings.PerformClick()
                        ' The restore ends the program without saving over the restored settings.
                        TestApp.Pump(1000)
+                       Assert.True(main.IsDisposed, "program ended")
                        Assert.False(File.Exists(Path.Combine(root, "libstub.so")))
                        TestApp.CloseProgram()
                        ' A new process starts without the restore's pending flag.
