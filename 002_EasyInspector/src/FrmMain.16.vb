@@ -507,6 +507,7 @@ Partial Public Class FrmMain
                                 Else
                                     ExecuteCommand = "-1"
                                     SetLblStatus("Invalid command parameters." & vbCrLf & strItem, Color.Red)
+                                    Exit Try
                                 End If
                                 If Not camsize.Width = InspectionEngine.ImageSize.Width Or Not camsize.Height = InspectionEngine.ImageSize.Height Then
                                     InspectionEngine.ImageSize.Width = camsize.Width

@@ -243,6 +243,8 @@ Public Class RemoteTests
 
                        Assert.Matches("^ *-?\d{5}, *-?\d{5}, ?-?\d{3}\.\d{3}$", Ask("P"))
                        Assert.Equal("0", Ask("RS,640,480"))
+                       Assert.Equal("-1", Ask("RS,1,2,3"))
+                       Assert.Equal(640, InspectionEngine.ImageSize.Width)
                    End Sub)
     End Sub
 
