@@ -104,9 +104,12 @@ Public Class IoTests
 
     <Fact>
     Public Sub ArduinoInputsStartAnInspectionAndResetNgWithPins18To20AsBusyOkNg()
+        If Not SerialTry.PtySerialLoaded("EasyInspector.Tests.IoTests.ArduinoInputsStartAnInspectionAndResetNgWithPins18To20AsBusyOkNg") Then Return
+        Dim board As String = Path.Combine(Path.GetTempPath(), "ei_" & Guid.NewGuid().ToString("N") & "_COM4")
+        Dim port As Process = SerialTry.StartSocat("pty,raw,echo=0,link=" & board & " pty,raw,echo=0", board)
         TestApp.Ui(Sub()
                        LattePanda.Firmata.frmArduino.InputBits = 0
-                       Dim main As FrmMain = TestApp.StartProgram(NewRootKeepingNg("<chk_use_iotype4>true</chk_use_iotype4><cbo_commport_type4>COM4</cbo_commport_type4>"))
+                       Dim main As FrmMain = TestApp.StartProgram(NewRootKeepingNg("<chk_use_iotype4>true</chk_use_iotype4><cbo_commport_type4>" & board & "</cbo_commport_type4>"))
                        Dim runs As Integer = main.Dgv_Result.Rows.Count
                        NextResult(True)
 
@@ -132,6 +135,7 @@ Public Class IoTests
                        LattePanda.Firmata.frmArduino.InputBits = 0
                        TestApp.CloseProgram()
                    End Sub)
+        SerialTry.Halt(port)
     End Sub
 
     <Fact>

@@ -1,6 +1,7 @@
 ' Stand-in for LattePanda.Firmata.frmArduino, the form that drives the Arduino of a LattePanda
 ' board over a serial port with the Firmata protocol, which no package registry serves.
-' It is one board with digital pins 0-23, opened on whatever serial port it is given. A pin that
+' It is one board with digital pins 0-23 on the serial port it is given, which is opened (Firmata's
+' 57600 baud) and must be there: a socat pseudo-terminal stands in for the board's port. A pin that
 ' Output wrote is an output and keeps its level (frmArduino.OutputBits: bit n = pin n high); every
 ' other pin is an input with a pull-up. Inputs: frmArduino.InputBits (or the STUB_IO_INPUTS file,
 ' see StubInputs.vb), bit n = input pin n ON, which pulls it low: ReadInputs gives the level of the
@@ -25,6 +26,7 @@ Namespace LattePanda.Firmata
         Private Shared ReadOnly boardLock As New Object
 
         Private isOpen As Boolean
+        Private port As IO.Ports.SerialPort
         Private callback As ArduinoIO_Callback_Delegate
         Private lastInputs As Integer
         Private WithEvents pollTimer As New System.Windows.Forms.Timer
@@ -69,8 +71,8 @@ Namespace LattePanda.Firmata
         End Property
 
         ''' <summary>
-        ''' Opens the board on portName; showForm shows this form too. False when no port is named or
-        ''' another form holds the board.
+        ''' Opens the board on the serial port portName; showForm shows this form too. False when no
+        ''' port is named, the port cannot be opened or another form holds the board.
         ''' </summary>
         Public Function OpenArduino(ByVal portName As String, ByVal showForm As Boolean) As Boolean
             If isOpen Then Return True
@@ -79,6 +81,13 @@ Namespace LattePanda.Firmata
                 If openForm IsNot Nothing Then Return False
                 openForm = Me
             End SyncLock
+            port = New IO.Ports.SerialPort(portName, 57600)
+            Try
+                port.Open()
+            Catch ex As Exception
+                openForm = Nothing
+                Return False
+            End Try
             isOpen = True
             lastInputs = ReadInputs()
             pollTimer.Interval = 50
@@ -90,6 +99,7 @@ Namespace LattePanda.Firmata
         Public Sub CloseArduino()
             If Not isOpen Then Exit Sub
             pollTimer.Enabled = False
+            port.Close()
             isOpen = False
             SyncLock boardLock
                 openForm = Nothing
