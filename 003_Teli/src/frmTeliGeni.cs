@@ -619,7 +619,7 @@ namespace Teli
 				}
 				AppendText(String.Format(" maxPayloadSize : {0}\r\n" , maxPayloadSize));
 				// Register ImageAcquired event
-				if (!started)
+				camDevice.camStream.ImageAcquired -= new ImageAcquiredEventHandler(camStream_ImageAcquired);
 	                camDevice.camStream.ImageAcquired += new ImageAcquiredEventHandler(camStream_ImageAcquired);
 				bStreamOpened = true;
 			}
@@ -680,8 +680,8 @@ namespace Teli
 
             // Frames are marshalled with BeginInvoke, so several can be queued on the UI thread.
             // This flag drops a frame that arrives while another is being copied, so the single
-            // shared bmp is not locked twice. It is cleared only at the end of the method.
-            if (event_processing == true)
+            // shared bmp is not locked twice. It is cleared once the copy is done.
+            if (event_processing == true || bmp == null)
                 return;
             event_processing = true;
 
@@ -702,8 +702,9 @@ namespace Teli
                     catch (Exception ex)
                     {
                         // AbortThread例外スキップ
+                        return;
                     }
-                    // The bitmap is filled with one flat copy of maxPayloadSize bytes. That
+                    // The bitmap is filled with one flat copy of imgInfo.Size bytes. That
                     // matches the layout only when each row needs no padding, since GDI+ pads 8bpp
                     // rows to a multiple of 4 bytes. For widths that are not a multiple of 4, the
                     // frame is not copied.
@@ -711,7 +712,7 @@ namespace Teli
                     {
                         CameraUtility.CopyMemoryT(bmpData.Scan0,
                             imgInfo.BufferPointer,
-                            maxPayloadSize);
+                            imgInfo.Size);
                     }
                 }
                 else if (imgInfo.PixelFormat == CameraPixelFormat.RGB_8)
@@ -724,6 +725,7 @@ namespace Teli
                     catch (Exception ex)
                     {
                         // AbortThread例外スキップ
+                        return;
                     }
 
                     byte* srcP = (byte*)(void*)(IntPtr)imgInfo.BufferPointer;
@@ -744,7 +746,9 @@ namespace Teli
             finally
             {
                 // Unlock bitmap
-                bmp.UnlockBits(bmpData);
+                if (bmpData != null)
+                    bmp.UnlockBits(bmpData);
+                event_processing = false;
             }
             // Once the image size has been recorded and the form is hidden, the host is notified
             // through the callback instead of the preview being updated. The first frame always
@@ -917,9 +921,10 @@ namespace Teli
         private void Form1_FormClosing(object sender, FormClosingEventArgs e)
 		{
 			Terminate();
-			// Closes the device first, then shuts down the camera system. This needs FormInit to
-			// have run, otherwise camSystem is null.
-			camSystem.Terminate();
+			// Closes the device first, then shuts down the camera system if FormInit has created
+			// it.
+			if (camSystem != null)
+				camSystem.Terminate();
 		}
 		#endregion
 

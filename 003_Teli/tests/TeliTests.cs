@@ -53,6 +53,12 @@ public class TeliTests
             Assert.Equal(Color.Blue.ToArgb(), bmp.GetPixel(50, 40).ToArgb());
         }
         form.End();
+
+        Assert.True(form.Start());           // after End, Start again takes frames from the new stream
+        Assert.True(form.SendSWTrigger());
+        WaitFor(() => calls > 1);
+        Assert.Equal(2, calls);
+        form.End();
     }
 
     [Fact]
