@@ -437,15 +437,15 @@ namespace Basler
                         throw new Exception("Failed to find the buffer associated with the handle returned in grab result.");
                     }
                     int b = CallBack();
-                    // The buffer goes back to the queue only when the callback returns 0. Any
-                    // other return, or a status other than Grabbed, leaves the buffer out of the
-                    // queue; with 5 buffers, 5 such frames leave none queued.
+                    // The buffer goes back to the queue here when the callback returns 0. Any
+                    // other return, or a status other than Grabbed, requeues it below.
                     if (b == 0)
                     {
                         Pylon.StreamGrabberQueueBuffer(hGrabber, grabResult.hBuffer, context);
                         return;
                     }
                 }
+                Pylon.StreamGrabberQueueBuffer(hGrabber, grabResult.hBuffer, context);
                 return;
             }
 
