@@ -9,7 +9,7 @@ class CModel
     /// <summary>
     /// On any read or parse failure this shows the error and returns default settings with exactly
     /// one ocrpar entry. Its ppp and fsp are set, so callers can index ocrpar[0] without checking.
-    /// The stream stays open if Deserialize throws.
+    /// The stream is closed even if Deserialize throws.
     /// </summary>
     public CModelParam LoadModelParam(String filename)
     {
@@ -18,9 +18,11 @@ class CModel
         try
         {
             XmlSerializer serializer = new XmlSerializer(typeof(CModelParam));
-            FileStream fs = new FileStream(filename, FileMode.Open);
-            mp = (CModelParam)serializer.Deserialize(fs);
-            fs.Close();
+            using (FileStream fs = new FileStream(filename, FileMode.Open))
+            {
+                mp = (CModelParam)serializer.Deserialize(fs);
+                fs.Close();
+            }
             return mp;
         }
         catch (System.Exception ex)
