@@ -845,7 +845,6 @@ ocr_result:
         txtRecognitionName1.Text = ""
         txtRecognitionName2.Text = ""
         picBoundary.Image = Nothing
-        ' The binary picture of the last clicked character is the engine's, which OpenFonts disposed.
         picBinary.Image = Nothing
         lblRecogPts0.Text = ""
         lblRecogPts1.Text = ""

@@ -139,7 +139,7 @@ public class COcr
         try
         {
             // Allocates fixed storage for MAX_ENTRY fonts, each with MAX_BOUNDARY by MAX_POINT
-            // coordinates. OpenFonts does not check numEntry against MAX_ENTRY.
+            // coordinates. OpenFonts loads at most MAX_ENTRY of them.
             fontbnd = new Boundary[MAX_ENTRY];
             fontdesc = new Descriptor[MAX_ENTRY];
 
@@ -564,7 +564,7 @@ public class COcr
         if (System.IO.Directory.Exists(foldername))
         {
             finfo = dinfo.GetFileSystemInfos("*.bmp");
-            numEntry = finfo.GetLength(0);
+            numEntry = Math.Min(finfo.GetLength(0), MAX_ENTRY);
         }
         else
         {
@@ -581,7 +581,7 @@ public class COcr
         }
         for (int ii = 0; ii < numEntry; ii++)
         {
-            if (binBmp_tmp != null)
+            if (binBmp_tmp != null && ii > 0)
             {
                 binBmp_tmp.Dispose();
             }
@@ -957,7 +957,7 @@ public class COcr
             {
                 // ドット文字の場合
                 int yytop;
-                yytop = charrect[0].Y;
+                yytop = MAX_IMGSZ;
                 for (jj = 0; jj < charrect.Length; jj++)
                 {
                     if (processed[jj])
