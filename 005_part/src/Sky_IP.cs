@@ -528,23 +528,25 @@ public class Sky_IP      //System.Drawing.Bitmap画像処理ライブラリ
         }
 
         BitmapData bmpdata8 = null;
-        // The copy below assumes Stride == Width, with no row padding. This only holds when the
-        // width is a multiple of 4.
+        // The copy below reads each row at its stride offset and skips any row padding.
         bmpdata8 = bmp8.LockBits(new Rectangle(0, 0, bmp8.Width, bmp8.Height), ImageLockMode.ReadOnly, bmp8.PixelFormat);
 
         byte[] bytearr8 = new byte[bmp8.Width * bmp8.Height];
 
         IntPtr ptr8 = bmpdata8.Scan0;
 
-        Marshal.Copy(ptr8, bytearr8, 0, bytearr8.Length);
+        for (int y = 0; y < bmp8.Height; y++)
+        {
+            Marshal.Copy(new IntPtr(ptr8.ToInt64() + (long)y * bmpdata8.Stride), bytearr8, y * bmp8.Width, bmp8.Width);
+        }
         bmp8.UnlockBits(bmpdata8);
 
         return bytearr8;
     }
 
     /// <summary>
-    /// Only the green channel is kept as grey, with no weighting of the colour channels. As with
-    /// the other readers, the copy assumes there is no stride padding.
+    /// Only the green channel is kept as grey, with no weighting of the colour channels. The copy
+    /// reads each row at its stride offset and skips any stride padding.
     /// </summary>
     public byte[] Bmp24ToByteArray8(Bitmap bmp24)			//２４ビットビットマップオブジェクト⇒８ビットグレースケール配列
     {
@@ -560,7 +562,10 @@ public class Sky_IP      //System.Drawing.Bitmap画像処理ライブラリ
 
         IntPtr ptr24 = bmpdata24.Scan0;
 
-        Marshal.Copy(ptr24, bytearr24, 0, bytearr24.Length);
+        for (int y = 0; y < bmp24.Height; y++)
+        {
+            Marshal.Copy(new IntPtr(ptr24.ToInt64() + (long)y * bmpdata24.Stride), bytearr24, y * bmp24.Width * 3, bmp24.Width * 3);
+        }
         bmp24.UnlockBits(bmpdata24);
 
         //G成分のみ取り出し
@@ -619,7 +624,10 @@ public class Sky_IP      //System.Drawing.Bitmap画像処理ライブラリ
 
         IntPtr ptr24 = bmpdata24.Scan0;
 
-        Marshal.Copy(ptr24, bytearr24, 0, bytearr24.Length);
+        for (int y = 0; y < bmp24.Height; y++)
+        {
+            Marshal.Copy(new IntPtr(ptr24.ToInt64() + (long)y * bmpdata24.Stride), bytearr24, y * bmp24.Width * 3, bmp24.Width * 3);
+        }
         bmp24.UnlockBits(bmpdata24);
 
         return bytearr24;
@@ -635,8 +643,8 @@ public class Sky_IP      //System.Drawing.Bitmap画像処理ライブラリ
             return null;
         }
 
-        // The grey value is repeated into B, G and R. The copy into the bitmap assumes w * 3 is a
-        // multiple of 4, which means no stride padding.
+        // The grey value is repeated into B, G and R. The copy into the bitmap writes each row at
+        // its stride offset.
         byte[] bytearr24 = new byte[bytearr8.Length * 3];
         int i;
         for (i = 0; i < bytearr8.Length; i++)
@@ -652,7 +660,10 @@ public class Sky_IP      //System.Drawing.Bitmap画像処理ライブラリ
 
         IntPtr ptr24 = bmpdata24.Scan0;
 
-        Marshal.Copy(bytearr24, 0, ptr24, bytearr24.Length);
+        for (int y = 0; y < h; y++)
+        {
+            Marshal.Copy(bytearr24, y * w * 3, new IntPtr(ptr24.ToInt64() + (long)y * bmpdata24.Stride), w * 3);
+        }
         bmp24.UnlockBits(bmpdata24);
 
         return bmp24;
@@ -676,7 +687,10 @@ public class Sky_IP      //System.Drawing.Bitmap画像処理ライブラリ
         IntPtr ptr24 = bmpdata24.Scan0;
 
         //ビットマップ保存用配列に転送
-        Marshal.Copy(bytearr24, 0, ptr24, bytearr24.Length);
+        for (int y = 0; y < h; y++)
+        {
+            Marshal.Copy(bytearr24, y * w * 3, new IntPtr(ptr24.ToInt64() + (long)y * bmpdata24.Stride), w * 3);
+        }
         bmp24.UnlockBits(bmpdata24);
 
         return bmp24;
@@ -707,7 +721,10 @@ public class Sky_IP      //System.Drawing.Bitmap画像処理ライブラリ
 
         IntPtr ptr8 = bmpdata8.Scan0;
 
-        Marshal.Copy(bytearr8, 0, ptr8, bytearr8.Length);
+        for (int y = 0; y < h; y++)
+        {
+            Marshal.Copy(bytearr8, y * w, new IntPtr(ptr8.ToInt64() + (long)y * bmpdata8.Stride), w);
+        }
         bmp8.UnlockBits(bmpdata8);
 
         return bmp8;
@@ -978,9 +995,12 @@ public class Sky_IP      //System.Drawing.Bitmap画像処理ライブラリ
     public Bitmap OpenImageFile(string fname, bool ConvTo8bpp)
     {
         FileStream fs = new FileStream(fname, FileMode.Open, FileAccess.Read);
-        // The stream is closed right after decoding. Later access to a bitmap decoded from a
-        // closed stream can fail in GDI+, which is why the save helper re-encodes images first.
-        Bitmap bmp = (Bitmap)Image.FromStream(fs);
+        // The file stream is closed right after decoding. The bitmap is decoded from an in-memory
+        // copy that stays open for the lifetime of the bitmap.
+        MemoryStream ms = new MemoryStream();
+        fs.CopyTo(ms);
+        ms.Position = 0;
+        Bitmap bmp = (Bitmap)Image.FromStream(ms);
         fs.Close();
 
         //グレースケール画像処理のために、８ビットに変換する
