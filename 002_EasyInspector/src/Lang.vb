@@ -28,13 +28,12 @@ Public Class Lang
     ''' </summary>
     Friend Shared Function LoadLanguage(ByVal languageName As String) As Int32
         Try
-            Dim fs As FileStream
             Dim s As XmlSerializer = New XmlSerializer(GetType(Sentences))
 
-            fs = New System.IO.FileStream(InspectionEngine.AppRootDir + "\" + languageName + ".xml", System.IO.FileMode.Open)
-            ' If opening or parsing throws, the previous sentences stay loaded.
-            LoadedSentences = s.Deserialize(fs)
-            fs.Close()
+            Using fs As New System.IO.FileStream(InspectionEngine.AppRootDir + "\" + languageName + ".xml", System.IO.FileMode.Open)
+                ' If opening or parsing throws, the previous sentences stay loaded.
+                LoadedSentences = s.Deserialize(fs)
+            End Using
             If LoadedSentences Is Nothing Then
                 Return -1
             End If

@@ -384,12 +384,11 @@ Public Class StageControlForm
         Dim rowdat As String = InspectionEngine.AppRootDir & "\SetupFiles\Models\initSMan.xml"
 
         Try
-            Dim fs As System.IO.FileStream
             Dim serializer As XmlSerializer = New XmlSerializer(GetType(InitSMan))
-            fs = New System.IO.FileStream(rowdat, System.IO.FileMode.Open)
-            ' デシリアライズして読み込む
-            inivals = CType(serializer.Deserialize(fs), InitSMan)
-            fs.Close()
+            Using fs As New System.IO.FileStream(rowdat, System.IO.FileMode.Open)
+                ' デシリアライズして読み込む
+                inivals = CType(serializer.Deserialize(fs), InitSMan)
+            End Using
         Catch ex As Exception
             ' On failure inivals keeps its previous values, and those are still copied into the
             ' controls below.

@@ -27,9 +27,9 @@ Partial Public Class StageManagerForm
             Dim xmlSer As New XmlSerializer(GetType(Init))
             Dim FileToRead As String
             FileToRead = InspectionEngine.AppRootDir & "\SetupFiles\Models\initSMan_O.xml"
-            Dim fsR As New FileStream(FileToRead, FileMode.Open)
-            _initializer = xmlSer.Deserialize(fsR)
-            fsR.Close()
+            Using fsR As New FileStream(FileToRead, FileMode.Open)
+                _initializer = xmlSer.Deserialize(fsR)
+            End Using
             Return 0
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)

@@ -289,10 +289,9 @@ Public Class StdUtilities
 
         Try
             Dim s As New XmlSerializer(GetType(KensaPar))
-            Dim fs As New FileStream(fname, FileMode.Open)
-
-            init = DirectCast(s.Deserialize(fs), KensaPar)
-            fs.Close()
+            Using fs As New FileStream(fname, FileMode.Open)
+                init = DirectCast(s.Deserialize(fs), KensaPar)
+            End Using
             If init Is Nothing Then Return -1
         Catch ex As Exception
             MessageBox.Show(ex.Message)
@@ -304,10 +303,9 @@ Public Class StdUtilities
 
         Try
             Dim s As New XmlSerializer(GetType(KensaParFile))
-            Dim fs As New FileStream(fname, FileMode.Open)
-
-            _kensaParFile = DirectCast(s.Deserialize(fs), KensaParFile)
-            fs.Close()
+            Using fs As New FileStream(fname, FileMode.Open)
+                _kensaParFile = DirectCast(s.Deserialize(fs), KensaParFile)
+            End Using
             If _kensaParFile Is Nothing Then Return -1
         Catch
             Return -1
@@ -330,14 +328,12 @@ Public Class StdUtilities
     Public Shared Function OpenInit_Com(ByVal fname As String, ByRef init As KensaPar_Com) As Integer
 
         Dim s As XmlSerializer
-        Dim fs As FileStream
 
         Try
             s = New XmlSerializer(GetType(KensaPar_Com))
-            fs = New FileStream(fname, FileMode.Open)
-
-            init = DirectCast(s.Deserialize(fs), KensaPar_Com)
-            fs.Close()
+            Using fs As New FileStream(fname, FileMode.Open)
+                init = DirectCast(s.Deserialize(fs), KensaPar_Com)
+            End Using
         Catch
             Return -1
         End Try

@@ -15,9 +15,9 @@ Public Class frmDictionary
     Friend Function LoadDictionary(ByVal filePath As String) As Integer
         Try
             Dim ser As New XmlSerializer(GetType(ConversionDictionary))
-            Dim fs As New FileStream(filePath, System.IO.FileMode.Open)
-            cd = ser.Deserialize(fs)
-            fs.Close()
+            Using fs As New FileStream(filePath, System.IO.FileMode.Open)
+                cd = ser.Deserialize(fs)
+            End Using
             Return 0
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
@@ -42,9 +42,9 @@ Public Class frmDictionary
         Dim dictionaryFilePath As String = InspectionEngine.AppRootDir & "\SetupFiles\dictionary.xml"
         Try
             Dim ser As New XmlSerializer(GetType(ConversionDictionary))
-            Dim fs As New FileStream(dictionaryFilePath, System.IO.FileMode.Open)
-            cd = ser.Deserialize(fs)
-            fs.Close()
+            Using fs As New FileStream(dictionaryFilePath, System.IO.FileMode.Open)
+                cd = ser.Deserialize(fs)
+            End Using
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
