@@ -5,7 +5,7 @@
 Namespace AlignmentData
 
     ''' <summary>
-    ''' One cell of the Hough circle vote (FrmMain.9 FindHoughPeaks).
+    ''' One cell of the Hough circle vote (FrmMain.EdgeCircleSearch FindHoughPeaks).
     ''' </summary>
     Public Structure VotedPoint
         Implements IComparable(Of VotedPoint)
@@ -27,7 +27,7 @@ Namespace AlignmentData
     End Structure
 
     ''' <summary>
-    ''' One (rho, angle) cell of the Hough line vote (FrmMain.11 EstimateAngle, ExtractPeakCells).
+    ''' One (rho, angle) cell of the Hough line vote (FrmMain.DimAngleMath EstimateAngle, ExtractPeakCells).
     ''' </summary>
     Public Structure AccumulatorCell
         Implements IComparable(Of AccumulatorCell)
@@ -49,7 +49,7 @@ Namespace AlignmentData
     End Structure
 
     ''' <summary>
-    ''' One (offset, angle) cell of the point-pattern vote (FrmMain.24 MatchPatternPoints).
+    ''' One (offset, angle) cell of the point-pattern vote (FrmMain.Alignment MatchPatternPoints).
     ''' </summary>
     Public Structure MatchedPoint
         Implements IComparable(Of MatchedPoint)
@@ -69,7 +69,7 @@ Namespace AlignmentData
     End Structure
 
     ''' <summary>
-    ''' One bin of the angle-difference vote (FrmMain.24 FindDominantAngle).
+    ''' One bin of the angle-difference vote (FrmMain.Alignment FindDominantAngle).
     ''' </summary>
     Public Structure AngleBin
         Implements IComparable(Of AngleBin)

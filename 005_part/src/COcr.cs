@@ -839,7 +839,7 @@ public class COcr
     }
 
     /// <summary>
-    /// Hidden diagnostic (Shift with the table-save button, frmMain3 RunDiagnostic(1)): like
+    /// Hidden diagnostic (Shift with the table-save button, FrmMain.ViewAndPanel RunDiagnostic(1)): like
     /// diagnostic 0 there, it reads past the end of an array on purpose, here inside the OCR
     /// library, so that the host's handling of an exception thrown by this library can be checked.
     /// </summary>

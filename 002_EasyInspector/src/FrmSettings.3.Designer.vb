@@ -1,4 +1,0 @@
-Partial Class FrmSettings
-    Inherits System.Windows.Forms.Form
-
-End Class
