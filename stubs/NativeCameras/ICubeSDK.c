@@ -1,4 +1,4 @@
-/* Stand-in for the NET iCube camera SDK (ICubeSDK64.dll), which 002_EasyInspector/src/ICube.vb
+/* Stand-in for the NET iCube camera SDK (ICubeSDK64.dll), which EasyInspector/src/ICube.vb
  * calls through the declarations in ICubeApi.vb; built as libICubeSDK64.so, the name Mono looks
  * for. Only the functions ICube.vb calls, written from those calls.
  * It is one colour camera (index 0), there while STUB_CAMERA_IMAGE names a picture (picture.c).

@@ -1,5 +1,5 @@
 /* Stand-in for EPIX's XCLIB frame-grabber library (XCLIBWNT.DLL), which
- * 002_EasyInspector/src/FrameGrabber.vb declares; built as libXCLIBWNT.so. The DLL's exports
+ * EasyInspector/src/FrameGrabber.vb declares; built as libXCLIBWNT.so. The DLL's exports
  * carry stdcall decorations ("_pxd_PIXCIopen@12"), which an ELF name cannot: EasyInspector.exe.config
  * maps each decorated name the program calls to the plain name here. Only the functions
  * FrameGrabber.vb calls, written from those calls.

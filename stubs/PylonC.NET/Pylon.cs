@@ -1,5 +1,5 @@
 // Stand-in for Basler's pylon C .NET wrapper (PylonC.NET.dll, namespace PylonC.NET), the vendor SDK
-// and driver that 004_Basler/src/frmBasler.cs drives. Only the members that form calls, written
+// and driver that Basler/src/frmBasler.cs drives. Only the members that form calls, written
 // from those calls.
 // It is one colour camera with a Bayer sensor. Its frames are raw Bayer mosaics (BayerGB8 or
 // BayerBG8, as PixelFormat is set) made from the picture file named by the environment variable

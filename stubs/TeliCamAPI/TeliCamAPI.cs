@@ -1,5 +1,5 @@
 // Stand-in for the Toshiba Teli camera API for .NET (TeliCamAPI.NET, namespaces Teli.TeliCamAPI.NET
-// and Teli.TeliCamAPI.NET.Utility), the vendor SDK and driver that 003_Teli/src/frmTeliGeni.cs
+// and Teli.TeliCamAPI.NET.Utility), the vendor SDK and driver that Teli/src/frmTeliGeni.cs
 // drives. Only the members that form calls, written from those calls.
 // It is one USB3 Vision camera. Its frames come from the picture file named by the environment
 // variable STUB_CAMERA_IMAGE; with that unset, or naming no file, the system finds no camera.
