@@ -1,14 +1,14 @@
 ''' <summary>
-''' Joystick hook of the start-up sequence (FrmMain_Load calls method_0 for every edition).
+''' Joystick hook of the start-up sequence (FrmMain_Load calls OpenJoystick for every edition).
 ''' No joystick device, driver or setting is defined anywhere in the program, so there is
-''' nothing to open: method_0 reports that no joystick is in use.
+''' nothing to open: OpenJoystick reports that no joystick is in use.
 ''' </summary>
 Public Class FrmJoystick
 
     ''' <summary>
     ''' Returns -1: no joystick is connected to the program.
     ''' </summary>
-    Friend Function method_0() As Integer
+    Friend Function OpenJoystick() As Integer
         Return -1
     End Function
 

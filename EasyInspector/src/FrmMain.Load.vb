@@ -1454,7 +1454,7 @@ goIOTypeCheck:
         End If
 
         'joystick
-        My.Forms.FrmJoystick.method_0()
+        My.Forms.FrmJoystick.OpenJoystick()
 
         'to check a device condition
         AddHandler tmrCamCtrl.Tick, AddressOf OnCamCtrlTick
@@ -1648,10 +1648,10 @@ goIOTypeCheck:
             Select Case MasterImagePath
                 Case "EI ROBO - F", "EI ROBO - O"
                     My.Forms.FrmSettings.chkIncludeAxisAddressToFilename.Visible = True
-                    My.Forms.FrmRoboAxis.method_9()
-                    My.Forms.FrmRobo.method_2()
+                    My.Forms.FrmRoboAxis.SetUpAxes()
+                    My.Forms.FrmRobo.SetUpGrid()
                     If MasterImagePath = "EI ROBO - F" Then
-                        ' Only a 0 result from method_2 continues setup on this path. Any other
+                        ' Only a 0 result from SetUpGrid continues setup on this path. Any other
                         ' result only shows the failure text.
                         If My.Forms.frmDIO_H.InitializeBoards() = 0 Then
                             My.Forms.StageControlForm.InitializeAxes()

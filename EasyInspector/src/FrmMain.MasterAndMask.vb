@@ -269,7 +269,7 @@ SkipFlag1:
         End If
 
         'コントロール値をローカル変数にセット
-        frmParCopyAll.method_3()
+        frmParCopyAll.StoreEditorToParams()
 
         '枠番号をパラメータから取得
         Dim no As Integer = Convert.ToInt32(nudKensaWakuBangou.Value) - 1
@@ -286,7 +286,7 @@ SkipFlag1:
         My.Forms.frmParCopyAll.nudWakuSize_W.Value = InspectionEngine.InspectionParamsList(no).waku_right - InspectionEngine.InspectionParamsList(no).waku_left + 1
         My.Forms.frmParCopyAll.nudWakuSize_H.Value = InspectionEngine.InspectionParamsList(no).waku_bottom - InspectionEngine.InspectionParamsList(no).waku_top + 1
 
-        frmParCopyAll.method_4()
+        frmParCopyAll.ListTargets()
 
         SelectWaku(no, False)
 

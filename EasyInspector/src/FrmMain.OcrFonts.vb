@@ -90,7 +90,7 @@ Partial Public Class FrmMain
         If My.Forms.frmParCopyAll.Visible AndAlso My.Forms.frmParCopyAll.chkWakuSelect.Checked Then
             ' While the copy-all form is open with frame selection checked, the click goes to that
             ' form and the main form's current frame is left unchanged.
-            My.Forms.frmParCopyAll.method_0(min_idx)
+            My.Forms.frmParCopyAll.ToggleTarget(min_idx)
         Else
             ' The spinner is 1-based and frame indices are 0-based.
             nudKensaWakuBangou.Value = min_idx + 1

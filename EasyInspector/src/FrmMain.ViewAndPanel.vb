@@ -359,7 +359,7 @@ Partial Public Class FrmMain
                 End If
             Case Keys.F12
                 If My.Forms.FrmRobo.Visible Then
-                    My.Forms.FrmRobo.method_0()
+                    My.Forms.FrmRobo.RunPointList()
                 End If
         End Select
 

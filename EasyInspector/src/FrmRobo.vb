@@ -5,7 +5,7 @@ Imports System.Xml.Serialization
 ''' Point list of the EI ROBO editions: one row per command (Move Axes, Test, Master, Wait,
 ''' Digital output, Message, Go Origin, END) in the tab-separated layout of frmStgPtsCmd
 ''' (command, empty, X, Y, Z, comment). Rows are made and edited in frmStgPtsCmd, run in order
-''' by method_0 (also F12 on the main form) and kept in a .seq file as a Model (delay and the
+''' by RunPointList (also F12 on the main form) and kept in a .seq file as a Model (delay and the
 ''' grid text). tgt_robo picks the stage that frmStgPtsCmd drives: 0 StageControlForm (EI ROBO
 ''' - F), 1 StageManagerForm (EI ROBO - O); any other value moves nothing.
 ''' </summary>
@@ -18,7 +18,7 @@ Public Class FrmRobo
     ''' <summary>
     ''' Sets up the grid and the command list. Returns 0.
     ''' </summary>
-    Friend Function method_2() As Integer
+    Friend Function SetUpGrid() As Integer
         If dgvPos.Columns.Count = 0 Then
             Dim headers As String() = {"Command", "", "X", "Y", "Z", "Comment"}
             For i As Integer = 0 To headers.Length - 1
@@ -39,7 +39,7 @@ Public Class FrmRobo
     ''' Runs the rows from the top until an END row or the last row. Returns 0 when all rows ran,
     ''' -1 when a row failed or Stop was pressed.
     ''' </summary>
-    Friend Function method_0() As Integer
+    Friend Function RunPointList() As Integer
         If running Or dgvPos.Rows.Count = 0 Then Return -1
         If Not IsNumeric(txtDelay_ms.Text) Then
             MsgBox("The delay is not a number.", MsgBoxStyle.Exclamation)
@@ -70,7 +70,7 @@ Public Class FrmRobo
     End Function
 
     Private Sub btnRun_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRun.Click
-        method_0()
+        RunPointList()
     End Sub
 
     Private Sub btnStop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStop.Click

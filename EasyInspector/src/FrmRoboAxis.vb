@@ -1,12 +1,12 @@
 ''' <summary>
-''' Axis hook of the EI ROBO editions (FrmMain_Load calls method_9 before the point list is set
+''' Axis hook of the EI ROBO editions (FrmMain_Load calls SetUpAxes before the point list is set
 ''' up). The axes themselves are set up by the edition's stage form (StageControlForm for
 ''' EI ROBO - F, StageManagerForm for EI ROBO - O); nothing else about this step is defined in
-''' the program, so method_9 has no work of its own and returns 0.
+''' the program, so SetUpAxes has no work of its own and returns 0.
 ''' </summary>
 Public Class FrmRoboAxis
 
-    Friend Function method_9() As Integer
+    Friend Function SetUpAxes() As Integer
         Return 0
     End Function
 

@@ -2,10 +2,10 @@ Imports System.Reflection
 
 ''' <summary>
 ''' "Apply to all frames" dialog (btnApplyToAllWaku). The caller shows only the group of the
-''' method tab in use, calls method_3, sets the source frame (NudWaku_BunkatsuTaishou) and its
-''' size (nudWakuSize_W/H), then calls method_4 and shows the form modeless. Apply copies the
+''' method tab in use, calls StoreEditorToParams, sets the source frame (NudWaku_BunkatsuTaishou) and its
+''' size (nudWakuSize_W/H), then calls ListTargets and shows the form modeless. Apply copies the
 ''' checked settings of the source frame to every checked target frame. While chkWakuSelect is
-''' checked, a click on a frame in the main picture toggles that frame as a target (method_0)
+''' checked, a click on a frame in the main picture toggles that frame as a target (ToggleTarget)
 ''' instead of selecting it.
 ''' </summary>
 Public Class frmParCopyAll
@@ -29,7 +29,7 @@ Public Class frmParCopyAll
     ''' Stores the main form's controls into the current frame's parameters, so the copy starts
     ''' from what the editor shows.
     ''' </summary>
-    Friend Sub method_3()
+    Friend Sub StoreEditorToParams()
         With My.Forms.FrmMain
             If .SelectedFrameIndex >= 0 AndAlso .SelectedFrameIndex <= UBound(InspectionEngine.InspectionParamsList) Then
                 InspectionEngine.CaptureFormToParams(My.Forms.FrmMain, .SelectedFrameIndex)
@@ -40,7 +40,7 @@ Public Class frmParCopyAll
     ''' <summary>
     ''' Lists every frame as a target, all checked except the source frame.
     ''' </summary>
-    Friend Sub method_4()
+    Friend Sub ListTargets()
         Dim src As Integer = SourceIndex()
         lstTargets.Items.Clear()
         For i As Integer = 0 To UBound(InspectionEngine.InspectionParamsList)
@@ -52,7 +52,7 @@ Public Class frmParCopyAll
     ''' <summary>
     ''' Toggles frame index as a target; the source frame cannot be a target.
     ''' </summary>
-    Friend Sub method_0(ByVal index As Integer)
+    Friend Sub ToggleTarget(ByVal index As Integer)
         If index < 0 OrElse index >= lstTargets.Items.Count OrElse index = SourceIndex() Then Exit Sub
         lstTargets.SetItemChecked(index, Not lstTargets.GetItemChecked(index))
     End Sub
@@ -86,7 +86,7 @@ Public Class frmParCopyAll
             If .nudKensaWakuBangou.Value <> NudWaku_BunkatsuTaishou.Value AndAlso NudWaku_BunkatsuTaishou.Value <= .nudKensaWakuBangou.Maximum Then
                 .nudKensaWakuBangou.Value = NudWaku_BunkatsuTaishou.Value
                 .SetCurrentWaku(SourceIndex())
-                method_4()
+                ListTargets()
             End If
         End With
     End Sub
@@ -95,7 +95,7 @@ Public Class frmParCopyAll
         Dim src As Integer = SourceIndex()
         If src < 0 OrElse src > UBound(InspectionEngine.InspectionParamsList) Then Exit Sub
         ' The editor may have changed since the dialog opened.
-        method_3()
+        StoreEditorToParams()
 
         Dim groups As New List(Of String())
         If grbColor.Visible AndAlso chkColor.Checked Then groups.Add(ColorFields)

@@ -23,7 +23,7 @@ Public Class StageTests
                        Dim f = EasyInspector.My.MyProject.Forms
                        Dim stage As StageControlForm = f.StageControlForm
                        ' EI ROBO - F: the point list, the axes; the list's Stage button shows them.
-                       f.FrmRobo.method_2()
+                       f.FrmRobo.SetUpGrid()
                        stage.InitializeAxes()
                        f.frmStgPtsCmd.InitializeBitLabels()
                        f.FrmRobo.tgt_robo = 0
@@ -114,7 +114,7 @@ Public Class StageTests
                            Dim stage As StageManagerForm = f.StageManagerForm
                            ' EI ROBO - O: the point list, then the controller: connect, read the
                            ' parameters and teach points, home the axes in use.
-                           f.FrmRobo.method_2()
+                           f.FrmRobo.SetUpGrid()
                            stage.InitializeForm()
                            f.frmStgPtsCmd.InitializeBitLabels()
                            f.FrmRobo.tgt_robo = 1
