@@ -11,18 +11,18 @@ Namespace AlignmentData
         Implements IComparable(Of VotedPoint)
 
         ''' <summary>Circle centre X in pixels.</summary>
-        Public int_0 As Integer
+        Public CenterX As Integer
         ''' <summary>Circle centre Y in pixels.</summary>
-        Public int_1 As Integer
+        Public CenterY As Integer
         ''' <summary>Circle radius in pixels.</summary>
-        Public int_2 As Integer
+        Public Radius As Integer
         ''' <summary>Number of votes the cell got.</summary>
-        Public int_3 As Integer
+        Public Votes As Integer
         ''' <summary>1 while the cell is kept, 0 once a stronger nearby circle suppresses it.</summary>
-        Public int_4 As Integer
+        Public Kept As Integer
 
         Public Function CompareTo(ByVal other As VotedPoint) As Integer Implements IComparable(Of VotedPoint).CompareTo
-            Return int_3.CompareTo(other.int_3)
+            Return Votes.CompareTo(other.Votes)
         End Function
     End Structure
 
@@ -33,18 +33,18 @@ Namespace AlignmentData
         Implements IComparable(Of AccumulatorCell)
 
         ''' <summary>X of the last point that voted, measured from the image centre.</summary>
-        Public int_0 As Integer
+        Public LastX As Integer
         ''' <summary>Y of the last point that voted, measured from the image centre (up is positive).</summary>
-        Public int_1 As Integer
+        Public LastY As Integer
         ''' <summary>Angle index (degrees times the bins per degree).</summary>
-        Public int_2 As Integer
+        Public AngleIndex As Integer
         ''' <summary>Rho index, the distance from the centre plus half the diagonal.</summary>
-        Public int_3 As Integer
+        Public RhoIndex As Integer
         ''' <summary>Number of votes the cell got.</summary>
-        Public int_4 As Integer
+        Public Votes As Integer
 
         Public Function CompareTo(ByVal other As AccumulatorCell) As Integer Implements IComparable(Of AccumulatorCell).CompareTo
-            Return int_4.CompareTo(other.int_4)
+            Return Votes.CompareTo(other.Votes)
         End Function
     End Structure
 
@@ -55,16 +55,16 @@ Namespace AlignmentData
         Implements IComparable(Of MatchedPoint)
 
         ''' <summary>X offset of the model in the target area.</summary>
-        Public int_0 As Integer
+        Public OffsetX As Integer
         ''' <summary>Y offset of the model in the target area.</summary>
-        Public int_1 As Integer
+        Public OffsetY As Integer
         ''' <summary>Rotation of the model in degrees.</summary>
-        Public int_2 As Integer
+        Public Angle As Integer
         ''' <summary>Number of votes the cell got.</summary>
-        Public int_3 As Integer
+        Public Votes As Integer
 
         Public Function CompareTo(ByVal other As MatchedPoint) As Integer Implements IComparable(Of MatchedPoint).CompareTo
-            Return int_3.CompareTo(other.int_3)
+            Return Votes.CompareTo(other.Votes)
         End Function
     End Structure
 
@@ -75,12 +75,12 @@ Namespace AlignmentData
         Implements IComparable(Of AngleBin)
 
         ''' <summary>Angle difference in degrees, -180 to 180.</summary>
-        Public int_0 As Integer
+        Public AngleDiff As Integer
         ''' <summary>Number of peak pairs with that difference.</summary>
-        Public int_1 As Integer
+        Public Count As Integer
 
         Public Function CompareTo(ByVal other As AngleBin) As Integer Implements IComparable(Of AngleBin).CompareTo
-            Return int_1.CompareTo(other.int_1)
+            Return Count.CompareTo(other.Count)
         End Function
     End Structure
 

@@ -400,7 +400,7 @@ Partial Public Class FrmMain
 
     ''' <summary>
     ''' Votes on the angle difference between every pair of peak cells from the two point sets.
-    ''' Returns int_0 of the first bin after sorting.
+    ''' Returns AngleDiff of the first bin after sorting.
     ''' </summary>
     Private Function FindDominantAngle(ByVal pointsA() As Integer, ByVal widthA As Integer, ByVal heightA As Integer, ByVal pointsB() As Integer, ByVal widthB As Integer, ByVal heightB As Integer) As Integer
         Dim cellsA(0) As AlignmentData.AccumulatorCell
@@ -418,18 +418,18 @@ Partial Public Class FrmMain
 
                 Dim angleDiff As Integer
 
-                angleDiff = cellsB(idxB).int_2 - cellsA(idxA).int_2
-                ' The index is the difference plus 180, so differences of int_2 must lie in
+                angleDiff = cellsB(idxB).AngleIndex - cellsA(idxA).AngleIndex
+                ' The index is the difference plus 180, so differences of AngleIndex must lie in
                 ' -180..180 to stay inside the 361 bins.
-                angleBins(angleDiff + 180).int_0 = angleDiff
-                angleBins(angleDiff + 180).int_1 += 1
+                angleBins(angleDiff + 180).AngleDiff = angleDiff
+                angleBins(angleDiff + 180).Count += 1
             Next
         Next
         ' Order comes from AngleBin's own comparison, and Reverse puts the greatest first. With no
         ' pairs every bin is zero and 0 is returned.
         Array.Sort(angleBins)
         Array.Reverse(angleBins)
-        Return angleBins(0).int_0
+        Return angleBins(0).AngleDiff
     End Function
 
 
@@ -519,12 +519,12 @@ Partial Public Class FrmMain
                         If (dy >= 0) And (dy < areaHeight) Then
 
                             cellIdx = dx + dy * areaWidth + angleIdx * areaHeight * areaWidth
-                            votes(cellIdx).int_0 = dx
+                            votes(cellIdx).OffsetX = dx
 
-                            votes(cellIdx).int_1 = dy
-                            votes(cellIdx).int_2 = angles(angleIdx)
+                            votes(cellIdx).OffsetY = dy
+                            votes(cellIdx).Angle = angles(angleIdx)
 
-                            votes(cellIdx).int_3 += 1
+                            votes(cellIdx).Votes += 1
 
                         End If
                     End If
@@ -534,14 +534,14 @@ Partial Public Class FrmMain
 
         Next
 
-        'votes.int_3 '点数
+        'votes.Votes '点数
 
         Dim maxVotes As Integer = 0
         Dim i As Integer
 
         For i = 0 To UBound(votes)
-            If maxVotes < votes(i).int_3 Then
-                maxVotes = votes(i).int_3
+            If maxVotes < votes(i).Votes Then
+                maxVotes = votes(i).Votes
             End If
         Next
 
@@ -557,7 +557,7 @@ Partial Public Class FrmMain
         hitCount = 0
 
         For i = 0 To UBound(votes)
-            If votes(i).int_3 > threshold Then
+            If votes(i).Votes > threshold Then
                 hitCount += 1
             End If
         Next
@@ -571,7 +571,7 @@ Partial Public Class FrmMain
         Dim hitIdx As Integer = 0
 
         For i = 0 To UBound(votes)
-            If votes(i).int_3 > threshold Then
+            If votes(i).Votes > threshold Then
                 hits(hitIdx) = votes(i)
                 hitIdx += 1
             End If
@@ -588,10 +588,10 @@ Partial Public Class FrmMain
         ReDim matches(0 To votes.Length - 1)
 
         For i = 0 To votes.Length - 1
-            matches(i).int_0 = votes(i).int_0
-            matches(i).int_1 = votes(i).int_1
-            matches(i).int_2 = votes(i).int_2
-            matches(i).int_3 = votes(i).int_3
+            matches(i).OffsetX = votes(i).OffsetX
+            matches(i).OffsetY = votes(i).OffsetY
+            matches(i).Angle = votes(i).Angle
+            matches(i).Votes = votes(i).Votes
 
         Next
 

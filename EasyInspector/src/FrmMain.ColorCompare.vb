@@ -500,7 +500,7 @@ Partial Public Class FrmMain
             ' A marked pixel with fewer marked neighbours than this value is unmarked. With 3, a
             ' pixel with only 2 marked neighbours out of 8 is cleared. At 9 or more every mark is
             ' cleared, since at most 8 can be counted. Convert.ToInt32 rounds halves to even.
-            Dim int_1 As Integer = Convert.ToInt32(InspectionEngine.InspectionParamsList(int_flowIndex).nudjudgdetec_noiseelim)
+            Dim int_minNeighbours As Integer = Convert.ToInt32(InspectionEngine.InspectionParamsList(int_flowIndex).nudjudgdetec_noiseelim)
 
             ' The eight neighbours are read without bounds checks, so every target pixel must lie
             ' at least one pixel inside the image. A pixel in the first or last row throws
@@ -520,20 +520,20 @@ Partial Public Class FrmMain
 
                 Dim int_pixelnum As Integer = InspectionEngine.InspectionParamsList(int_flowIndex).AlignmentIndices(list_count)
 
-                Dim int_4 As Integer = 0
+                Dim int_neighbours As Integer = 0
                 ' Bit 7 of a pixel's blue-byte slot in ImageBuffer is this call's NG mark. The
                 ' comparisons above set it, this pass clears it for isolated pixels, and it is
                 ' replaced by a plain code before the method returns.
                 If (ImageBuffer(int_pixelnum) And 1 << 7) > 0 Then
-                    If (ImageBuffer(int_pixelnum + int_near_up) And 1 << 7) > 0 Then int_4 += 1
-                    If (ImageBuffer(int_pixelnum + int_near_down) And 1 << 7) > 0 Then int_4 += 1
-                    If (ImageBuffer(int_pixelnum + int_near_left) And 1 << 7) > 0 Then int_4 += 1
-                    If (ImageBuffer(int_pixelnum + int_near_right) And 1 << 7) > 0 Then int_4 += 1
-                    If (ImageBuffer(int_pixelnum + int_near_up + int_near_left) And 1 << 7) > 0 Then int_4 += 1
-                    If (ImageBuffer(int_pixelnum + int_near_up + int_near_right) And 1 << 7) > 0 Then int_4 += 1
-                    If (ImageBuffer(int_pixelnum + int_near_down + int_near_left) And 1 << 7) > 0 Then int_4 += 1
-                    If (ImageBuffer(int_pixelnum + int_near_down + int_near_right) And 1 << 7) > 0 Then int_4 += 1
-                    If int_4 < int_1 Then
+                    If (ImageBuffer(int_pixelnum + int_near_up) And 1 << 7) > 0 Then int_neighbours += 1
+                    If (ImageBuffer(int_pixelnum + int_near_down) And 1 << 7) > 0 Then int_neighbours += 1
+                    If (ImageBuffer(int_pixelnum + int_near_left) And 1 << 7) > 0 Then int_neighbours += 1
+                    If (ImageBuffer(int_pixelnum + int_near_right) And 1 << 7) > 0 Then int_neighbours += 1
+                    If (ImageBuffer(int_pixelnum + int_near_up + int_near_left) And 1 << 7) > 0 Then int_neighbours += 1
+                    If (ImageBuffer(int_pixelnum + int_near_up + int_near_right) And 1 << 7) > 0 Then int_neighbours += 1
+                    If (ImageBuffer(int_pixelnum + int_near_down + int_near_left) And 1 << 7) > 0 Then int_neighbours += 1
+                    If (ImageBuffer(int_pixelnum + int_near_down + int_near_right) And 1 << 7) > 0 Then int_neighbours += 1
+                    If int_neighbours < int_minNeighbours Then
                         List(i) = int_pixelnum
                         i = i + 1
                     End If

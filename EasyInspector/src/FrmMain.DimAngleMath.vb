@@ -348,16 +348,16 @@ Partial Public Class FrmMain
                 ' 180.
                 radian = angleIndex * Math.PI / (angleCount * angleStep)
                 rho = ((offsetX * Math.Cos(radian)) + (offsetY * Math.Sin(radian)) + (diagonal / 2)) * resolution
-                cells(rho * (angleCount * angleStep) + angleIndex).int_2 = angleIndex
-                cells(rho * (angleCount * angleStep) + angleIndex).int_3 = rho
-                cells(rho * (angleCount * angleStep) + angleIndex).int_4 = cells(rho * (angleCount * angleStep) + angleIndex).int_4 + 1
+                cells(rho * (angleCount * angleStep) + angleIndex).AngleIndex = angleIndex
+                cells(rho * (angleCount * angleStep) + angleIndex).RhoIndex = rho
+                cells(rho * (angleCount * angleStep) + angleIndex).Votes = cells(rho * (angleCount * angleStep) + angleIndex).Votes + 1
             Next angleIndex
         Next index
         'ループ終了
         Dim maxCount As Integer
         maxCount = 0
         For index = 0 To UBound(cells, 1)
-            If maxCount < cells(index).int_4 Then maxCount = cells(index).int_4
+            If maxCount < cells(index).Votes Then maxCount = cells(index).Votes
         Next index
         '最大のピクの半分
         Dim threshold As Integer
@@ -366,7 +366,7 @@ Partial Public Class FrmMain
         Dim peakCount As Integer
         peakCount = 0
         For index = 0 To UBound(cells, 1)
-            If cells(index).int_4 > threshold Then peakCount = peakCount + 1
+            If cells(index).Votes > threshold Then peakCount = peakCount + 1
         Next index
         Dim peaks() As AlignmentData.AccumulatorCell
         ' With no votes, peakCount is 0 and cells(0) below throws, so at least one point is
@@ -375,7 +375,7 @@ Partial Public Class FrmMain
         Dim copyIndex As Integer
         copyIndex = 0
         For index = 0 To UBound(cells, 1)
-            If cells(index).int_4 > threshold Then
+            If cells(index).Votes > threshold Then
                 peaks(copyIndex) = cells(index)
                 copyIndex = copyIndex + 1
             End If
@@ -388,9 +388,9 @@ Partial Public Class FrmMain
         Dim weightSum As Integer
         angleValue = 0
         'ソートをしているので　0番目のピクが一番でかい
-        weightSum = cells(0).int_4
-        basePosition = cells(0).int_3 / resolution - (diagonal / 2)
-        angleSum = cells(0).int_2 * cells(0).int_4 / angleStep
+        weightSum = cells(0).Votes
+        basePosition = cells(0).RhoIndex / resolution - (diagonal / 2)
+        angleSum = cells(0).AngleIndex * cells(0).Votes / angleStep
         '一番でかい物から比較する。
         Dim lastIndex As Integer
         ' At most the ten strongest peaks are compared with the top one.
@@ -398,7 +398,7 @@ Partial Public Class FrmMain
         If lastIndex > (peakCount - 1) Then lastIndex = (peakCount - 1)
         For index = 1 To lastIndex
             Dim otherPosition As Integer
-            otherPosition = cells(index).int_3 / resolution - (diagonal / 2)
+            otherPosition = cells(index).RhoIndex / resolution - (diagonal / 2)
             '極性が違うことを確認
             If basePosition <> 0 And otherPosition <> 0 Then
                 ' Peaks whose |rho| is within 1 of the top peak are treated as the same line. An
@@ -407,18 +407,18 @@ Partial Public Class FrmMain
                 If Math.Abs(Math.Abs(basePosition) - Math.Abs(otherPosition)) <= 1 Then
                     If basePosition * otherPosition > 0 Then
                         '極性が同じ
-                        angleValue = cells(index).int_2 / angleStep
-                    ElseIf cells(0).int_2 / angleStep <= 1 Then
-                        angleValue = cells(index).int_2 / angleStep - 180
-                    ElseIf cells(0).int_2 / angleStep >= 179 Then
-                        angleValue = 180 + cells(index).int_2 / angleStep
+                        angleValue = cells(index).AngleIndex / angleStep
+                    ElseIf cells(0).AngleIndex / angleStep <= 1 Then
+                        angleValue = cells(index).AngleIndex / angleStep - 180
+                    ElseIf cells(0).AngleIndex / angleStep >= 179 Then
+                        angleValue = 180 + cells(index).AngleIndex / angleStep
                     Else
-                        angleValue = cells(index).int_2 / angleStep - 180
+                        angleValue = cells(index).AngleIndex / angleStep - 180
                     End If
                     '今回の物と最大の物と角度差が小さい場合それを記録
-                    If Math.Abs(cells(0).int_2 / angleStep - angleValue) <= 1 Then
-                        angleSum = angleSum + (angleValue * cells(index).int_4)
-                        weightSum = weightSum + cells(index).int_4
+                    If Math.Abs(cells(0).AngleIndex / angleStep - angleValue) <= 1 Then
+                        angleSum = angleSum + (angleValue * cells(index).Votes)
+                        weightSum = weightSum + cells(index).Votes
                     End If
                 End If
             End If
@@ -456,10 +456,10 @@ Partial Public Class FrmMain
         ' element.
         If coords.Length < 2 Then
             SetLblStatus(Lang.LoadedSentences.VI115 & "?", Color.Red)
-            cells(0).int_0 = 0
-            cells(0).int_1 = 0
-            cells(0).int_3 = 0
-            cells(0).int_2 = 0
+            cells(0).LastX = 0
+            cells(0).LastY = 0
+            cells(0).RhoIndex = 0
+            cells(0).AngleIndex = 0
             Return 0
         End If
         positionCount = diagonal + 1
@@ -473,18 +473,18 @@ Partial Public Class FrmMain
                 radian = angleIndex * Math.PI / 180
                 rho = offsetX * Math.Cos(radian) + offsetY * Math.Sin(radian) + (diagonal / 2)
                 ' Each cell keeps the centred offsets of the last point that voted for it.
-                cells(rho * 180 + angleIndex).int_0 = offsetX
-                cells(rho * 180 + angleIndex).int_1 = offsetY
-                cells(rho * 180 + angleIndex).int_3 = rho
-                cells(rho * 180 + angleIndex).int_2 = angleIndex
-                cells(rho * 180 + angleIndex).int_4 = cells(rho * 180 + angleIndex).int_4 + 1
+                cells(rho * 180 + angleIndex).LastX = offsetX
+                cells(rho * 180 + angleIndex).LastY = offsetY
+                cells(rho * 180 + angleIndex).RhoIndex = rho
+                cells(rho * 180 + angleIndex).AngleIndex = angleIndex
+                cells(rho * 180 + angleIndex).Votes = cells(rho * 180 + angleIndex).Votes + 1
             Next angleIndex
         Next index
         'maxピクを取り出す
         maxCount = 0
         For index = 0 To UBound(cells, 1)
-            If maxCount < cells(index).int_4 Then
-                maxCount = cells(index).int_4
+            If maxCount < cells(index).Votes Then
+                maxCount = cells(index).Votes
             End If
         Next index
         '最大のピクの半分
@@ -492,14 +492,14 @@ Partial Public Class FrmMain
         '結果配列の要素数
         peakCount = 0
         For index = 0 To UBound(cells, 1)
-            If cells(index).int_4 > threshold Then
+            If cells(index).Votes > threshold Then
                 peakCount = peakCount + 1
             End If
         Next index
         ReDim peaks(peakCount - 1)
         copyIndex = 0
         For index = 0 To UBound(cells, 1)
-            If cells(index).int_4 > threshold Then
+            If cells(index).Votes > threshold Then
                 peaks(copyIndex) = cells(index)
                 copyIndex = copyIndex + 1
             End If

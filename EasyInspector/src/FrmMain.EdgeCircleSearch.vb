@@ -463,9 +463,9 @@ Partial Public Class FrmMain
         FindHoughPeaks(edgePoints, width / 4, width * 2, 1, 1, 0.2, 1.5, 0, width, height, peaks)
 
         'Set the return value.
-        center.X = peaks(0).int_0
-        center.Y = peaks(0).int_1
-        Return peaks(0).int_2
+        center.X = peaks(0).CenterX
+        center.Y = peaks(0).CenterY
+        Return peaks(0).Radius
 
     End Function
 
@@ -551,8 +551,8 @@ Partial Public Class FrmMain
         Loop
         ReDim votes(width * height * radii.Length - 1)
         For index = 0 To votes.Length - 1
-            ' int_4 = 1 marks an entry as still kept; suppression below clears it to 0.
-            votes(index).int_4 = 1
+            ' Kept = 1 marks an entry as still kept; suppression below clears it to 0.
+            votes(index).Kept = 1
         Next index
         angleIncrement = 1
         For radiusIndex = 0 To radii.Length - 1
@@ -574,10 +574,10 @@ Partial Public Class FrmMain
                         ' Cell layout is x + y·width + radiusIndex·width·height, so each
                         ' radius has its own plane.
                         cell = posX + posY * width + radiusIndex * height * width
-                        votes(cell).int_0 = posX
-                        votes(cell).int_1 = posY
-                        votes(cell).int_2 = radii(radiusIndex)
-                        votes(cell).int_3 += 1
+                        votes(cell).CenterX = posX
+                        votes(cell).CenterY = posY
+                        votes(cell).Radius = radii(radiusIndex)
+                        votes(cell).Votes += 1
                     End If
                 Next angleIndex
             Next pointIndex
@@ -586,8 +586,8 @@ Partial Public Class FrmMain
         'Keep the circles whose vote count is above half of the maximum.
         maxVotes = 0
         For index = 0 To UBound(votes)
-            If maxVotes < votes(index).int_3 Then
-                maxVotes = votes(index).int_3
+            If maxVotes < votes(index).Votes Then
+                maxVotes = votes(index).Votes
             End If
         Next index
 
@@ -596,7 +596,7 @@ Partial Public Class FrmMain
         voteThreshold = maxVotes / 2
         candidateCount = 0
         For index = 0 To UBound(votes)
-            If votes(index).int_3 > voteThreshold Then
+            If votes(index).Votes > voteThreshold Then
                 candidateCount = candidateCount + 1
             End If
         Next index
@@ -604,7 +604,7 @@ Partial Public Class FrmMain
 
         cell = 0
         For index = 0 To UBound(votes)
-            If votes(index).int_3 > voteThreshold Then
+            If votes(index).Votes > voteThreshold Then
                 candidates(cell) = votes(index)
                 cell = cell + 1
             End If
@@ -621,12 +621,12 @@ Partial Public Class FrmMain
         For radiusIndex = 0 To radii.Length - 1
             minDistance = radii(radiusIndex) * distanceFactor
             For index = 0 To compareCount - 1
-                If Not votes(index).int_4 = 1 Then Continue For
+                If Not votes(index).Kept = 1 Then Continue For
                 For other = index + 1 To compareCount - 1
-                    If votes(other).int_4 = 1 Then
+                    If votes(other).Kept = 1 Then
                         If GetRoundedDistance(votes(index), votes(other)) < minDistance Then
-                            If votes(index).int_2 - votes(other).int_2 < radiusTolerance Then
-                                votes(other).int_4 = 0
+                            If votes(index).Radius - votes(other).Radius < radiusTolerance Then
+                                votes(other).Kept = 0
                             End If
                         End If
                     End If
@@ -640,11 +640,11 @@ Partial Public Class FrmMain
         For index = 0 To UBound(votes)
             ' Only entries among the first maxResults sorted positions that are still marked
             ' kept are returned.
-            If votes(index).int_4 = 1 And index < maxResults Then
+            If votes(index).Kept = 1 And index < maxResults Then
                 ReDim Preserve peaks(resultCount)
-                peaks(resultCount).int_0 = votes(index).int_0
-                peaks(resultCount).int_1 = votes(index).int_1
-                peaks(resultCount).int_2 = votes(index).int_2
+                peaks(resultCount).CenterX = votes(index).CenterX
+                peaks(resultCount).CenterY = votes(index).CenterY
+                peaks(resultCount).Radius = votes(index).Radius
                 resultCount = resultCount + 1
             End If
         Next index
@@ -656,7 +656,7 @@ Partial Public Class FrmMain
     ''' Euclidean distance between the two centres, rounded to Int32 on return.
     ''' </summary>
     Private Function GetRoundedDistance(ByVal first As AlignmentData.VotedPoint, ByVal second As AlignmentData.VotedPoint) As Int32
-        Return Sqrt((first.int_0 - second.int_0) * (first.int_0 - second.int_0) + (first.int_1 - second.int_1) * (first.int_1 - second.int_1))
+        Return Sqrt((first.CenterX - second.CenterX) * (first.CenterX - second.CenterX) + (first.CenterY - second.CenterY) * (first.CenterY - second.CenterY))
     End Function
 
     ''' <summary>
