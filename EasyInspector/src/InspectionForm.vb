@@ -308,19 +308,19 @@ Partial Public Class InspectionForm
         Dim blobSize As Size
         ' New arrays start zeroed, which MarkPixelsByThreshold relies on because it only ever sets
         ' 1.
-        Dim numArray As Byte() = New Byte(((width * height) - 1)) {}
-        MarkPixelsByThreshold(InspectionEngine.PatternImageBytes, numArray, rect2, al360_trkBinThresh.Value, tgtColor, al360_chkBWReverse.Checked)
-        Dim numArray3 As Integer() = New Integer(((width * height) - 1)) {}
-        Dim numArray4 As Integer() = New Integer(99) {}
+        Dim binaryMask As Byte() = New Byte(((width * height) - 1)) {}
+        MarkPixelsByThreshold(InspectionEngine.PatternImageBytes, binaryMask, rect2, al360_trkBinThresh.Value, tgtColor, al360_chkBWReverse.Checked)
+        Dim labels As Integer() = New Integer(((width * height) - 1)) {}
+        Dim blobSizes As Integer() = New Integer(99) {}
         Dim pointArray1 As Point() = New Point(99) {}
         Dim pointArray2 As Point() = New Point(99) {}
         Dim rectangleArray As Rectangle() = New Rectangle(99) {}
-        Dim num2 As Integer = 0
+        Dim blobCount As Integer = 0
         ImageProcessor.TraceBlobContours(False, True, False, False, width, height, rect2.Left, rect2.Top, _
                        rect2.Right, rect2.Bottom, 0, 0, _
-                                         num2, blobSize, numArray, numArray3, _
-                                         numArray4, pointArray1, pointArray2, rectangleArray)
-        If (numArray4.Length <= 0) Then
+                                         blobCount, blobSize, binaryMask, labels, _
+                                         blobSizes, pointArray1, pointArray2, rectangleArray)
+        If (blobSizes.Length <= 0) Then
             'Detection failed
             lblInstruction.Text = "No object found."
             lblInstruction.BackColor = Color.Red
@@ -328,25 +328,25 @@ Partial Public Class InspectionForm
             Return -1
         End If
 
-        Dim num4 As Integer = 0
-        Dim num5 As Integer = 0
-        Dim num6 As Integer = 0
+        Dim largestSize As Integer = 0
+        Dim largestIndex As Integer = 0
+        Dim previousLargest As Integer = 0
         Dim index As Integer
-        ' The largest entry of numArray4 selects the object. Its value is stored as int360Min and
+        ' The largest entry of blobSizes selects the object. Its value is stored as int360Min and
         ' its point as the center.
-        If (numArray4.Length = 1) Then
-            num4 = 0
+        If (blobSizes.Length = 1) Then
+            largestSize = 0
         Else
-            For index = 0 To (numArray4.Length - 1)
-                If (num4 < numArray4(index)) Then
-                    num6 = num4
-                    num4 = numArray4(index)
-                    num5 = index
+            For index = 0 To (blobSizes.Length - 1)
+                If (largestSize < blobSizes(index)) Then
+                    previousLargest = largestSize
+                    largestSize = blobSizes(index)
+                    largestIndex = index
                 End If
             Next
-            ' num6 is the maximum held before the last increase. A ratio above 0.9, such as 950
+            ' previousLargest is the maximum held before the last increase. A ratio above 0.9, such as 950
             ' against 1000, shows the warning but does not stop the search.
-            If ((num6 / num4) > 0.9) Then
+            If ((previousLargest / largestSize) > 0.9) Then
                 lblInstruction.Text = Lang.LoadedSentences.F3003
                 lblInstruction.BackColor = Color.Red
                 lblInstruction.ForeColor = Color.White
@@ -359,30 +359,30 @@ Partial Public Class InspectionForm
         End If
 
         'Save result
-        int360Min = numArray4(num5)
-        ptCenter360 = pointArray2(num5)
+        int360Min = blobSizes(largestIndex)
+        ptCenter360 = pointArray2(largestIndex)
 
         'Get maximum radius
-        Dim num1 As Double = 0
-        ' num1 collects the squared distance of the blob's farthest pixel from its center. The
+        Dim maxRadius As Double = 0
+        ' maxRadius collects the squared distance of the blob's farthest pixel from its center. The
         ' square root is taken once after the loops, so an offset of 30 by 40 gives 2500 and then
         ' 50.
         For index1 As Integer = rect2.Top To rect2.Bottom - 1
             For index2 As Integer = rect2.Left To rect2.Right - 1
                 Dim pos As Integer = index1 * InspectionEngine.ImageSize.Width + index2
-                ' Labels are 1-based, so blob index num5 carries label num5 + 1. Only pixels
+                ' Labels are 1-based, so blob index largestIndex carries label largestIndex + 1. Only pixels
                 ' inside rect2 are scanned.
-                If numArray3(pos) = num5 + 1 Then
+                If labels(pos) = largestIndex + 1 Then
                     Dim distance As Double = Math.Pow((index2 - ptCenter360.X), 2) + Math.Pow((index1 - ptCenter360.Y), 2)
-                    If (num1 < distance) Then
-                        num1 = distance
+                    If (maxRadius < distance) Then
+                        maxRadius = distance
                     End If
                 End If
             Next index2
         Next index1
 
         ' matching
-        num1 = Math.Pow(num1, 0.5)
+        maxRadius = Math.Pow(maxRadius, 0.5)
         If al360_chkFineMatch.Checked Then
             ' Fine matching tries the distances from the center to the corners and midpoints of
             ' rect0 and rect1.
@@ -400,8 +400,8 @@ Partial Public Class InspectionForm
             For count As Integer = 0 To 9
                 ' Each candidate radius is capped at 95% of the blob's outer radius. An outer
                 ' radius of 100 caps them at 95.
-                If radiusArray(count) > CInt(num1 * 0.95) Then
-                    radiusArray(count) = CInt(num1 * 0.95)
+                If radiusArray(count) > CInt(maxRadius * 0.95) Then
+                    radiusArray(count) = CInt(maxRadius * 0.95)
                 End If
             Next count
             int360Radius = Search360Radius(radiusArray, width, tgtColor)
@@ -411,7 +411,7 @@ Partial Public Class InspectionForm
                 ' Coarse matching tries 50% to 95% of the outer radius in 5% steps. An outer
                 ' radius of 80 gives 40, 44, 48 and so on up to 76.
                 Dim radius As Integer = (50 + (count * 5))
-                radiusArray(count) = CInt(num1 * radius / 100)
+                radiusArray(count) = CInt(maxRadius * radius / 100)
             Next count
             int360Radius = Search360Radius(radiusArray, width, tgtColor)
         End If
