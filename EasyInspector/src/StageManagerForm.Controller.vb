@@ -9,89 +9,89 @@ Partial Public Class StageManagerForm
         'Make button images transparent
         For Each ctl In Me.grbXYArrow.Controls
             If TypeOf ctl Is Button Then
-                _bufferList1.Add(ctl)
+                _arrowButtons.Add(ctl)
             End If
         Next
 
         For Each ctl In Me.grbZArrow.Controls
             If TypeOf ctl Is Button Then
-                _bufferList1.Add(ctl)
+                _arrowButtons.Add(ctl)
             End If
         Next
 
         ' Each list below is filled in X, Y, Z order, and the I/O labels in bit 0 to 7 order, so
         ' one index picks the matching control in every list. A second call would append
         ' duplicates, because nothing here clears the lists.
-        For intLoopIndex = 0 To _bufferList1.Count - 1
-            objbmp = CType(CType(_bufferList1(intLoopIndex), Button).Image, Bitmap)
+        For intLoopIndex = 0 To _arrowButtons.Count - 1
+            objbmp = CType(CType(_arrowButtons(intLoopIndex), Button).Image, Bitmap)
             If Not objbmp Is Nothing Then
                 objbmp.MakeTransparent(Color.Magenta) 'this color should not present in the image to draw
-                CType(_bufferList1(intLoopIndex), Button).Image = objbmp
+                CType(_arrowButtons(intLoopIndex), Button).Image = objbmp
             End If
         Next
 
         ' Collect controls into arraylists
-        _bufferList2.Add(btnCCWX)
-        _bufferList2.Add(btnCCWY)
-        _bufferList2.Add(btnCCWZ)
+        _ccwButtons.Add(btnCCWX)
+        _ccwButtons.Add(btnCCWY)
+        _ccwButtons.Add(btnCCWZ)
 
-        _bufferList3.Add(btnCWX)
-        _bufferList3.Add(btnCWY)
-        _bufferList3.Add(btnCWZ)
+        _cwButtons.Add(btnCWX)
+        _cwButtons.Add(btnCWY)
+        _cwButtons.Add(btnCWZ)
 
-        _bufferList12.Add(chkReverseX)
-        _bufferList12.Add(chkReverseY)
-        _bufferList12.Add(chkReverseZ)
+        _reverseChecks.Add(chkReverseX)
+        _reverseChecks.Add(chkReverseY)
+        _reverseChecks.Add(chkReverseZ)
 
-        _bufferList4.Add(rdoJogX)
-        _bufferList4.Add(rdoJogY)
-        _bufferList4.Add(rdoJogZ)
+        _jogRadios.Add(rdoJogX)
+        _jogRadios.Add(rdoJogY)
+        _jogRadios.Add(rdoJogZ)
 
-        _bufferList5.Add(rdoStepX)
-        _bufferList5.Add(rdoStepY)
-        _bufferList5.Add(rdoStepZ)
+        _stepRadios.Add(rdoStepX)
+        _stepRadios.Add(rdoStepY)
+        _stepRadios.Add(rdoStepZ)
 
-        _bufferList6.Add(txtStepX)
-        _bufferList6.Add(txtStepY)
-        _bufferList6.Add(txtStepZ)
+        _stepTextBoxes.Add(txtStepX)
+        _stepTextBoxes.Add(txtStepY)
+        _stepTextBoxes.Add(txtStepZ)
 
-        _bufferList7.Add(btnHomeX)
-        _bufferList7.Add(btnHomeY)
-        _bufferList7.Add(btnHomeZ)
+        _homeButtons.Add(btnHomeX)
+        _homeButtons.Add(btnHomeY)
+        _homeButtons.Add(btnHomeZ)
 
-        _bufferList8.Add(txtMaxSpdX)
-        _bufferList8.Add(txtMaxSpdY)
-        _bufferList8.Add(txtMaxSpdZ)
+        _maxSpeedBoxes.Add(txtMaxSpdX)
+        _maxSpeedBoxes.Add(txtMaxSpdY)
+        _maxSpeedBoxes.Add(txtMaxSpdZ)
 
-        _bufferList9.Add(txtStartSpdX)
-        _bufferList9.Add(txtStartSpdY)
-        _bufferList9.Add(txtStartSpdZ)
+        _startSpeedBoxes.Add(txtStartSpdX)
+        _startSpeedBoxes.Add(txtStartSpdY)
+        _startSpeedBoxes.Add(txtStartSpdZ)
 
         _accelComboBoxes.Add(cboAccelX)
         _accelComboBoxes.Add(cboAccelY)
         _accelComboBoxes.Add(cboAccelZ)
 
-        _bufferList11.Add(lblAddressX)
-        _bufferList11.Add(lblAddressY)
-        _bufferList11.Add(lblAddressZ)
+        _addressLabels.Add(lblAddressX)
+        _addressLabels.Add(lblAddressY)
+        _addressLabels.Add(lblAddressZ)
 
-        _bufferList13.Add(lblI0)
-        _bufferList13.Add(lblI1)
-        _bufferList13.Add(lblI2)
-        _bufferList13.Add(lblI3)
-        _bufferList13.Add(lblI4)
-        _bufferList13.Add(lblI5)
-        _bufferList13.Add(lblI6)
-        _bufferList13.Add(lblI7)
+        _inputLabels.Add(lblI0)
+        _inputLabels.Add(lblI1)
+        _inputLabels.Add(lblI2)
+        _inputLabels.Add(lblI3)
+        _inputLabels.Add(lblI4)
+        _inputLabels.Add(lblI5)
+        _inputLabels.Add(lblI6)
+        _inputLabels.Add(lblI7)
 
-        _bufferList14.Add(lblO0)
-        _bufferList14.Add(lblO1)
-        _bufferList14.Add(lblO2)
-        _bufferList14.Add(lblO3)
-        _bufferList14.Add(lblO4)
-        _bufferList14.Add(lblO5)
-        _bufferList14.Add(lblO6)
-        _bufferList14.Add(lblO7)
+        _outputLabels.Add(lblO0)
+        _outputLabels.Add(lblO1)
+        _outputLabels.Add(lblO2)
+        _outputLabels.Add(lblO3)
+        _outputLabels.Add(lblO4)
+        _outputLabels.Add(lblO5)
+        _outputLabels.Add(lblO6)
+        _outputLabels.Add(lblO7)
 
         'Init data grid
         With dgvTeach
@@ -256,10 +256,10 @@ Partial Public Class StageManagerForm
     ''' </summary>
     Friend Sub RefreshAxisPosition(ByVal axis As Integer)
         Do
-            CType(_bufferList11(axis), Label).Text = SendCommand("Q" & _axisNames(axis))
+            CType(_addressLabels(axis), Label).Text = SendCommand("Q" & _axisNames(axis))
             Application.DoEvents()
         Loop While GetAxisBusyStatus(axis, False) = "1"
-        CType(_bufferList11(axis), Label).Text = SendCommand("Q" & _axisNames(axis))
+        CType(_addressLabels(axis), Label).Text = SendCommand("Q" & _axisNames(axis))
     End Sub
 
     'Wait until every axis in use has stopped

@@ -205,17 +205,17 @@ Partial Public Class StageManagerForm
         ' The loop variable i is used after the loop as the axis index. The CW and CCW button
         ' lists must therefore be ordered the same way as _axisNames.
         For i = 0 To cboNoAxes.SelectedIndex
-            If sender.Equals(_bufferList3(i)) Then
+            If sender.Equals(_cwButtons(i)) Then
                 ' A checked Step Direction box inverts the sign, so CW sends "-" and CCW sends
                 ' "+".
-                If CType(_bufferList12(i), CheckBox).Checked = False Then
+                If CType(_reverseChecks(i), CheckBox).Checked = False Then
                     strD = "+"
                 Else
                     strD = "-"
                 End If
                 Exit For
-            ElseIf sender.Equals(_bufferList2(i)) Then
-                If CType(_bufferList12(i), CheckBox).Checked = False Then
+            ElseIf sender.Equals(_ccwButtons(i)) Then
+                If CType(_reverseChecks(i), CheckBox).Checked = False Then
                     strD = "-"
                 Else
                     strD = "+"
@@ -228,10 +228,10 @@ Partial Public Class StageManagerForm
         If GetAxisBusyStatus(i, False) <> "0" Then   '//specified axis busy
             Exit Sub
         End If
-        If CType(_bufferList4(i), RadioButton).Checked Then
+        If CType(_jogRadios(i), RadioButton).Checked Then
             SendJogCommand(i, strD)
-        ElseIf CType(_bufferList5(i), RadioButton).Checked Then
-            SendStepCommand(i, strD, CType(_bufferList6(i), TextBox).Text.Trim(_trimChars))
+        ElseIf CType(_stepRadios(i), RadioButton).Checked Then
+            SendStepCommand(i, strD, CType(_stepTextBoxes(i), TextBox).Text.Trim(_trimChars))
         End If
         RefreshAxisPosition(i)
     End Sub
@@ -240,20 +240,20 @@ Partial Public Class StageManagerForm
         Dim i As Integer
         Dim strResult As String
         For i = 0 To cboNoAxes.SelectedIndex
-            If sender.Equals(_bufferList3(i)) OrElse _
-                sender.Equals(_bufferList2(i)) Then
+            If sender.Equals(_cwButtons(i)) OrElse _
+                sender.Equals(_ccwButtons(i)) Then
                 Exit For
             End If
         Next
         ' Only jog mode needs a stop on release. A step move ends after its set length, so release
         ' sends nothing in that mode.
-        If CType(_bufferList4(i), RadioButton).Checked Then
+        If CType(_jogRadios(i), RadioButton).Checked Then
             strResult = SendCommand("E" & _axisNames(i))
             If strResult <> "OK" Then
                 MsgBox("Controller returned: " + strResult)
                 Exit Sub
             End If
-        ElseIf CType(_bufferList5(i), RadioButton).Checked Then
+        ElseIf CType(_stepRadios(i), RadioButton).Checked Then
         End If
     End Sub
 
@@ -283,7 +283,7 @@ Partial Public Class StageManagerForm
     Private Sub btnHomeZ_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHomeZ.Click, btnHomeY.Click, btnHomeX.Click
         Dim i As Integer
         For i = 0 To cboNoAxes.SelectedIndex
-            If sender.Equals(_bufferList7(i)) Then Exit For
+            If sender.Equals(_homeButtons(i)) Then Exit For
         Next
         HomeAxis(i)
         RefreshAxisPosition(i)
@@ -353,8 +353,8 @@ Partial Public Class StageManagerForm
                 ' text.
                 strSplit = Split(strResult, ",", -1)
                 If strSplit.Length >= 2 Then
-                    CType(_bufferList8(i), TextBox).Text = strSplit(0).Trim(_trimChars)
-                    CType(_bufferList9(i), TextBox).Text = strSplit(1).Trim(_trimChars)
+                    CType(_maxSpeedBoxes(i), TextBox).Text = strSplit(0).Trim(_trimChars)
+                    CType(_startSpeedBoxes(i), TextBox).Text = strSplit(1).Trim(_trimChars)
 
                     strResult = SendCommand("R" + _axisNames(i))
                     ' The acceleration reply is hexadecimal. With the "&H" prefix it becomes the
@@ -373,7 +373,7 @@ Partial Public Class StageManagerForm
         Dim i As Integer
         Dim strResult As String
         For i = 0 To 2
-            strResult = SendCommand("V" + _axisNames(i) + CType(_bufferList8(i), TextBox).Text.Trim(_trimChars) + "," + CType(_bufferList9(i), TextBox).Text.Trim(_trimChars))
+            strResult = SendCommand("V" + _axisNames(i) + CType(_maxSpeedBoxes(i), TextBox).Text.Trim(_trimChars) + "," + CType(_startSpeedBoxes(i), TextBox).Text.Trim(_trimChars))
             If strResult = "OK" Then
                 '//Setting acceleration.
                 strResult = SendCommand("R" + _axisNames(i) + Hex(CType(_accelComboBoxes(i), ComboBox).Text.Substring(0, 2)))
@@ -498,9 +498,9 @@ Partial Public Class StageManagerForm
                 ' Character 7 - i is bit i counted from the right. "00000101" lights inputs 0 and
                 ' 2.
                 If strBin.Substring(7 - i, 1) <> "0" Then
-                    CType(_bufferList13(i), Label).BackColor = Color.OrangeRed
+                    CType(_inputLabels(i), Label).BackColor = Color.OrangeRed
                 Else
-                    CType(_bufferList13(i), Label).BackColor = Color.SlateBlue
+                    CType(_inputLabels(i), Label).BackColor = Color.SlateBlue
                 End If
             Next
         Catch ex As Exception
@@ -518,9 +518,9 @@ Partial Public Class StageManagerForm
             Next
             For i = 0 To 7
                 If strBin.Substring(7 - i, 1) <> "0" Then
-                    CType(_bufferList14(i), Label).BackColor = Color.OrangeRed
+                    CType(_outputLabels(i), Label).BackColor = Color.OrangeRed
                 Else
-                    CType(_bufferList14(i), Label).BackColor = Color.SlateBlue
+                    CType(_outputLabels(i), Label).BackColor = Color.SlateBlue
                 End If
             Next
         Catch ex As Exception
@@ -539,7 +539,7 @@ Partial Public Class StageManagerForm
             Dim Value As Integer = 0
             Dim i As Integer
             For i = 0 To 7
-                If CType(_bufferList14(i), Label).BackColor = Color.OrangeRed Then
+                If CType(_outputLabels(i), Label).BackColor = Color.OrangeRed Then
                     ' The value is built from the label colours. Outputs 0 and 3 on give 1 + 8 =
                     ' 9. CInt is needed because ^ returns a Double.
                     Value = Value + CInt(2 ^ i)
@@ -609,7 +609,7 @@ Partial Public Class StageManagerForm
                 ' while it waits.
                 Do
                     For posIdx = 0 To cboNoAxes.SelectedIndex
-                        CType(_bufferList11(posIdx), Label).Text = SendCommand("Q" & _axisNames(posIdx))
+                        CType(_addressLabels(posIdx), Label).Text = SendCommand("Q" & _axisNames(posIdx))
                         If SendCommand("B") = "0" Then
                             Exit Do
                         End If
@@ -619,7 +619,7 @@ Partial Public Class StageManagerForm
                 ' Positions are read once more after motion ends, so the labels show where the
                 ' axes stopped rather than the last reading taken while moving.
                 For posIdx = 0 To cboNoAxes.SelectedIndex
-                    CType(_bufferList11(posIdx), Label).Text = SendCommand("Q" & _axisNames(posIdx))
+                    CType(_addressLabels(posIdx), Label).Text = SendCommand("Q" & _axisNames(posIdx))
                 Next posIdx
             End If
         ElseIf currCol = 4 Then
@@ -629,12 +629,12 @@ Partial Public Class StageManagerForm
             Else
                 currRow = e.RowIndex
                 For axisIdx = 0 To cboNoAxes.SelectedIndex
-                    CType(_bufferList11(axisIdx), Label).Text = SendCommand("Q" & _axisNames(axisIdx))
+                    CType(_addressLabels(axisIdx), Label).Text = SendCommand("Q" & _axisNames(axisIdx))
                 Next axisIdx
                 For axisIdx = 0 To cboNoAxes.SelectedIndex
                     ' The label text is whatever "Q" returned, so an error reply is copied into
                     ' the table as well.
-                    dgv.Item(axisIdx, currRow).Value = CType(_bufferList11(axisIdx), Label).Text
+                    dgv.Item(axisIdx, currRow).Value = CType(_addressLabels(axisIdx), Label).Text
                 Next axisIdx
             End If
             Exit Sub

@@ -89,24 +89,20 @@ Partial Public Class StageManagerForm
     Dim _isBusy As Boolean = False
     Dim _initializer As New Init()
 
-    Dim _bufferList1 As New ArrayList
-    Dim _bufferList2 As New ArrayList
-    Dim _bufferList3 As New ArrayList
-    Dim _bufferList4 As New ArrayList
-    Dim _bufferList5 As New ArrayList
-    Dim _bufferList6 As New ArrayList
-    Dim _bufferList7 As New ArrayList
-    Dim _bufferList8 As New ArrayList
-    Dim _bufferList9 As New ArrayList
-    ''' <summary>
-    ''' Unlike the numbered buffer lists around it, this one is named for the acceleration combo
-    ''' boxes it is meant to hold.
-    ''' </summary>
+    Dim _arrowButtons As New ArrayList
+    Dim _ccwButtons As New ArrayList
+    Dim _cwButtons As New ArrayList
+    Dim _jogRadios As New ArrayList
+    Dim _stepRadios As New ArrayList
+    Dim _stepTextBoxes As New ArrayList
+    Dim _homeButtons As New ArrayList
+    Dim _maxSpeedBoxes As New ArrayList
+    Dim _startSpeedBoxes As New ArrayList
     Dim _accelComboBoxes As New ArrayList
-    Dim _bufferList11 As New ArrayList
-    Dim _bufferList12 As New ArrayList
-    Dim _bufferList13 As New ArrayList
-    Dim _bufferList14 As New ArrayList
+    Dim _addressLabels As New ArrayList
+    Dim _reverseChecks As New ArrayList
+    Dim _inputLabels As New ArrayList
+    Dim _outputLabels As New ArrayList
 
     ''' <summary>
     ''' The order must stay X, Y, Z to match AxisXIndex, AxisYIndex and AxisZIndex.
