@@ -13,13 +13,12 @@ Public Class frmConci
     Private arrQuestion(1000) As QuestionStep
 
     ''' <summary>
-    ''' Position codes for methodFormPos. Back here is a position and has nothing to do with
-    ''' btnBack.
+    ''' Position codes for methodFormPos.
     ''' </summary>
-    Private Const Back As Integer = 0
-    Private Const Neko As Integer = 1
-    Private Const Nabe As Integer = 2
-    Private Const Mohaya As Integer = 3
+    Private Const PosTopLeft As Integer = 0
+    Private Const PosBottomLeft As Integer = 1
+    Private Const PosTopRight As Integer = 2
+    Private Const PosBottomRight As Integer = 3
 
     Private Sub frmConci_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
@@ -101,7 +100,7 @@ Public Class frmConci
         Select Case nextFlow
 
             Case 11
-                methodFormPos(Nabe)
+                methodFormPos(PosTopRight)
                 mainForm.Rdo_ViewChange_Li.PerformClick()
             Case 12
                 mainForm.Rdo_ViewChange_Mst.PerformClick()
@@ -128,65 +127,65 @@ Public Class frmConci
                     rdo2.Enabled = False
                 End If
             Case 33
-                methodFormPos(Nabe)
+                methodFormPos(PosTopRight)
                 mainForm.Rdo_ViewChange_Mst.PerformClick()
             Case 35
-                methodFormPos(Nabe)
+                methodFormPos(PosTopRight)
                 mainForm.da_cmdMethodChange.PerformClick()
             Case 48
-                methodFormPos(Back)
+                methodFormPos(PosTopLeft)
             Case 50
                 mainForm.Rdo_ViewChange_Li.PerformClick()
             Case 60
-                methodFormPos(Mohaya)
+                methodFormPos(PosBottomRight)
             Case 62
                 mainForm.Rdo_ViewChange_Li.PerformClick()
             Case 64
-                methodFormPos(Mohaya)
+                methodFormPos(PosBottomRight)
                 mainForm.Rdo_ViewChange_DUT.PerformClick()
             Case 66
-                methodFormPos(Mohaya)
+                methodFormPos(PosBottomRight)
                 mainForm.da_btnSunpouHenkan.PerformClick()
             Case 55
-                methodFormPos(Mohaya)
+                methodFormPos(PosBottomRight)
                 mainForm.Rdo_ViewChange_DUT.PerformClick()
             Case 58
-                methodFormPos(Neko)
+                methodFormPos(PosBottomLeft)
             Case 70
-                methodFormPos(Nabe)
+                methodFormPos(PosTopRight)
                 mainForm.Rdo_ViewChange_Mst.PerformClick()
             Case 72
                 mainForm.Rdo_ViewChange_Li.PerformClick()
             Case 80
-                methodFormPos(Nabe)
+                methodFormPos(PosTopRight)
                 mainForm.Rdo_ViewChange_Mst.PerformClick()
             Case 84
-                methodFormPos(Mohaya)
+                methodFormPos(PosBottomRight)
             Case 95
-                methodFormPos(Nabe)
+                methodFormPos(PosTopRight)
                 mainForm.Rdo_ViewChange_Mst.PerformClick()
             Case 105
-                methodFormPos(Nabe)
+                methodFormPos(PosTopRight)
                 mainForm.Rdo_ViewChange_Mst.PerformClick()
             Case 110
-                methodFormPos(Mohaya)
+                methodFormPos(PosBottomRight)
 
             Case 130
-                methodFormPos(Nabe)
+                methodFormPos(PosTopRight)
                 mainForm.tabMasterMask.SelectedTab = mainForm.tabSColor
                 mainForm.btnColorPicker.PerformClick()
 
             Case 200
-                methodFormPos(Mohaya)
+                methodFormPos(PosBottomRight)
             Case 210
                 mainForm.Rdo_ViewChange_Li.PerformClick()
             Case 220
-                methodFormPos(Mohaya)
+                methodFormPos(PosBottomRight)
             Case 240
-                methodFormPos(Nabe)
+                methodFormPos(PosTopRight)
 
             Case 260
-                methodFormPos(Mohaya)
+                methodFormPos(PosBottomRight)
             Case 1000
                 pctConci.Visible = False
         End Select
@@ -208,15 +207,15 @@ Public Class frmConci
 
         Select Case pos
 
-            Case Back
+            Case PosTopLeft
                 nowY = mainForm.Top
                 nowX = mainForm.Left
-            Case Neko
+            Case PosBottomLeft
                 ' Bottom edges line up: for example, main form Top 50 and Height 700 with this
                 ' form 200 high give Y = 550.
                 nowY = mainForm.Top + (mainForm.Height - Me.Height)
                 nowX = mainForm.Left
-            Case Nabe
+            Case PosTopRight
                 nowY = mainForm.Top
                 ' Places the form right of Pic_Master, or flush with the screen's right edge if it
                 ' would run past it. For example, Left 100, Pic_Master 800 wide and this form 300
@@ -227,7 +226,7 @@ Public Class frmConci
                 Else
                     nowX = screen_area.Width - Me.Width
                 End If
-            Case Mohaya
+            Case PosBottomRight
                 nowY = mainForm.Top + (mainForm.Height - Me.Height)
                 If mainForm.Left + mainForm.Pic_Master.Width + Me.Width < screen_area.Width Then
                     nowX = mainForm.Left + mainForm.Pic_Master.Width
