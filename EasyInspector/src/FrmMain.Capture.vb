@@ -317,7 +317,7 @@ lb01retry:
         ' The first flag set in this chain picks the image source; later branches are not
         ' consulted.
         If InspectionEngine.AlignmentState <> 3 Then
-            If IsFlagFiveSet Then
+            If IsEpix Then
                 Dim w As Integer = InspectionEngine.ImageSize.Width
                 Dim h As Integer = InspectionEngine.ImageSize.Height
                 ' VB sizes the array by upper bound, so it holds _bufferSize + 1 bytes.
@@ -325,11 +325,11 @@ lb01retry:
 
                 FrameGrabber.ReadBuffer(buf)
                 bmp = ImageProcessor.CreateBitmapFromBytes(buf, w, h, PixelFormat.Format24bppRgb)
-            ElseIf IsFlagSixSet Then
+            ElseIf IsBaumer Then
                 ' bm is taken as a pointer to 24-bit pixels with a stride of Width * 3.
                 bmp = ImageProcessor.CreateBitmapFromPointer(bm, InspectionEngine.ImageSize.Width, InspectionEngine.ImageSize.Height)
 
-            ElseIf BaslerBayerActive Or BaslerActive Then 'Basler
+            ElseIf IsBaslerHardTrigger Or BaslerActive Then 'Basler
                 Dim imgSize As Drawing.Size = BaslerCamForm.imgsz
                 Dim arr As Byte()
                 ' The Bayer layout reported by the camera picks the demosaic routine; any other
@@ -348,15 +348,15 @@ lb01retry:
                     pBmp = ImageProcessor.DemosaicPatternD(arr, BaslerCamForm.GetByteArr().Length, imgSize.Width, imgSize.Height)
                 End If
                 bmp = ImageProcessor.CreateBitmapFromPointer(pBmp, imgSize.Width, imgSize.Height)
-            ElseIf CubeBayerActive Or CubeActive Then
+            ElseIf IsICubeHardTrigger Or CubeActive Then
                 Dim buff() As Byte
                 buff = CubeCamera.GetByteArr
                 bmp = ImageProcessor.CreateBitmapFromBytes(buff, CubeCamera.imgsz.Width, CubeCamera.imgsz.Height, PixelFormat.Format24bppRgb)
-            ElseIf IsDirty Or IsFlagTwelveSet Then 'Teli
+            ElseIf IsTeliHardTrigger Or IsTeli Then 'Teli
                 bmp = TeliCamForm.GetBitmap
-            ElseIf BitmapCopyActive Then
+            ElseIf IsNetworkCam Then
                 bmp = ImageProcessor.CopyBMP24toBMP24(CurrentFrame)
-            ElseIf GrabberActive Then
+            ElseIf IsDirectShow Then
                 Dim rawbuf As IntPtr
                 Dim ret As Integer
                 Dim pulbyteCount As Integer
@@ -514,13 +514,13 @@ lbGrabRetry:
         Value1 = RunInspection(bytarr, bmp, mode)
         System.Windows.Forms.Application.DoEvents()
 
-        If IsFlagFourSet Then
+        If IsEasyMonitoring Then
             ' The first three characters of the quality text must convert to an integer.
             Dim val As Integer = CInt(My.Forms.FrmSettings.cboKekkagazouJpegQuality.Text.Substring(0, 3))
             ImageProcessor.SaveJpegImageWithQuality(bmp, InspectionEngine.CurrentWakuName, val)
         End If
 
-        If Not IsFlagFiveSet AndAlso Not IsFlagSixSet Then
+        If Not IsEpix AndAlso Not IsBaumer Then
             ' The Bitmaps built on pBmp do not own that memory, so this free must come after the
             ' inspection and the JPEG save, the last uses of bmp's pixels here. The flag-five and
             ' flag-six images are not backed by pBmp and are skipped.
@@ -583,7 +583,7 @@ lbGrabRetry:
                 ArduinoForm.Output(19, 0)
                 ArduinoForm.Output(HitResize, 0)
             End If
-            If ControlBusyLamp Then
+            If IsBaumerHardTrigger Then
                 ' With DontSwOffWhenBusyIsOn the OK and NG lamps keep their last state during busy
                 ' and change only when the result arrives; DontSwOffUntilResetIsOn additionally
                 ' never switches the NG lamp off here.
@@ -627,7 +627,7 @@ lbGrabRetry:
                 End If
                 ArduinoForm.Output(18, 0)
             End If
-            If ControlBusyLamp Then
+            If IsBaumerHardTrigger Then
                 If My.Forms.FrmSettings.chkS_DontSwOffWhenBusyIsOn.Checked Then
                     If IsOK Then
                         If Not My.Forms.FrmSettings.chkS_DontSwOffUntilResetIsOn.Checked Then

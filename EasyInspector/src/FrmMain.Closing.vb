@@ -29,25 +29,25 @@ Partial Public Class FrmMain
     ''' the earliest code is returned. Returns Nothing when no camera flag is set.
     ''' </summary>
     Friend Function GetModeCode() As String
-        If IsFlagSixSet Or ControlBusyLamp Then
+        If IsBaumer Or IsBaumerHardTrigger Then
             Return "BM"
         End If
-        If IsFlagFiveSet Then
+        If IsEpix Then
             Return "EP"
         End If
-        If BaslerActive Or BaslerBayerActive Then
+        If BaslerActive Or IsBaslerHardTrigger Then
             Return "BL"
         End If
         If CubeActive Then
             Return "IC"
         End If
-        If IsFlagTwelveSet Or IsDirty Then
+        If IsTeli Or IsTeliHardTrigger Then
             Return "TL"
         End If
-        If BitmapCopyActive Then
+        If IsNetworkCam Then
             Return "NW"
         End If
-        If GrabberActive Then
+        If IsDirectShow Then
             Return "DS"
         End If
         Return Nothing
@@ -189,16 +189,16 @@ Partial Public Class FrmMain
 
         ' Only the first matching camera type is released, following nearly the same priority as
         ' GetModeCode.
-        If IsFlagFiveSet Then
+        If IsEpix Then
             FrameGrabber.StopLive()
             FrameGrabber.CloseCamera()
-        ElseIf IsFlagSixSet Then
+        ElseIf IsBaumer Then
             CameraController.ReleaseCamera()
-        ElseIf BaslerBayerActive Or BaslerActive Then
+        ElseIf IsBaslerHardTrigger Or BaslerActive Then
             BaslerCamForm.Terminate()
-        ElseIf CubeBayerActive Or CubeActive Then
+        ElseIf IsICubeHardTrigger Or CubeActive Then
             CubeCamera.Terminate()
-        ElseIf IsDirty Or IsFlagTwelveSet Then
+        ElseIf IsTeliHardTrigger Or IsTeli Then
             TeliCamForm.[End]()
         End If
     End Sub

@@ -43,38 +43,38 @@ Partial Public Class FrmMain
     Dim HistogramBuffer(120400 * 3) As Integer
     Dim PixelBufferThree(120400 * 3) As Integer
 
-    Dim IsFlagThreeSet As Boolean = False
+    Dim IsNoCameraMode As Boolean = False
 
-    Dim IsFlagFourSet As Boolean = False
+    Dim IsEasyMonitoring As Boolean = False
 
     Private WithEvents tmrCamCtrl As New Timer
 
-    Dim IsFlagFiveSet As Boolean = False
-    Dim IsFlagSixSet As Boolean = False
-    Dim ControlBusyLamp As Boolean = False
+    Dim IsEpix As Boolean = False
+    Dim IsBaumer As Boolean = False
+    Dim IsBaumerHardTrigger As Boolean = False
     Dim BaslerActive As Boolean = False
 
-    Dim BaslerBayerActive As Boolean = False
+    Dim IsBaslerHardTrigger As Boolean = False
     Dim CubeActive As Boolean = False
-    Dim CubeBayerActive As Boolean = False
+    Dim IsICubeHardTrigger As Boolean = False
 
-    Dim IsFlagTwelveSet As Boolean = False
-    Dim IsDirty As Boolean = False
-    Dim BitmapCopyActive As Boolean = False
+    Dim IsTeli As Boolean = False
+    Dim IsTeliHardTrigger As Boolean = False
+    Dim IsNetworkCam As Boolean = False
 
-    Dim GrabberActive As Boolean = False
+    Dim IsDirectShow As Boolean = False
 
     Dim LastPositionX As Integer = -999
     Dim FrameIndex As Integer = -9
 
-    Dim IsFlagSixteenSet As Boolean = False
-    Dim IsFlagSeventeenSet As Boolean = False
+    Dim IsLiveCapturePending As Boolean = False
+    Dim IsStartArmed As Boolean = False
 
     Dim LastResultScore As Integer = -99999
     Dim IsAutoGain As Boolean = False
     Dim LiveDisplay As New LiveDisp
 
-    Dim IsFlagTwentyOneSet As Boolean = False
+    Dim IsStopRequested As Boolean = False
     Friend IsBusy As Boolean = False
 
     '字母識別
@@ -85,7 +85,7 @@ Partial Public Class FrmMain
     Dim OcrPoolSize As Integer = 1000
     Dim MaxResultCount As Integer = 100000
 
-    Dim IsFlagTwentyFourSet As Boolean = False
+    Dim IsPictureMouseDown As Boolean = False
 
 #End Region
 

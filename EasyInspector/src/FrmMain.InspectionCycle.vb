@@ -37,12 +37,12 @@ Partial Public Class FrmMain
         CachedIndex += 1
         If CachedIndex >= 3 Then tmrCamCtrl.Enabled = False
 
-        If IsDirty Or IsFlagTwelveSet Then 'Teli CISSAMercury Or geni
+        If IsTeliHardTrigger Or IsTeli Then 'Teli CISSAMercury Or geni
             If InspectionEngine.CommonParams.chknocamctrl = False Then
                 TeliCamForm.SetExposureTime(Convert.ToSingle(nudExposure.Value))
                 TeliCamForm.SetGain(Convert.ToSingle(nudGain.Value))
             End If
-        ElseIf BaslerBayerActive Or BaslerActive Then 'Basler pylon2
+        ElseIf IsBaslerHardTrigger Or BaslerActive Then 'Basler pylon2
             exposure = Convert.ToInt32(nudExposure.Value)
             ' Basler exposure is rounded down to a multiple of the increment, so 1050 with
             ' increment 100 becomes 1000. A result below one increment skips this tick without
@@ -56,12 +56,12 @@ Partial Public Class FrmMain
                 BaslerCamForm.SetExposure(Convert.ToSingle(nudExposure.Value))
                 BaslerCamForm.SetGain(Convert.ToSingle(nudGain.Value))
             End If
-        ElseIf CubeBayerActive Or CubeActive Then 'ICube Firefly MV
+        ElseIf IsICubeHardTrigger Or CubeActive Then 'ICube Firefly MV
             If InspectionEngine.CommonParams.chknocamctrl = False Then
                 CubeCamera.SetExposure(Convert.ToSingle(nudExposure.Value))
                 CubeCamera.SetGain(Convert.ToSingle(nudGain.Value))
             End If
-        ElseIf GrabberActive Then
+        ElseIf IsDirectShow Then
             DirectShowUtility.ExposureAndGainSet(CaptureDeviceDialog.Filter, Convert.ToInt32(nudExposure.Value), Convert.ToInt32(nudGain.Value))
         End If
     End Sub
@@ -79,7 +79,7 @@ Partial Public Class FrmMain
 
         Try
 
-            If IsDirty Or IsFlagTwelveSet Then 'Teli CISSAMercury Or geni
+            If IsTeliHardTrigger Or IsTeli Then 'Teli CISSAMercury Or geni
                 expMin = 100
                 expMax = 16000000
                 expStep = 100
@@ -88,7 +88,7 @@ Partial Public Class FrmMain
                 gainStep = 1
                 expCurrent = CInt(TeliCamForm.GetExposureTime())
                 gainCurrent = CInt(TeliCamForm.GetGain())
-            ElseIf BaslerBayerActive Or BaslerActive Then 'Basler pylon2
+            ElseIf IsBaslerHardTrigger Or BaslerActive Then 'Basler pylon2
                 expMin = CInt(BaslerCamForm.GetExposure("min"))
                 expMax = CInt(BaslerCamForm.GetExposure("max"))
                 expStep = CInt(BaslerCamForm.GetExposure("step"))
@@ -97,7 +97,7 @@ Partial Public Class FrmMain
                 gainMax = CInt(BaslerCamForm.GetGain("max"))
                 gainStep = CInt(BaslerCamForm.GetGain("step"))
                 gainCurrent = CInt(BaslerCamForm.GetGain("current"))
-            ElseIf CubeBayerActive Or CubeActive Then 'ICube Firefly MV
+            ElseIf IsICubeHardTrigger Or CubeActive Then 'ICube Firefly MV
                 expMin = CInt(CubeCamera.GetExposure("min"))
                 expMax = CInt(CubeCamera.GetExposure("max"))
                 expStep = 1
@@ -106,7 +106,7 @@ Partial Public Class FrmMain
                 gainMax = CInt(CubeCamera.GetGain("max"))
                 gainStep = 1
                 gainCurrent = CInt(CubeCamera.GetGain("current"))
-            ElseIf BitmapCopyActive = False AndAlso GrabberActive Then
+            ElseIf IsNetworkCam = False AndAlso IsDirectShow Then
                 ' These helpers return True on failure. Either failure disables the camera-control
                 ' tab and leaves the spin boxes as they are, and OrElse skips reading current
                 ' values once the range read fails.
@@ -228,7 +228,7 @@ Partial Public Class FrmMain
     End Sub
 
     Private Sub Pic_DShow_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Pic_DShow.Resize
-        If IsFlagFiveSet Then Return
+        If IsEpix Then Return
         Try
             AttachVideoRenderer()
         Catch
@@ -270,7 +270,7 @@ Partial Public Class FrmMain
         End If
 
         Btn_Snap.Enabled = False
-        If IsFlagThreeSet Then
+        If IsNoCameraMode Then
             If InspectionEngine.CommonParams.chkfolderinsp Then
                 Dim folderPath As String = My.Forms.FrmSettings.txtFolderInspection.Text
                 If Not Directory.Exists(folderPath) Then
@@ -283,7 +283,7 @@ Partial Public Class FrmMain
                     Btn_Snap.Enabled = True
                     Return -1
                 End If
-                IsFlagTwentyOneSet = False
+                IsStopRequested = False
                 btnStop.Visible = True
                 ShowDutView()
 
@@ -292,7 +292,7 @@ Partial Public Class FrmMain
                 ' loop's only exit.
                 Do
                     ProcessFolderImages(folderPath)
-                    If IsFlagTwentyOneSet Then Exit Do
+                    If IsStopRequested Then Exit Do
                     Application.DoEvents()
                     Thread.Sleep(100)
                 Loop
@@ -316,7 +316,7 @@ Partial Public Class FrmMain
                 End If
                 result = InspectImageFile(My.Forms.FrmNoCamMode.txtNCDUT.Text, mode)
             End If
-        ElseIf ControlBusyLamp Or IsDirty Or BaslerBayerActive Or CubeBayerActive Then 'Teli CISSAMercury Or Basler pylon2 Or ICube Firefly MV
+        ElseIf IsBaumerHardTrigger Or IsTeliHardTrigger Or IsBaslerHardTrigger Or IsICubeHardTrigger Then 'Teli CISSAMercury Or Basler pylon2 Or ICube Firefly MV
             ' No capture is taken on this path and result is never assigned, so it always returns
             ' 0.
             liveEnabled = False
@@ -324,11 +324,11 @@ Partial Public Class FrmMain
             Me.Grb_PicSw.Enabled = False
             Pnl_Settings.Enabled = False
             Rdo_ViewChange_DUT.Checked = True
-            If ControlBusyLamp Then
+            If IsBaumerHardTrigger Then
                 CameraController.SetTriggerMode(True)
-            ElseIf IsDirty Then 'Teli CISSAMercury
+            ElseIf IsTeliHardTrigger Then 'Teli CISSAMercury
                 TeliCamForm.SetHardTriggerMode()
-            ElseIf BaslerBayerActive Then 'Basler pylon2
+            ElseIf IsBaslerHardTrigger Then 'Basler pylon2
                 BaslerCamForm.SetHardTriggerMode()
             End If
             Thread.Sleep(200)
@@ -338,10 +338,10 @@ Partial Public Class FrmMain
             ShowDutView()
             Me.Grb_PicSw.Enabled = False
 
-        ElseIf IsFlagTwelveSet Or BaslerActive Or CubeActive Or BitmapCopyActive Or GrabberActive Or IsFlagFiveSet Or IsFlagSixSet Then 'Teli geni3 Or Basler Dart(Pylon) Or ICube Firefly MV Or Networkcam Or USBWebCam Or EPIX Or Baumer
+        ElseIf IsTeli Or BaslerActive Or CubeActive Or IsNetworkCam Or IsDirectShow Or IsEpix Or IsBaumer Then 'Teli geni3 Or Basler Dart(Pylon) Or ICube Firefly MV Or Networkcam Or USBWebCam Or EPIX Or Baumer
 
             If My.Forms.FrmSettings.chkKurikaeshi.Checked Then
-                IsFlagTwentyOneSet = False
+                IsStopRequested = False
                 btnStop.Visible = True
                 ShowDutView()
                 Grb_PicSw.Enabled = False
@@ -353,10 +353,10 @@ Partial Public Class FrmMain
                 ' result of 0 ends the loop.
                 For retryCount = 0 To Convert.ToInt32(My.Forms.FrmSettings.nudRetry.Value)
 
-                    If IsFlagTwelveSet Or BaslerActive Or CubeActive Or IsFlagSixSet Then 'Teli geni3 Or Basler Dart(Pylon)  Or ICube Firefly MV Or Baumer
+                    If IsTeli Or BaslerActive Or CubeActive Or IsBaumer Then 'Teli geni3 Or Basler Dart(Pylon)  Or ICube Firefly MV Or Baumer
                         liveEnabled = False
                         tmrLive.Enabled = False
-                        If IsFlagSixteenSet Then
+                        If IsLiveCapturePending Then
                             waitCount = 0
                             ' Waits for a capture still in flight to deliver before the sentinel
                             ' is reset, giving up after 500 polls of HitMove ms each.
@@ -374,7 +374,7 @@ Partial Public Class FrmMain
                         ' after the trigger could overwrite a frame that arrives quickly.
                         FrameIndex = ErrorFatal
 
-                        If IsFlagTwelveSet Then 'Teli geni3
+                        If IsTeli Then 'Teli geni3
                             TeliCamForm.SendSWTrigger()
                         ElseIf BaslerActive Then 'Basler Dart(Pylon)
                             BaslerCamForm.SendSWTrigger()
@@ -398,7 +398,7 @@ Partial Public Class FrmMain
                             result = FrameIndex
                         End If
 
-                    ElseIf GrabberActive Or BitmapCopyActive Or IsFlagFiveSet Then 'USBWebCam or Networkcam or EPIX
+                    ElseIf IsDirectShow Or IsNetworkCam Or IsEpix Then 'USBWebCam or Networkcam or EPIX
                         ' The live view state is saved so a single shot can restore it, while
                         ' repeat mode leaves live view off.
                         liveEnabled = tmrLive.Enabled
@@ -407,7 +407,7 @@ Partial Public Class FrmMain
 
                         ' A network camera must download successfully (0) before CaptureImage
                         ' runs; any other return counts as a failed attempt.
-                        If BitmapCopyActive Then 'Networkcam
+                        If IsNetworkCam Then 'Networkcam
                             result = DownloadImageSync(InspectionEngine.CommonParams.txtNWCamURL, InspectionEngine.CommonParams.txtNWCamID, InspectionEngine.CommonParams.txtNWCamPasswd)
                             Me.Pic_View.Image = Nothing
                         End If
@@ -422,7 +422,7 @@ Partial Public Class FrmMain
 
                     If result = 0 Then Exit For
 
-                    If IsFlagFourSet Then
+                    If IsEasyMonitoring Then
                         ' The fail interval is waited only between attempts, never after the last
                         ' one.
                         If retryCount < Convert.ToInt32(My.Forms.FrmSettings.nudRetry.Value) Then WaitSeconds(My.Forms.FrmSettings.em_nudFailInterval.Value)
@@ -438,7 +438,7 @@ Partial Public Class FrmMain
                 If IsBusy Then ReconnectUsbDevice()
 
                 If My.Forms.FrmSettings.chkKurikaeshi.Checked Then
-                    If IsFlagFourSet Then SendAlertMail(result, InspectionEngine.InspectionResults(0).values(0).ToString)
+                    If IsEasyMonitoring Then SendAlertMail(result, InspectionEngine.InspectionResults(0).values(0).ToString)
                     ' A pass waits the pass time on top of the cycle interval.
                     If result = 0 Then WaitSeconds(My.Forms.FrmSettings.nudKurikaeshiPass.Value)
                     WaitSeconds(My.Forms.FrmSettings.nudKurikaeshiInterval.Value)
@@ -449,7 +449,7 @@ Partial Public Class FrmMain
 
                 ' Stop is checked only at the end of a cycle, though WaitSeconds ends early when
                 ' it is set.
-                If IsFlagTwentyOneSet Then
+                If IsStopRequested Then
                     btnStop.Visible = False
                     Grb_PicSw.Enabled = True
                     Exit Do
@@ -520,7 +520,7 @@ Partial Public Class FrmMain
         Do
             ' Seconds are compared in milliseconds, so 1.5 becomes 1500.
             If (Now - startTime).TotalMilliseconds > CInt(seconds * 1000) Then Exit Do
-            If IsFlagTwentyOneSet Then Exit Do
+            If IsStopRequested Then Exit Do
             Application.DoEvents()
             Thread.Sleep(HitMove)
             ' With CameraInterface 2, each poll reads the USB-HID board's inputs. A clear bit value
@@ -571,7 +571,7 @@ Partial Public Class FrmMain
                 If My.Forms.FrmSettings.chkFolderStopOnFail.Checked Then ResetLiveState()
             End If
             Application.DoEvents()
-            If IsFlagTwentyOneSet Then Exit For
+            If IsStopRequested Then Exit For
         Next
     End Sub
 

@@ -101,8 +101,8 @@ Partial Public Class FrmMain
 
     End Sub
     Friend Sub ResetLiveState()
-        IsFlagTwentyOneSet = True
-        If ControlBusyLamp Or IsDirty Or BaslerBayerActive Then
+        IsStopRequested = True
+        If IsBaumerHardTrigger Or IsTeliHardTrigger Or IsBaslerHardTrigger Then
             btnStop.Visible = False
             Grb_PicSw.Enabled = True
 
@@ -117,18 +117,18 @@ Partial Public Class FrmMain
         tmrLive.Enabled = False
 
 
-        If GrabberActive Then
+        If IsDirectShow Then
             If CaptureLiveFrame() = False Then
                 '-------------------------- 軸以上 BaumerSXG -----------------------
             End If
-        ElseIf IsFlagSixSet Then ' Baumer: polled frames feed the live view; FrameIndex is left to RunInspection
-        ElseIf IsFlagFiveSet Then
+        ElseIf IsBaumer Then ' Baumer: polled frames feed the live view; FrameIndex is left to RunInspection
+        ElseIf IsEpix Then
             '-------------------------- 軸以上 -----------------------
 
 
             Pic_View.Invalidate()
 
-        ElseIf BitmapCopyActive Then
+        ElseIf IsNetworkCam Then
             If LoadCameraImage() <> 0 Then Exit Sub
 
         Else
@@ -136,7 +136,7 @@ Partial Public Class FrmMain
             Dim sendTrigger As Boolean = True
             If FrameIndex <> ErrorFatal Then
                 FrameIndex = ErrorFatal
-                IsFlagSixteenSet = True
+                IsLiveCapturePending = True
             Else
                 RecordIndex += 1
                 If RecordIndex > 200 Then
@@ -146,11 +146,11 @@ Partial Public Class FrmMain
                 End If
             End If
             If sendTrigger Then
-                If BaslerBayerActive Or BaslerActive Then
+                If IsBaslerHardTrigger Or BaslerActive Then
                     BaslerCamForm.SendSWTrigger()
-                ElseIf CubeBayerActive Or CubeActive Then
+                ElseIf IsICubeHardTrigger Or CubeActive Then
                     CubeCamera.SendSWTrigger()
-                ElseIf IsDirty Or IsFlagTwelveSet Then
+                ElseIf IsTeliHardTrigger Or IsTeli Then
                     TeliCamForm.SendSWTrigger()
 
                 End If
@@ -428,11 +428,11 @@ Partial Public Class FrmMain
     End Sub
     Private Sub ApplyExposureGainOnMouse(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles nudExposure.MouseUp, nudGain.MouseUp
 
-        If IsDirty Or IsFlagTwelveSet Then
+        If IsTeliHardTrigger Or IsTeli Then
             TeliCamForm.SetExposureTime(nudExposure.Value)
             TeliCamForm.SetGain(nudGain.Value)
 
-        ElseIf BaslerBayerActive Or BaslerActive Then
+        ElseIf IsBaslerHardTrigger Or BaslerActive Then
             '-------------------------- 軸以下 Baumer -----------------------
             Dim exposure As Integer
             exposure = CInt(nudExposure.Value)
@@ -450,12 +450,12 @@ Partial Public Class FrmMain
             BaslerCamForm.SetExposure(nudExposure.Value)
             BaslerCamForm.SetGain(nudGain.Value)
             '-------------------------- 軸以上 Baumer -----------------------
-        ElseIf CubeBayerActive Or CubeActive Then
+        ElseIf IsICubeHardTrigger Or CubeActive Then
             '-------------------------- 軸以下 ICube -----------------------       
             CubeCamera.SetExposure(nudExposure.Value)
             CubeCamera.SetGain(nudGain.Value)
             '-------------------------- 軸以上 ICube -----------------------
-        ElseIf GrabberActive Then
+        ElseIf IsDirectShow Then
             'BaumerSXG
             DirectShowUtility.ExposureAndGainSet(CaptureDeviceDialog.Filter, CInt(nudExposure.Value), CInt(nudGain.Value))
         End If
@@ -464,11 +464,11 @@ Partial Public Class FrmMain
 
     Private Sub ApplyExposureGainOnKey(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles nudExposure.KeyDown, nudGain.KeyDown
         If e.KeyCode <> Keys.Enter Then Exit Sub
-        If IsDirty Or IsFlagTwelveSet Then
+        If IsTeliHardTrigger Or IsTeli Then
             TeliCamForm.SetExposureTime(nudExposure.Value)
             TeliCamForm.SetGain(nudGain.Value)
 
-        ElseIf BaslerBayerActive Or BaslerActive Then
+        ElseIf IsBaslerHardTrigger Or BaslerActive Then
             '-------------------------- 軸以下 Baumer -----------------------
             Dim exposure As Integer
             exposure = nudExposure.Value
@@ -486,7 +486,7 @@ Partial Public Class FrmMain
             BaslerCamForm.SetGain(nudGain.Value)
 
             '-------------------------- 軸以上 Baumer -----------------------
-        ElseIf CubeBayerActive Or CubeActive Then
+        ElseIf IsICubeHardTrigger Or CubeActive Then
             '-------------------------- 軸以下 ICube -----------------------       
             CubeCamera.SetExposure(nudExposure.Value)
             CubeCamera.SetGain(nudGain.Value)
@@ -814,7 +814,7 @@ Partial Public Class FrmMain
             Pic_View.Image = bmp
 
             FrameIndex = -9
-            IsFlagSixteenSet = False
+            IsLiveCapturePending = False
         End If
 
         Return 0
@@ -931,7 +931,7 @@ Partial Public Class FrmMain
     End Sub
 
     Private Sub OnPanelMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Pic_Master.MouseDown, Pic_DUT.MouseDown
-        IsFlagTwentyFourSet = True
+        IsPictureMouseDown = True
     End Sub
 
 End Class

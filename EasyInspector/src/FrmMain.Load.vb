@@ -247,7 +247,7 @@ Partial Public Class FrmMain
             ' Only info_code 0 enables this feature. Any other value clears the stored fields at
             ' 224-228 and removes the settings tab.
             If info_code = 0 Then
-                IsFlagFourSet = True
+                IsEasyMonitoring = True
                 MailSender = New EMailFunctions
                 ' The alert mail's attachments: the window screenshot (SendAlertMail) and the
                 ' last captured frame (CaptureImage), written there on every run. GDI+ writes them,
@@ -453,21 +453,21 @@ Partial Public Class FrmMain
                 raderType = camType
                 Select Case raderType
                     Case "TXG"
-                        IsFlagSixSet = True
+                        IsBaumer = True
                         GoTo goIOTypeCheck
 
                     Case "TXG_TRIG"
                         ' The triggered type is honoured only with its edition. Otherwise it falls
                         ' to 599, where it matches no case and the DirectShow grabber is used.
                         If MasterImagePath <> "EI SNIPER" Then GoTo bfCheckDShowCam
-                        IsFlagSixSet = True
-                        ControlBusyLamp = True
+                        IsBaumer = True
+                        IsBaumerHardTrigger = True
                         GoTo goIOTypeCheck
 
                     Case "BASLER_HW"
                         ' BASLER_HW takes effect only with the SNIPER2 edition string.
                         If MasterImagePath <> "EI SNIPER2" Then GoTo goIOTypeCheck
-                        BaslerBayerActive = True
+                        IsBaslerHardTrigger = True
                         GoTo goIOTypeCheck
 
                 End Select
@@ -484,10 +484,10 @@ bfCheckDShowCam:
                 Select Case camType
 
                     Case "EPIX"
-                        IsFlagFiveSet = True
+                        IsEpix = True
 
                     Case "TXG"
-                        IsFlagSixSet = True
+                        IsBaumer = True
 
                     Case "BASLER_SW"
                         BaslerActive = True
@@ -499,16 +499,16 @@ bfCheckDShowCam:
                         CubeActive = True
 
                     Case "TELI_SW"
-                        IsFlagTwelveSet = True
+                        IsTeli = True
 
                     Case "NETWORK_CAM"
-                        BitmapCopyActive = True
+                        IsNetworkCam = True
                     Case Else
-                        GrabberActive = True
+                        IsDirectShow = True
                 End Select
 
             Else
-                GrabberActive = True
+                IsDirectShow = True
             End If
 
 goIOTypeCheck:
@@ -520,7 +520,7 @@ goIOTypeCheck:
             ' of the resolution setting, and the 956 swap still applies.
             If InspectionEngine.AlignmentState <> 3 Then
                 LiveDisplay.target = Pic_DShow
-                If IsFlagFiveSet Then
+                If IsEpix Then
                     'EPIX SDK
                     FrameGrabber.OpenCamera()
                     FrameGrabber.AttachPaintTarget(Pic_View)
@@ -532,7 +532,7 @@ goIOTypeCheck:
                     tmrLive.Enabled = True
                     My.Forms.FrmSettings.btnCamSelect.Enabled = False
 
-                ElseIf IsFlagSixSet Then
+                ElseIf IsBaumer Then
                     'Baumer camera
                     Dim ret As Integer = 0
                     ' Instance numbers below 0 or from 100 up use the first camera. This call is
@@ -568,7 +568,7 @@ goIOTypeCheck:
 
                     My.Forms.FrmSettings.btnCamSelect.Enabled = False
 
-                ElseIf BaslerBayerActive Or BaslerActive Then
+                ElseIf IsBaslerHardTrigger Or BaslerActive Then
                     '#######################################################################
                     '        Basler camera
                     '#######################################################################
@@ -583,7 +583,7 @@ goIOTypeCheck:
 
                     If actcaminit = False Then
                         MessageBox.Show("Basler camera not found.")
-                        IsFlagThreeSet = True
+                        IsNoCameraMode = True
                         If InspectionEngine.CommonParams.chkresolarb = False Then
                             InspectionEngine.ImageSize.Width = ResolutionWidths(InspectionEngine.CommonParams.camresolution_idx)
                             InspectionEngine.ImageSize.Height = ResolutionHeights(InspectionEngine.CommonParams.camresolution_idx)
@@ -598,7 +598,7 @@ goIOTypeCheck:
                         End If
 
 
-                        BaslerBayerActive = False
+                        IsBaslerHardTrigger = False
                         BaslerActive = False
                     Else
                         ' Each camera type that opens sets its own camctrl_avail code: Basler 3,
@@ -650,7 +650,7 @@ goIOTypeCheck:
                     End If
                     If Not actcaminit Then
                         MessageBox.Show("iCube camera not found.")
-                        IsFlagThreeSet = True
+                        IsNoCameraMode = True
 
                         If InspectionEngine.CommonParams.chkresolarb = False Then
                             InspectionEngine.ImageSize.Width = ResolutionWidths(InspectionEngine.CommonParams.camresolution_idx)
@@ -701,7 +701,7 @@ goIOTypeCheck:
 
                     End If
 
-                ElseIf IsDirty Or IsFlagTwelveSet Then
+                ElseIf IsTeliHardTrigger Or IsTeli Then
                     TeliCamForm = New Teli.frmTeliGeni
                     If InspectionEngine.InstanceNumber < 0 Or InspectionEngine.InstanceNumber >= 100 Then
                         actcaminit = TeliCamForm.FormInit(0)
@@ -710,7 +710,7 @@ goIOTypeCheck:
                     End If
                     If Not actcaminit Then
                         MessageBox.Show("Teli camera not found.")
-                        IsFlagThreeSet = True
+                        IsNoCameraMode = True
                         If InspectionEngine.CommonParams.chkresolarb = False Then
                             InspectionEngine.ImageSize.Width = ResolutionWidths(InspectionEngine.CommonParams.camresolution_idx)
                             InspectionEngine.ImageSize.Height = ResolutionHeights(InspectionEngine.CommonParams.camresolution_idx)
@@ -725,8 +725,8 @@ goIOTypeCheck:
                         End If
 
 
-                        IsDirty = False
-                        IsFlagTwelveSet = False
+                        IsTeliHardTrigger = False
+                        IsTeli = False
                     Else
                         DirectShowUtility.camctrl_avail = 2
                         TeliCamForm.SetCallbackFunction(New Teli.frmTeliGeni.TeliCam_CallbackDelegate(AddressOf InvokeTeliCamCallback))
@@ -771,7 +771,7 @@ goIOTypeCheck:
                         My.Forms.FrmSettings.btnCamSelect.Enabled = False
                     End If
 
-                ElseIf BitmapCopyActive Then
+                ElseIf IsNetworkCam Then
                     If InspectionEngine.CommonParams.chkresolarb = False Then
                         InspectionEngine.ImageSize.Width = ResolutionWidths(InspectionEngine.CommonParams.camresolution_idx)
                         InspectionEngine.ImageSize.Height = ResolutionHeights(InspectionEngine.CommonParams.camresolution_idx)
@@ -786,7 +786,7 @@ goIOTypeCheck:
                         End Try
                     End If
 
-                ElseIf GrabberActive Then
+                ElseIf IsDirectShow Then
                     'Normal DirectShow Camera
                     If Not My.Forms.FrmSettings.chkNoCamAlways.Checked Then
 
@@ -833,7 +833,7 @@ goIOTypeCheck:
                                 End Try
                             End If
 
-                            IsFlagThreeSet = True
+                            IsNoCameraMode = True
                         End If
                     Else
                         tabpWakuCommon_CamCtrl.Enabled = False
@@ -850,13 +850,13 @@ goIOTypeCheck:
                             End Try
                         End If
 
-                        IsFlagThreeSet = True
+                        IsNoCameraMode = True
                     End If
                 End If
                 ' Image averaging and the show-result choice stay available only with the
                 ' DirectShow grabber. Other camera types force an average count of 1 and results
                 ' shown.
-                If GrabberActive Then
+                If IsDirectShow Then
                     My.Forms.FrmSettings.nudImageAvgCount.Enabled = True
                     My.Forms.FrmSettings.chkShowResult.Enabled = True
                 Else
@@ -874,7 +874,7 @@ goIOTypeCheck:
                     InspectionEngine.ImageSize.Width = CInt(InspectionEngine.CommonParams.txtresolw)
                     InspectionEngine.ImageSize.Height = CInt(InspectionEngine.CommonParams.txtresolh)
                 End If
-                IsFlagThreeSet = True
+                IsNoCameraMode = True
             End If
 
             ' Modes 1 and 2 swap width and height, e.g. 1280x1024 becomes 1024x1280. This runs for
@@ -888,16 +888,16 @@ goIOTypeCheck:
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
-            IsFlagFiveSet = False
-            IsFlagSixSet = False
-            ControlBusyLamp = False
+            IsEpix = False
+            IsBaumer = False
+            IsBaumerHardTrigger = False
             BaslerActive = False
-            BaslerBayerActive = False
+            IsBaslerHardTrigger = False
             CubeActive = False
-            CubeBayerActive = False
-            IsFlagTwelveSet = False
-            IsDirty = False
-            BitmapCopyActive = False
+            IsICubeHardTrigger = False
+            IsTeli = False
+            IsTeliHardTrigger = False
+            IsNetworkCam = False
 
             If InspectionEngine.CommonParams.chkresolarb = False Then
                 InspectionEngine.ImageSize.Width = ResolutionWidths(InspectionEngine.CommonParams.camresolution_idx)
@@ -911,7 +911,7 @@ goIOTypeCheck:
                 End Try
             End If
 
-            IsFlagThreeSet = True
+            IsNoCameraMode = True
         End Try
         frm.lblMessage.Text = "Processing other settings .."
         frm.lblMessage.Refresh()
@@ -943,9 +943,9 @@ goIOTypeCheck:
         Next
 
 
-        ' IsFlagThreeSet means no-camera mode. Master refresh is disabled and the master image is
+        ' IsNoCameraMode means no-camera mode. Master refresh is disabled and the master image is
         ' shown instead of live view.
-        If IsFlagThreeSet Then
+        If IsNoCameraMode Then
             btnNewMaster.Enabled = False
             Btn_MasterRefresh.Enabled = False
             da_Btn_MasterRefresh.Enabled = False
@@ -1500,7 +1500,7 @@ goIOTypeCheck:
 
         tmrAfterBoot.Enabled = True
         ' The snap button stays enabled only in no-camera mode.
-        If Not IsFlagThreeSet Then
+        If Not IsNoCameraMode Then
             Btn_Snap.Enabled = False
         End If
         Me.Enabled = True
@@ -1524,7 +1524,7 @@ goIOTypeCheck:
         Dim bmp As New Bitmap(picW, PicH)
         Dim gr As Graphics = Graphics.FromImage(bmp)
         Dim fnt As New Font("MS UI Gothic", 12)
-        If IsFlagThreeSet Then
+        If IsNoCameraMode Then
             gr.DrawString("[Live view]  No camera mode.", fnt, Brushes.White, 20, 20)
         Else
             gr.DrawString("[Live view]  Please wait...", fnt, Brushes.White, 20, 20)

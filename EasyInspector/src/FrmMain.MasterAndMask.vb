@@ -311,7 +311,7 @@ SkipFlag1:
             ' In alignment state 3 no frame is grabbed and capturedBitmap stays Nothing.
             If InspectionEngine.AlignmentState <> 3 Then
                 'IMAGE READ
-                If IsFlagFiveSet Then
+                If IsEpix Then
                     Dim w As Integer = InspectionEngine.ImageSize.Width
                     Dim h As Integer = InspectionEngine.ImageSize.Height
 
@@ -321,9 +321,9 @@ SkipFlag1:
 
                     capturedBitmap = ImageProcessor.CreateBitmapFromBytes(frameBytes, w, h, PixelFormat.Format24bppRgb)
 
-                ElseIf IsFlagSixSet Then
+                ElseIf IsBaumer Then
                     capturedBitmap = Pic_View.Image.Clone
-                ElseIf BaslerBayerActive Or BaslerActive Then  'basler
+                ElseIf IsBaslerHardTrigger Or BaslerActive Then  'basler
                     Dim wh As Size = BaslerCamForm.imgsz
                     If (BaslerCamForm.GetImageFormat() = BaslerCamForm.IMGFMT_BAYERGB8) Then
                         buffer = ImageProcessor.DemosaicPatternA(BaslerCamForm.GetByteArr(), BaslerCamForm.GetByteArr.Length, wh.Width, wh.Height)
@@ -336,12 +336,12 @@ SkipFlag1:
                     End If
                     capturedBitmap = ImageProcessor.CreateBitmapFromPointer(buffer, wh.Width, wh.Height)
 
-                ElseIf CubeBayerActive Or CubeActive Then  'icubeset
+                ElseIf IsICubeHardTrigger Or CubeActive Then  'icubeset
                     capturedBitmap = ImageProcessor.CreateBitmapFromBytes(CubeCamera.GetByteArr(), CubeCamera.imgsz.Width, CubeCamera.imgsz.Height, PixelFormat.Format24bppRgb)
-                ElseIf IsDirty Or IsFlagTwelveSet Then   'teli
+                ElseIf IsTeliHardTrigger Or IsTeli Then   'teli
                     capturedBitmap = TeliCamForm.GetBitmap()
 
-                ElseIf BitmapCopyActive Then 'IPCAM
+                ElseIf IsNetworkCam Then 'IPCAM
                     Dim ret As Integer = DownloadImageSync(InspectionEngine.CommonParams.txtNWCamURL, InspectionEngine.CommonParams.txtNWCamID, InspectionEngine.CommonParams.txtNWCamPasswd)
                     Pic_View.Image = Nothing
                     If ret = 0 Then
@@ -352,7 +352,7 @@ SkipFlag1:
                 Else
                     If InspectionEngine.InstanceNumber = &H65 Then
                         capturedBitmap = Pic_View.Image.Clone
-                    ElseIf GrabberActive Then
+                    ElseIf IsDirectShow Then
                         If GraphBuilder Is Nothing Then Exit Sub
                         If SampleGrabber Is Nothing Then Exit Sub
 
@@ -488,8 +488,8 @@ SkipFlag1:
 
 
             ' Paths that never set buffer leave it at IntPtr.Zero, which FreeHGlobal ignores.
-            If IsFlagFiveSet = False Then
-                If IsFlagSixSet = False Then
+            If IsEpix = False Then
+                If IsBaumer = False Then
                     Marshal.FreeHGlobal(buffer)
                 End If
             End If
@@ -730,27 +730,27 @@ SkipFlag1:
         If InspectionEngine.AlignmentState = 3 Then Exit Sub
 
         If Me.Visible Then
-            If Not IsFlagThreeSet Then
+            If Not IsNoCameraMode Then
 
                 'Live
-                If IsFlagFiveSet Or BaslerActive Or IsFlagTwelveSet Or CubeActive Then
+                If IsEpix Or BaslerActive Or IsTeli Or CubeActive Then
                     LastPositionX = -999
                     tmrLive.Enabled = True
-                ElseIf IsFlagSixSet Then
-                ElseIf ControlBusyLamp Then
+                ElseIf IsBaumer Then
+                ElseIf IsBaumerHardTrigger Then
                     CameraController.SetTriggerMode(False)
-                ElseIf BaslerBayerActive Then            'basler
+                ElseIf IsBaslerHardTrigger Then            'basler
                     BaslerCamForm.SetSoftTriggerMode()
                     LastPositionX = -999
                     tmrLive.Enabled = True
-                ElseIf CubeBayerActive Then            'icubeset
-                ElseIf IsDirty Then            'teli
+                ElseIf IsICubeHardTrigger Then            'icubeset
+                ElseIf IsTeliHardTrigger Then            'teli
                     TeliCamForm.SetSoftTriggerMode()
                     LastPositionX = -999
                     tmrLive.Enabled = True
-                ElseIf BitmapCopyActive Then            'ipcam
+                ElseIf IsNetworkCam Then            'ipcam
                     tmrLive.Enabled = True
-                ElseIf GrabberActive Then            'camera direct show
+                ElseIf IsDirectShow Then            'camera direct show
                     Dim objMediaControl As DirectShowDefine.IMediaControl = GraphBuilder
                     ' Stop then Run restarts the graph from a stopped state.
                     objMediaControl.Stop()

@@ -415,7 +415,7 @@ Partial Public Class FrmMain
                 ' ranges instead of writing the values into the spinners. Assigning a value
                 ' outside a NumericUpDown range throws, which lands in the Catch below and returns
                 ' -1.
-                If (IsDirty Or IsFlagTwelveSet) Then
+                If (IsTeliHardTrigger Or IsTeli) Then
                     ' For this camera, True means success. Or does not short-circuit, so the gain
                     ' is still sent even when the exposure fails.
                     If Not TeliCamForm.SetExposureTime(InspectionEngine.InspectionParamsList(0).camctrl_exposure) _
@@ -425,7 +425,7 @@ Partial Public Class FrmMain
                         nudExposure.Value = InspectionEngine.InspectionParamsList(0).camctrl_exposure
                         nudGain.Value = InspectionEngine.InspectionParamsList(0).camctrl_gain
                     End If
-                ElseIf (BaslerBayerActive Or BaslerActive) Then
+                ElseIf (IsBaslerHardTrigger Or BaslerActive) Then
 
                     ' An exposure of 0 is replaced by 35000 and stored back into frame 0, so the
                     ' next save keeps 35000.
@@ -443,7 +443,7 @@ Partial Public Class FrmMain
                         nudGain.Value = InspectionEngine.InspectionParamsList(0).camctrl_gain
                     End If
 
-                ElseIf (CubeBayerActive Or CubeActive) Then
+                ElseIf (IsICubeHardTrigger Or CubeActive) Then
 
                     If (CubeCamera.SetExposure(InspectionEngine.InspectionParamsList(0).camctrl_exposure) <> 0) _
                         Or (CubeCamera.SetGain(InspectionEngine.InspectionParamsList(0).camctrl_gain) <> 0) Then
@@ -452,7 +452,7 @@ Partial Public Class FrmMain
                         nudExposure.Value = InspectionEngine.InspectionParamsList(0).camctrl_exposure
                         nudGain.Value = InspectionEngine.InspectionParamsList(0).camctrl_gain
                     End If
-                ElseIf Not BitmapCopyActive AndAlso GrabberActive Then 'DirectShow
+                ElseIf Not IsNetworkCam AndAlso IsDirectShow Then 'DirectShow
                     ' Unlike the calls above, True here means the set failed.
                     If DirectShowUtility.ExposureAndGainSet(CaptureDeviceDialog.Filter, InspectionEngine.InspectionParamsList(0).camctrl_exposure, InspectionEngine.InspectionParamsList(0).camctrl_gain) Then
                         LoadExposureGainRanges()

@@ -12,8 +12,8 @@ Partial Public Class FrmMain
     Private Sub SelectWakuAtMouse(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Pic_Master.MouseUp, Pic_DUT.MouseUp
         ' The flag arms this handler for one mouse-up only. It is cleared at once, so later
         ' mouse-ups do nothing until something sets it again.
-        If IsFlagTwentyFourSet = False Then Exit Sub
-        IsFlagTwentyFourSet = False
+        If IsPictureMouseDown = False Then Exit Sub
+        IsPictureMouseDown = False
 
         '変換（画像は描画上10%等になってたら座標はそう対応させる必要あり）
         Dim pos As Point = ToPictureLocation(CInt(sender.Width), CInt(sender.Height), e.X, e.Y, True)
@@ -564,10 +564,10 @@ Partial Public Class FrmMain
     End Sub
 
     Private Sub tmrAfterBoot_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrAfterBoot.Tick
-        ' One-shot after startup. Live capture starts only when IsFlagThreeSet is False.
+        ' One-shot after startup. Live capture starts only when IsNoCameraMode is False.
         tmrAfterBoot.Enabled = False
 
-        If Not IsFlagThreeSet Then
+        If Not IsNoCameraMode Then
             tmrLive.Enabled = True
             Btn_Snap.Enabled = True
         End If

@@ -719,17 +719,17 @@ TryAgain:
             Try
                 Dim int As Integer = USBIO.uio_inp_retry(byt, 1, 0)
                 If int = 0 Then
-                    ' This is a one-shot trigger. A high input arms IsFlagSeventeenSet, a low input
+                    ' This is a one-shot trigger. A high input arms IsStartArmed, a low input
                     ' captures once and disarms it, and the input must go high again before the
                     ' next capture. A nonzero return from uio_inp_retry leaves the state
                     ' unchanged.
                     If (byt And 1) = 0 Then '開始信号がLo
-                        If IsFlagSeventeenSet Then '開始信号がON
+                        If IsStartArmed Then '開始信号がON
                             RunInspection(0)
-                            IsFlagSeventeenSet = False '次のタイミングまで保留
+                            IsStartArmed = False '次のタイミングまで保留
                         End If
                     Else
-                        IsFlagSeventeenSet = True '開始可能
+                        IsStartArmed = True '開始可能
                     End If
                 End If
             Catch
