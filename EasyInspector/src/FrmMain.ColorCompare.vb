@@ -4,7 +4,7 @@ Partial Public Class FrmMain
     '''<summary>
     '''単一画像に対する検査処理
     '''</summary>
-    Private Function RunInspection2(ByVal int_flowIndex As Integer, ByVal int_index As Integer, ByVal int_flowkind As Integer, ByVal int_shoriindex As Integer, _
+    Private Function InspectColorFrame(ByVal int_flowIndex As Integer, ByVal int_index As Integer, ByVal int_flowkind As Integer, ByVal int_shoriindex As Integer, _
                                 ByRef int_NGcount As Integer, ByRef byte_img_kensasource() As Byte, _
                                 ByRef byte_img_ref() As Byte, ByRef byte_img_orig() As Byte, _
                                 ByVal int_width_kensasource As Integer, ByVal int_height_kensasource As Integer, _

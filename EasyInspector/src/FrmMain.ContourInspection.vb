@@ -135,7 +135,7 @@ Partial Public Class FrmMain
     ''' point count and spread against the limits of this index, draws into outImage and records
     ''' pass or fail. Buffers hold 3 bytes per pixel with rows of exactly imageWidth * 3 bytes.
     ''' </summary>
-    Private Function EvaluateKensa(ByVal index As Integer, ByVal reserved1 As Integer, ByVal reserved2 As Integer, ByVal reserved3 As Integer, ByRef failCount As Integer, ByRef outImage As Byte(), ByRef imageData1 As Byte(), ByRef imageData2 As Byte(), ByVal imageWidth As Integer, ByVal imageHeight As Integer, ByVal sourceBitmap As Bitmap, ByRef resultBitmap As Bitmap, ByVal copyToOutput As Boolean) As Integer
+    Private Function InspectContourFrame(ByVal index As Integer, ByVal reserved1 As Integer, ByVal reserved2 As Integer, ByVal reserved3 As Integer, ByRef failCount As Integer, ByRef outImage As Byte(), ByRef imageData1 As Byte(), ByRef imageData2 As Byte(), ByVal imageWidth As Integer, ByVal imageHeight As Integer, ByVal sourceBitmap As Bitmap, ByRef resultBitmap As Bitmap, ByVal copyToOutput As Boolean) As Integer
         Dim contourStarts() As Point
         Dim contourLengths() As Integer
         Dim centerX As Integer

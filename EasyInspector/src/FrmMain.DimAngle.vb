@@ -168,7 +168,7 @@ Partial Public Class FrmMain
                     '-------------------------------------------------------------------------------------------------------
 
                 Case "r"
-                    radius = DetectDominantLine(grayImage, frameWidth, frameHeight, edgeSensitivity, edgeSharpness, detectedPoints, edgePoint, frameIndex)
+                    radius = DetectDominantCircle(grayImage, frameWidth, frameHeight, edgeSensitivity, edgeSharpness, detectedPoints, edgePoint, frameIndex)
                     ' A radius of -1 means no circle was found.
                     If radius = -1 Then measureError = True
 

@@ -442,7 +442,7 @@ Partial Public Class FrmMain
     ''' Returns the radius of the strongest circle peak and puts its centre in center. It
     ''' returns -1 for one or fewer edge points, or for more than 40000.
     ''' </summary>
-    Private Function DetectDominantLine(ByRef image() As Byte, ByVal width As Int32, ByVal height As Int32, ByVal threshold As Byte, ByVal stepSize As Int32, ByRef edgePoints() As Point, ByRef center As Point, ByVal frameIndex As Int32) As Double
+    Private Function DetectDominantCircle(ByRef image() As Byte, ByVal width As Int32, ByVal height As Int32, ByVal threshold As Byte, ByVal stepSize As Int32, ByRef edgePoints() As Point, ByRef center As Point, ByVal frameIndex As Int32) As Double
 
         Dim peaks(0) As AlignmentData.VotedPoint
 
@@ -499,7 +499,7 @@ Partial Public Class FrmMain
         If count > 0 Then
             ReDim Preserve edgePoints(count - 1)
         Else
-            ' With no hits the array keeps a single (0,0) entry, which DetectDominantLine
+            ' With no hits the array keeps a single (0,0) entry, which DetectDominantCircle
             ' treats as failure because its length is 1.
             ReDim edgePoints(0)
         End If

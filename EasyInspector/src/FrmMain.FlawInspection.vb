@@ -12,7 +12,7 @@ Partial Public Class FrmMain
     Inherits System.Windows.Forms.Form
 
 
-    Private Function RunInspection(ByVal kensaIdx As Integer, ByVal reserved1 As Integer, ByVal reserved2 As Integer, ByVal outputMode As Integer, _
+    Private Function InspectFlawFrame(ByVal kensaIdx As Integer, ByVal reserved1 As Integer, ByVal reserved2 As Integer, ByVal outputMode As Integer, _
                                    ByRef ngCount As Integer, ByRef outImage() As Byte, ByRef srcImage() As Byte, ByRef workImage() As Byte, _
                                    ByVal imgWidth As Integer, ByVal imgHeight As Integer, ByVal srcBitmap As Bitmap, ByRef alignedBitmap As Bitmap, ByVal copyToOutput As Boolean) As Integer
 

@@ -237,7 +237,7 @@ nextExtAligment:
                     MsgBox(Lang.LoadedSentences.VI121, MsgBoxStyle.Information)
                     Return 0
                 End If
-                If RunInspection2(i, startIdx, endIdx, runMode, ngCount, resultBytes, targetBytes, alignedBytes, imgWidth, imgHeight, targetBitmap, dutBitmap, wakujouzai_chk) <> 0 Then
+                If InspectColorFrame(i, startIdx, endIdx, runMode, ngCount, resultBytes, targetBytes, alignedBytes, imgWidth, imgHeight, targetBitmap, dutBitmap, wakujouzai_chk) <> 0 Then
 
                     Exit For
 
@@ -265,7 +265,7 @@ nextExtAligment:
                     Return 0
                 End If
 
-                If InspectPatternFrame(i, startIdx, endIdx, runMode, ngCount, resultBytes, targetBytes, alignedBytes, imgWidth, imgHeight, targetBitmap, dutBitmap, wakujouzai_chk) <> 0 Then
+                If InspectProfileFrame(i, startIdx, endIdx, runMode, ngCount, resultBytes, targetBytes, alignedBytes, imgWidth, imgHeight, targetBitmap, dutBitmap, wakujouzai_chk) <> 0 Then
 
                     Exit For
 
@@ -278,7 +278,7 @@ nextExtAligment:
                     Return 0
                 End If
 
-                If RunInspection(i, startIdx, endIdx, runMode, ngCount, resultBytes, targetBytes, alignedBytes, imgWidth, imgHeight, targetBitmap, dutBitmap, wakujouzai_chk) <> 0 Then
+                If InspectFlawFrame(i, startIdx, endIdx, runMode, ngCount, resultBytes, targetBytes, alignedBytes, imgWidth, imgHeight, targetBitmap, dutBitmap, wakujouzai_chk) <> 0 Then
 
                     Exit For
 
@@ -310,7 +310,7 @@ nextExtAligment:
 
             ElseIf InspectionEngine.InspectionParamsList(i).inspmode = HitMove Then
 
-                If EvaluateKensa(i, startIdx, endIdx, runMode, ngCount, resultBytes, targetBytes, alignedBytes, imgWidth, imgHeight, targetBitmap, dutBitmap, wakujouzai_chk) <> 0 Then
+                If InspectContourFrame(i, startIdx, endIdx, runMode, ngCount, resultBytes, targetBytes, alignedBytes, imgWidth, imgHeight, targetBitmap, dutBitmap, wakujouzai_chk) <> 0 Then
 
                     Exit For
 

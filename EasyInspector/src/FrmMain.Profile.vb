@@ -690,7 +690,7 @@ Partial Public Class FrmMain
     ''' mask or the ellipse leave out of AlignmentIndices count as 0. Like the other frame routines
     ''' it always returns 0; the outcome is in passfail and ngCount.
     ''' </summary>
-    Private Function InspectPatternFrame(ByVal frameIndex As Integer, ByVal reserved1 As Integer, ByVal reserved2 As Integer, ByVal reserved3 As Integer, ByRef ngCount As Integer, ByRef outputImage() As Byte, ByRef sourceBytes() As Byte, ByRef alignedBytes() As Byte, ByVal imageWidth As Integer, ByVal imageHeight As Integer, ByVal sourceBitmap As Bitmap, ByRef alignedBitmap As Bitmap, ByVal copyToOutput As Boolean) As Integer
+    Private Function InspectProfileFrame(ByVal frameIndex As Integer, ByVal reserved1 As Integer, ByVal reserved2 As Integer, ByVal reserved3 As Integer, ByRef ngCount As Integer, ByRef outputImage() As Byte, ByRef sourceBytes() As Byte, ByRef alignedBytes() As Byte, ByVal imageWidth As Integer, ByVal imageHeight As Integer, ByVal sourceBitmap As Bitmap, ByRef alignedBitmap As Bitmap, ByVal copyToOutput As Boolean) As Integer
 
         Dim par As KensaPar = InspectionEngine.InspectionParamsList(frameIndex)
         Dim workImage() As Byte = SelectAlignedImage(frameIndex, sourceBytes, alignedBytes, imageWidth, imageHeight, sourceBitmap, alignedBitmap)
