@@ -1766,13 +1766,13 @@ public class COcr
                 ttly += boundary_info.y[jj, ii];
             }
         }
-        double cycoef = 1;
         double cxcoef = 1;
+        double cycoef = 1;
         // The sum runs over points of every boundary but is divided by the outer point count only,
         // so holes raise the value. With a zero width or height (maxx == minx) the division gives
         // infinity or NaN.
-        addinfo[1] = ttlx / (double)(boundary_info.numpts[0]) / (maxx - minx) * cycoef;
-        addinfo[2] = ttly / (double)(boundary_info.numpts[0]) / (maxy - miny) * cxcoef;
+        addinfo[1] = ttlx / (double)(boundary_info.numpts[0]) / (maxx - minx) * cxcoef;
+        addinfo[2] = ttly / (double)(boundary_info.numpts[0]) / (maxy - miny) * cycoef;
         //                                                         3,4,5,6
         int ddx, ddy;
         int dst;
