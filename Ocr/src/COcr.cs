@@ -1776,44 +1776,42 @@ public class COcr
         //                                                         3,4,5,6
         int ddx, ddy;
         int dst;
-        int len_minx, len_miny, len_maxx, len_maxy;
-        len_minx = MAX_IMGSZ;
-        len_maxx = MAX_IMGSZ;
-        len_miny = MAX_IMGSZ;
-        len_maxy = MAX_IMGSZ;
+        int len_tl, len_bl, len_tr, len_br;
+        len_tl = MAX_IMGSZ;
+        len_tr = MAX_IMGSZ;
+        len_bl = MAX_IMGSZ;
+        len_br = MAX_IMGSZ;
         // Each value is the smallest squared distance from the outer contour to one corner of the
-        // bounding box. The names do not match the corners: len_maxx is the top-right corner,
-        // len_miny the bottom-left and len_maxy the bottom-right. Each is divided by the box area
-        // and scaled by 10.
+        // bounding box. Each is divided by the box area and scaled by 10.
         for (ii = 0; ii < boundary_info.numpts[0]; ii++)
         {
             ddx = minx - boundary_info.x[0, ii];
             ddy = miny - boundary_info.y[0, ii];
             dst = ddx * ddx + ddy * ddy;
-            if (len_minx > dst)
+            if (len_tl > dst)
             {
-                len_minx = dst;
+                len_tl = dst;
             }
             ddx = maxx - boundary_info.x[0, ii];
             ddy = miny - boundary_info.y[0, ii];
             dst = ddx * ddx + ddy * ddy;
-            if (len_maxx > dst)
+            if (len_tr > dst)
             {
-                len_maxx = dst;
+                len_tr = dst;
             }
             ddx = minx - boundary_info.x[0, ii];
             ddy = maxy - boundary_info.y[0, ii];
             dst = ddx * ddx + ddy * ddy;
-            if (len_miny > dst)
+            if (len_bl > dst)
             {
-                len_miny = dst;
+                len_bl = dst;
             }
             ddx = maxx - boundary_info.x[0, ii];
             ddy = maxy - boundary_info.y[0, ii];
             dst = ddx * ddx + ddy * ddy;
-            if (len_maxy > dst)
+            if (len_br > dst)
             {
-                len_maxy = dst;
+                len_br = dst;
             }
         }
 
@@ -1824,10 +1822,10 @@ public class COcr
         int deltax = maxx - minx;
         int deltay = maxy - miny;
         int swku = deltax * deltay;
-        addinfo[3 + 0] = len_minx / (double)swku * cl1;
-        addinfo[3 + 1] = len_maxx / (double)swku * cl2;
-        addinfo[3 + 2] = len_miny / (double)swku * cl3;
-        addinfo[3 + 3] = len_maxy / (double)swku * cl4;
+        addinfo[3 + 0] = len_tl / (double)swku * cl1;
+        addinfo[3 + 1] = len_tr / (double)swku * cl2;
+        addinfo[3 + 2] = len_bl / (double)swku * cl3;
+        addinfo[3 + 3] = len_br / (double)swku * cl4;
         //                                                         7,8,9,10
         double[] spinfo = new double[4];
         int spsum, spcnt;
