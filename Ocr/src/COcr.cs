@@ -1821,11 +1821,11 @@ public class COcr
         double cl4 = 10;
         int deltax = maxx - minx;
         int deltay = maxy - miny;
-        int swku = deltax * deltay;
-        addinfo[3 + 0] = len_tl / (double)swku * cl1;
-        addinfo[3 + 1] = len_tr / (double)swku * cl2;
-        addinfo[3 + 2] = len_bl / (double)swku * cl3;
-        addinfo[3 + 3] = len_br / (double)swku * cl4;
+        int boxArea = deltax * deltay;
+        addinfo[3 + 0] = len_tl / (double)boxArea * cl1;
+        addinfo[3 + 1] = len_tr / (double)boxArea * cl2;
+        addinfo[3 + 2] = len_bl / (double)boxArea * cl3;
+        addinfo[3 + 3] = len_br / (double)boxArea * cl4;
         //                                                         7,8,9,10
         double[] spinfo = new double[4];
         int spsum, spcnt;
