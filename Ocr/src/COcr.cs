@@ -1614,8 +1614,8 @@ public class COcr
         lblInfo = _lblInfo;
         pctErr = _pctErr;
 
-        PointF[] xxx = new PointF[0];
-        neural.BackPropagation(ref xxx,
+        PointF[] errCurve = new PointF[0];
+        neural.BackPropagation(ref errCurve,
             learnconst, xx,
             u, v, modelID,
             numEntry, numInput, numHidden, numOutput,
