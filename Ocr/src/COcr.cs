@@ -1943,17 +1943,17 @@ public class COcr
     public bool SaveWeightData(string fname)
     {
         FileStream fs;
-        BinaryWriter br;
+        BinaryWriter writer;
         fs = new FileStream(fname, FileMode.Create, FileAccess.Write);
-        br = new BinaryWriter(fs);
+        writer = new BinaryWriter(fs);
         try
         {
-            br.Write(now_eps);
-            br.Write(reserved_f0);
-            br.Write(reserved_f1);
-            br.Write(total_iterat);
-            br.Write(reserved_i0);
-            br.Write(reserved_i1);
+            writer.Write(now_eps);
+            writer.Write(reserved_f0);
+            writer.Write(reserved_f1);
+            writer.Write(total_iterat);
+            writer.Write(reserved_i0);
+            writer.Write(reserved_i1);
 
             int jj;
             // The file format is six header values (3 floats, 3 ints), then u with the hidden
@@ -1964,22 +1964,22 @@ public class COcr
             {
                 for (jj = 0; jj <= numInput; jj++)
                 {
-                    br.Write(u[jj, h]);
+                    writer.Write(u[jj, h]);
                 }
             }
             for (int i = 0; i < numOutput; i++)
             {
                 for (int h = 0; h <= numHidden; h++)
                 {
-                    br.Write(v[h, i]);
+                    writer.Write(v[h, i]);
                 }
             }
-            br.Close();
+            writer.Close();
         }
         catch (Exception er)
         {
             MessageBox.Show(er.Message);
-            br.Close();
+            writer.Close();
             return true;
         }
         return false;
