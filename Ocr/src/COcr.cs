@@ -85,10 +85,10 @@ public class COcr
     private int numHidden = 30;
     private int numOutput = 256;
     private double learnconst = 0.05;
-    private double[,] xx = new double[256, 500];
+    private double[,] xx = new double[256, MAX_ENTRY];
     private double[,] u = new double[256, 100 + 1];
     private double[,] v = new double[100 + 1, 256];
-    private int[] modelID = new int[500];
+    private int[] modelID = new int[MAX_ENTRY];
 
     public int num_entry
     {
