@@ -598,9 +598,7 @@ public class COcr
             // shorter than 6 characters that start with "_ASC" throw.
             if (finfo[ii].Name.Substring(0, 4) == "_ASC")
             {
-                int aa;
-                aa = Convert.ToInt32(finfo[ii].Name.Substring(4, 2), 16);
-                fontbnd[ii].name = Convert.ToChar(aa);
+                fontbnd[ii].name = Convert.ToChar(Convert.ToInt32(finfo[ii].Name.Substring(4, 2), 16));
             }
             else
             {
@@ -1649,9 +1647,8 @@ public class COcr
     // delegateで処理
     public void BackPropCompleted(PointF[] eps)
     {
-        string str = "Frame " + (waku + 1).ToString() 
+        lblInfo.Text = "Frame " + (waku + 1).ToString() 
             + " completed.\r\n" + "Error: " + eps[eps.Length - 1].Y.ToString();
-        lblInfo.Text = str;
 
         int nn;
         PointF[] myeps = new PointF[eps.Length];
@@ -1740,9 +1737,7 @@ public class COcr
                 }
             }
             int ctr_y = (tmpmin + tmpmax) / 2;
-            double htrat;
-            htrat = (ctr_y - miny) / (double)(maxy - miny);
-            addinfo[0] = htrat;
+            addinfo[0] = (ctr_y - miny) / (double)(maxy - miny);
         }
         else if (boundary_info.numbounds == 1)
         {
