@@ -1656,7 +1656,7 @@ public class COcr
         for (nn = 0; nn < eps.Length; nn++)
         {
             myeps[nn].X = eps[nn].X;
-            myeps[nn].Y = (float)(Math.Log10((double)eps[nn].Y));
+            myeps[nn].Y = (float)(Math.Log10(eps[nn].Y));
         }
 
         Graphics g = Graphics.FromImage(pctErr.Image);
