@@ -913,11 +913,11 @@ public class COcr
                         if (charrect_excl[jj] == CREXCL_HYPHEN ||
                             charrect_excl[jj] == CREXCL_PERIOD)
                         {
-                            int exlyc;
-                            exlyc = charrect[jj].Y + charrect[jj].Height / 2;
+                            int centerY;
+                            centerY = charrect[jj].Y + charrect[jj].Height / 2;
                             if (charrect[adrmin].Top <
-                                exlyc + pub.ini.linezone
-                                && exlyc - pub.ini.linezone <
+                                centerY + pub.ini.linezone
+                                && centerY - pub.ini.linezone <
                                 charrect[adrmin].Bottom
                                 && charrect[jj].X < charrect[adrmin].X)
                             {
@@ -938,18 +938,18 @@ public class COcr
             indexnum++;
             processed[adrmin] = true;
 
-            int deltatop;
-            int deltabtm;
-            int deltalft;
+            int bandTop;
+            int bandBottom;
+            int bandLeft;
             // A line head shorter than min_height, such as an underscore, cannot define the band.
             // The band is then taken from the topmost unprocessed box, with half the average
             // character height, and the search starts half a maximum width to the left.
             if (charrect[adrmin].Height >= fsp.min_height)
             {
                 // 探索対象範囲、次の１文字探索
-                deltatop = charrect[adrmin].Y;
-                deltabtm = charrect[adrmin].Bottom;
-                deltalft = charrect[adrmin].X;
+                bandTop = charrect[adrmin].Y;
+                bandBottom = charrect[adrmin].Bottom;
+                bandLeft = charrect[adrmin].X;
             }
             else
             {
@@ -964,9 +964,9 @@ public class COcr
                     if (yytop > charrect[jj].Y)
                         yytop = charrect[jj].Y;
                 }
-                deltatop = yytop;
-                deltabtm = yytop + (fsp.min_height + fsp.max_height) / 2;
-                deltalft = charrect[adrmin].X - fsp.max_width / 2;
+                bandTop = yytop;
+                bandBottom = yytop + (fsp.min_height + fsp.max_height) / 2;
+                bandLeft = charrect[adrmin].X - fsp.max_width / 2;
             }
             // search through other characters
             while (true)
@@ -978,18 +978,18 @@ public class COcr
                 {
                     if (processed[jj])
                         continue;
-                    if (charrect[jj].X < deltalft)
+                    if (charrect[jj].X < bandLeft)
                         continue;
-                    int yytgt;
-                    yytgt = charrect[jj].Y + charrect[jj].Height / 2;
+                    int centerY;
+                    centerY = charrect[jj].Y + charrect[jj].Height / 2;
                     // Adds the nearest box to the right whose vertical centre lies in the current
                     // band widened by linezone. Only boxes taller than min_height move the band,
                     // so dots and hyphens do not shift it.
-                    if (deltatop < yytgt + pub.ini.linezone
-                        && yytgt -  pub.ini.linezone < deltabtm
-                        && distmin > charrect[jj].X - deltalft)
+                    if (bandTop < centerY + pub.ini.linezone
+                        && centerY -  pub.ini.linezone < bandBottom
+                        && distmin > charrect[jj].X - bandLeft)
                     {
-                        distmin = charrect[jj].X - deltalft;
+                        distmin = charrect[jj].X - bandLeft;
                         adrmin3 = jj;
                     }
                 }
@@ -1002,10 +1002,10 @@ public class COcr
 
                 if (charrect[adrmin3].Height > fsp.min_height)
                 {
-                    deltatop = charrect[adrmin3].Y;
-                    deltabtm = charrect[adrmin3].Bottom;
+                    bandTop = charrect[adrmin3].Y;
+                    bandBottom = charrect[adrmin3].Bottom;
                 }
-                deltalft = charrect[adrmin3].X;
+                bandLeft = charrect[adrmin3].X;
             }
             // CrLfIdx records the output position of the last box of each line. GetOCRString emits
             // a newline after that position.
