@@ -571,13 +571,13 @@ public class COcr
             MessageBox.Show("Folder does not exist.", "folderName");
             return -1;
         }
-        byte[] bu = new byte[0];
+        byte[] savedArea = new byte[0];
         // arrinsparea is reused as scratch space for each font bitmap, so the inspection image is
         // saved first and restored afterwards. An empty saved buffer means nothing is restored.
         if (arrinsparea != null)
         {
-            Array.Resize(ref bu, arrinsparea.Length);
-            Array.Copy(arrinsparea, bu, arrinsparea.Length);
+            Array.Resize(ref savedArea, arrinsparea.Length);
+            Array.Copy(arrinsparea, savedArea, arrinsparea.Length);
         }
         for (int ii = 0; ii < numEntry; ii++)
         {
@@ -605,10 +605,10 @@ public class COcr
                 fontbnd[ii].name = finfo[ii].Name.ToCharArray()[0];
             }
         }
-        if (bu.Length > 0)
+        if (savedArea.Length > 0)
         {
-            Array.Resize(ref arrinsparea, bu.Length);
-            Array.Copy(bu, arrinsparea, bu.Length);
+            Array.Resize(ref arrinsparea, savedArea.Length);
+            Array.Copy(savedArea, arrinsparea, savedArea.Length);
         }
         return numEntry;
     }
