@@ -118,7 +118,7 @@ public class PreProcessParam
     public PreProcessParam()
     {
         invert_bw = false;
-        binmode = 0;
+        binmode = pub.PPPAR_BINMODE_FIXED;
         // The array initializers have already run before the constructor body, so cbodilero exists
         // here.
         cbodilero[0] = 0;
@@ -133,8 +133,8 @@ public class PreProcessParam
     /// Deserializing can replace these arrays with shorter ones, so the fixed sizes shown here are
     /// not guaranteed after loading.
     /// </summary>
-    public int[] cbodilero = new int[10];
-    public int[] txtretry_thresh = new int[6];
+    public int[] cbodilero = new int[OcrPub.NUM_DILERO];
+    public int[] txtretry_thresh = new int[OcrPub.NUM_RETRY_THRESH];
 }
 
 public class FilterSortParam
