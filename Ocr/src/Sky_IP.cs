@@ -87,11 +87,7 @@ public class Sky_IP      //System.Drawing.Bitmap画像処理ライブラリ
             int l1, r1, u1, d1, lu, ru, dl, dr;					        						//座標計算は個別にしておく
 
 
-            // The names are crossed against the offsets. l1 and r1 step a whole row (vertical)
-            // while u1 and d1 step one pixel (horizontal), but both pairs are tested together, so
-            // the result is the same. For example, with width 640 and compdist 3, l1 = -1920 and
-            // u1 = -3.
-            l1 = -sz.Width * compdist; r1 = sz.Width * compdist; u1 = -compdist; d1 = compdist;
+            u1 = -sz.Width * compdist; d1 = sz.Width * compdist; l1 = -compdist; r1 = compdist;
             lu = -sz.Width * compdist - compdist; ru = -sz.Width * compdist + compdist;
             dl = sz.Width * compdist - compdist; dr = sz.Width * compdist + compdist;
 
@@ -108,7 +104,7 @@ public class Sky_IP      //System.Drawing.Bitmap画像処理ライブラリ
                         // A pixel turns black when both neighbours on some axis (horizontal,
                         // vertical or either diagonal) are brighter than it by more than sens.
                         // This means it is a dark stroke narrower than about 2 * compdist.
-                        if (gaus8[idx + l1] - gaus8[idx] > sens && gaus8[idx + r1] - gaus8[idx] > sens || gaus8[idx + u1] - gaus8[idx] > sens && gaus8[idx + d1] - gaus8[idx] > sens || gaus8[idx + lu] - gaus8[idx] > sens && gaus8[idx + dr] - gaus8[idx] > sens || gaus8[idx + ru] - gaus8[idx] > sens && gaus8[idx + dl] - gaus8[idx] > sens)
+                        if (gaus8[idx + u1] - gaus8[idx] > sens && gaus8[idx + d1] - gaus8[idx] > sens || gaus8[idx + l1] - gaus8[idx] > sens && gaus8[idx + r1] - gaus8[idx] > sens || gaus8[idx + lu] - gaus8[idx] > sens && gaus8[idx + dr] - gaus8[idx] > sens || gaus8[idx + ru] - gaus8[idx] > sens && gaus8[idx + dl] - gaus8[idx] > sens)
                         {
                             arrgray8[idx] = 0;
                         }
