@@ -78,8 +78,8 @@ public class Sky_IP      //System.Drawing.Bitmap画像処理ライブラリ
 
         // The neighbours are read from this snapshot, so pixels already written in this pass never
         // affect later decisions.
-        byte[] gaus8 = new byte[arrgray8.Length];	    											//入力グレースケール配列はそのままにして、コピーを用意
-        Array.Copy(arrgray8, gaus8, arrgray8.Length);
+        byte[] src8 = new byte[arrgray8.Length];	    											//入力グレースケール配列はそのままにして、コピーを用意
+        Array.Copy(arrgray8, src8, arrgray8.Length);
 
         if (!profile)
         {
@@ -104,7 +104,7 @@ public class Sky_IP      //System.Drawing.Bitmap画像処理ライブラリ
                         // A pixel turns black when both neighbours on some axis (horizontal,
                         // vertical or either diagonal) are brighter than it by more than sens.
                         // This means it is a dark stroke narrower than about 2 * compdist.
-                        if (gaus8[idx + u1] - gaus8[idx] > sens && gaus8[idx + d1] - gaus8[idx] > sens || gaus8[idx + l1] - gaus8[idx] > sens && gaus8[idx + r1] - gaus8[idx] > sens || gaus8[idx + lu] - gaus8[idx] > sens && gaus8[idx + dr] - gaus8[idx] > sens || gaus8[idx + ru] - gaus8[idx] > sens && gaus8[idx + dl] - gaus8[idx] > sens)
+                        if (src8[idx + u1] - src8[idx] > sens && src8[idx + d1] - src8[idx] > sens || src8[idx + l1] - src8[idx] > sens && src8[idx + r1] - src8[idx] > sens || src8[idx + lu] - src8[idx] > sens && src8[idx + dr] - src8[idx] > sens || src8[idx + ru] - src8[idx] > sens && src8[idx + dl] - src8[idx] > sens)
                         {
                             arrgray8[idx] = 0;
                         }
@@ -162,7 +162,7 @@ public class Sky_IP      //System.Drawing.Bitmap画像処理ライブラリ
                     // more than sens. It leaves i == compdist when none is.
                     for (i = 0; i < compdist; i++)
                     {
-                        if (gaus8[idx + l0[i]] - gaus8[idx] > sens)
+                        if (src8[idx + l0[i]] - src8[idx] > sens)
                         {
                             break;
                         }
@@ -175,7 +175,7 @@ public class Sky_IP      //System.Drawing.Bitmap画像処理ライブラリ
                     {
                         for (i = 0; i < compdist; i++)
                         {
-                            if (gaus8[idx + r0[i]] - gaus8[idx] > sens)
+                            if (src8[idx + r0[i]] - src8[idx] > sens)
                             {
                                 break;
                             }
@@ -188,7 +188,7 @@ public class Sky_IP      //System.Drawing.Bitmap画像処理ライブラリ
                     {
                         for (i = 0; i < compdist; i++)
                         {
-                            if (gaus8[idx + u0[i]] - gaus8[idx] > sens)
+                            if (src8[idx + u0[i]] - src8[idx] > sens)
                             {
                                 break;
                             }
@@ -198,7 +198,7 @@ public class Sky_IP      //System.Drawing.Bitmap画像処理ライブラリ
                         {
                             for (i = 0; i < compdist; i++)
                             {
-                                if (gaus8[idx + d0[i]] - gaus8[idx] > sens)
+                                if (src8[idx + d0[i]] - src8[idx] > sens)
                                 {
                                     break;
                                 }
@@ -209,7 +209,7 @@ public class Sky_IP      //System.Drawing.Bitmap画像処理ライブラリ
                         {
                             for (i = 0; i < compdist; i++)
                             {
-                                if (gaus8[idx + l1[i]] - gaus8[idx] > sens)
+                                if (src8[idx + l1[i]] - src8[idx] > sens)
                                 {
                                     break;
                                 }
@@ -219,7 +219,7 @@ public class Sky_IP      //System.Drawing.Bitmap画像処理ライブラリ
                             {
                                 for (i = 0; i < compdist; i++)
                                 {
-                                    if (gaus8[idx + r1[i]] - gaus8[idx] > sens)
+                                    if (src8[idx + r1[i]] - src8[idx] > sens)
                                     {
                                         break;
                                     }
@@ -230,7 +230,7 @@ public class Sky_IP      //System.Drawing.Bitmap画像処理ライブラリ
                             {
                                 for (i = 0; i < compdist; i++)
                                 {
-                                    if (gaus8[idx + u1[i]] - gaus8[idx] > sens)
+                                    if (src8[idx + u1[i]] - src8[idx] > sens)
                                     {
                                         break;
                                     }
@@ -240,7 +240,7 @@ public class Sky_IP      //System.Drawing.Bitmap画像処理ライブラリ
                                 {
                                     for (i = 0; i < compdist; i++)
                                     {
-                                        if (gaus8[idx + d1[i]] - gaus8[idx] > sens)
+                                        if (src8[idx + d1[i]] - src8[idx] > sens)
                                         {
                                             break;
                                         }
