@@ -958,7 +958,7 @@ public class Sky_IP      //System.Drawing.Bitmap画像処理ライブラリ
 
         // The label is drawn one font height above the rectangle, so a rectangle near the top edge
         // puts it outside the image.
-        gr.DrawString(dispstr, fnt, brs, rect.X, rect.Y - (int)fnt.Height);
+        gr.DrawString(dispstr, fnt, brs, rect.X, rect.Y - fnt.Height);
 
         brs.Dispose();
         fnt.Dispose();
@@ -977,9 +977,9 @@ public class Sky_IP      //System.Drawing.Bitmap画像処理ライブラリ
         SolidBrush brs = new SolidBrush(drawcolor);     // 文字の色
 
         // 矩形の上部に表示
-        gr.DrawString(dispstr, fnt, brs, rect.X, rect.Y - (int)fnt.Height);
+        gr.DrawString(dispstr, fnt, brs, rect.X, rect.Y - fnt.Height);
         // 矩形の中部に表示
-        gr.DrawString(dispstr_center, fnt, brs, rect.X + Convert.ToInt32(rect.Width / 2) - 5, rect.Y + Convert.ToInt32((rect.Height - (int)fnt.Height) / 2));
+        gr.DrawString(dispstr_center, fnt, brs, rect.X + rect.Width / 2 - 5, rect.Y + (rect.Height - fnt.Height) / 2);
 
         brs.Dispose();
         fnt.Dispose();
