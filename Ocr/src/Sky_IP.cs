@@ -776,10 +776,7 @@ public class Sky_IP      //System.Drawing.Bitmap画像処理ライブラリ
         }
 
         //byte[]配列を経由せず、直接Cloneメソッドを使用する
-        Bitmap tmpbmp = null;
-        tmpbmp = (Bitmap)srcbmp.Clone();
-
-        return tmpbmp;
+        return (Bitmap)srcbmp.Clone();
     }
 
     //*******************************************************************
