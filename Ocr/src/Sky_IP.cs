@@ -475,7 +475,7 @@ public class Sky_IP      //System.Drawing.Bitmap画像処理ライブラリ
             }
 
             cnt++;
-            //落ちてくるケースの時はerrrectに値を入れずに終了
+            //落ちてくるケースの時はtgtrectに値を入れずに終了
             if (x0 < mg || x0 > sz.Width - mg || y0 < mg || y0 > sz.Height - mg)
             {
                 return false;
@@ -504,8 +504,7 @@ public class Sky_IP      //System.Drawing.Bitmap画像処理ライブラリ
 
         tgtrect.X = min_x;
         tgtrect.Y = min_y;
-        // Width and height are max - min. They include the padding but not the closing pixel, so
-        // the result is 12 in the example above.
+        // Width and height are max - min. They include the padding but not the closing pixel.
         tgtrect.Width = max_x - min_x;
         tgtrect.Height = max_y - min_y;
 
