@@ -46,7 +46,7 @@ class CNeural
 
         if (!bw.IsBusy)
         {
-            bw.RunWorkerAsync((object)bgwa);
+            bw.RunWorkerAsync(bgwa);
         }
     }
     
