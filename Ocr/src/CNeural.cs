@@ -77,7 +77,7 @@ class CNeural
         Double eps, zz, sigma;
         double[,] delta = new double[MaxOutput, MaxEntry];
         double[] tx = new double[MaxEntry];
-        double[,] xx = new double[MaxInput, MaxEntry];
+        double[,] xh = new double[MaxInput, MaxEntry];
         double[,] zw = new double[MaxOutput, MaxEntry];
         double[,] tt = new double[MaxOutput, MaxEntry];
 
@@ -88,9 +88,9 @@ class CNeural
             bgwa.xx[0, n] = 1.0;
             // Row 0 of the local hidden activations is 1.0 for every pass, so v[0, jo] acts as the
             // output bias; rows 1..numHidden are recomputed each iteration.
-            xx[0, n] = 1.0;
+            xh[0, n] = 1.0;
             for (int jh = 1; jh <= bgwa.numHidden; jh++)
-                xx[jh, n] = 0.0;
+                xh[jh, n] = 0.0;
         }
         // One-hot targets: modelID[n] must lie in 0..numOutput-1, otherwise the entry gets an
         // all-zero target.
@@ -127,14 +127,14 @@ class CNeural
                     zz = 0.0;
                     for (int i = 0; i <= bgwa.numInput; i++)
                         zz = zz + bgwa.u[i, jh] * bgwa.xx[i, n];
-                    xx[jh, n] = 1.0 / (1.0 + Math.Exp(-zz));
+                    xh[jh, n] = 1.0 / (1.0 + Math.Exp(-zz));
                 }
             for (int jo = 0; jo < bgwa.numOutput; jo++)
                 for (int n = 0; n < bgwa.numEntry; n++)
                 {
                     zz = 0.0;
                     for (int jh = 0; jh <= bgwa.numHidden; jh++)
-                        zz = zz + bgwa.v[jh, jo] * xx[jh, n];
+                        zz = zz + bgwa.v[jh, jo] * xh[jh, n];
                     zw[jo, n] = 1.0 / (1.0 + Math.Exp(-zz));
                     // Output delta = (target - output) * output * (1 - output); for example,
                     // target 1 and output 0.8 give 0.2 * 0.8 * 0.2 = 0.032.
@@ -145,7 +145,7 @@ class CNeural
             for (int jo = 0; jo < bgwa.numOutput; jo++)
                 for (int jh = 0; jh <= bgwa.numHidden; jh++)
                     for (int n = 0; n < bgwa.numEntry; n++)
-                        bgwa.v[jh, jo] = bgwa.v[jh, jo] + bgwa.eta * delta[jo, n] * xx[jh, n];
+                        bgwa.v[jh, jo] = bgwa.v[jh, jo] + bgwa.eta * delta[jo, n] * xh[jh, n];
             // Starts at jh = 1 because row 0 is the constant bias unit and has no incoming weights
             // to train.
             for (int jh = 1; jh <= bgwa.numHidden; jh++)
@@ -155,7 +155,7 @@ class CNeural
                     sigma = 0.0;
                     for (int jo = 0; jo < bgwa.numOutput; jo++)
                         sigma = sigma + delta[jo, n] * bgwa.v[jh, jo];
-                    tx[n] = sigma * xx[jh, n] * (1.0 - xx[jh, n]);
+                    tx[n] = sigma * xh[jh, n] * (1.0 - xh[jh, n]);
                 }
                 for (int i = 0; i <= bgwa.numInput; i++)
                     for (int n = 0; n < bgwa.numEntry; n++)
