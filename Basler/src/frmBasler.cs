@@ -290,10 +290,10 @@ namespace Basler
 
                 // Each buffer is queued with its ordinal as context; bw_DoWork hands that same
                 // context back when it requeues a buffer.
-                int tmp1 = 0;
+                int context = 0;
                 foreach (KeyValuePair<PYLON_STREAMBUFFER_HANDLE, PylonBuffer<Byte>> pair in buffers)
                 {
-                    Pylon.StreamGrabberQueueBuffer(hGrabber, pair.Key, tmp1++);
+                    Pylon.StreamGrabberQueueBuffer(hGrabber, pair.Key, context++);
                 }
 
                 return true;
