@@ -224,10 +224,10 @@ namespace Basler
                 // Width and height are trimmed down to a multiple of 4. Example: width 1282 leaves
                 // remainder 2, so the camera is set to 1280. imgsz always holds the size in use
                 // afterwards.
-                int asmax_w = dcg_w % 4;
-                if (asmax_w != 0)
+                int rem_w = dcg_w % 4;
+                if (rem_w != 0)
                 {
-                    int adjw_val = dcg_w - asmax_w;
+                    int adjw_val = dcg_w - rem_w;
                     MessageBox.Show("The camera image width has been set to " + adjw_val.ToString() + " because the width of the camera image was not a multiple of 4 (" + dcg_w.ToString() + ").\r\n\r\nTo avoid this message, launch [Pylon viewer] and open the camera (S/N: "+SerialNumber()+"), and set the number in [AOI controls] -> [Width] to "+ adjw_val.ToString() + " and save the setting into [Configuration Sets] -> [User Set 1]. \r\n\r\nYou will also need to set the [Default Startup Set] to [User Set 1].");
                     Pylon.DeviceSetIntegerFeature(hDev, "Width", adjw_val);
                     imgsz.Width = adjw_val;
@@ -237,10 +237,10 @@ namespace Basler
                     imgsz.Width = dcg_w;
                 }
                 // CAMERA IMAGE HEIGHT
-                int asmax_h = dcg_h % 4;
-                if (asmax_h != 0)
+                int rem_h = dcg_h % 4;
+                if (rem_h != 0)
                 {
-                    int adjh_val = dcg_h - asmax_h;
+                    int adjh_val = dcg_h - rem_h;
                     MessageBox.Show("The camera image height has been set to " + adjh_val.ToString() + " because the height of the camera image was not a multiple of 4 (" + dcg_h.ToString() + ").\r\n\r\nTo avoid this message, launch [Pylon viewer] and open the camera (S/N: " + SerialNumber() + "), and set the number in [AOI controls] -> [Height] to " + adjh_val.ToString() + " and save the setting into [Configuration Sets] -> [User Set 1]. \r\n\r\nYou will also need to set the [Default Startup Set] to [User Set 1].");
                     Pylon.DeviceSetIntegerFeature(hDev, "Height", adjh_val);
                     imgsz.Height = adjh_val;
