@@ -124,14 +124,14 @@ namespace Basler
 
                     // Example: serials "300", "100", "200" sort to "100", "200", "300"; cam_order
                     // 1 picks "200", found at unsorted index 2.
-                    string sn_temp = serial_number[cam_order];
+                    string wantedSerial = serial_number[cam_order];
 
                     // If two devices report the same serial, the first match in enumeration order
                     // wins.
                     int sn_order = 0;
                     for (int i = 0; i <= n_dev - 1; i++)
                     {
-                        if (serial_number_nonsort[i] == sn_temp)
+                        if (serial_number_nonsort[i] == wantedSerial)
                         {
                             sn_order = i;
                             break;
