@@ -329,8 +329,7 @@ namespace Basler
         public string SerialNumber()
         {
             PylonC.NET.PYLON_DEVICE_INFO_HANDLE di = Pylon.DeviceGetDeviceInfoHandle(hDev);
-            string SerialNumber = Pylon.DeviceInfoGetPropertyValueByName(di, "SerialNumber");
-            return (SerialNumber);
+            return Pylon.DeviceInfoGetPropertyValueByName(di, "SerialNumber");
         }
 
 
