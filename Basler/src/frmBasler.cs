@@ -412,8 +412,6 @@ namespace Basler
         // スレッド(BgwbgmThread)内で繰り返し動作させる処理
         private void bw_DoWork(object sender, DoWorkEventArgs e)
         {
-            BgwArg bgwa = (BgwArg)e.Argument;
-
             isReady = Pylon.WaitObjectWait(hWait, 0xFFFFFFFF);
 
             if (!isReady)
