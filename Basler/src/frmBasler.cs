@@ -409,7 +409,7 @@ namespace Basler
             }
         }
 
-        // スレッド(BgwbgmThread)内で繰り返し動作させる処理
+        // スレッド(bw)内で繰り返し動作させる処理
         private void bw_DoWork(object sender, DoWorkEventArgs e)
         {
             isReady = Pylon.WaitObjectWait(hWait, 0xFFFFFFFF);
@@ -452,7 +452,7 @@ namespace Basler
         {
         }
 
-        // スレッド(BgwbgmThread)が完了したときのイベント
+        // スレッド(bw)が完了したときのイベント
         private void bw_RunWorkerCompleted(object sender, RunWorkerCompletedEventArgs e)
         {
             if (e.Cancelled)
