@@ -69,9 +69,9 @@ namespace Basler
             return imgfmt;
         }
 
-        public void SetCallbackFunction(frmBasler.Basler_CallbackDelegate a)
+        public void SetCallbackFunction(frmBasler.Basler_CallbackDelegate callback)
         {
-            CallBack = a;
+            CallBack = callback;
         }
 
         /// <summary>

@@ -39,9 +39,9 @@ namespace Teli
         #endregion
 
         #region コールバック設定
-        public void SetCallbackFunction(TeliCam_CallbackDelegate a)
+        public void SetCallbackFunction(TeliCam_CallbackDelegate callback)
         {
-            CallBack = a;
+            CallBack = callback;
         }
         #endregion
         #region Lockしないで画像を返す
