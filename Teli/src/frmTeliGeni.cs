@@ -728,8 +728,8 @@ namespace Teli
                         return;
                     }
 
-                    byte* srcP = (byte*)(void*)(IntPtr)imgInfo.BufferPointer;
-                    byte* dstP = (byte*)(void*)(IntPtr)bmpData.Scan0;
+                    byte* srcP = (byte*)(void*)imgInfo.BufferPointer;
+                    byte* dstP = (byte*)(void*)bmpData.Scan0;
 
                     int size = imgInfo.Size;
                     // Swaps the first and third byte of every pixel, because Format24bppRgb stores
