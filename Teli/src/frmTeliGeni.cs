@@ -51,10 +51,8 @@ namespace Teli
         /// </summary>
         public Bitmap GetBitmap()
         {
-            Bitmap ret = null;
             // 画像をコピーして返す
-            ret = (Bitmap)bmp.Clone();
-            return ret;
+            return (Bitmap)bmp.Clone();
         }
         #endregion
 
