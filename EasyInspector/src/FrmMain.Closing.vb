@@ -152,15 +152,15 @@ Partial Public Class FrmMain
                 FirstFlg = File.Exists(mytext)
                 sw = New StreamWriter(mytext, True, System.Text.Encoding.Default)
                 If FirstFlg = False Then sw.Write("Date,Time,Frame No.,X,Y,W,H" & ControlChars.CrLf)
-                ' Only the first PassCount entries are written.
-                For i = 0 To PassCount - 1
+                ' Only the first FailLogCount entries are written.
+                For i = 0 To FailLogCount - 1
                     ' wakuno is written as a one-based, three-digit frame number, e.g. 4 becomes
                     ' "005".
                     sw.Write(Format(FailLogs(i).datetime, "yy/MM/dd,HH:mm:ss") & "," & Format(FailLogs(i).wakuno + 1, "000") & "," & FailLogs(i).Position.X.ToString & "," & FailLogs(i).Position.Y.ToString & "," & FailLogs(i).Dimensions.Width.ToString & "," & FailLogs(i).Dimensions.Height.ToString & ControlChars.CrLf)
                 Next
                 ' When the count has reached the array length, this line marks that further
                 ' entries were not kept.
-                If PassCount >= FailLogs.Length Then sw.Write("The number of items reached to the set maximum number of items." & ControlChars.CrLf)
+                If FailLogCount >= FailLogs.Length Then sw.Write("The number of items reached to the set maximum number of items." & ControlChars.CrLf)
                 sw.Close()
             End If
             ' A negative instance number uses the shared init_com.xml; otherwise the file is per

@@ -646,10 +646,9 @@ nextExtAligment:
         If runMode <> 1 Or chkSaveImg.Checked Then
             If FrmSettings.IsKeyHandled Then
                 If ngCount > 0 Then
-                    ' DefectPoints counts passing runs and is shown in lblPassCnt.
                     FailCount += 1
                 Else
-                    DefectPoints += 1
+                    PassCount += 1
                 End If
             End If
 
@@ -846,7 +845,7 @@ nextExtAligment:
 
             If FrmSettings.chkPassFailCnt.Checked Then
 
-                lblPassCnt.Text = DefectPoints.ToString
+                lblPassCnt.Text = PassCount.ToString
                 lblFailCnt.Text = FailCount.ToString
 
             End If
@@ -854,17 +853,17 @@ nextExtAligment:
             If InspectionEngine.CommonParams.chkfaillog AndAlso ngCount > 0 Then
 
                 For i = startIdx To endIdx
-                    ' FailLogs has a fixed length and PassCount is the next slot. Once it is
+                    ' FailLogs has a fixed length and FailLogCount is the next slot. Once it is
                     ' full, further failures are not logged. wakuno is 0-based.
-                    If InspectionEngine.InspectionResults(i).passfail AndAlso PassCount < FailLogs.Length Then
+                    If InspectionEngine.InspectionResults(i).passfail AndAlso FailLogCount < FailLogs.Length Then
 
-                        FailLogs(PassCount).datetime = LastInspectTime
-                        FailLogs(PassCount).wakuno = i
-                        FailLogs(PassCount).Position.X = InspectionEngine.InspectionParamsList(i).waku_left
-                        FailLogs(PassCount).Position.Y = InspectionEngine.InspectionParamsList(i).waku_top
-                        FailLogs(PassCount).Dimensions.Width = InspectionEngine.InspectionParamsList(i).waku_right - InspectionEngine.InspectionParamsList(i).waku_left
-                        FailLogs(PassCount).Dimensions.Height = InspectionEngine.InspectionParamsList(i).waku_bottom - InspectionEngine.InspectionParamsList(i).waku_top
-                        PassCount += 1
+                        FailLogs(FailLogCount).datetime = LastInspectTime
+                        FailLogs(FailLogCount).wakuno = i
+                        FailLogs(FailLogCount).Position.X = InspectionEngine.InspectionParamsList(i).waku_left
+                        FailLogs(FailLogCount).Position.Y = InspectionEngine.InspectionParamsList(i).waku_top
+                        FailLogs(FailLogCount).Dimensions.Width = InspectionEngine.InspectionParamsList(i).waku_right - InspectionEngine.InspectionParamsList(i).waku_left
+                        FailLogs(FailLogCount).Dimensions.Height = InspectionEngine.InspectionParamsList(i).waku_bottom - InspectionEngine.InspectionParamsList(i).waku_top
+                        FailLogCount += 1
 
                     End If
                 Next

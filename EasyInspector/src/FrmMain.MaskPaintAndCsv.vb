@@ -131,13 +131,13 @@ Partial Public Class FrmMain
                     ' The line uses the same width as the dots, so its ends join them without a
                     ' step.
                     Dim myPen As New Pen(myBrush, CSng(My.Forms.frmMask.nud_Width.Value))
-                    g.DrawLine(myPen, Me.ClickedIndex, Me.DragStartX, pos.X, pos.Y)
+                    g.DrawLine(myPen, Me.LastStrokeX, Me.LastStrokeY, pos.X, pos.Y)
                 End If
                 Pic_Mask.Refresh()
                 g.Dispose()
                 ' Remembered so that the next Shift-click joins onto this dot.
-                Me.ClickedIndex = pos.X
-                Me.DragStartX = pos.Y
+                Me.LastStrokeX = pos.X
+                Me.LastStrokeY = pos.Y
             End If
         ElseIf My.Forms.frmMask.Rdo_MskEraser.Checked Then
             If e.Button = Windows.Forms.MouseButtons.Left Then
@@ -185,15 +185,15 @@ Partial Public Class FrmMain
 
                     'shiftキーが押されていれば、前回の位置と現在の位置を結ぶ線を引く(mod 090126)
                     If System.Windows.Forms.Control.ModifierKeys = Keys.Shift Then
-                        g.DrawLine(myPen, Me.ClickedIndex, Me.DragStartX, pos.X, pos.Y)
+                        g.DrawLine(myPen, Me.LastStrokeX, Me.LastStrokeY, pos.X, pos.Y)
                     End If
 
                     Pic_Mask.Refresh()
                     g.Dispose()
                     ' Updated on every move, so a later Shift-click joins onto the end of the
                     ' drag.
-                    Me.ClickedIndex = pos.X
-                    Me.DragStartX = pos.Y
+                    Me.LastStrokeX = pos.X
+                    Me.LastStrokeY = pos.Y
                 End If
             ElseIf My.Forms.frmMask.Rdo_MskEraser.Checked Then
                 If e.Button = Windows.Forms.MouseButtons.Left Then

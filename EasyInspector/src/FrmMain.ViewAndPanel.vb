@@ -453,9 +453,9 @@ Partial Public Class FrmMain
         ' While the pass/fail counters are shown, only the counters are reset. The table is kept
         ' and no prompt appears.
         If pnlPassFailCnt.Visible Then
-            DefectPoints = 0
+            PassCount = 0
             FailCount = 0
-            lblPassCnt.Text = DefectPoints.ToString
+            lblPassCnt.Text = PassCount.ToString
             lblFailCnt.Text = FailCount.ToString
 
             Exit Sub

@@ -265,12 +265,8 @@ Partial Public Class FrmMain
     Const AlignAutoValue As Integer = 0
     Const AlignManualValue As Integer = 1
 
-    ''' <summary>
-    ''' In a VB declaration list a trailing As applies to every name without its own type, so all
-    ''' three of these are Integer.
-    ''' </summary>
-    Dim ClickedIndex As Integer
-    Dim DragStartX As Integer
+    Dim LastStrokeX As Integer
+    Dim LastStrokeY As Integer
 
 #End Region
 
@@ -530,9 +526,9 @@ Partial Public Class FrmMain
     ''' With VB's default overflow checking, incrementing an Integer past 2,147,483,647 throws
     ''' OverflowException rather than wrapping.
     ''' </summary>
-    Dim PassCount As Integer
+    Dim FailLogCount As Integer
     Dim FailCount As Integer
-    Dim DefectPoints As Integer
+    Dim PassCount As Integer
 #End Region
 
 
