@@ -44,9 +44,9 @@ Partial Public Class FrmMain
                    CInt(Microsoft.VisualBasic.Left(al_cboSchRange.Items(InspectionEngine.InspectionParamsList(wakuIdx).algn_schrange).ToString, 3)), _
                                          1, _
                    InspectionEngine.InspectionParamsList(wakuIdx).waku_left, InspectionEngine.InspectionParamsList(wakuIdx).waku_top, InspectionEngine.InspectionParamsList(wakuIdx).waku_right, _
-                   InspectionEngine.InspectionParamsList(wakuIdx).waku_bottom, CurrentIndex, AlignShiftY)
+                   InspectionEngine.InspectionParamsList(wakuIdx).waku_bottom, AlignShiftX, AlignShiftY)
                 RotationAngle = 0.0
-                dstBitmap = ImageProcessor.TranslateBitmap(workBitmap, CurrentIndex, AlignShiftY, Color.Blue)
+                dstBitmap = ImageProcessor.TranslateBitmap(workBitmap, AlignShiftX, AlignShiftY, Color.Blue)
 
                 ' The earlier corrected bitmap has been replaced by the translated one and is
                 ' released. The source bitmap stays with the caller.
@@ -140,7 +140,7 @@ Partial Public Class FrmMain
                         CInt(Microsoft.VisualBasic.Left(al_cboSchRange.Items(InspectionEngine.InspectionParamsList(wakuIdx).algn_schrange).ToString, 3)), _
                         1, _
                         InspectionEngine.InspectionParamsList(wakuIdx).rect0_l, InspectionEngine.InspectionParamsList(wakuIdx).rect0_t, InspectionEngine.InspectionParamsList(wakuIdx).rect0_r, _
-                        InspectionEngine.InspectionParamsList(wakuIdx).rect0_b, CurrentIndex, AlignShiftY)
+                        InspectionEngine.InspectionParamsList(wakuIdx).rect0_b, AlignShiftX, AlignShiftY)
                     RotationAngle = 0.0
                     If InspectionEngine.InspectionParamsList(wakuIdx).ichiawase_shift = True Then
                         '補正あり
@@ -148,7 +148,7 @@ Partial Public Class FrmMain
                         'avoid memory leak
                         If Not IsNothing(dstBitmap) Then dstBitmap.Dispose()
 
-                        dstBitmap = ImageProcessor.TranslateBitmap(srcBitmap, CurrentIndex, AlignShiftY, Color.Blue)
+                        dstBitmap = ImageProcessor.TranslateBitmap(srcBitmap, AlignShiftX, AlignShiftY, Color.Blue)
                     End If
 
                     If dstBytes Is Nothing Then
@@ -166,7 +166,7 @@ Partial Public Class FrmMain
                 If InspectionEngine.InspectionParamsList(0).extal_chkenable = False Then
 
                     '20100730　for each frame
-                    CurrentIndex = 0
+                    AlignShiftX = 0
                     ' This reads extal_chkenable of frame 0, whatever wakuIdx is. When it is set
                     ' nothing is reset, and this call adds to the shifts and angle left by the
                     ' previous call.
@@ -218,7 +218,7 @@ Partial Public Class FrmMain
                         InspectionEngine.InspectionParamsList(wakuIdx).rect1_l, InspectionEngine.InspectionParamsList(wakuIdx).rect1_t, InspectionEngine.InspectionParamsList(wakuIdx).rect1_r, _
                         InspectionEngine.InspectionParamsList(wakuIdx).rect1_b, shiftX1, shiftY1)
 
-                    CurrentIndex = CurrentIndex + shiftX0
+                    AlignShiftX = AlignShiftX + shiftX0
                     AlignShiftY = AlignShiftY + shiftY0
 
                     Frame1OffsetX = Frame1OffsetX + shiftX1
@@ -338,19 +338,19 @@ Partial Public Class FrmMain
     ''' the aqua strip (rect1, 20 px wide) the y shift of the image against the master, each found
     ''' by FindBestMatchOffset. With rotation, the blue strip (rect2) gives a second y shift, and
     ''' the slope between the two strips gives the angle. The shifts and angle are left in
-    ''' CurrentIndex, AlignShiftY and RotationAngle, and the corrected copy of srcBitmap is
+    ''' AlignShiftX, AlignShiftY and RotationAngle, and the corrected copy of srcBitmap is
     ''' returned with the uncovered area in blue.
     ''' </summary>
     Private Function AlignBitmapByFrames(ByVal srcBitmap As Bitmap, ByRef srcBytes() As Byte, ByVal wakuIdx As Integer, _
                 ByVal imgWidth As Integer, ByVal imgHeight As Integer) As Bitmap
         Dim shiftY1, shiftY2 As Integer
-        CurrentIndex = 0
+        AlignShiftX = 0
         AlignShiftY = 0
         RotationAngle = 0
         With InspectionEngine.InspectionParamsList(wakuIdx)
             shiftY1 = FindBestMatchOffset(InspectionEngine.PatternImageBytes, srcBytes, imgWidth, imgHeight, .rect1_l, .rect1_t, .rect1_r - .rect1_l, .rect1_b - .rect1_t, 2)
             If .ichiawase_shift Then
-                CurrentIndex = FindBestMatchOffset(InspectionEngine.PatternImageBytes, srcBytes, imgWidth, imgHeight, .rect0_l, .rect0_t, .rect0_r - .rect0_l, .rect0_b - .rect0_t, 0)
+                AlignShiftX = FindBestMatchOffset(InspectionEngine.PatternImageBytes, srcBytes, imgWidth, imgHeight, .rect0_l, .rect0_t, .rect0_r - .rect0_l, .rect0_b - .rect0_t, 0)
                 AlignShiftY = shiftY1
             End If
             ' Strips one above the other give no slope, and the angle then stays 0.
@@ -359,7 +359,7 @@ Partial Public Class FrmMain
                 ' Taught slope minus found slope, as in the pattern alignment.
                 RotationAngle = -(Math.Atan((.rect2_t + shiftY2 - .rect1_t - shiftY1) / (.rect2_l - .rect1_l)) - Math.Atan((.rect2_t - .rect1_t) / (.rect2_l - .rect1_l))) * 180 / Math.PI
             End If
-            Return ImageProcessor.RotateBitmapAroundCenter(srcBitmap, CurrentIndex, AlignShiftY, RotationAngle, .rect1_l, .rect1_t, Color.Blue)
+            Return ImageProcessor.RotateBitmapAroundCenter(srcBitmap, AlignShiftX, AlignShiftY, RotationAngle, .rect1_l, .rect1_t, Color.Blue)
         End With
     End Function
 

@@ -1094,10 +1094,10 @@ Partial Public Class FrmMain
                               CInt(Strings.Left(Me.al_cboSchRange.Items.Item(InspectionEngine.InspectionParamsList(0).algn_schrange).ToString, 3)), 1, _
                               InspectionEngine.InspectionParamsList(0).waku_left, InspectionEngine.InspectionParamsList(0).waku_top, _
                               InspectionEngine.InspectionParamsList(0).waku_right, InspectionEngine.InspectionParamsList(0).waku_bottom, _
-                              Me.CurrentIndex, Me.AlignShiftY)
+                              Me.AlignShiftX, Me.AlignShiftY)
                 Me.RotationAngle = 0
             Else
-                Me.CurrentIndex = 0
+                Me.AlignShiftX = 0
                 Me.AlignShiftY = 0
                 Me.RotationAngle = 0
             End If
@@ -1105,7 +1105,7 @@ Partial Public Class FrmMain
             If InspectionEngine.InspectionParamsList(0).algn_waku_pattern Then
                 ' With neither shift nor rotation enabled, all offsets and the angle are zero.
                 If InspectionEngine.InspectionParamsList(0).ichiawase_shift = False And InspectionEngine.InspectionParamsList(0).ichiawase_rot = False Then
-                    Me.CurrentIndex = 0
+                    Me.AlignShiftX = 0
                     Me.AlignShiftY = 0
                     Me.RotationAngle = 0
                 Else
@@ -1113,13 +1113,13 @@ Partial Public Class FrmMain
                     ' bottom.
                     If InspectionEngine.InspectionParamsList(0).ichiawase_shift = True AndAlso (InspectionEngine.InspectionParamsList(0).rect0_l >= InspectionEngine.InspectionParamsList(0).rect0_r Or InspectionEngine.InspectionParamsList(0).rect0_t >= InspectionEngine.InspectionParamsList(0).rect0_b) Then
                         MsgBox("Alignment Frame (red) is not properly set." + vbNewLine + "Frame No. = " + Format(1, "000"), MsgBoxStyle.Information)
-                        Me.CurrentIndex = 0
+                        Me.AlignShiftX = 0
                         Me.AlignShiftY = 0
                         Me.RotationAngle = 0
                     End If
                     If InspectionEngine.InspectionParamsList(0).ichiawase_rot = True AndAlso (InspectionEngine.InspectionParamsList(0).rect1_l >= InspectionEngine.InspectionParamsList(0).rect1_r Or InspectionEngine.InspectionParamsList(0).rect1_t >= InspectionEngine.InspectionParamsList(0).rect1_b) Then
                         MsgBox("Alignment Frame (aqua) is not properly set." + vbNewLine + "Frame No. = " + Format(1, "000"), MsgBoxStyle.Information)
-                        Me.CurrentIndex = 0
+                        Me.AlignShiftX = 0
                         Me.AlignShiftY = 0
                         Me.RotationAngle = 0
                     End If
@@ -1129,10 +1129,10 @@ Partial Public Class FrmMain
                                       CInt(Strings.Left(Me.al_cboSchRange.Items.Item(InspectionEngine.InspectionParamsList(0).algn_schrange).ToString, 3)), 1, _
                                       InspectionEngine.InspectionParamsList(0).rect0_l, InspectionEngine.InspectionParamsList(0).rect0_t, _
                                       InspectionEngine.InspectionParamsList(0).rect0_r, InspectionEngine.InspectionParamsList(0).rect0_b, _
-                                      Me.CurrentIndex, Me.AlignShiftY)
+                                      Me.AlignShiftX, Me.AlignShiftY)
                         Me.RotationAngle = 0
                     Else
-                        Me.CurrentIndex = 0
+                        Me.AlignShiftX = 0
                         Me.AlignShiftY = 0
                         Me.Frame1OffsetX = 0
                         Me.Frame1OffsetY = 0
@@ -1141,7 +1141,7 @@ Partial Public Class FrmMain
                                       CInt(Strings.Left(Me.al_cboSchRange.Items.Item(InspectionEngine.InspectionParamsList(0).algn_schrange).ToString, 3)), 1, _
                                       InspectionEngine.InspectionParamsList(0).rect0_l, InspectionEngine.InspectionParamsList(0).rect0_t, _
                                       InspectionEngine.InspectionParamsList(0).rect0_r, InspectionEngine.InspectionParamsList(0).rect0_b, _
-                                      Me.CurrentIndex, Me.AlignShiftY)
+                                      Me.AlignShiftX, Me.AlignShiftY)
                         MatchTemplate(InspectionEngine.PatternImageBytes, byte_buf, InspectionEngine.ImageSize.Width, _
                                       CInt(Strings.Left(Me.al_cboSchRange.Items.Item(InspectionEngine.InspectionParamsList(0).algn_schrange).ToString, 3)), 1, _
                                       InspectionEngine.InspectionParamsList(0).rect1_l, InspectionEngine.InspectionParamsList(0).rect1_t, _
@@ -1156,13 +1156,13 @@ Partial Public Class FrmMain
                         Else
                             radian1 = Math.Atan((InspectionEngine.InspectionParamsList(0).rect1_t - InspectionEngine.InspectionParamsList(0).rect0_t) / (InspectionEngine.InspectionParamsList(0).rect1_l - InspectionEngine.InspectionParamsList(0).rect0_l))
                         End If
-                        ' Here CurrentIndex and AlignShiftY are frame 0's found X and Y offsets,
+                        ' Here AlignShiftX and AlignShiftY are frame 0's found X and Y offsets,
                         ' paired with rect0_l and rect0_t. Frame1OffsetX and Frame1OffsetY belong
                         ' to frame 1.
-                        If InspectionEngine.InspectionParamsList(0).rect1_l + Me.Frame1OffsetX - (InspectionEngine.InspectionParamsList(0).rect0_l + Me.CurrentIndex) = 0 Then
+                        If InspectionEngine.InspectionParamsList(0).rect1_l + Me.Frame1OffsetX - (InspectionEngine.InspectionParamsList(0).rect0_l + Me.AlignShiftX) = 0 Then
                             radian0 = Math.PI / 2
                         Else
-                            radian0 = Math.Atan((InspectionEngine.InspectionParamsList(0).rect1_t + Me.Frame1OffsetY - (InspectionEngine.InspectionParamsList(0).rect0_t + Me.AlignShiftY)) / (InspectionEngine.InspectionParamsList(0).rect1_l + Me.Frame1OffsetX - (InspectionEngine.InspectionParamsList(0).rect0_l + Me.CurrentIndex)))
+                            radian0 = Math.Atan((InspectionEngine.InspectionParamsList(0).rect1_t + Me.Frame1OffsetY - (InspectionEngine.InspectionParamsList(0).rect0_t + Me.AlignShiftY)) / (InspectionEngine.InspectionParamsList(0).rect1_l + Me.Frame1OffsetX - (InspectionEngine.InspectionParamsList(0).rect0_l + Me.AlignShiftX)))
                         End If
                         ' The sign is flipped so the angle is taught direction minus found
                         ' direction. Taught corners (100,100) and (300,100) give radian1 = 0. A

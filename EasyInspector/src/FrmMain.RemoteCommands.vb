@@ -346,7 +346,7 @@ Partial Public Class FrmMain
                             str = " "
                         End If
                         str = str & RotationAngle.ToString("000.000")
-                        ExecuteCommand = String.Format("{0,6:D5}", CurrentIndex) & "," & String.Format("{0,6:D5}", AlignShiftY) & "," & str
+                        ExecuteCommand = String.Format("{0,6:D5}", AlignShiftX) & "," & String.Format("{0,6:D5}", AlignShiftY) & "," & str
                     Else
                         ExecuteCommand = "-1"
                         SetLblStatus("Extended commands feature required.", Color.Red)
@@ -609,7 +609,7 @@ Partial Public Class FrmMain
                     Else
                         InspectImageFile(Trim(aryItem(1)), 0)
                     End If
-                    ExecuteCommand = CurrentIndex.ToString & "," & AlignShiftY.ToString
+                    ExecuteCommand = AlignShiftX.ToString & "," & AlignShiftY.ToString
                 Case "INSPECTSINGLE"
                     If UBound(aryItem) = 0 Then
                         LastMessage = ""

@@ -215,7 +215,7 @@ Partial Public Class FrmMain
     ''' them. Changing a name or type here affects those users too.
     ''' </summary>
     Friend IsExternalCapture As Boolean
-    Friend CurrentIndex As Integer
+    Friend AlignShiftX As Integer
     Friend AlignShiftY As Integer
     Friend Frame1OffsetX As Integer
     Friend Frame1OffsetY As Integer

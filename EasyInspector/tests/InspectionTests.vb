@@ -346,7 +346,7 @@ Public Class FlawAndAlignmentTests
                        Assert.Equal(1, Snap(Picture(4, 3)))
                        Par().algn_none = False : Par().algn_omakase = True
                        Assert.Equal(0, Snap(Picture(4, 3)))
-                       Assert.Equal(4, Main.CurrentIndex)
+                       Assert.Equal(4, Main.AlignShiftX)
                        Assert.Equal(3, Main.AlignShiftY)
                        ' A shift beyond the 5 px search range is not found.
                        Assert.Equal(1, Snap(Picture(8, 0)))
@@ -355,7 +355,7 @@ Public Class FlawAndAlignmentTests
                        Par().algn_schrange = 1
                        EasyInspector.My.MyProject.Forms.FrmNoCamMode.txtNCDUT.Text = SavePicture("dut.bmp", Picture(8, 0))
                        Assert.Equal(0, Main.RunInspection(2))
-                       Assert.Equal(8, Main.CurrentIndex)
+                       Assert.Equal(8, Main.AlignShiftX)
                        Assert.Equal(0, Main.AlignShiftY)
                    End Sub)
     End Sub
@@ -375,7 +375,7 @@ Public Class FlawAndAlignmentTests
                                       p.algn_none = False : p.algn_maewakutekiyou = True
                                   End Sub)
                        Assert.Equal(0, Snap(Picture(-3, 2)))
-                       Assert.Equal(-3, Main.CurrentIndex)
+                       Assert.Equal(-3, Main.AlignShiftX)
                        Assert.Equal(2, Main.AlignShiftY)
                        Assert.Equal(0, Result(1).passfail)
                        ' Edge alignment: the red strip across the square's left edge gives x, the aqua
@@ -384,7 +384,7 @@ Public Class FlawAndAlignmentTests
                        Par().rect0_l = 60 : Par().rect0_t = 200 : Par().rect0_r = 140 : Par().rect0_b = 220
                        Par().rect1_l = 180 : Par().rect1_t = 80 : Par().rect1_r = 200 : Par().rect1_b = 160
                        Assert.Equal(0, Snap(Picture(-3, 2)))
-                       Assert.Equal(-3, Main.CurrentIndex)
+                       Assert.Equal(-3, Main.AlignShiftX)
                        Assert.Equal(2, Main.AlignShiftY)
                        ' With rotation, a second pattern (the two ends of the bar) gives the angle:
                        ' a picture turned 2 degrees is turned back by about 2 degrees.
