@@ -76,23 +76,23 @@ Partial Public Class FrmMain
             End If
         End If
 
-        If Not InspectionEngine.RefreshPending AndAlso Not IsAutoTrim Then
-            If IsAutoGain Then
+        If Not InspectionEngine.RefreshPending AndAlso Not ClosedByRemoteCommand Then
+            If SettingsPanelOpened Then
                 ' With AlignmentState 4 the default button is No; otherwise it is Yes. Cancel
                 ' aborts the close before anything is saved or released.
                 Select Case InspectionEngine.AlignmentState
                     Case 4
                         Select Case MessageBox.Show(Lang.LoadedSentences.VI000, SoftTitle, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
-                            ' IsAutoScan set here decides whether the master image is saved
+                            ' SaveMasterOnClose set here decides whether the master image is saved
                             ' further down.
-                            Case Windows.Forms.DialogResult.Yes : IsAutoScan = True
-                            Case Windows.Forms.DialogResult.No : IsAutoScan = False
+                            Case Windows.Forms.DialogResult.Yes : SaveMasterOnClose = True
+                            Case Windows.Forms.DialogResult.No : SaveMasterOnClose = False
                             Case Else : e.Cancel = True : Exit Sub
                         End Select
                     Case Else
                         Select Case MessageBox.Show(Lang.LoadedSentences.VI000, SoftTitle, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
-                            Case Windows.Forms.DialogResult.Yes : IsAutoScan = True
-                            Case Windows.Forms.DialogResult.No : IsAutoScan = False
+                            Case Windows.Forms.DialogResult.Yes : SaveMasterOnClose = True
+                            Case Windows.Forms.DialogResult.No : SaveMasterOnClose = False
                             Case Else : e.Cancel = True : Exit Sub
                         End Select
                 End Select
@@ -105,7 +105,7 @@ Partial Public Class FrmMain
         Call Application.DoEvents()
 
         If Not InspectionEngine.RefreshPending Then
-            If IsAutoScan Then
+            If SaveMasterOnClose Then
                 Call SaveMasterImage2("")
             End If
         End If
@@ -145,7 +145,7 @@ Partial Public Class FrmMain
 
                 ' One log file per month, named from the two-digit year and month, is appended to
                 ' under the export folder.
-                mytext = InspectionEngine.AppRootDir & "\" & ExportFileName & "\EILOG_" & Format(Now, "yyMM") & ".csv"
+                mytext = InspectionEngine.AppRootDir & "\" & LogFolderName & "\EILOG_" & Format(Now, "yyMM") & ".csv"
 
                 ' Checked before the writer opens the file, because opening creates it. The header
                 ' is written only for a new file.

@@ -60,9 +60,9 @@ Partial Public Class FrmMain
         ' it is 1.5, which rounds to 2.
         Dim bytehaba As Integer = (CInt(Strings.Left(Cbo_MatchLevel.Items(InspectionEngine.InspectionParamsList(int_flowIndex).matchlevel).ToString, 2)) - 1) / 2
 
-        ' This is the last index into PixelBufferOne for an n by n neighbourhood, where n is
+        ' This is the last index into SpiralByteOffsets for an n by n neighbourhood, where n is
         ' parsed from the first two characters of the selected match-level item. For "03" it is
-        ' 3^2 - 1 = 8, so nine offsets are tried. PixelBufferOne must hold at least n^2 entries.
+        ' 3^2 - 1 = 8, so nine offsets are tried. SpiralByteOffsets must hold at least n^2 entries.
         Dim int_pixelhyoujihaba As Integer = CInt(CInt(Strings.Left(Cbo_MatchLevel.Items(InspectionEngine.InspectionParamsList(int_flowIndex).matchlevel).ToString, 2)) ^ 2) - 1
 
         '最後に画像判定結果を記録する配列
@@ -98,10 +98,10 @@ Partial Public Class FrmMain
                             ' Subtracting the smaller byte from the larger keeps the Byte result
                             ' in 0..255. A negative Byte result would throw OverflowException
                             ' under the default overflow checking.
-                            If byte_img_comp(int_pixelnum + PixelBufferOne(int_pixelhyouji) + int_hanbetsu) <= byte_shiteishokuRGB(int_hanbetsu) Then
-                                byte_diff = byte_shiteishokuRGB(int_hanbetsu) - byte_img_comp(int_pixelnum + PixelBufferOne(int_pixelhyouji) + int_hanbetsu)
+                            If byte_img_comp(int_pixelnum + SpiralByteOffsets(int_pixelhyouji) + int_hanbetsu) <= byte_shiteishokuRGB(int_hanbetsu) Then
+                                byte_diff = byte_shiteishokuRGB(int_hanbetsu) - byte_img_comp(int_pixelnum + SpiralByteOffsets(int_pixelhyouji) + int_hanbetsu)
                             Else
-                                byte_diff = byte_img_comp(int_pixelnum + PixelBufferOne(int_pixelhyouji) + int_hanbetsu) - byte_shiteishokuRGB(int_hanbetsu)
+                                byte_diff = byte_img_comp(int_pixelnum + SpiralByteOffsets(int_pixelhyouji) + int_hanbetsu) - byte_shiteishokuRGB(int_hanbetsu)
                             End If
 
                             ' Each channel has its own tolerance, indexed blue 0, green 1, red 2
@@ -117,7 +117,7 @@ Partial Public Class FrmMain
                         Dim s_img_kensasource As Double
                         Dim v_img_kensasource As Double
                         ' RgbToHsv takes red, green, blue, hence the offsets +2, +1, +0.
-                        RgbToHsv(byte_img_comp(int_pixelnum + PixelBufferOne(int_pixelhyouji) + 2), byte_img_comp(int_pixelnum + PixelBufferOne(int_pixelhyouji) + 1), byte_img_comp(int_pixelnum + PixelBufferOne(int_pixelhyouji)), h_img_kensasource, s_img_kensasource, v_img_kensasource)
+                        RgbToHsv(byte_img_comp(int_pixelnum + SpiralByteOffsets(int_pixelhyouji) + 2), byte_img_comp(int_pixelnum + SpiralByteOffsets(int_pixelhyouji) + 1), byte_img_comp(int_pixelnum + SpiralByteOffsets(int_pixelhyouji)), h_img_kensasource, s_img_kensasource, v_img_kensasource)
                         ' In HSV mode all three tests run, and any failure marks this offset NG.
                         ' Saturation and value pass within plus or minus their tolerance, bounds
                         ' included.
@@ -174,10 +174,10 @@ Partial Public Class FrmMain
 
                                 For nhanbetsu As Integer = 0 To 2
 
-                                    If byte_img_comp(int_pixelnum + nhanbetsu) <= InspectionEngine.PatternImageBytes(int_pixelnum + PixelBufferOne(int_pixelhyouji) + nhanbetsu) Then
-                                        byte_diff = InspectionEngine.PatternImageBytes(int_pixelnum + PixelBufferOne(int_pixelhyouji) + nhanbetsu) - byte_img_comp(int_pixelnum + nhanbetsu)
+                                    If byte_img_comp(int_pixelnum + nhanbetsu) <= InspectionEngine.PatternImageBytes(int_pixelnum + SpiralByteOffsets(int_pixelhyouji) + nhanbetsu) Then
+                                        byte_diff = InspectionEngine.PatternImageBytes(int_pixelnum + SpiralByteOffsets(int_pixelhyouji) + nhanbetsu) - byte_img_comp(int_pixelnum + nhanbetsu)
                                     Else
-                                        byte_diff = byte_img_comp(int_pixelnum + nhanbetsu) - InspectionEngine.PatternImageBytes(int_pixelnum + PixelBufferOne(int_pixelhyouji) + nhanbetsu)
+                                        byte_diff = byte_img_comp(int_pixelnum + nhanbetsu) - InspectionEngine.PatternImageBytes(int_pixelnum + SpiralByteOffsets(int_pixelhyouji) + nhanbetsu)
                                     End If
                                     If byte_diff > byte_pixelkyoyou(nhanbetsu) Then nG = 1 : Exit For
 
@@ -188,7 +188,7 @@ Partial Public Class FrmMain
                                 Dim h_dst As Double
                                 Dim s_dst As Double
                                 Dim v_dst As Double
-                                RgbToHsv(InspectionEngine.PatternImageBytes(int_pixelnum + PixelBufferOne(int_pixelhyouji) + 2), InspectionEngine.PatternImageBytes(int_pixelnum + PixelBufferOne(int_pixelhyouji) + 1), InspectionEngine.PatternImageBytes(int_pixelnum + PixelBufferOne(int_pixelhyouji)), h_dst, s_dst, v_dst)
+                                RgbToHsv(InspectionEngine.PatternImageBytes(int_pixelnum + SpiralByteOffsets(int_pixelhyouji) + 2), InspectionEngine.PatternImageBytes(int_pixelnum + SpiralByteOffsets(int_pixelhyouji) + 1), InspectionEngine.PatternImageBytes(int_pixelnum + SpiralByteOffsets(int_pixelhyouji)), h_dst, s_dst, v_dst)
                                 Dim h_src As Double
                                 Dim s_src As Double
                                 Dim v_src As Double
@@ -237,13 +237,13 @@ Partial Public Class FrmMain
                         Dim int_pixelnum As Integer = InspectionEngine.InspectionParamsList(int_flowIndex).AlignmentIndices(i_pixellist)
 
                         For int_pixelhyouji As Integer = 0 To int_pixelhyoujihaba
-                            If byte_img_comp(int_pixelnum + int_selectcolor) > InspectionEngine.PatternImageBytes(int_pixelnum + PixelBufferOne(int_pixelhyouji) + int_selectcolor) Then
+                            If byte_img_comp(int_pixelnum + int_selectcolor) > InspectionEngine.PatternImageBytes(int_pixelnum + SpiralByteOffsets(int_pixelhyouji) + int_selectcolor) Then
 
-                                byte_diff = byte_img_comp(int_pixelnum + int_selectcolor) - InspectionEngine.PatternImageBytes(int_pixelnum + PixelBufferOne(int_pixelhyouji) + int_selectcolor)
+                                byte_diff = byte_img_comp(int_pixelnum + int_selectcolor) - InspectionEngine.PatternImageBytes(int_pixelnum + SpiralByteOffsets(int_pixelhyouji) + int_selectcolor)
 
                             Else
 
-                                byte_diff = InspectionEngine.PatternImageBytes(int_pixelnum + PixelBufferOne(int_pixelhyouji) + int_selectcolor) - byte_img_comp(int_pixelnum + int_selectcolor)
+                                byte_diff = InspectionEngine.PatternImageBytes(int_pixelnum + SpiralByteOffsets(int_pixelhyouji) + int_selectcolor) - byte_img_comp(int_pixelnum + int_selectcolor)
 
                             End If
                             ' Only the selected channel is compared, against its own tolerance. A
@@ -278,10 +278,10 @@ Partial Public Class FrmMain
 
                                 For nhanbetsu As Integer = 0 To 2
 
-                                    If byte_img_comp(int_pixelnum + PixelBufferOne(int_pixelhyouji) + nhanbetsu) <= InspectionEngine.PatternImageBytes(int_pixelnum + nhanbetsu) Then
-                                        byte_diff = InspectionEngine.PatternImageBytes(int_pixelnum + nhanbetsu) - byte_img_comp(int_pixelnum + PixelBufferOne(int_pixelhyouji) + nhanbetsu)
+                                    If byte_img_comp(int_pixelnum + SpiralByteOffsets(int_pixelhyouji) + nhanbetsu) <= InspectionEngine.PatternImageBytes(int_pixelnum + nhanbetsu) Then
+                                        byte_diff = InspectionEngine.PatternImageBytes(int_pixelnum + nhanbetsu) - byte_img_comp(int_pixelnum + SpiralByteOffsets(int_pixelhyouji) + nhanbetsu)
                                     Else
-                                        byte_diff = byte_img_comp(int_pixelnum + PixelBufferOne(int_pixelhyouji) + nhanbetsu) - InspectionEngine.PatternImageBytes(int_pixelnum + nhanbetsu)
+                                        byte_diff = byte_img_comp(int_pixelnum + SpiralByteOffsets(int_pixelhyouji) + nhanbetsu) - InspectionEngine.PatternImageBytes(int_pixelnum + nhanbetsu)
                                     End If
 
                                     If byte_diff > byte_pixelkyoyou(nhanbetsu) Then nG = 1 : Exit For
@@ -297,7 +297,7 @@ Partial Public Class FrmMain
                                 Dim h_src As Double
                                 Dim s_src As Double
                                 Dim v_src As Double
-                                RgbToHsv(byte_img_comp(int_pixelnum + PixelBufferOne(int_pixelhyouji) + 2), byte_img_comp(int_pixelnum + PixelBufferOne(int_pixelhyouji) + 1), byte_img_comp(int_pixelnum + PixelBufferOne(int_pixelhyouji)), h_src, s_src, v_src)
+                                RgbToHsv(byte_img_comp(int_pixelnum + SpiralByteOffsets(int_pixelhyouji) + 2), byte_img_comp(int_pixelnum + SpiralByteOffsets(int_pixelhyouji) + 1), byte_img_comp(int_pixelnum + SpiralByteOffsets(int_pixelhyouji)), h_src, s_src, v_src)
 
 
                                 If IsAngleInRange(h_dst, h_src, flo_pixelkyoyoumin_h) = False Then nG = 1
@@ -340,13 +340,13 @@ Partial Public Class FrmMain
                         Dim int_pixelnum As Integer = InspectionEngine.InspectionParamsList(int_flowIndex).AlignmentIndices(i_pixellist)
 
                         For int_pixelhyouji As Integer = 0 To int_pixelhyoujihaba
-                            If byte_img_comp(int_pixelnum + PixelBufferOne(int_pixelhyouji) + int_selectcolor) > InspectionEngine.PatternImageBytes(int_pixelnum + int_selectcolor) Then
+                            If byte_img_comp(int_pixelnum + SpiralByteOffsets(int_pixelhyouji) + int_selectcolor) > InspectionEngine.PatternImageBytes(int_pixelnum + int_selectcolor) Then
 
-                                byte_diff = byte_img_comp(int_pixelnum + PixelBufferOne(int_pixelhyouji) + int_selectcolor) - InspectionEngine.PatternImageBytes(int_pixelnum + int_selectcolor)
+                                byte_diff = byte_img_comp(int_pixelnum + SpiralByteOffsets(int_pixelhyouji) + int_selectcolor) - InspectionEngine.PatternImageBytes(int_pixelnum + int_selectcolor)
 
                             Else
 
-                                byte_diff = InspectionEngine.PatternImageBytes(int_pixelnum + int_selectcolor) - byte_img_comp(int_pixelnum + PixelBufferOne(int_pixelhyouji) + int_selectcolor)
+                                byte_diff = InspectionEngine.PatternImageBytes(int_pixelnum + int_selectcolor) - byte_img_comp(int_pixelnum + SpiralByteOffsets(int_pixelhyouji) + int_selectcolor)
 
                             End If
                             If byte_diff <= byte_pixelkyoyou(int_selectcolor) Then
@@ -382,10 +382,10 @@ Partial Public Class FrmMain
 
                                 For nhanbetsu As Integer = 0 To 2
 
-                                    If byte_img_comp(int_pixelnum + nhanbetsu) <= InspectionEngine.PatternImageBytes(int_pixelnum + PixelBufferOne(int_pixelhyouji) + nhanbetsu) Then
-                                        byte_diff = InspectionEngine.PatternImageBytes(int_pixelnum + PixelBufferOne(int_pixelhyouji) + nhanbetsu) - byte_img_comp(int_pixelnum + nhanbetsu)
+                                    If byte_img_comp(int_pixelnum + nhanbetsu) <= InspectionEngine.PatternImageBytes(int_pixelnum + SpiralByteOffsets(int_pixelhyouji) + nhanbetsu) Then
+                                        byte_diff = InspectionEngine.PatternImageBytes(int_pixelnum + SpiralByteOffsets(int_pixelhyouji) + nhanbetsu) - byte_img_comp(int_pixelnum + nhanbetsu)
                                     Else
-                                        byte_diff = byte_img_comp(int_pixelnum + nhanbetsu) - InspectionEngine.PatternImageBytes(int_pixelnum + PixelBufferOne(int_pixelhyouji) + nhanbetsu)
+                                        byte_diff = byte_img_comp(int_pixelnum + nhanbetsu) - InspectionEngine.PatternImageBytes(int_pixelnum + SpiralByteOffsets(int_pixelhyouji) + nhanbetsu)
                                     End If
                                     If byte_diff > byte_pixelkyoyou(nhanbetsu) Then nG = 1 : Exit For
                                 Next
@@ -394,10 +394,10 @@ Partial Public Class FrmMain
                                 If nG <> 1 Then
                                     For nhanbetsu As Integer = 0 To 2
 
-                                        If byte_img_comp(int_pixelnum + PixelBufferOne(int_pixelhyouji) + nhanbetsu) <= InspectionEngine.PatternImageBytes(int_pixelnum + nhanbetsu) Then
-                                            byte_diff = InspectionEngine.PatternImageBytes(int_pixelnum + nhanbetsu) - byte_img_comp(int_pixelnum + PixelBufferOne(int_pixelhyouji) + nhanbetsu)
+                                        If byte_img_comp(int_pixelnum + SpiralByteOffsets(int_pixelhyouji) + nhanbetsu) <= InspectionEngine.PatternImageBytes(int_pixelnum + nhanbetsu) Then
+                                            byte_diff = InspectionEngine.PatternImageBytes(int_pixelnum + nhanbetsu) - byte_img_comp(int_pixelnum + SpiralByteOffsets(int_pixelhyouji) + nhanbetsu)
                                         Else
-                                            byte_diff = byte_img_comp(int_pixelnum + PixelBufferOne(int_pixelhyouji) + nhanbetsu) - InspectionEngine.PatternImageBytes(int_pixelnum + nhanbetsu)
+                                            byte_diff = byte_img_comp(int_pixelnum + SpiralByteOffsets(int_pixelhyouji) + nhanbetsu) - InspectionEngine.PatternImageBytes(int_pixelnum + nhanbetsu)
                                         End If
                                         If byte_diff > byte_pixelkyoyou(nhanbetsu) Then nG = 1 : Exit For
                                     Next
@@ -408,7 +408,7 @@ Partial Public Class FrmMain
                                 Dim h_dst As Double
                                 Dim s_dst As Double
                                 Dim v_dst As Double
-                                RgbToHsv(InspectionEngine.PatternImageBytes(int_pixelnum + PixelBufferOne(int_pixelhyouji) + 2), InspectionEngine.PatternImageBytes(int_pixelnum + PixelBufferOne(int_pixelhyouji) + 1), InspectionEngine.PatternImageBytes(int_pixelnum + PixelBufferOne(int_pixelhyouji)), h_dst, s_dst, v_dst)
+                                RgbToHsv(InspectionEngine.PatternImageBytes(int_pixelnum + SpiralByteOffsets(int_pixelhyouji) + 2), InspectionEngine.PatternImageBytes(int_pixelnum + SpiralByteOffsets(int_pixelhyouji) + 1), InspectionEngine.PatternImageBytes(int_pixelnum + SpiralByteOffsets(int_pixelhyouji)), h_dst, s_dst, v_dst)
                                 Dim h_src As Double
                                 Dim s_src As Double
                                 Dim v_src As Double
@@ -425,7 +425,7 @@ Partial Public Class FrmMain
                                 RgbToHsv(InspectionEngine.PatternImageBytes(int_pixelnum + 2), InspectionEngine.PatternImageBytes(int_pixelnum + 1), InspectionEngine.PatternImageBytes(int_pixelnum), h_dst, s_dst, v_dst)
                                 ' The HSV variables are reused for the reverse direction. All six
                                 ' tests run, and any failure makes this offset NG.
-                                RgbToHsv(byte_img_comp(int_pixelnum + PixelBufferOne(int_pixelhyouji) + 2), byte_img_comp(int_pixelnum + PixelBufferOne(int_pixelhyouji) + 1), byte_img_comp(int_pixelnum + PixelBufferOne(int_pixelhyouji)), h_src, s_src, v_src)
+                                RgbToHsv(byte_img_comp(int_pixelnum + SpiralByteOffsets(int_pixelhyouji) + 2), byte_img_comp(int_pixelnum + SpiralByteOffsets(int_pixelhyouji) + 1), byte_img_comp(int_pixelnum + SpiralByteOffsets(int_pixelhyouji)), h_src, s_src, v_src)
 
 
                                 If IsAngleInRange(h_dst, h_src, flo_pixelkyoyoumin_h) = False Then nG = 1
@@ -467,13 +467,13 @@ Partial Public Class FrmMain
                         Dim int_pixelnum As Integer = InspectionEngine.InspectionParamsList(int_flowIndex).AlignmentIndices(i_pixellist)
 
                         For int_pixelhyouji As Integer = 0 To int_pixelhyoujihaba
-                            If byte_img_comp(int_pixelnum + int_selectcolor) > InspectionEngine.PatternImageBytes(int_pixelnum + PixelBufferOne(int_pixelhyouji) + int_selectcolor) Then
+                            If byte_img_comp(int_pixelnum + int_selectcolor) > InspectionEngine.PatternImageBytes(int_pixelnum + SpiralByteOffsets(int_pixelhyouji) + int_selectcolor) Then
 
-                                byte_diff = byte_img_comp(int_pixelnum + int_selectcolor) - InspectionEngine.PatternImageBytes(int_pixelnum + PixelBufferOne(int_pixelhyouji) + int_selectcolor)
+                                byte_diff = byte_img_comp(int_pixelnum + int_selectcolor) - InspectionEngine.PatternImageBytes(int_pixelnum + SpiralByteOffsets(int_pixelhyouji) + int_selectcolor)
 
                             Else
 
-                                byte_diff = InspectionEngine.PatternImageBytes(int_pixelnum + PixelBufferOne(int_pixelhyouji) + int_selectcolor) - byte_img_comp(int_pixelnum + int_selectcolor)
+                                byte_diff = InspectionEngine.PatternImageBytes(int_pixelnum + SpiralByteOffsets(int_pixelhyouji) + int_selectcolor) - byte_img_comp(int_pixelnum + int_selectcolor)
 
                             End If
                             If byte_diff <= byte_pixelkyoyou(int_selectcolor) Then

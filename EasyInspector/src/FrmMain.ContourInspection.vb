@@ -12,40 +12,40 @@ Partial Public Class FrmMain
 #Region "OCR"
     ''' <summary>
     ''' Fills the list with one 10 by 16 icon per .bmp file; each icon index equals the file's index
-    ''' in ColorNames and ThumbnailImages.
+    ''' in FontImageFiles and FontImages.
     ''' </summary>
     Private Sub LoadFontImages(ByVal fontDirectory As String)
         'render font images in selected directory to ListView and ImageList
         Try
-            'if ColorNames contains something, initialize it
-            If Not IsNothing(ColorNames) Then ColorNames = Nothing
+            'if FontImageFiles contains something, initialize it
+            If Not IsNothing(FontImageFiles) Then FontImageFiles = Nothing
             ' GetFiles does not guarantee any order, so the list follows the order returned.
-            ColorNames = System.IO.Directory.GetFiles(fontDirectory, "*.bmp")
+            FontImageFiles = System.IO.Directory.GetFiles(fontDirectory, "*.bmp")
             lvFontImages.View = View.SmallIcon
             lvFontImages.Clear()
             ilFonts.Images.Clear()
             ilFonts.ImageSize = New Size(HitMove, 16)
             lvFontImages.SmallImageList = ilFonts
 
-            'if ThumbnailImages contains something, initialize it
-            If Not IsNothing(ThumbnailImages) Then ThumbnailImages = Nothing
+            'if FontImages contains something, initialize it
+            If Not IsNothing(FontImages) Then FontImages = Nothing
             ' An empty directory gives empty arrays and an empty list.
-            ReDim ThumbnailImages(ColorNames.Length - 1)
+            ReDim FontImages(FontImageFiles.Length - 1)
 
             'load bitmaps of all font (monochrome)
-            For fileIndex As Integer = 0 To ColorNames.Length - 1
-                ThumbnailImages(fileIndex) = ImageProcessor.LoadBitmapFromFile(ColorNames(fileIndex))
+            For fileIndex As Integer = 0 To FontImageFiles.Length - 1
+                FontImages(fileIndex) = ImageProcessor.LoadBitmapFromFile(FontImageFiles(fileIndex))
             Next fileIndex
 
             'render character font bitmaps to ListView and ImageList
-            For imageIndex As Integer = 0 To ColorNames.Length - 1
-                ilFonts.Images.Add(ThumbnailImages(imageIndex))
-                Dim character As String = Path.GetFileNameWithoutExtension(ColorNames(imageIndex)).Substring(0, 1)
+            For imageIndex As Integer = 0 To FontImageFiles.Length - 1
+                ilFonts.Images.Add(FontImages(imageIndex))
+                Dim character As String = Path.GetFileNameWithoutExtension(FontImageFiles(imageIndex)).Substring(0, 1)
                 If character = "_" Then
                     ' A name starting with "_" carries a two-digit hex code in its fifth and sixth
                     ' characters, e.g. "2F" gives 47, shown as "/". Such a name needs at least six
                     ' characters.
-                    Dim charCode As Integer = Convert.ToInt32(Path.GetFileName(ColorNames(imageIndex)).Substring(4, 2), 16)
+                    Dim charCode As Integer = Convert.ToInt32(Path.GetFileName(FontImageFiles(imageIndex)).Substring(4, 2), 16)
                     character = ChrW(charCode).ToString
                 End If
                 lvFontImages.Items.Add("    " + character, imageIndex)

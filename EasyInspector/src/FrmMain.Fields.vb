@@ -36,12 +36,12 @@ Partial Public Class FrmMain
     Public SoftTitle As String = "EasyInspector"
 
     '設定儲存的檢測結果 array大小
-    Dim PixelBufferOne(120400 * 3) As Integer
+    Dim SpiralByteOffsets(120400 * 3) As Integer
     ''' <summary>
     ''' The bound is the upper index, so each buffer holds 120400 * 3 + 1 = 361201 elements.
     ''' </summary>
-    Dim HistogramBuffer(120400 * 3) As Integer
-    Dim PixelBufferThree(120400 * 3) As Integer
+    Dim SpiralDx(120400 * 3) As Integer
+    Dim SpiralDy(120400 * 3) As Integer
 
     Dim IsNoCameraMode As Boolean = False
 
@@ -71,19 +71,19 @@ Partial Public Class FrmMain
     Dim IsStartArmed As Boolean = False
 
     Dim LastResultScore As Integer = -99999
-    Dim IsAutoGain As Boolean = False
+    Dim SettingsPanelOpened As Boolean = False
     Dim LiveDisplay As New LiveDisp
 
     Dim IsStopRequested As Boolean = False
-    Friend IsBusy As Boolean = False
+    Friend IsUsbIoFault As Boolean = False
 
     '字母識別
     Dim OcrEngines(999) As OcrEngine
     ''' <summary>
-    ''' OcrEngines(999) has 1000 slots, so this pool size must match its bound.
+    ''' LearningStart's repeat count: the iterations of one learning round.
     ''' </summary>
-    Dim OcrPoolSize As Integer = 1000
-    Dim MaxResultCount As Integer = 100000
+    Dim LearningRepeatCount As Integer = 1000
+    Dim MaxLearningIterations As Integer = 100000
 
     Dim IsPictureMouseDown As Boolean = False
 

@@ -435,7 +435,7 @@ Partial Public Class FrmMain
                     SetOutputs(False, False, True)
                 End If
 
-                If IsBusy Then ReconnectUsbDevice()
+                If IsUsbIoFault Then ReconnectUsbDevice()
 
                 If My.Forms.FrmSettings.chkKurikaeshi.Checked Then
                     If IsEasyMonitoring Then SendAlertMail(result, InspectionEngine.InspectionResults(0).values(0).ToString)
@@ -524,9 +524,9 @@ Partial Public Class FrmMain
             Application.DoEvents()
             Thread.Sleep(HitMove)
             ' With CameraInterface 2, each poll reads the USB-HID board's inputs. A clear bit value
-            ' 2 resets the live state; after a failed exchange (IsBusy) the board is reconnected.
+            ' 2 resets the live state; after a failed exchange (IsUsbIoFault) the board is reconnected.
             If CameraInterface = 2 Then
-                If Not IsBusy Then
+                If Not IsUsbIoFault Then
                     If (My.Forms.frmUsbio.ReadPort2Input() And 2) = 0 Then ResetLiveState()
                 Else
                     ReconnectUsbDevice()

@@ -9,8 +9,8 @@ Partial Public Class FrmMain
 
     Private IsStaticInitDone As Boolean
     Private LastClickPoint As Point
-    Private RecordIndex As Integer
-    Private CachedHeight As Integer
+    Private CallbackWaitTicks As Integer
+    Private LiveFrameSkip As Integer
     Private PresetName As String
     Private OcrStatusText As String
 
@@ -138,8 +138,8 @@ Partial Public Class FrmMain
                 FrameIndex = ErrorFatal
                 IsLiveCapturePending = True
             Else
-                RecordIndex += 1
-                If RecordIndex > 200 Then
+                CallbackWaitTicks += 1
+                If CallbackWaitTicks > 200 Then
                     SetLblStatus("Callback timeout (10sec) occurred.", Color.Red)
                 Else
                     sendTrigger = False
@@ -154,7 +154,7 @@ Partial Public Class FrmMain
                     TeliCamForm.SendSWTrigger()
 
                 End If
-                RecordIndex = 0
+                CallbackWaitTicks = 0
             End If
         End If
 
@@ -180,9 +180,9 @@ Partial Public Class FrmMain
     ''' </summary>
     Private Function DownloadImageSync(ByVal url As String, ByVal id As String, ByVal passwd As String) As Integer
         Try
-            If IsNothing(UpdateClient) Then UpdateClient = New Net.WebClient
-            UpdateClient.Credentials = New Net.NetworkCredential(id, passwd)
-            Using ms As New IO.MemoryStream(UpdateClient.DownloadData(url)), bmp As New Bitmap(ms)
+            If IsNothing(NetworkCamClient) Then NetworkCamClient = New Net.WebClient
+            NetworkCamClient.Credentials = New Net.NetworkCredential(id, passwd)
+            Using ms As New IO.MemoryStream(NetworkCamClient.DownloadData(url)), bmp As New Bitmap(ms)
                 bmp.SetResolution(96, 96)
                 If Not IsNothing(CurrentFrame) Then CurrentFrame.Dispose()
                 CurrentFrame = ImageProcessor.CopyBMP24toBMP24(bmp)
@@ -209,10 +209,10 @@ Partial Public Class FrmMain
             '-----------------------------------------------------------------
             '                                       ユニバーサルビューアー 以下 ＿
         ElseIf Rdo_ViewChange_Li.Checked Then
-            If CachedHeight < 5 Then
-                CachedHeight += 1
+            If LiveFrameSkip < 5 Then
+                LiveFrameSkip += 1
             Else
-                CachedHeight = 0
+                LiveFrameSkip = 0
                 img = Nothing
                 bgImage.get(img)
                 If Not IsNothing(CachedBitmap) Then CachedBitmap.Dispose()
@@ -780,23 +780,23 @@ Partial Public Class FrmMain
 
             If IsNothing(Pic_View.Image) = False Then Pic_View.Image.Dispose()
 
-            If IsNothing(Me.NativeHandle) = False Then
-                Marshal.FreeHGlobal(Me.NativeHandle)
+            If IsNothing(Me.DemosaicBuffer) = False Then
+                Marshal.FreeHGlobal(Me.DemosaicBuffer)
             End If
 
             Dim imageSize As Size = Me.BaslerCamForm.imgsz
 
             If Me.BaslerCamForm.GetImageFormat = Me.BaslerCamForm.IMGFMT_BAYERGB8 Then
-                Me.NativeHandle = ImageProcessor.DemosaicPatternA(Me.BaslerCamForm.GetByteArr, Me.BaslerCamForm.GetByteArr.Length, imageSize.Width, imageSize.Height)
+                Me.DemosaicBuffer = ImageProcessor.DemosaicPatternA(Me.BaslerCamForm.GetByteArr, Me.BaslerCamForm.GetByteArr.Length, imageSize.Width, imageSize.Height)
             ElseIf Me.BaslerCamForm.GetImageFormat = Me.BaslerCamForm.IMGFMT_BAYERBG8 Then
-                Me.NativeHandle = ImageProcessor.DemosaicPatternB(Me.BaslerCamForm.GetByteArr, Me.BaslerCamForm.GetByteArr.Length, imageSize.Width, imageSize.Height)
+                Me.DemosaicBuffer = ImageProcessor.DemosaicPatternB(Me.BaslerCamForm.GetByteArr, Me.BaslerCamForm.GetByteArr.Length, imageSize.Width, imageSize.Height)
             ElseIf Me.BaslerCamForm.GetImageFormat = Me.BaslerCamForm.IMGFMT_BAYERRG8 Then
-                Me.NativeHandle = ImageProcessor.DemosaicPatternC(Me.BaslerCamForm.GetByteArr, Me.BaslerCamForm.GetByteArr.Length, imageSize.Width, imageSize.Height)
+                Me.DemosaicBuffer = ImageProcessor.DemosaicPatternC(Me.BaslerCamForm.GetByteArr, Me.BaslerCamForm.GetByteArr.Length, imageSize.Width, imageSize.Height)
             Else
-                Me.NativeHandle = ImageProcessor.DemosaicPatternD(Me.BaslerCamForm.GetByteArr, Me.BaslerCamForm.GetByteArr.Length, imageSize.Width, imageSize.Height)
+                Me.DemosaicBuffer = ImageProcessor.DemosaicPatternD(Me.BaslerCamForm.GetByteArr, Me.BaslerCamForm.GetByteArr.Length, imageSize.Width, imageSize.Height)
             End If
 
-            Dim bmp As Bitmap = ImageProcessor.CreateBitmapFromPointer(Me.NativeHandle, imageSize.Width, imageSize.Height)
+            Dim bmp As Bitmap = ImageProcessor.CreateBitmapFromPointer(Me.DemosaicBuffer, imageSize.Width, imageSize.Height)
 
             If InspectionEngine.CommonParams.cbocamrotflip > 0 Then        '2012/03/31
 

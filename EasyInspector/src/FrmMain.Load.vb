@@ -933,9 +933,9 @@ goIOTypeCheck:
                         ' are exactly Width*3 bytes long. With Width 640, X=1 and Y=-1 give (1 -
                         ' 640)*3 = -1917. This depends on Width, so it must run after the final
                         ' ImageSize, including the rotate/flip swap at 956.
-                        PixelBufferOne(mesh) = ((X + InspectionEngine.ImageSize.Width * Y) * 3)
-                        HistogramBuffer(mesh) = X
-                        PixelBufferThree(mesh) = Y
+                        SpiralByteOffsets(mesh) = ((X + InspectionEngine.ImageSize.Width * Y) * 3)
+                        SpiralDx(mesh) = X
+                        SpiralDy(mesh) = Y
                         mesh = mesh + 1
                     End If
                 Next
@@ -1417,10 +1417,10 @@ goIOTypeCheck:
 
         If InspectionEngine.CommonParams.chkfaillog Then
             If InspectionEngine.InstanceNumber < 0 Then
-                ExportFileName = "LOG"
+                LogFolderName = "LOG"
             Else
                 ' Instance 2 writes to "LOG02".
-                ExportFileName = "LOG" & Format(InspectionEngine.InstanceNumber, "00")
+                LogFolderName = "LOG" & Format(InspectionEngine.InstanceNumber, "00")
             End If
 
             ' nudfaillog_maxitems 0 gives an empty array (ReDim to -1), and the loop below does
@@ -1431,14 +1431,14 @@ goIOTypeCheck:
                 FailLogs(m) = New FailLog
             Next
 
-            If Not Directory.Exists(InspectionEngine.AppRootDir & "\" & ExportFileName) Then
+            If Not Directory.Exists(InspectionEngine.AppRootDir & "\" & LogFolderName) Then
 
-                Directory.CreateDirectory(InspectionEngine.AppRootDir & "\" & ExportFileName)
+                Directory.CreateDirectory(InspectionEngine.AppRootDir & "\" & LogFolderName)
 
             End If
             ' In GetFiles patterns ? matches zero or one character, so names with up to four
             ' characters after the underscore match.
-            For Each stries As String In Directory.GetFiles(InspectionEngine.AppRootDir & "\" & ExportFileName, "EILOG_????.csv", System.IO.SearchOption.TopDirectoryOnly)
+            For Each stries As String In Directory.GetFiles(InspectionEngine.AppRootDir & "\" & LogFolderName, "EILOG_????.csv", System.IO.SearchOption.TopDirectoryOnly)
 
                 Dim ts As TimeSpan
                 ts = Now - System.IO.File.GetLastWriteTime(stries)

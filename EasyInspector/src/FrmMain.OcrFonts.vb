@@ -308,8 +308,8 @@ Partial Public Class FrmMain
         If MessageBox.Show(cnt.ToString & Lang.LoadedSentences.VI208, "", MessageBoxButtons.OKCancel, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Cancel Then Exit Sub
 
         For i As Integer = 0 To cnt - 1
-            ' ColorNames is indexed by list position, so it must be in step with lvFontImages.
-            System.IO.File.Delete(ColorNames(lvFontImages.SelectedIndices(i)))
+            ' FontImageFiles is indexed by list position, so it must be in step with lvFontImages.
+            System.IO.File.Delete(FontImageFiles(lvFontImages.SelectedIndices(i)))
         Next
 
         FontReloadAndDisplay(nudKensaWakuBangou.Value - 1) 'Window更新
@@ -330,7 +330,7 @@ Partial Public Class FrmMain
     'OCR機能 登録された基文字がクリックされた時
     Private Sub ShowSelectedRegisteredChar(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lvFontImages.Click
         Dim i As Integer = lvFontImages.SelectedIndices(0)
-        pctRegisteredChar.Image = ThumbnailImages(i)
+        pctRegisteredChar.Image = FontImages(i)
     End Sub
 
     'OCR機能 フォントフォルダ
@@ -379,7 +379,7 @@ Partial Public Class FrmMain
         ' OnFontLearningCompleted.
         OcrEngines(wakuIndex).SetLearningCompletedCallbackDelegate(New OcrEngine.LearningCompletedCallback_Delegate(AddressOf OnFontLearningCompleted))
         ' The first start passes True as the third argument, while continuation rounds pass False.
-        OcrEngines(wakuIndex).LearningStart(OcrPoolSize, reset, True, lblLearningInfo, pctErr)
+        OcrEngines(wakuIndex).LearningStart(LearningRepeatCount, reset, True, lblLearningInfo, pctErr)
     End Sub
 
     'OCR機能 学習中断
@@ -417,12 +417,12 @@ Partial Public Class FrmMain
             End If
         Next
 
-        ' Training restarts round by round until total_iteration reaches MaxResultCount. The
+        ' Training restarts round by round until total_iteration reaches MaxLearningIterations. The
         ' controls disabled in ForceFontLearning come back only at that point.
-        If OcrEngines(wakuIndex).total_iteration < MaxResultCount Then
+        If OcrEngines(wakuIndex).total_iteration < MaxLearningIterations Then
             '学習継続
             lblLearningProgressRepo.Text = Lang.LoadedSentences.VI209 & OcrEngines(wakuIndex).current_eps.ToString & " / " & OcrEngines(wakuIndex).total_iteration.ToString
-            OcrEngines(wakuIndex).LearningStart(OcrPoolSize, False, False, lblLearningInfo, pctErr)
+            OcrEngines(wakuIndex).LearningStart(LearningRepeatCount, False, False, lblLearningInfo, pctErr)
         Else
             '学習終了
             lblLearningProgressRepo.Text = ""

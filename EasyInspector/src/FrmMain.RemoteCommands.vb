@@ -248,12 +248,12 @@ Partial Public Class FrmMain
                 Case "E"
                     If UBound(aryItem) = 1 Then
                         If CInt(Trim(aryItem(1))) = 1 Then
-                            IsAutoScan = True
+                            SaveMasterOnClose = True
                         Else
-                            IsAutoScan = False
+                            SaveMasterOnClose = False
                         End If
                     End If
-                    IsAutoTrim = True
+                    ClosedByRemoteCommand = True
                     ExecuteCommand = "0"
                     tmrEnd.Enabled = True
                 Case "L"
@@ -537,9 +537,9 @@ Partial Public Class FrmMain
                                         For x As Integer = -max_r To max_r
                                             For y As Integer = -max_r To max_r
                                                 If Math.Abs(x) = max_r Or Math.Abs(y) = max_r Then
-                                                    PixelBufferOne(tmpcount) = (x + InspectionEngine.ImageSize.Width * y) * 3
-                                                    HistogramBuffer(tmpcount) = x
-                                                    PixelBufferThree(tmpcount) = y
+                                                    SpiralByteOffsets(tmpcount) = (x + InspectionEngine.ImageSize.Width * y) * 3
+                                                    SpiralDx(tmpcount) = x
+                                                    SpiralDy(tmpcount) = y
                                                     tmpcount = tmpcount + 1
                                                 End If
                                             Next
@@ -652,12 +652,12 @@ Partial Public Class FrmMain
                 Case "EXIT"
                     If UBound(aryItem) = 1 Then
                         If CInt(Trim(aryItem(1))) = 1 Then
-                            IsAutoScan = True
+                            SaveMasterOnClose = True
                         Else
-                            IsAutoScan = False
+                            SaveMasterOnClose = False
                         End If
                     End If
-                    IsAutoTrim = True
+                    ClosedByRemoteCommand = True
                     ExecuteCommand = "0"
                     tmrEnd.Enabled = True
                 Case "LOCKGUI"

@@ -378,7 +378,7 @@ Partial Public Class FrmMain
         End If
 
         ' The height is saved before widening so that CloseSettingsPanel can restore it.
-        IsAutoGain = True
+        SettingsPanelOpened = True
         InspectionEngine.CommonParams.frmheight = Me.Height
 
         ' The width grows by the panel width plus 8. CloseSettingsPanel subtracts the same amount,
@@ -687,7 +687,7 @@ TryAgain:
 
             MaskFlags = My.Forms.frmUsbio.ReadPort2Input()
 
-            If Not IsBusy Then
+            If Not IsUsbIoFault Then
 
                 ' Bit 0 starts an inspection only on a high-to-low change: set in the previous
                 ' read (ExtraFlags) and clear now (MaskFlags). A line held low therefore starts

@@ -472,7 +472,7 @@ Partial Public Class FrmMain
     ''' is True throws NotSupportedException. Completion events come back on the synchronization
     ''' context captured when the call started.
     ''' </summary>
-    Dim UpdateClient As WebClient
+    Dim NetworkCamClient As WebClient
 #End Region
 
 
@@ -499,8 +499,8 @@ Partial Public Class FrmMain
     Const StateLatched As UShort = &H4
     Dim CurrentState As UShort
 
-    Dim IsAutoScan As Boolean
-    Dim IsAutoTrim As Boolean
+    Dim SaveMasterOnClose As Boolean
+    Dim ClosedByRemoteCommand As Boolean
 
 #End Region
 
@@ -514,7 +514,7 @@ Partial Public Class FrmMain
 #End Region
 
 #Region "NG画像自動保存関連"
-    Dim ExportFileName As String
+    Dim LogFolderName As String
 
     ''' <summary>
     ''' A Date field starts at Date.MinValue. Subtracting it from Now before its first assignment
@@ -543,15 +543,15 @@ Partial Public Class FrmMain
 #End Region
 
 #Region "CodeRead"
-    Dim ColorNames() As String
+    Dim FontImageFiles() As String
 #End Region
 
 #Region "重ね合わせ画像"
-    Dim ThumbnailImages() As Image
+    Dim FontImages() As Image
     ''' <summary>
     ''' Starts as IntPtr.Zero until a handle is stored.
     ''' </summary>
-    Dim NativeHandle As IntPtr
+    Dim DemosaicBuffer As IntPtr
 #End Region
 
 End Class

@@ -333,14 +333,14 @@ Partial Public Class frmUsbio
             If (nRetry > 99) Then
                 ' The counter rises only when the flag goes from clear to set. A run of failed
                 ' exchanges counts once until a good exchange clears the flag again.
-                If My.Forms.FrmMain.IsBusy = False Then
+                If My.Forms.FrmMain.IsUsbIoFault = False Then
                     nErrCnt += 1
                     My.Forms.FrmMain.lblErrCnt.Text = nErrCnt.ToString
                 End If
-                My.Forms.FrmMain.IsBusy = True
+                My.Forms.FrmMain.IsUsbIoFault = True
             Else
                 ' A matched reply clears the flag, so the next failure is counted again.
-                My.Forms.FrmMain.IsBusy = False
+                My.Forms.FrmMain.IsUsbIoFault = False
             End If
             SendAndReceiveReport = byteRecv
         Catch ex As Exception
@@ -500,7 +500,7 @@ ErrHandler:
         Catch
             bNow = False
             ' An exception here sets the error flag but does not touch the error counter.
-            My.Forms.FrmMain.IsBusy = True
+            My.Forms.FrmMain.IsUsbIoFault = True
         End Try
     End Function
 
@@ -533,7 +533,7 @@ ErrHandler:
             ' If an exception occurs, the function returns 0 after flagging the error.
             ReadPort2Input = byteRcv(3)
         Catch
-            My.Forms.FrmMain.IsBusy = True
+            My.Forms.FrmMain.IsUsbIoFault = True
         End Try
     End Function
 #End Region
