@@ -644,7 +644,7 @@ nextExtAligment:
 
         ' Counting, saving, table, fail log and CSV run only for full runs or a manual save.
         If runMode <> 1 Or chkSaveImg.Checked Then
-            If FrmSettings.IsKeyHandled Then
+            If FrmSettings.ShowPassFailCount Then
                 If ngCount > 0 Then
                     FailCount += 1
                 Else

@@ -19,10 +19,10 @@ Partial Public Class FrmMain
                 DrawWakuRectangles(True, Nothing, False, True)
             End If
         End If
-        If FrmSettings.IsLoaded Then
+        If FrmSettings.HotPixelCheckRequested Then
             ' The flag is cleared before the hot pixel wizard opens, so it opens only once per
             ' request. The wizard opens modeless.
-            FrmSettings.IsLoaded = False
+            FrmSettings.HotPixelCheckRequested = False
             frmHotPixel.BeginHotPixelCheck()
             frmHotPixel.Show(Me)
         End If

@@ -493,11 +493,11 @@ Partial Public Class FrmSettings
             End If
         End With
 
-        ' IsKeyHandled follows the pass/fail counter display.
+        ' ShowPassFailCount follows the pass/fail counter display.
         If chkPassFailCnt.Checked Then
-            IsKeyHandled = True
+            ShowPassFailCount = True
         Else
-            IsKeyHandled = False
+            ShowPassFailCount = False
         End If
     End Sub
 
@@ -613,11 +613,11 @@ Partial Public Class FrmSettings
     End Sub
 
     ''' <summary>
-    ''' IsLoaded is set before PerformClick, so the OK path, including validation and hiding, runs
+    ''' HotPixelCheckRequested is set before PerformClick, so the OK path, including validation and hiding, runs
     ''' with it already True.
     ''' </summary>
     Private Sub btnHotpixelCorr_Click(sender As Object, e As EventArgs) Handles btnHotpixelCorr.Click
-        IsLoaded = True
+        HotPixelCheckRequested = True
         btnOK.PerformClick()
     End Sub
 

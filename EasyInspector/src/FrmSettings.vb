@@ -4,12 +4,12 @@ Partial Public Class FrmSettings
 
 #Region "Declarations"
 
-    Friend IsLoaded As Boolean = False
+    Friend HotPixelCheckRequested As Boolean = False
     ''' <summary>
     ''' Upper bound 63 gives 64 slots, indices 0 through 63.
     ''' </summary>
     Dim ActionButtons(63) As System.Windows.Forms.Button, StatusLabels(63) As System.Windows.Forms.Label
-    Friend IsKeyHandled As Boolean = False
+    Friend ShowPassFailCount As Boolean = False
     Dim NavigationButtons(63) As System.Windows.Forms.Button
 
 
