@@ -11,9 +11,9 @@ Partial Public Class FrmMain
     ''' These three bytes hold the sampled values of the last grabbed frame and live across calls,
     ''' so the first frame of a capture is compared with the last frame of the previous one.
     ''' </summary>
-    Private CachedFlags As Byte
-    Private LastSampleMiddle As Byte
-    Private LastSampleLast As Byte
+    Private LastSampleB As Byte
+    Private LastSampleG As Byte
+    Private LastSampleR As Byte
     Private LampName As String
     ''' <summary>
     ''' Start folders of the master, mask, open, new and save dialogs (taken from txtWakuFolder)
@@ -21,10 +21,10 @@ Partial Public Class FrmMain
     ''' </summary>
     Private ProfileName, MasterName, OcrFontName, OcrResultText, DutName, GaugeName As String
     ''' <summary>
-    ''' USB-IO port 2 input of this tick (MaskFlags) and of the last idle tick (ExtraFlags), so
-    ''' that tmr_IOChk sees a falling edge.
+    ''' USB-IO port 2 input of this tick and of the last idle tick, so that tmr_IOChk sees a
+    ''' falling edge.
     ''' </summary>
-    Private MaskFlags, ExtraFlags As Byte
+    Private Port2Inputs, LastIdlePort2Inputs As Byte
 #End Region
 
 #Region "Directshow"
@@ -428,7 +428,7 @@ lbGrabRetry:
                         ' not yet refreshed and fetched again, except when all are at least 254 or
                         ' all are 0, where repeated values are expected. This retry has no count
                         ' limit.
-                        If CachedFlags = blue1 And LastSampleMiddle = green1 And LastSampleLast = red1 Then
+                        If LastSampleB = blue1 And LastSampleG = green1 And LastSampleR = red1 Then
                             If blue1 >= 254 And green1 >= 254 And red1 >= 254 Then
                                 SetLblStatus("Pixel saturated.", Color.Blue)
                             ElseIf blue1 = 0 And green1 = 0 And red1 = 0 Then
@@ -437,9 +437,9 @@ lbGrabRetry:
                                 GoTo lbGrabRetry
                             End If
                         Else
-                            CachedFlags = blue1
-                            LastSampleMiddle = green1
-                            LastSampleLast = red1
+                            LastSampleB = blue1
+                            LastSampleG = green1
+                            LastSampleR = red1
                         End If
 
                         For m_sum = 0 To pulbyteCount - 1

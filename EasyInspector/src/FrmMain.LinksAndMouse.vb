@@ -340,24 +340,24 @@ sw_set_pct_pos_start:
             ' The first visible box whose HitTestRegion code is non-zero wins, in the order 0, 1,
             ' 2. Codes are 1 top-left, 2 top, 3 top-right, 4 right, 5 bottom-right, 6 bottom, 7
             ' bottom-left, 8 left and 10 inside (move). If nothing is hit, the loop leaves i at 3
-            ' and PreviewPictureBox keeps its old value.
+            ' and DraggedAlignBox keeps its old value.
             For i = 0 To UBound(descpctL)
                 If descpctL(i).Visible = True Then
-                    PreviewOffsetX = HitTestRegion(descpctL(i), e.X, e.Y, 3)
+                    DragHitCode = HitTestRegion(descpctL(i), e.X, e.Y, 3)
                     ' Grab offsets are in Pic_Master control pixels (e.X, e.Y), not image pixels,
                     ' because the boxes are children of Pic_Master.
-                    OverlayOffsetX = e.X - descpctL(i).Left
-                    OverlayOffsetY = e.Y - descpctL(i).Top
-                    If PreviewOffsetX <> 0 Then Exit For
+                    GrabOffsetX = e.X - descpctL(i).Left
+                    GrabOffsetY = e.Y - descpctL(i).Top
+                    If DragHitCode <> 0 Then Exit For
                 End If
             Next
             If i <= UBound(descpctL) Then
-                PreviewPictureBox = descpctL(i)
+                DraggedAlignBox = descpctL(i)
             End If
 
 sw_set_pct_pos:
             If i <= UBound(descpctL) Then
-                Select Case PreviewOffsetX
+                Select Case DragHitCode
                     Case 1
                         Me.Pic_Master.Cursor = Cursors.SizeNWSE
                     Case 2
@@ -388,7 +388,7 @@ sw_set_pct_pos:
                 ' Deactivates the mouse rectangle when its width plus height exceeds the grabbed
                 ' box's width plus height scaled by p. A 100 x 50 box at p = 2 gives 300, so a 200
                 ' x 150 rectangle (350) is deactivated.
-                If InspectionEngine.MouseRectangle.mrect.Width + InspectionEngine.MouseRectangle.mrect.Height > (PreviewPictureBox.Width + PreviewPictureBox.Height) * p Then
+                If InspectionEngine.MouseRectangle.mrect.Width + InspectionEngine.MouseRectangle.mrect.Height > (DraggedAlignBox.Width + DraggedAlignBox.Height) * p Then
                     InspectionEngine.MouseRectangle.active = False
                 End If
 
@@ -405,15 +405,15 @@ sw_set_pct_pos:
                 If i <= 1 Then
                     If e.Y > pctReticleL(i).Top - 3 And e.Y < pctReticleL(i).Bottom + 3 Then
                         selectPicbox.Cursor = Cursors.SizeNS
-                        OverlayPictureBox = pctReticleL(i)
-                        IsWakuDragging = True
+                        DraggedReticle = pctReticleL(i)
+                        IsReticleDragging = True
                         Exit For
                     End If
                 Else
                     If e.X > pctReticleL(i).Left - 3 And e.X < pctReticleL(i).Right + 3 Then
                         selectPicbox.Cursor = Cursors.SizeWE
-                        OverlayPictureBox = pctReticleL(i)
-                        IsWakuDragging = True
+                        DraggedReticle = pctReticleL(i)
+                        IsReticleDragging = True
                         Exit For
                     End If
                 End If
@@ -428,7 +428,7 @@ sw_set_pct_pos_end:
         ' Drag flags are cleared before the panel check, so a release always ends any drag.
         mdown = False
         pctout_mdown = False
-        IsWakuDragging = False
+        IsReticleDragging = False
 
         Me.SetLblStatus("", Color.Black)
 
@@ -460,7 +460,7 @@ sw_master_end:
 
             InspectionEngine.CaptureFormToParams(Me, i)
             ' Clearing the handle code stops MouseMove from resizing after the release.
-            PreviewOffsetX = 0
+            DragHitCode = 0
             pct.Cursor = Cursors.Default
         End If
 
@@ -585,11 +585,11 @@ sw_end:
                         ' second term is masked by 0. The test is therefore true only when the
                         ' dragged box is Pct_Rect_OUT0, which gets a fixed height; the other boxes
                         ' get a fixed width instead.
-                        If ((1 And CInt(PreviewPictureBox Is Pct_Rect_OUT0)) Or (0 And CInt(PreviewPictureBox Is Pct_Rect_OUT1 Or PreviewPictureBox Is Pct_Rect_OUT2))) <> 0 Then
-                            With PreviewPictureBox
+                        If ((1 And CInt(DraggedAlignBox Is Pct_Rect_OUT0)) Or (0 And CInt(DraggedAlignBox Is Pct_Rect_OUT1 Or DraggedAlignBox Is Pct_Rect_OUT2))) <> 0 Then
+                            With DraggedAlignBox
                                 .Height = h
 
-                                Select Case PreviewOffsetX
+                                Select Case DragHitCode
                                     Case 1
                                         Me.Pic_Master.Cursor = Cursors.SizeNWSE
                                         If e.X > sx And LimitWidthPixel < (.Left + .Width - e.X) Then
@@ -627,14 +627,14 @@ sw_end:
                                         End If
                                     Case 10
                                         Me.Pic_Master.Cursor = Cursors.SizeAll
-                                        If e.X - OverlayOffsetX > sx And e.X - OverlayOffsetX + .Width < ex Then .Left = e.X - OverlayOffsetX
-                                        If e.Y - OverlayOffsetY > sy And e.Y - OverlayOffsetY + .Height < ey Then .Top = e.Y - OverlayOffsetY
+                                        If e.X - GrabOffsetX > sx And e.X - GrabOffsetX + .Width < ex Then .Left = e.X - GrabOffsetX
+                                        If e.Y - GrabOffsetY > sy And e.Y - GrabOffsetY + .Height < ey Then .Top = e.Y - GrabOffsetY
                                 End Select
                             End With
                         Else
-                            With PreviewPictureBox
+                            With DraggedAlignBox
                                 .Width = h
-                                Select Case PreviewOffsetX
+                                Select Case DragHitCode
                                     Case 1
                                         Me.Pic_Master.Cursor = Cursors.SizeNWSE
                                         If e.X > sx Then
@@ -673,8 +673,8 @@ sw_end:
                                         If e.X > sx Then .Left = e.X
                                     Case 10
                                         Me.Pic_Master.Cursor = Cursors.SizeAll
-                                        If e.X - OverlayOffsetX > sx And e.X - OverlayOffsetX + .Width < ex Then .Left = e.X - OverlayOffsetX
-                                        If e.Y - OverlayOffsetY > sy And e.Y - OverlayOffsetY + .Height < ey Then .Top = e.Y - OverlayOffsetY
+                                        If e.X - GrabOffsetX > sx And e.X - GrabOffsetX + .Width < ex Then .Left = e.X - GrabOffsetX
+                                        If e.Y - GrabOffsetY > sy And e.Y - GrabOffsetY + .Height < ey Then .Top = e.Y - GrabOffsetY
                                 End Select
                             End With
                         End If
@@ -684,8 +684,8 @@ sw_end:
                     End If
 
 
-                    With PreviewPictureBox
-                        Select Case PreviewOffsetX
+                    With DraggedAlignBox
+                        Select Case DragHitCode
                             Case 1
                                 Me.Pic_Master.Cursor = Cursors.SizeNWSE
                                 ' Width is computed from the old Left before Left moves, so the
@@ -741,8 +741,8 @@ sw_end:
                                 ' A move is applied per axis only if the whole box stays strictly
                                 ' inside the limits, so the box can still slide along an edge it
                                 ' has reached.
-                                If e.X - OverlayOffsetX > sx And e.X - OverlayOffsetX + .Width < ex Then .Left = e.X - OverlayOffsetX
-                                If e.Y - OverlayOffsetY > sy And e.Y - OverlayOffsetY + .Height < ey Then .Top = e.Y - OverlayOffsetY
+                                If e.X - GrabOffsetX > sx And e.X - GrabOffsetX + .Width < ex Then .Left = e.X - GrabOffsetX
+                                If e.Y - GrabOffsetY > sy And e.Y - GrabOffsetY + .Height < ey Then .Top = e.Y - GrabOffsetY
                         End Select
                     End With
                     ' This skips the hover hit test below, so the handle picked at MouseDown stays
@@ -760,14 +760,14 @@ sw_end:
                     If descpctL(i).Visible = True Then
                         ' On hover, this finds which handle is under the pointer to set the
                         ' cursor, and keeps the offsets for a drag that starts there.
-                        PreviewOffsetX = HitTestRegion(descpctL(i), e.X, e.Y, 3)
-                        OverlayOffsetX = e.X - descpctL(i).Left
-                        OverlayOffsetY = e.Y - descpctL(i).Top
-                        If PreviewOffsetX <> 0 Then Exit For
+                        DragHitCode = HitTestRegion(descpctL(i), e.X, e.Y, 3)
+                        GrabOffsetX = e.X - descpctL(i).Left
+                        GrabOffsetY = e.Y - descpctL(i).Top
+                        If DragHitCode <> 0 Then Exit For
                     End If
                 Next
                 If i <= UBound(descpctL) Then
-                    PreviewPictureBox = descpctL(i)
+                    DraggedAlignBox = descpctL(i)
                 End If
 
                 If i > UBound(descpctL) Then
@@ -781,7 +781,7 @@ sw_end:
                     IsExternalCapture = False
                 End If
 
-                Select Case PreviewOffsetX
+                Select Case DragHitCode
                     Case 1
                         Me.Pic_Master.Cursor = Cursors.SizeNWSE
                     Case 2
@@ -807,17 +807,17 @@ sw_end:
             End If
 
 sw_reticle:
-            If IsWakuDragging Then
-                Dim pct As PictureBox = OverlayPictureBox
-                If OverlayPictureBox.Equals(pctReticleH0) Or OverlayPictureBox.Equals(pctReticleH1) Then
+            If IsReticleDragging Then
+                Dim pct As PictureBox = DraggedReticle
+                If DraggedReticle.Equals(pctReticleH0) Or DraggedReticle.Equals(pctReticleH1) Then
                     ' Centres the line on the pointer. CInt rounds halves to even, so Height 5
                     ' gives CInt(2.5) = 2, and e.Y 100 sets Top 98, covering 98 to 102.
-                    pct.Top = e.Y - CInt(OverlayPictureBox.Height / 2)
+                    pct.Top = e.Y - CInt(DraggedReticle.Height / 2)
                 Else
-                    pct.Left = e.X - CInt(OverlayPictureBox.Width / 2)
+                    pct.Left = e.X - CInt(DraggedReticle.Width / 2)
                 End If
                 pct = Nothing
-            ElseIf PreviewOffsetX = 0 And IsExternalCapture And InspectionEngine.MouseRectangle.outofrect Then 'reticle
+            ElseIf DragHitCode = 0 And IsExternalCapture And InspectionEngine.MouseRectangle.outofrect Then 'reticle
                 Dim pctReticleL As PictureBox() = {pctReticleH0, pctReticleH1, pctReticleV0, pctReticleV1}
                 ' Hovering over a reticle line shows the resize cursor. The GoTo skips the reset,
                 ' so i passes 3 only when no line is near.

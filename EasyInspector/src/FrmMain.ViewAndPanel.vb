@@ -685,18 +685,18 @@ TryAgain:
 
         If CameraInterface = 2 Then '外部制御
 
-            MaskFlags = My.Forms.frmUsbio.ReadPort2Input()
+            Port2Inputs = My.Forms.frmUsbio.ReadPort2Input()
 
             If Not IsUsbIoFault Then
 
                 ' Bit 0 starts an inspection only on a high-to-low change: set in the previous
-                ' read (ExtraFlags) and clear now (MaskFlags). A line held low therefore starts
+                ' read (LastIdlePort2Inputs) and clear now (Port2Inputs). A line held low therefore starts
                 ' one inspection, not one per tick. For example, previous 1 and now 0 runs;
                 ' previous 0 and now 0 does nothing.
-                If ((ExtraFlags And 1) > 0) And ((MaskFlags And 1) = 0) Then
+                If ((LastIdlePort2Inputs And 1) > 0) And ((Port2Inputs And 1) = 0) Then
                     RunInspection(0)
                 End If
-                If ((ExtraFlags And 2) > 0) And ((MaskFlags And 2) = 0) Then
+                If ((LastIdlePort2Inputs And 2) > 0) And ((Port2Inputs And 2) = 0) Then
                     If InspectionEngine.CommonParams.chkkeepngstat Then
                         ExecuteCommand("TR")
                     End If
@@ -706,9 +706,9 @@ TryAgain:
                 End If
 
                 ' The current read becomes the previous one only while idle. While busy,
-                ' ExtraFlags keeps the last idle value, so a change that happened during a busy
+                ' LastIdlePort2Inputs keeps the last idle value, so a change that happened during a busy
                 ' period is still seen on the first idle tick.
-                ExtraFlags = MaskFlags
+                LastIdlePort2Inputs = Port2Inputs
             Else
                 ReconnectUsbDevice()
             End If

@@ -286,7 +286,7 @@ Partial Public Class FrmMain
 #End Region
 
 #Region "車輪"
-    Dim IsWakuDragging As Boolean
+    Dim IsReticleDragging As Boolean
 #End Region
 
 #Region "枠ドラッグ中"
@@ -316,14 +316,14 @@ Partial Public Class FrmMain
     ''' This field is not declared WithEvents, so Handles clauses cannot bind to it. Handlers for it
     ''' must be attached with AddHandler and removed with RemoveHandler.
     ''' </summary>
-    Friend PreviewPictureBox As PictureBox
-    Dim PreviewOffsetX As Integer
+    Friend DraggedAlignBox As PictureBox
+    Dim DragHitCode As Integer
     ''' <summary>
     ''' Not WithEvents either, so its events are wired only through AddHandler.
     ''' </summary>
-    Private OverlayPictureBox As PictureBox
-    Dim OverlayOffsetX As Integer
-    Dim OverlayOffsetY As Integer
+    Private DraggedReticle As PictureBox
+    Dim GrabOffsetX As Integer
+    Dim GrabOffsetY As Integer
     Dim AlignFlags As Integer
 
 #End Region
