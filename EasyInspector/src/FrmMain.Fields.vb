@@ -64,7 +64,7 @@ Partial Public Class FrmMain
 
     Dim IsDirectShow As Boolean = False
 
-    Dim LastPositionX As Integer = -999
+    Dim PendingCaptureMode As Integer = -999
     Dim FrameIndex As Integer = -9
 
     Dim IsLiveCapturePending As Boolean = False

@@ -362,17 +362,17 @@ Partial Public Class FrmMain
                             ' is reset, giving up after 500 polls of HitMove ms each.
                             Do
                                 Application.DoEvents()
-                                If FrameIndex <> ErrorFatal Then Exit Do
+                                If FrameIndex <> AwaitingFrame Then Exit Do
                                 Thread.Sleep(HitMove)
                                 waitCount += 1
                                 If waitCount > 500 Then Exit Do
                             Loop
                         End If
-                        LastPositionX = mode
-                        ' FrameIndex is reset to the ErrorFatal sentinel before the trigger, and
+                        PendingCaptureMode = mode
+                        ' FrameIndex is reset to the AwaitingFrame sentinel before the trigger, and
                         ' the loop below treats any other value as the frame's result. Resetting
                         ' after the trigger could overwrite a frame that arrives quickly.
-                        FrameIndex = ErrorFatal
+                        FrameIndex = AwaitingFrame
 
                         If IsTeli Then 'Teli geni3
                             TeliCamForm.SendSWTrigger()
@@ -386,7 +386,7 @@ Partial Public Class FrmMain
                         ' timeout, which is how a timeout is told apart from a delivered frame.
                         Do
                             Application.DoEvents()
-                            If FrameIndex <> ErrorFatal Then Exit Do
+                            If FrameIndex <> AwaitingFrame Then Exit Do
                             Thread.Sleep(HitMove)
                             waitCount += 1
                             If waitCount > 500 Then Exit Do

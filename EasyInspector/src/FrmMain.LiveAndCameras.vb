@@ -5,7 +5,7 @@ Imports System.Runtime.InteropServices
 Partial Public Class FrmMain
     Inherits System.Windows.Forms.Form
 
-    Private Const ErrorFatal As Integer = -99
+    Private Const AwaitingFrame As Integer = -99
 
     Private IsStaticInitDone As Boolean
     Private LastClickPoint As Point
@@ -134,8 +134,8 @@ Partial Public Class FrmMain
         Else
 
             Dim sendTrigger As Boolean = True
-            If FrameIndex <> ErrorFatal Then
-                FrameIndex = ErrorFatal
+            If FrameIndex <> AwaitingFrame Then
+                FrameIndex = AwaitingFrame
                 IsLiveCapturePending = True
             Else
                 CallbackWaitTicks += 1
@@ -196,11 +196,11 @@ Partial Public Class FrmMain
 
     Private Function OnBaumerImageReceived(ByVal cameraObject As Object, ByRef bgImage As BGAPI.Image) As Integer
         Dim img As IntPtr
-        If FrameIndex = ErrorFatal Then ' RunInspection waits for this frame
+        If FrameIndex = AwaitingFrame Then ' RunInspection waits for this frame
             img = Nothing
             bgImage.get(img)
 
-            FrameIndex = CaptureImage(LastPositionX, img)
+            FrameIndex = CaptureImage(PendingCaptureMode, img)
             If FrameIndex = 1 Then
                 My.Forms.FrmMain.IsExternalCapture = True
             End If
@@ -767,12 +767,12 @@ Partial Public Class FrmMain
     End Function
 
     Private Function HandleBaslerFrame() As Integer
-        If Me.btnStop.Visible Or (LastPositionX <> -999) Then
+        If Me.btnStop.Visible Or (PendingCaptureMode <> -999) Then
             Dim wasEnabled As Boolean
             wasEnabled = tmrLive.Enabled
             tmrLive.Enabled = False
 
-            Dim captureResult As Integer = CaptureImage(LastPositionX, 0)
+            Dim captureResult As Integer = CaptureImage(PendingCaptureMode, 0)
             FrameIndex = captureResult
 
             Me.tmrLive.Enabled = wasEnabled
@@ -832,12 +832,12 @@ Partial Public Class FrmMain
     End Function
 
     Private Function HandleICubeFrame() As Integer
-        If Me.btnStop.Visible Or (LastPositionX <> -999) Then
+        If Me.btnStop.Visible Or (PendingCaptureMode <> -999) Then
             Dim wasEnabled As Boolean
             wasEnabled = tmrLive.Enabled
             tmrLive.Enabled = False
 
-            Dim captureResult As Integer = CaptureImage(LastPositionX, 0)
+            Dim captureResult As Integer = CaptureImage(PendingCaptureMode, 0)
             FrameIndex = captureResult
 
 
@@ -878,12 +878,12 @@ Partial Public Class FrmMain
 
     Private Function HandleTeliCamFrame(ByVal frameNumber As Integer) As Integer
 
-        If Me.btnStop.Visible Or (LastPositionX <> -999) Then
+        If Me.btnStop.Visible Or (PendingCaptureMode <> -999) Then
             Dim wasEnabled As Boolean
             wasEnabled = tmrLive.Enabled
             tmrLive.Enabled = False
 
-            Dim captureResult As Integer = CaptureImage(LastPositionX, 0)
+            Dim captureResult As Integer = CaptureImage(PendingCaptureMode, 0)
             FrameIndex = captureResult
 
             Me.tmrLive.Enabled = wasEnabled

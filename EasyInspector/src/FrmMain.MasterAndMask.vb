@@ -734,19 +734,19 @@ SkipFlag1:
 
                 'Live
                 If IsEpix Or BaslerActive Or IsTeli Or CubeActive Then
-                    LastPositionX = -999
+                    PendingCaptureMode = -999
                     tmrLive.Enabled = True
                 ElseIf IsBaumer Then
                 ElseIf IsBaumerHardTrigger Then
                     CameraController.SetTriggerMode(False)
                 ElseIf IsBaslerHardTrigger Then            'basler
                     BaslerCamForm.SetSoftTriggerMode()
-                    LastPositionX = -999
+                    PendingCaptureMode = -999
                     tmrLive.Enabled = True
                 ElseIf IsICubeHardTrigger Then            'icubeset
                 ElseIf IsTeliHardTrigger Then            'teli
                     TeliCamForm.SetSoftTriggerMode()
-                    LastPositionX = -999
+                    PendingCaptureMode = -999
                     tmrLive.Enabled = True
                 ElseIf IsNetworkCam Then            'ipcam
                     tmrLive.Enabled = True

@@ -350,8 +350,9 @@ Partial Public Class FrmMain
     Const FlagDisabledValue As Integer = 0
 
     ''' <summary>
-    ''' Every error code is negative and distinct, running -1 to -8 here. ErrorGeneric (-9) and
-    ''' ErrorFatal (-99) continue the set further down. A new code must stay clear of all ten.
+    ''' Every error code is negative and distinct, running -1 to -8 here. ErrorGeneric (-9) and the
+    ''' frame-wait sentinel AwaitingFrame (-99) continue the set further down. A new code must stay
+    ''' clear of all ten.
     ''' </summary>
     Const ErrorNotReady As Integer = -1
     Const ErrorNoDevice As Integer = -2
