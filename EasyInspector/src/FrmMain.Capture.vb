@@ -517,7 +517,7 @@ lbGrabRetry:
         If IsEasyMonitoring Then
             ' The first three characters of the quality text must convert to an integer.
             Dim val As Integer = CInt(My.Forms.FrmSettings.cboKekkagazouJpegQuality.Text.Substring(0, 3))
-            ImageProcessor.SaveJpegImageWithQuality(bmp, InspectionEngine.CurrentWakuName, val)
+            ImageProcessor.SaveJpegImageWithQuality(bmp, InspectionEngine.AlertImagePath, val)
         End If
 
         If Not IsEpix AndAlso Not IsBaumer Then
@@ -652,22 +652,22 @@ lbGrabRetry:
     End Sub
 
     ''' <summary>
-    ''' ScratchGrid is 2 x N: row 0 holds x, row 1 holds y. Each listed pixel is replaced by the
+    ''' DefectPixels is 2 x N: row 0 holds x, row 1 holds y. Each listed pixel is replaced by the
     ''' mean of the pixels two columns left and right, so every x must lie between 2 and width - 3.
     ''' Points run in order, so an earlier repaired pixel can feed a later one. Returns -1 when
     ''' there is no grid, else 0.
     ''' </summary>
     Private Function InterpolateDefectPixels(ByVal bmp As Bitmap) As Integer
-        If Not IsNothing(InspectionEngine.ScratchGrid) Then
-            For j As Integer = 0 To UBound(InspectionEngine.ScratchGrid, 2)
+        If Not IsNothing(InspectionEngine.DefectPixels) Then
+            For j As Integer = 0 To UBound(InspectionEngine.DefectPixels, 2)
 
-                Dim c1 As Color = bmp.GetPixel(InspectionEngine.ScratchGrid(0, j) - 2, InspectionEngine.ScratchGrid(1, j))
-                Dim c2 As Color = bmp.GetPixel(InspectionEngine.ScratchGrid(0, j) + 2, InspectionEngine.ScratchGrid(1, j))
+                Dim c1 As Color = bmp.GetPixel(InspectionEngine.DefectPixels(0, j) - 2, InspectionEngine.DefectPixels(1, j))
+                Dim c2 As Color = bmp.GetPixel(InspectionEngine.DefectPixels(0, j) + 2, InspectionEngine.DefectPixels(1, j))
                 ' Halves are rounded to even on conversion: R values 100 and 103 give 101.5,
                 ' stored as 102.
                 Dim c3 As Color = Color.FromArgb((CInt(c1.R) + CInt(c2.R)) / 2, (CInt(c1.G) + CInt(c2.G)) / 2, (CInt(c1.B) + CInt(c2.B)) / 2)
 
-                bmp.SetPixel(InspectionEngine.ScratchGrid(0, j), InspectionEngine.ScratchGrid(1, j), c3)
+                bmp.SetPixel(InspectionEngine.DefectPixels(0, j), InspectionEngine.DefectPixels(1, j), c3)
             Next
             Return 0
         Else

@@ -76,7 +76,7 @@ Partial Public Class FrmMain
             End If
         End If
 
-        If Not InspectionEngine.RefreshPending AndAlso Not ClosedByRemoteCommand Then
+        If Not InspectionEngine.RestoredFromBackup AndAlso Not ClosedByRemoteCommand Then
             If SettingsPanelOpened Then
                 ' With AlignmentState 4 the default button is No; otherwise it is Yes. Cancel
                 ' aborts the close before anything is saved or released.
@@ -104,7 +104,7 @@ Partial Public Class FrmMain
         ' continue.
         Call Application.DoEvents()
 
-        If Not InspectionEngine.RefreshPending Then
+        If Not InspectionEngine.RestoredFromBackup Then
             If SaveMasterOnClose Then
                 Call SaveMasterImage2("")
             End If
@@ -120,7 +120,7 @@ Partial Public Class FrmMain
         If InspectionEngine.AlignmentState = 3 Then
             LedControlForm.ClosePort()
         End If
-        If Not InspectionEngine.RefreshPending Then
+        If Not InspectionEngine.RestoredFromBackup Then
             Select Case MasterImagePath
                 Case "EI ROBO - F"
                     StageControlForm.SaveSettings()

@@ -709,9 +709,9 @@ nextExtAligment:
 
                 If txtID.Text <> "" Then
 
-                    ' An ID containing any TrimChars character is reported and left out of the
+                    ' An ID containing any InvalidIdChars character is reported and left out of the
                     ' file name.
-                    If txtID.Text.IndexOfAny(InspectionEngine.TrimChars) >= 0 Then
+                    If txtID.Text.IndexOfAny(InspectionEngine.InvalidIdChars) >= 0 Then
 
                         MessageBox.Show(Lang.LoadedSentences.VI222 & vbNewLine & txtID.Text)
 

@@ -188,7 +188,7 @@ Partial Public Class FrmMain
         ImageProcessor.CopyBitmap24ToByteArray(bmp, pixels)
         count = 0
         ' The grid is cleared first, so a map with no red pixels leaves it Nothing.
-        InspectionEngine.ScratchGrid = Nothing
+        InspectionEngine.DefectPixels = Nothing
         For y = 0 To InspectionEngine.ImageSize.Height - 1
             ' The two leftmost and two rightmost columns are never scanned.
             For x = 2 To InspectionEngine.ImageSize.Width - 2 - 1
@@ -200,9 +200,9 @@ Partial Public Class FrmMain
                 If pixels(offset + 2) = 255 And pixels(offset + 1) = 0 And pixels(offset) = 0 Then
                     ' ReDim Preserve can only grow the last dimension, which is why points are
                     ' indexed as (coordinate, count).
-                    ReDim Preserve InspectionEngine.ScratchGrid(1, count)
-                    InspectionEngine.ScratchGrid(0, count) = x
-                    InspectionEngine.ScratchGrid(1, count) = y
+                    ReDim Preserve InspectionEngine.DefectPixels(1, count)
+                    InspectionEngine.DefectPixels(0, count) = x
+                    InspectionEngine.DefectPixels(1, count) = y
                     count += 1
                 End If
             Next
@@ -482,13 +482,13 @@ Partial Public Class FrmMain
 
         If PendingAction = 0 And result <> 0 And My.Forms.FrmSettings.em_chkDisableAlertMail.Checked = False Then
             ' Captures the whole form as the mail's screenshot. It is written to the
-            ' CurrentMasterName path and attached with CurrentWakuName.
+            ' AlertScreenshotPath path and attached with AlertImagePath.
             Dim bmp As New Bitmap(Width, Height)             'Bitmap
             DrawToBitmap(bmp, New Rectangle(0, 0, Width, Height))    'フォーム全体を描画する
-            bmp.Save(InspectionEngine.CurrentMasterName)
+            bmp.Save(InspectionEngine.AlertScreenshotPath)
             bmp.Dispose()
 
-            Dim FilePath As String() = {InspectionEngine.CurrentMasterName, InspectionEngine.CurrentWakuName}
+            Dim FilePath As String() = {InspectionEngine.AlertScreenshotPath, InspectionEngine.AlertImagePath}
             Dim mailTitle As String = "Alert from EasyMonitoring"
             Dim mailMsg As String = "EasyMonitoring has detected an alert condition." & vbNewLine & "Please check the attached image(s)."
 

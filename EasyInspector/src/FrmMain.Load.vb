@@ -252,8 +252,8 @@ Partial Public Class FrmMain
                 ' The alert mail's attachments: the window screenshot (SendAlertMail) and the
                 ' last captured frame (CaptureImage), written there on every run. GDI+ writes them,
                 ' so the path is joined with the system's own separator.
-                InspectionEngine.CurrentMasterName = Path.Combine(InspectionEngine.AppRootDir, "EMScreenshot.png")
-                InspectionEngine.CurrentWakuName = Path.Combine(InspectionEngine.AppRootDir, "EMImage.jpg")
+                InspectionEngine.AlertScreenshotPath = Path.Combine(InspectionEngine.AppRootDir, "EMScreenshot.png")
+                InspectionEngine.AlertImagePath = Path.Combine(InspectionEngine.AppRootDir, "EMImage.jpg")
 
                 Dim pro As String = Process.GetCurrentProcess.ProcessName
                 ' The process list includes this process, so a count above 1 means another copy

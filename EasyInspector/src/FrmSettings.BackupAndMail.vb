@@ -271,7 +271,7 @@ Partial Public Class FrmSettings
     End Sub
 
     ''' <summary>
-    ''' Copies AppRootDir into LastSavedPath\yyyy-MM-dd-HHmm, writes bkinfo.txt, then copies the
+    ''' Copies AppRootDir into BackupRoot\yyyy-MM-dd-HHmm, writes bkinfo.txt, then copies the
     ''' comparison folder into its MasterImgFiles subfolder. Two backups within the same minute
     ''' share one folder. Returns the folder, or "" on failure.
     ''' </summary>
@@ -279,7 +279,7 @@ Partial Public Class FrmSettings
         Try
             Dim t = Date.Now
             Dim str As String = InspectionEngine.AppRootDir
-            Dim str2 As String = InspectionEngine.LastSavedPath & "\" & t.ToString("yyyy-MM-dd-HHmm")
+            Dim str2 As String = InspectionEngine.BackupRoot & "\" & t.ToString("yyyy-MM-dd-HHmm")
             InspectionEngine.CopyDirectoryRecursive(str, str2)
             ' Invariant culture lets CleanOldBackups parse the exact format under any regional
             ' setting. The comparison folder follows the first comma, and readers take only
@@ -300,10 +300,10 @@ Partial Public Class FrmSettings
     ''' </summary>
     Friend Function CleanOldBackups() As Integer
         Try
-            If Directory.Exists(InspectionEngine.LastSavedPath) = False Then
-                Directory.CreateDirectory(InspectionEngine.LastSavedPath)
+            If Directory.Exists(InspectionEngine.BackupRoot) = False Then
+                Directory.CreateDirectory(InspectionEngine.BackupRoot)
             End If
-            Dim list = Directory.GetDirectories(InspectionEngine.LastSavedPath)
+            Dim list = Directory.GetDirectories(InspectionEngine.BackupRoot)
             If list.Length = 0 Then
                 CreateBackup()
                 Return 2
@@ -361,7 +361,7 @@ Partial Public Class FrmSettings
     ''' </summary>
     Private Function RestoreFromBackup() As Integer
         Try
-            Dim subdirectoryEntries = Directory.GetDirectories(InspectionEngine.LastSavedPath)
+            Dim subdirectoryEntries = Directory.GetDirectories(InspectionEngine.BackupRoot)
             Dim recoveryDate As New frmRecovery
             recoveryDate.ListDirectories(subdirectoryEntries)
             recoveryDate.ShowDialog(Me)
@@ -377,7 +377,7 @@ Partial Public Class FrmSettings
             End If
 
             Dim folderName As String = recoveryDate.lstDates.SelectedItem.ToString()
-            Dim recoveryDateFolder As String = InspectionEngine.LastSavedPath & "\" & folderName
+            Dim recoveryDateFolder As String = InspectionEngine.BackupRoot & "\" & folderName
             ' backup current settings
             Me.CreateBackup()
             Dim bkInfostr = File.ReadAllText(recoveryDateFolder & "\bkinfo.txt")
@@ -399,7 +399,7 @@ Partial Public Class FrmSettings
             ' close form; the dialog result ends ShowDialog, so that tmrEnd can close the program (Mono)
             Me.DialogResult = DialogResult.OK
             Me.Hide()
-            InspectionEngine.RefreshPending = True
+            InspectionEngine.RestoredFromBackup = True
             My.Forms.FrmMain.tmrEnd.Enabled = True
             Return 0
         Catch ex As Exception

@@ -139,15 +139,15 @@ Public Class InspectionEngine
     Friend Shared IsEditing As Boolean
     Friend Shared AppRootDir As String
     Friend Shared LastLoadedPath As String
-    Friend Shared LastSavedPath As String
-    Friend Shared CurrentMasterName As String
-    Friend Shared CurrentWakuName As String
+    Friend Shared BackupRoot As String
+    Friend Shared AlertScreenshotPath As String
+    Friend Shared AlertImagePath As String
     Friend Shared StatusMessage As String
-    Friend Shared RefreshPending As Boolean
+    Friend Shared RestoredFromBackup As Boolean
     Friend Shared CrLfSplitChars() As Char = {ControlChars.Cr, ControlChars.Lf}
     Friend Shared SocketNewline As String
-    Friend Shared TrimChars() As Char = {"\"c, "/"c, ":"c, "*"c, "?"c, """"c, "<"c, ">"c, "|"c}
-    Friend Shared ScratchGrid(,) As Integer
+    Friend Shared InvalidIdChars() As Char = {"\"c, "/"c, ":"c, "*"c, "?"c, """"c, "<"c, ">"c, "|"c}
+    Friend Shared DefectPixels(,) As Integer
     Friend Const SpareDimension As Integer = 2
 
     ''' <summary>

@@ -18,7 +18,7 @@ Module Program
         InspectionEngine.AppRootDir = rootDir
         InspectionEngine.InstanceNumber = If(args.Length > 0, CInt(args(0)), -1)
         InspectionEngine.AlignmentState = 0
-        InspectionEngine.LastSavedPath = InspectionEngine.AppRootDir & "_Backup"
+        InspectionEngine.BackupRoot = InspectionEngine.AppRootDir & "_Backup"
 
         If InspectionEngine.InstanceNumber < 0 Then
             InspectionEngine.InitCommonSettings(InspectionEngine.AppRootDir & "\SetupFiles\init_com.xml")

@@ -93,7 +93,7 @@ Public Class frmHotPixel
                         Return
                     End If
 
-                    InspectionEngine.ScratchGrid = Nothing
+                    InspectionEngine.DefectPixels = Nothing
                 End If
 
                 lblDirection.Text = Lang.LoadedSentences.HP002

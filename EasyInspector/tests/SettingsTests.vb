@@ -120,7 +120,7 @@ Public Class SettingsTests
                        Dim root As String = TestApp.NewAppRoot(TestApp.NoCameraSettings())
                        Dim main As FrmMain = StartWithPanel(root)
                        ' CleanOldBackups made the first backup at the start; it is made older here.
-                       Dim backups As String = InspectionEngine.LastSavedPath
+                       Dim backups As String = InspectionEngine.BackupRoot
                        Dim first As String = Assert.Single(Directory.GetDirectories(backups))
                        Dim old As String = Path.Combine(backups, "2020-06-01-1200")
                        Directory.Move(first, old)
@@ -161,7 +161,7 @@ Public Class SettingsTests
                        Assert.False(File.Exists(Path.Combine(root, "libstub.so")))
                        TestApp.CloseProgram()
                        ' A new process starts without the restore's pending flag.
-                       InspectionEngine.RefreshPending = False
+                       InspectionEngine.RestoredFromBackup = False
                        Assert.DoesNotContain("<nudTableMax>444</nudTableMax>", File.ReadAllText(Path.Combine(root, "SetupFiles", "init_com.xml")))
                        main = Start(root)
                        Assert.Equal(100D, Settings().nudTableMax.Value)
@@ -250,7 +250,7 @@ Public Class SettingsTests
                        TestApp.CloseProgram()
 
                        main = Start(root, "7")
-                       Dim grid(,) As Integer = InspectionEngine.ScratchGrid
+                       Dim grid(,) As Integer = InspectionEngine.DefectPixels
                        Assert.NotNull(grid)
                        Assert.Equal(hot.Length, grid.GetLength(1))
                        For i As Integer = 0 To hot.Length - 1

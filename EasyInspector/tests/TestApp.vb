@@ -99,7 +99,7 @@ Public Module TestApp
             If GetType(Form).IsAssignableFrom(p.PropertyType) Then p.SetValue(forms, Nothing)
         Next
         InspectionEngine.CommonParams = Nothing
-        InspectionEngine.ScratchGrid = Nothing
+        InspectionEngine.DefectPixels = Nothing
         Program.Start(root, args)
         Dim main As FrmMain = EasyInspector.My.MyProject.Forms.FrmMain
         main.Show()
