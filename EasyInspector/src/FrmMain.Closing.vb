@@ -20,8 +20,7 @@ Partial Public Class FrmMain
     ''' reflects the current resolution settings.
     ''' </summary>
     Friend Function GetFrameSize(ByVal CamNo As Integer) As Drawing.Size
-        Dim imageSize As New Drawing.Size(ResolutionWidths(CamNo), ResolutionHeights(CamNo))
-        Return imageSize
+        Return New Drawing.Size(ResolutionWidths(CamNo), ResolutionHeights(CamNo))
     End Function
 
     ''' <summary>

@@ -384,7 +384,7 @@ nextExtAligment:
                     End If
 
                     Pic_DUT.Image = ImageProcessor.DrawRectangleWithLabel(CType(Pic_DUT.Image, Bitmap), _
-                                        New Rectangle(CInt(waku_left), CInt(waku_top), InspectionEngine.InspectionParamsList(0).rect2_r - InspectionEngine.InspectionParamsList(0).rect2_l, InspectionEngine.InspectionParamsList(0).rect2_b - InspectionEngine.InspectionParamsList(0).rect2_t), _
+                                        New Rectangle(waku_left, waku_top, InspectionEngine.InspectionParamsList(0).rect2_r - InspectionEngine.InspectionParamsList(0).rect2_l, InspectionEngine.InspectionParamsList(0).rect2_b - InspectionEngine.InspectionParamsList(0).rect2_t), _
                                         Color.SkyBlue, 4, "", 16)
                     Application.DoEvents()
                 End If

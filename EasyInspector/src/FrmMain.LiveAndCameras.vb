@@ -26,7 +26,7 @@ Partial Public Class FrmMain
             Return reply
 
         Catch ex As Exception
-            MsgBox("Error [" & InspectionEngine.InstanceNumber.ToString & "]:" & vbCrLf & ex.Message.ToString & vbCrLf)
+            MsgBox("Error [" & InspectionEngine.InstanceNumber.ToString & "]:" & vbCrLf & ex.Message & vbCrLf)
             Return "-1"
         End Try
 
@@ -321,8 +321,8 @@ Partial Public Class FrmMain
             Try
                 Select Case zoomIndex
                     Case 0
-                        pictureBoxes(intCnt).Width = CInt(fitWidth)
-                        pictureBoxes(intCnt).Height = CInt(fitHeight)
+                        pictureBoxes(intCnt).Width = fitWidth
+                        pictureBoxes(intCnt).Height = fitHeight
                     Case 1
                         pictureBoxes(intCnt).Width = InspectionEngine.ImageSize.Width
                         pictureBoxes(intCnt).Height = InspectionEngine.ImageSize.Height

@@ -337,10 +337,9 @@ Partial Public Class FrmMain
                 ' A non-numeric port makes CInt throw here before the worker starts. The Catch
                 ' shows the message on one line.
                 args(1) = CInt(InspectionEngine.CommonParams.comm_socket_txt_port)
-                Dim listArgs As Object() = args
-                bgwListener.RunWorkerAsync(listArgs)
+                bgwListener.RunWorkerAsync(args)
             Catch ex As Exception
-                MsgBox("ERROR:" & vbCrLf & ex.Message.ToString.Replace(vbCrLf, " "))
+                MsgBox("ERROR:" & vbCrLf & ex.Message.Replace(vbCrLf, " "))
 
             End Try
 

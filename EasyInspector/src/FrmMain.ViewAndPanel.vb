@@ -150,67 +150,67 @@ Partial Public Class FrmMain
     Private Sub MakeButtonImagesTransparent()
         Dim bm1 As New System.Drawing.Bitmap(Btn_TableSave.Image)
         bm1.MakeTransparent(Color.Magenta)
-        Btn_TableSave.Image = CType(bm1, Image)
+        Btn_TableSave.Image = bm1
 
         Dim bm2 As New System.Drawing.Bitmap(Btn_TableMax.Image)
         bm2.MakeTransparent(Color.Magenta)
-        Btn_TableMax.Image = CType(bm2, Image)
+        Btn_TableMax.Image = bm2
 
         Dim bm3 As New System.Drawing.Bitmap(Btn_TableClear.Image)
         bm3.MakeTransparent(Color.Magenta)
-        Btn_TableClear.Image = CType(bm3, Image)
+        Btn_TableClear.Image = bm3
 
         Dim bm4 As New System.Drawing.Bitmap(Btn_MasterRefresh.Image)
         bm4.MakeTransparent(Color.Magenta)
-        Btn_MasterRefresh.Image = CType(bm4, Image)
+        Btn_MasterRefresh.Image = bm4
 
         Dim bm5 As New System.Drawing.Bitmap(Btn_MasterLoad.Image)
         bm5.MakeTransparent(Color.Magenta)
-        Btn_MasterLoad.Image = CType(bm5, Image)
+        Btn_MasterLoad.Image = bm5
 
         Dim bm6 As New System.Drawing.Bitmap(Btn_MasterSave.Image)
         bm6.MakeTransparent(Color.Magenta)
-        Btn_MasterSave.Image = CType(bm6, Image)
+        Btn_MasterSave.Image = bm6
 
         Dim bm7 As New System.Drawing.Bitmap(Btn_MaskLoad.Image)
         bm7.MakeTransparent(Color.Magenta)
-        Btn_MaskLoad.Image = CType(bm7, Image)
+        Btn_MaskLoad.Image = bm7
 
         Dim bm8 As New System.Drawing.Bitmap(Btn_MaskSave.Image)
         bm8.MakeTransparent(Color.Magenta)
-        Btn_MaskSave.Image = CType(bm8, Image)
+        Btn_MaskSave.Image = bm8
 
         Dim bm11 As New System.Drawing.Bitmap(Btn_LoadDUT.Image)
         bm11.MakeTransparent(Color.Magenta)
-        Btn_LoadDUT.Image = CType(bm11, Image)
+        Btn_LoadDUT.Image = bm11
 
         Dim bm12 As New System.Drawing.Bitmap(da_Btn_MasterRefresh.Image)
         bm12.MakeTransparent(Color.Magenta)
-        da_Btn_MasterRefresh.Image = CType(bm12, Image)
+        da_Btn_MasterRefresh.Image = bm12
 
         Dim bm13 As New System.Drawing.Bitmap(da_Btn_MasterLoad.Image)
         bm13.MakeTransparent(Color.Magenta)
-        da_Btn_MasterLoad.Image = CType(bm13, Image)
+        da_Btn_MasterLoad.Image = bm13
 
         Dim bm14 As New System.Drawing.Bitmap(da_Btn_MasterSave.Image)
         bm14.MakeTransparent(Color.Magenta)
-        da_Btn_MasterSave.Image = CType(bm14, Image)
+        da_Btn_MasterSave.Image = bm14
 
         Dim bm15 As New System.Drawing.Bitmap(btnConcierge.Image)
         bm15.MakeTransparent(Color.Magenta)
-        btnConcierge.Image = CType(bm15, Image)
+        btnConcierge.Image = bm15
 
         Dim bm17 As New System.Drawing.Bitmap(Pic_ShowOK.Image)
         bm17.MakeTransparent(Color.Magenta)
-        Pic_ShowOK.Image = CType(bm17, Image)
+        Pic_ShowOK.Image = bm17
 
         Dim bm18 As New System.Drawing.Bitmap(Pic_ShowNG.Image)
         bm18.MakeTransparent(Color.Magenta)
-        Pic_ShowNG.Image = CType(bm18, Image)
+        Pic_ShowNG.Image = bm18
 
         Dim bm19 As New System.Drawing.Bitmap(pr_Btn_MasterRefresh.Image)
         bm19.MakeTransparent(Color.Magenta)
-        pr_Btn_MasterRefresh.Image = CType(bm19, Image)
+        pr_Btn_MasterRefresh.Image = bm19
     End Sub
 
 
