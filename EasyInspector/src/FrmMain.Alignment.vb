@@ -859,9 +859,9 @@ Partial Public Class FrmMain
                 MsgBox(Lang.LoadedSentences.VI167, MsgBoxStyle.Information)
 
                 da_txtRangeXL.SelectionStart = 0
-                ' HitMove (10) serves as the selection length, so up to the first ten characters
+                ' The selection length of 10 selects up to the first ten characters
                 ' are selected for retyping.
-                da_txtRangeXL.SelectionLength = HitMove
+                da_txtRangeXL.SelectionLength = 10
                 ' Cancelling keeps focus in the box until it holds a number.
                 e.Cancel = True
             End If
@@ -871,7 +871,7 @@ Partial Public Class FrmMain
                 MsgBox(Lang.LoadedSentences.VI167, MsgBoxStyle.Information)
 
                 da_txtRangeAL.SelectionStart = 0
-                da_txtRangeAL.SelectionLength = HitMove
+                da_txtRangeAL.SelectionLength = 10
                 e.Cancel = True
             End If
 
@@ -880,7 +880,7 @@ Partial Public Class FrmMain
                 MsgBox(Lang.LoadedSentences.VI167, MsgBoxStyle.Information)
 
                 da_txtRangeYL.SelectionStart = 0
-                da_txtRangeYL.SelectionLength = HitMove
+                da_txtRangeYL.SelectionLength = 10
                 e.Cancel = True
             End If
         End If
@@ -895,7 +895,7 @@ Partial Public Class FrmMain
                 MsgBox(Lang.LoadedSentences.VI167, MsgBoxStyle.Information)
 
                 da_txtRangeXH.SelectionStart = 0
-                da_txtRangeXH.SelectionLength = HitMove
+                da_txtRangeXH.SelectionLength = 10
                 e.Cancel = True
             End If
         ElseIf sender.Equals(da_txtRangeAH) Then
@@ -903,7 +903,7 @@ Partial Public Class FrmMain
                 MsgBox(Lang.LoadedSentences.VI167, MsgBoxStyle.Information)
 
                 da_txtRangeAH.SelectionStart = 0
-                da_txtRangeAH.SelectionLength = HitMove
+                da_txtRangeAH.SelectionLength = 10
                 e.Cancel = True
             End If
         Else
@@ -912,7 +912,7 @@ Partial Public Class FrmMain
                 MsgBox(Lang.LoadedSentences.VI167, MsgBoxStyle.Information)
 
                 da_txtRangeYH.SelectionStart = 0
-                da_txtRangeYH.SelectionLength = HitMove
+                da_txtRangeYH.SelectionLength = 10
                 e.Cancel = True
             End If
         End If

@@ -245,7 +245,7 @@ Partial Class FrmMain
 		'
 		'tmrExecInspect
 		'
-		Me.tmrExecInspect.Interval = HitMove
+		Me.tmrExecInspect.Interval = 10
 		'
 		'tmrEnd
 		'
@@ -263,7 +263,7 @@ Partial Class FrmMain
 		'
 		'tmrAfterBoot
 		'
-		Me.tmrAfterBoot.Interval = MaxFrameCount
+		Me.tmrAfterBoot.Interval = 3000
 		'
 		'FrmMain
 		'

@@ -557,7 +557,7 @@ lbGrabRetry:
     ''' <summary>
     ''' Output bits for interface 2 (frmUsbio port 1): bit 0 busy, bit 1 OK, bit 2 NG. For
     ''' interface 1 (USBIO port 1) bits 0 and 1 are always written high, bit 2 is cleared while
-    ''' busy, bit 3 is set for NG. Arduino pins are 18 busy, 19 OK and 20 (HitResize) NG. Lamps are
+    ''' busy, bit 3 is set for NG. Arduino pins are 18 busy, 19 OK and 20 NG. Lamps are
     ''' 1 OK, 2 NG, 3 busy.
     ''' </summary>
     Private Sub SetOutputs(ByVal IsBusy As Boolean, ByVal IsOK As Boolean, ByVal IsAlarm As Boolean)
@@ -581,7 +581,7 @@ lbGrabRetry:
             If InspectionEngine.CommonParams.chk_use_iotype4 Then
                 ArduinoForm.Output(18, 1)
                 ArduinoForm.Output(19, 0)
-                ArduinoForm.Output(HitResize, 0)
+                ArduinoForm.Output(20, 0)
             End If
             If IsBaumerHardTrigger Then
                 ' With DontSwOffWhenBusyIsOn the OK and NG lamps keep their last state during busy
@@ -623,7 +623,7 @@ lbGrabRetry:
                 If IsOK Then
                     ArduinoForm.Output(19, 1)
                 Else
-                    ArduinoForm.Output(HitResize, 1)
+                    ArduinoForm.Output(20, 1)
                 End If
                 ArduinoForm.Output(18, 0)
             End If
@@ -677,7 +677,7 @@ lbGrabRetry:
     End Function
 
     ''' <summary>
-    ''' No warning below an ErrorStreak of 10 (HitMove). From 10 to 49 one shows with 30% chance and
+    ''' No warning below an ErrorStreak of 10. From 10 to 49 one shows with 30% chance and
     ''' a bar maximum of 5; from 50 to 99 with 50% chance and a maximum of 10; from 100 on always,
     ''' since Rnd is below 1, with a maximum of 20.
     ''' </summary>
@@ -689,7 +689,7 @@ lbGrabRetry:
             Randomize()
             rndNumber = Rnd()
             'RND が 0.3 を下回っていたら表示
-            If ErrorStreak >= HitMove Then
+            If ErrorStreak >= 10 Then
                 If ErrorStreak < 50 Then
                     If rndNumber < 0.3 Then
                         Dim warningForm As New FrmHaspWarning()
@@ -700,14 +700,14 @@ lbGrabRetry:
                 ElseIf ErrorStreak < 100 Then
                     If rndNumber < 0.5 Then
                         Dim warningForm As New FrmHaspWarning()
-                        warningForm.ProgressBar1.Maximum = HitMove
+                        warningForm.ProgressBar1.Maximum = 10
                         warningForm.ShowDialog(Me)
                         warningForm.Dispose()
                     End If
                 Else
                     If rndNumber < 1 Then
                         Dim warningForm As New FrmHaspWarning()
-                        warningForm.ProgressBar1.Maximum = HitResize
+                        warningForm.ProgressBar1.Maximum = 20
                         warningForm.ShowDialog(Me)
                         warningForm.Dispose()
                     End If

@@ -180,7 +180,7 @@ Partial Public Class FrmMain
                     ArduinoForm.Output(23, 0)
                     ArduinoForm.Output(18, 0)
                     ArduinoForm.Output(19, 0)
-                    ArduinoForm.Output(HitResize, 0)
+                    ArduinoForm.Output(20, 0)
                     ArduinoForm.CloseArduino()
                 End If
             End If

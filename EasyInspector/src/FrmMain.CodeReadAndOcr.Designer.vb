@@ -247,7 +247,7 @@ Partial Class FrmMain
         Me.ocr_nudSubStringEnd.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
         Me.ocr_nudSubStringEnd.Name = "ocr_nudSubStringEnd"
         Me.ToolTip1.SetToolTip(Me.ocr_nudSubStringEnd, resources.GetString("ocr_nudSubStringEnd.ToolTip"))
-        Me.ocr_nudSubStringEnd.Value = New Decimal(New Integer() {HitMove, 0, 0, 0})
+        Me.ocr_nudSubStringEnd.Value = New Decimal(New Integer() {10, 0, 0, 0})
         ''
         ''ocr_nudSubStringStart
         ''
@@ -902,7 +902,7 @@ Partial Class FrmMain
         resources.ApplyResources(Me.ocr_nudGoukakuTen, "ocr_nudGoukakuTen")
         Me.ocr_nudGoukakuTen.Name = "ocr_nudGoukakuTen"
         Me.ToolTip1.SetToolTip(Me.ocr_nudGoukakuTen, resources.GetString("ocr_nudGoukakuTen.ToolTip"))
-        Me.ocr_nudGoukakuTen.Value = New Decimal(New Integer() {HitResize, 0, 0, 0})
+        Me.ocr_nudGoukakuTen.Value = New Decimal(New Integer() {20, 0, 0, 0})
         ''
         ''pctRegisteredChar
         ''

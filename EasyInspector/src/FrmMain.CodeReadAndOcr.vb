@@ -551,7 +551,7 @@ Partial Public Class FrmMain
 
                     ocrEngines(waku).PreProcess(New Rectangle(rect2.Location, frameBitmap.Size), preParam, k, 0)
 
-                    text = ocrEngines(waku).GetOCRString(filterParam, InspectionEngine.InspectionParamsList(waku).ocr_txtincludestring, HitResize)
+                    text = ocrEngines(waku).GetOCRString(filterParam, InspectionEngine.InspectionParamsList(waku).ocr_txtincludestring, 20)
 
                     ' "Check format": the read is put into the format, through the dictionary's tables
                     ' (read from dictionary.xml the first time), before it is judged.

@@ -779,28 +779,28 @@ Partial Class FrmMain
         Me.ToolTip1.SetToolTip(Me.Label3, resources.GetString("Label3.ToolTip"))
         'Trk_B
         resources.ApplyResources(Me.Trk_B, "Trk_B")
-        Me.Trk_B.LargeChange = Me.HitMove
+        Me.Trk_B.LargeChange = 10
         Me.Trk_B.Maximum = 255
         Me.Trk_B.Name = "Trk_B"
-        Me.Trk_B.TickFrequency = Me.HitMove
+        Me.Trk_B.TickFrequency = 10
         Me.Trk_B.TickStyle = System.Windows.Forms.TickStyle.None
         Me.ToolTip1.SetToolTip(Me.Trk_B, resources.GetString("Trk_B.ToolTip"))
         Me.Trk_B.Value = 30
         'Trk_G
         resources.ApplyResources(Me.Trk_G, "Trk_G")
-        Me.Trk_G.LargeChange = Me.HitMove
+        Me.Trk_G.LargeChange = 10
         Me.Trk_G.Maximum = 255
         Me.Trk_G.Name = "Trk_G"
-        Me.Trk_G.TickFrequency = Me.HitMove
+        Me.Trk_G.TickFrequency = 10
         Me.Trk_G.TickStyle = System.Windows.Forms.TickStyle.None
         Me.ToolTip1.SetToolTip(Me.Trk_G, resources.GetString("Trk_G.ToolTip"))
         Me.Trk_G.Value = 30
         'Trk_R
         resources.ApplyResources(Me.Trk_R, "Trk_R")
-        Me.Trk_R.LargeChange = Me.HitMove
+        Me.Trk_R.LargeChange = 10
         Me.Trk_R.Maximum = 255
         Me.Trk_R.Name = "Trk_R"
-        Me.Trk_R.TickFrequency = Me.HitMove
+        Me.Trk_R.TickFrequency = 10
         Me.Trk_R.TickStyle = System.Windows.Forms.TickStyle.None
         Me.ToolTip1.SetToolTip(Me.Trk_R, resources.GetString("Trk_R.ToolTip"))
         Me.Trk_R.Value = 30

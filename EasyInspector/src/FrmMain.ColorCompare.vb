@@ -698,7 +698,7 @@ Partial Public Class FrmMain
 
                             If bool_setFlag = True Then
                                 'NG座標を赤枠で囲う
-                                g.DrawRectangle(pn_HanteiRed, r_BlobBouds(i_TekiouData).X - HitMove, r_BlobBouds(i_TekiouData).Y - HitMove, r_BlobBouds(i_TekiouData).Width + HitResize, r_BlobBouds(i_TekiouData).Height + HitResize)
+                                g.DrawRectangle(pn_HanteiRed, r_BlobBouds(i_TekiouData).X - 10, r_BlobBouds(i_TekiouData).Y - 10, r_BlobBouds(i_TekiouData).Width + 20, r_BlobBouds(i_TekiouData).Height + 20)
 
                                 bool_countBlob = True
 
@@ -747,7 +747,7 @@ Partial Public Class FrmMain
                 End If
             End If
 
-            If int_shoriindex = HitMove Or int_shoriindex = 11 Then  '連続点検知、寸法検知が動いている場合
+            If int_shoriindex = 10 Or int_shoriindex = 11 Then  '連続点検知、寸法検知が動いている場合
                 '連続点検知、寸法検知が動いている場合は、Blob検出枠情報を得る
                 Dim sb As New Text.StringBuilder
                 For i_tekioudata As Integer = 0 To r_BlobBouds.Length - 1

@@ -24,7 +24,7 @@ Partial Public Class FrmMain
             lvFontImages.View = View.SmallIcon
             lvFontImages.Clear()
             ilFonts.Images.Clear()
-            ilFonts.ImageSize = New Size(HitMove, 16)
+            ilFonts.ImageSize = New Size(10, 16)
             lvFontImages.SmallImageList = ilFonts
 
             'if FontImages contains something, initialize it

@@ -117,13 +117,13 @@ Partial Class FrmMain
         Me.ToolTip1.SetToolTip(Me.da_rdoCalcWidth, resources.GetString("da_rdoCalcWidth.ToolTip"))
         Me.da_rdoCalcWidth.UseVisualStyleBackColor = True
         resources.ApplyResources(Me.da_NudMinus, "da_NudMinus")
-        Me.da_NudMinus.Maximum = New Decimal(New Integer() {DrawFlagHighlight, 0, 0, 0})
+        Me.da_NudMinus.Maximum = New Decimal(New Integer() {32, 0, 0, 0})
         Me.da_NudMinus.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
         Me.da_NudMinus.Name = "da_NudMinus"
         Me.ToolTip1.SetToolTip(Me.da_NudMinus, resources.GetString("da_NudMinus.ToolTip"))
         Me.da_NudMinus.Value = New Decimal(New Integer() {1, 0, 0, 0})
         resources.ApplyResources(Me.da_NudCrossLine, "da_NudCrossLine")
-        Me.da_NudCrossLine.Maximum = New Decimal(New Integer() {DrawFlagHighlight, 0, 0, 0})
+        Me.da_NudCrossLine.Maximum = New Decimal(New Integer() {32, 0, 0, 0})
         Me.da_NudCrossLine.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
         Me.da_NudCrossLine.Name = "da_NudCrossLine"
         Me.ToolTip1.SetToolTip(Me.da_NudCrossLine, resources.GetString("da_NudCrossLine.ToolTip"))

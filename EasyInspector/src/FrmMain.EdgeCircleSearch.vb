@@ -78,13 +78,13 @@ Partial Public Class FrmMain
 
             'Set the minimum group size.
             If direction = 0 Or direction = 1 Then
-                ' The minimum group size is 10% of the scan lines, capped at HitMove (10);
+                ' The minimum group size is 10% of the scan lines, capped at 10;
                 ' e.g. height 60 gives 6 and height 300 gives 10.
                 minGroupSize = height * 0.1
             Else
                 minGroupSize = width * 0.1
             End If
-            If minGroupSize > HitMove Then minGroupSize = HitMove
+            If minGroupSize > 10 Then minGroupSize = 10
 
             ' If excluding short groups leaves no usable point, the pass repeats with
             ' minGroupSize 0 so every found point counts.
@@ -420,10 +420,10 @@ Partial Public Class FrmMain
             Next index
 
             peakIndex = 21
-            ' HitResize is 20, so the starting difference is the step from curve(20) to
+            ' The starting difference is the step from curve(20) to
             ' curve(21). Ties keep the earlier index because only a strictly larger step
             ' replaces it.
-            maxDiff = Abs(curve(21) - curve(HitResize))
+            maxDiff = Abs(curve(21) - curve(20))
             For index = 21 To 39
                 If Not (maxDiff < Abs(curve(index) - curve(index - 1))) Then
                     Continue For

@@ -86,7 +86,7 @@ Partial Public Class FrmMain
         Me.ToolTip1.SetToolTip(Me.pr_btnSunpouHenkan, resources.GetString("pr_btnSunpouHenkan.ToolTip"))
         Me.pr_btnSunpouHenkan.UseVisualStyleBackColor = True
         resources.ApplyResources(Me.pr_nudPlotWidth, "pr_nudPlotWidth")
-        Me.pr_nudPlotWidth.Maximum = New Decimal(New Integer() {HitMove, 0, 0, 0})
+        Me.pr_nudPlotWidth.Maximum = New Decimal(New Integer() {10, 0, 0, 0})
         Me.pr_nudPlotWidth.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
         Me.pr_nudPlotWidth.Name = "pr_nudPlotWidth"
         Me.ToolTip1.SetToolTip(Me.pr_nudPlotWidth, resources.GetString("pr_nudPlotWidth.ToolTip"))
@@ -563,7 +563,7 @@ Partial Public Class FrmMain
         Me.cr_nudSubStringEnd.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
         Me.cr_nudSubStringEnd.Name = "cr_nudSubStringEnd"
         Me.ToolTip1.SetToolTip(Me.cr_nudSubStringEnd, resources.GetString("cr_nudSubStringEnd.ToolTip"))
-        Me.cr_nudSubStringEnd.Value = New Decimal(New Integer() {HitMove, 0, 0, 0})
+        Me.cr_nudSubStringEnd.Value = New Decimal(New Integer() {10, 0, 0, 0})
         resources.ApplyResources(Me.cr_nudSubStringStart, "cr_nudSubStringStart")
         Me.cr_nudSubStringStart.Maximum = New Decimal(New Integer() {999, 0, 0, 0})
         Me.cr_nudSubStringStart.Minimum = New Decimal(New Integer() {1, 0, 0, 0})

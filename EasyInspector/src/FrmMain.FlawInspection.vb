@@ -789,7 +789,7 @@ Partial Public Class FrmMain
         Dim wakuwidth_ave As Integer = 0
 
 
-        If outputMode = HitMove Or outputMode = 11 Or FrmSettings.chkVisualCheck.Checked Then
+        If outputMode = 10 Or outputMode = 11 Or FrmSettings.chkVisualCheck.Checked Then
             isVisualCheck = True
         End If
 
@@ -915,11 +915,11 @@ Partial Public Class FrmMain
                         End If
 
                         ' A blob outside the tolerance is boxed with its rectangle shifted by
-                        ' HitMove and widened by HitResize. Any one such blob fails the frame in
+                        ' 10 and widened by 20. Any one such blob fails the frame in
                         ' count mode.
                         If bNG = True Then
-                            g1.DrawRectangle(myPen, rectArray(ii).X - HitMove, rectArray(ii).Y - HitMove, _
-                                        rectArray(ii).Width + HitResize, rectArray(ii).Height + HitResize)
+                            g1.DrawRectangle(myPen, rectArray(ii).X - 10, rectArray(ii).Y - 10, _
+                                        rectArray(ii).Width + 20, rectArray(ii).Height + 20)
                             isNG = True
                         End If
                     End If
@@ -1010,7 +1010,7 @@ Partial Public Class FrmMain
         ' The result string lists left, top, right and bottom of each blob in the calibrated
         ' range, plus its size in mode 11, all comma-separated. Size here is always multiplied by
         ' da_lencalib, which matches the unscaled test when da_lencalib is 1.
-        If outputMode = HitMove Or outputMode = 11 Then
+        If outputMode = 10 Or outputMode = 11 Then
 
             Dim outValue As New System.Text.StringBuilder
             Dim sizeval As Double

@@ -453,7 +453,7 @@ Partial Class FrmMain
         Me.gau_nudTolerance_Lamp.DecimalPlaces = 1
         Me.gau_nudTolerance_Lamp.Name = "gau_nudTolerance_Lamp"
         ToolTip1.SetToolTip(Me.gau_nudTolerance_Lamp, resources.GetString("gau_nudTolerance_Lamp.ToolTip"))
-        Me.gau_nudTolerance_Lamp.Value = New Decimal(New Integer() {HitMove, 0, 0, 0})
+        Me.gau_nudTolerance_Lamp.Value = New Decimal(New Integer() {10, 0, 0, 0})
         '
         'Label139
         '
@@ -812,7 +812,7 @@ Partial Class FrmMain
         'nudKensaWakuBangou
         '
         resources.ApplyResources(Me.nudKensaWakuBangou, "nudKensaWakuBangou")
-        Me.nudKensaWakuBangou.Maximum = New Decimal(New Integer() {DrawFlagHighlight, 0, 0, 0})
+        Me.nudKensaWakuBangou.Maximum = New Decimal(New Integer() {32, 0, 0, 0})
         Me.nudKensaWakuBangou.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
         Me.nudKensaWakuBangou.Name = "nudKensaWakuBangou"
         ToolTip1.SetToolTip(Me.nudKensaWakuBangou, resources.GetString("nudKensaWakuBangou.ToolTip"))

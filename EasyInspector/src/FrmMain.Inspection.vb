@@ -308,7 +308,7 @@ nextExtAligment:
 
                 End If
 
-            ElseIf InspectionEngine.InspectionParamsList(i).inspmode = HitMove Then
+            ElseIf InspectionEngine.InspectionParamsList(i).inspmode = 10 Then
 
                 If InspectContourFrame(i, startIdx, endIdx, runMode, ngCount, resultBytes, targetBytes, alignedBytes, imgWidth, imgHeight, targetBitmap, dutBitmap, wakujouzai_chk) <> 0 Then
 

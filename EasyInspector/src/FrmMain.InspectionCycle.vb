@@ -149,9 +149,9 @@ Partial Public Class FrmMain
         nudWhiteBalance.Minimum = wbMin
         nudWhiteBalance.Maximum = wbMax
 
-        ' A step of 1 over a span wider than HitMove is widened to a tenth of the span, so
+        ' A step of 1 over a span wider than 10 is widened to a tenth of the span, so
         ' 2800..6500 gives a step of 370.
-        If wbStep = 1 And Math.Abs(wbMax - wbMin) > HitMove Then
+        If wbStep = 1 And Math.Abs(wbMax - wbMin) > 10 Then
             wbStep = CInt(Math.Abs(wbMax - wbMin) / 10)
         End If
         nudWhiteBalance.Increment = wbStep
@@ -359,11 +359,11 @@ Partial Public Class FrmMain
                         If IsLiveCapturePending Then
                             waitCount = 0
                             ' Waits for a capture still in flight to deliver before the sentinel
-                            ' is reset, giving up after 500 polls of HitMove ms each.
+                            ' is reset, giving up after 500 polls of 10 ms each.
                             Do
                                 Application.DoEvents()
                                 If FrameIndex <> AwaitingFrame Then Exit Do
-                                Thread.Sleep(HitMove)
+                                Thread.Sleep(10)
                                 waitCount += 1
                                 If waitCount > 500 Then Exit Do
                             Loop
@@ -387,7 +387,7 @@ Partial Public Class FrmMain
                         Do
                             Application.DoEvents()
                             If FrameIndex <> AwaitingFrame Then Exit Do
-                            Thread.Sleep(HitMove)
+                            Thread.Sleep(10)
                             waitCount += 1
                             If waitCount > 500 Then Exit Do
                         Loop
@@ -522,7 +522,7 @@ Partial Public Class FrmMain
             If (Now - startTime).TotalMilliseconds > CInt(seconds * 1000) Then Exit Do
             If IsStopRequested Then Exit Do
             Application.DoEvents()
-            Thread.Sleep(HitMove)
+            Thread.Sleep(10)
             ' With CameraInterface 2, each poll reads the USB-HID board's inputs. A clear bit value
             ' 2 resets the live state; after a failed exchange (IsUsbIoFault) the board is reconnected.
             If CameraInterface = 2 Then
@@ -629,13 +629,13 @@ Partial Public Class FrmMain
         CopyKensaParByRef(newPar, InspectionEngine.InspectionParamsList(insertAfter + 1))
 
         If My.Forms.frmParCopy.chkDoNotShift.Checked = False Then
-            ' The copy is offset by HitMove on both axes only if its right and bottom edges stay
+            ' The copy is offset by 10 on both axes only if its right and bottom edges stay
             ' inside the image. This keeps it from sitting exactly on its source.
-            If InspectionEngine.InspectionParamsList(insertAfter + 1).waku_right + HitMove < InspectionEngine.ImageSize.Width And InspectionEngine.InspectionParamsList(insertAfter + 1).waku_bottom + HitMove < InspectionEngine.ImageSize.Height Then
-                InspectionEngine.InspectionParamsList(insertAfter + 1).waku_left += HitMove
-                InspectionEngine.InspectionParamsList(insertAfter + 1).waku_top += HitMove
-                InspectionEngine.InspectionParamsList(insertAfter + 1).waku_right += HitMove
-                InspectionEngine.InspectionParamsList(insertAfter + 1).waku_bottom += HitMove
+            If InspectionEngine.InspectionParamsList(insertAfter + 1).waku_right + 10 < InspectionEngine.ImageSize.Width And InspectionEngine.InspectionParamsList(insertAfter + 1).waku_bottom + 10 < InspectionEngine.ImageSize.Height Then
+                InspectionEngine.InspectionParamsList(insertAfter + 1).waku_left += 10
+                InspectionEngine.InspectionParamsList(insertAfter + 1).waku_top += 10
+                InspectionEngine.InspectionParamsList(insertAfter + 1).waku_right += 10
+                InspectionEngine.InspectionParamsList(insertAfter + 1).waku_bottom += 10
             End If
         End If
 

@@ -374,7 +374,7 @@ sw_set_pct_pos:
                         Me.Pic_Master.Cursor = Cursors.SizeNESW
                     Case 8
                         Me.Pic_Master.Cursor = Cursors.SizeWE
-                    Case 10
+                    Case HitMove
                         Me.Pic_Master.Cursor = Cursors.SizeAll
                     Case 0
                 End Select
@@ -625,7 +625,7 @@ sw_end:
                                             .Width = .Left + .Width - e.X
                                             .Left = e.X
                                         End If
-                                    Case 10
+                                    Case HitMove
                                         Me.Pic_Master.Cursor = Cursors.SizeAll
                                         If e.X - GrabOffsetX > sx And e.X - GrabOffsetX + .Width < ex Then .Left = e.X - GrabOffsetX
                                         If e.Y - GrabOffsetY > sy And e.Y - GrabOffsetY + .Height < ey Then .Top = e.Y - GrabOffsetY
@@ -671,7 +671,7 @@ sw_end:
                                     Case 8
                                         Me.Pic_Master.Cursor = Cursors.SizeWE
                                         If e.X > sx Then .Left = e.X
-                                    Case 10
+                                    Case HitMove
                                         Me.Pic_Master.Cursor = Cursors.SizeAll
                                         If e.X - GrabOffsetX > sx And e.X - GrabOffsetX + .Width < ex Then .Left = e.X - GrabOffsetX
                                         If e.Y - GrabOffsetY > sy And e.Y - GrabOffsetY + .Height < ey Then .Top = e.Y - GrabOffsetY
@@ -736,7 +736,7 @@ sw_end:
                                     .Width = .Left + .Width - e.X
                                     .Left = e.X
                                 End If
-                            Case 10
+                            Case HitMove
                                 Me.Pic_Master.Cursor = Cursors.SizeAll
                                 ' A move is applied per axis only if the whole box stays strictly
                                 ' inside the limits, so the box can still slide along an edge it
@@ -798,7 +798,7 @@ sw_end:
                         Me.Pic_Master.Cursor = Cursors.SizeNESW
                     Case 8
                         Me.Pic_Master.Cursor = Cursors.SizeWE
-                    Case 10
+                    Case HitMove
                         Me.Pic_Master.Cursor = Cursors.SizeAll
                 End Select
 

@@ -35,7 +35,7 @@ Partial Public Class FrmMain
                     frm.BackgroundImage = SplashImages.GetObvolixImage()
                     frm.Show()
                     Application.DoEvents()
-                Case HitMove
+                Case 10
                     frm.BackgroundImage = SplashImages.GetPridevelImage()
                     frm.Show()
                     Application.DoEvents()
@@ -215,7 +215,7 @@ Partial Public Class FrmMain
                 ' If this parse fails, kt stays at DateTime.MinValue. The checks at 192 and 204
                 ' then also add 128, and usually 1024.
                 If Not DateTime.TryParseExact(sTime2, "MM/dd/yyyy HH:mm:ss", Nothing, Globalization.DateTimeStyles.AllowWhiteSpaces, kt) Then
-                    info_code = info_code + DrawFlagHighlight
+                    info_code = info_code + 32
                 End If
 
                 ' These checks together require st <= zt <= now <= kt. Any break in that order
@@ -385,7 +385,7 @@ Partial Public Class FrmMain
                 btnParCopy.Visible = False
                 btnApplyToAllWaku.Visible = False
 
-                tabMeasMode.Top = txtKensamei.Bottom + HitMove
+                tabMeasMode.Top = txtKensamei.Bottom + 10
 
                 tabMeasMode.TabPages.Remove(tabpageBCR)
                 tabMeasMode.TabPages.Remove(tabpageColorCompare)
@@ -1017,7 +1017,7 @@ goIOTypeCheck:
             Case 8
                 SoftTitle = "BOTHΣSENSOR"
                 Me.Text = Me.Text & SoftTitle
-            Case HitMove
+            Case 10
                 SoftTitle = "簡易検査システム "
                 ' "OCR/BCR" puts a fixed "4" in place of the licensefunc digits.
                 If PrimaryText = "OCR/BCR" Then
@@ -1052,7 +1052,7 @@ goIOTypeCheck:
                 Me.Text = Me.Text & " Litware"
             Case 8
                 Me.Text = Me.Text & " Proseware"
-            Case HitMove
+            Case 10
                 Me.Text = Me.Text & "　Adventure Works"
             Case Else
                 Me.Text = Me.Text & " Lucerne Labs"
@@ -1457,8 +1457,7 @@ goIOTypeCheck:
 
         'to check a device condition
         AddHandler tmrCamCtrl.Tick, AddressOf OnCamCtrlTick
-        ' MaxFrameCount is used as the tick interval in milliseconds.
-        tmrCamCtrl.Interval = MaxFrameCount
+        tmrCamCtrl.Interval = 3000
         tmrCamCtrl.Enabled = True
 
         Dim bVis As Boolean

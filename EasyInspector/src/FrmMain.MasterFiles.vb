@@ -366,12 +366,12 @@ Partial Public Class FrmMain
             End If
 
             ' This runs after scaling. Only coordinates past the far edge are pulled back: left
-            ' and top to HitMove, right and bottom to the image size minus HitMove.
+            ' and top to 10, right and bottom to the image size minus 10.
             For i = 0 To UBound(InspectionEngine.InspectionParamsList)
-                If InspectionEngine.InspectionParamsList(i).waku_left > InspectionEngine.ImageSize.Width Then InspectionEngine.InspectionParamsList(i).waku_left = HitMove
-                If InspectionEngine.InspectionParamsList(i).waku_top > InspectionEngine.ImageSize.Height Then InspectionEngine.InspectionParamsList(i).waku_top = HitMove
-                If InspectionEngine.InspectionParamsList(i).waku_right > InspectionEngine.ImageSize.Width Then InspectionEngine.InspectionParamsList(i).waku_right = InspectionEngine.ImageSize.Width - HitMove
-                If InspectionEngine.InspectionParamsList(i).waku_bottom > InspectionEngine.ImageSize.Height Then InspectionEngine.InspectionParamsList(i).waku_bottom = InspectionEngine.ImageSize.Height - HitMove
+                If InspectionEngine.InspectionParamsList(i).waku_left > InspectionEngine.ImageSize.Width Then InspectionEngine.InspectionParamsList(i).waku_left = 10
+                If InspectionEngine.InspectionParamsList(i).waku_top > InspectionEngine.ImageSize.Height Then InspectionEngine.InspectionParamsList(i).waku_top = 10
+                If InspectionEngine.InspectionParamsList(i).waku_right > InspectionEngine.ImageSize.Width Then InspectionEngine.InspectionParamsList(i).waku_right = InspectionEngine.ImageSize.Width - 10
+                If InspectionEngine.InspectionParamsList(i).waku_bottom > InspectionEngine.ImageSize.Height Then InspectionEngine.InspectionParamsList(i).waku_bottom = InspectionEngine.ImageSize.Height - 10
             Next
 
             ' Every OCR engine is dropped first, so an engine from the previous master never

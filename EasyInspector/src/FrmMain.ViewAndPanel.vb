@@ -762,7 +762,7 @@ TryAgain:
             End If
             ArduinoForm.Output(18, 0)
             ArduinoForm.Output(19, 0)
-            ArduinoForm.Output(HitResize, 0)
+            ArduinoForm.Output(20, 0)
         End If
     End Sub
 
