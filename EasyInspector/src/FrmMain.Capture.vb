@@ -14,12 +14,12 @@ Partial Public Class FrmMain
     Private LastSampleB As Byte
     Private LastSampleG As Byte
     Private LastSampleR As Byte
-    Private LampName As String
+    Private MaskSaveFolder As String
     ''' <summary>
     ''' Start folders of the master, mask, open, new and save dialogs (taken from txtWakuFolder)
     ''' and of the table CSV dialog (AppRootDir until set); each becomes the folder chosen.
     ''' </summary>
-    Private ProfileName, MasterName, OcrFontName, OcrResultText, DutName, GaugeName As String
+    Private MasterLoadFolder, MaskLoadFolder, MasterOpenFolder, NewMasterFolder, MasterSaveFolder, TableCsvFolder As String
     ''' <summary>
     ''' USB-IO port 2 input of this tick and of the last idle tick, so that tmr_IOChk sees a
     ''' falling edge.

@@ -11,8 +11,8 @@ Partial Public Class FrmMain
     Private LastClickPoint As Point
     Private CallbackWaitTicks As Integer
     Private LiveFrameSkip As Integer
-    Private PresetName As String
-    Private OcrStatusText As String
+    Private InspectFileFolder As String
+    Private MasterSaveAsFolder As String
 
     Private Function HandleReceivedMessage(ByVal receivedText As String) As String
 
@@ -519,9 +519,9 @@ Partial Public Class FrmMain
 #Region " 接続状況を確認するBBS2品番・チェック用 Socket通信 "
     Private Sub btnMasterSaveAs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMasterSaveAs.Click
         Dim fileName As String
-        OcrStatusText = txtWakuFolder.Text
+        MasterSaveAsFolder = txtWakuFolder.Text
         CurrentState = CurrentState Or 1US
-        fileName = StdUtilities.MakeFName(Lang.LoadedSentences.VI150, OcrStatusText, "JPGBMP")
+        fileName = StdUtilities.MakeFName(Lang.LoadedSentences.VI150, MasterSaveAsFolder, "JPGBMP")
         If fileName = "" Then Exit Sub
         SaveMasterImage2(fileName)
         txtMasterGazou.Text = StdUtilities.DeletePathNameFromFileName(fileName)

@@ -538,10 +538,10 @@ SkipFlag1:
     Public Function LoadMaster(Optional ByVal fname As String = "") As Integer
         Dim img_h, img_w As Integer
 
-        ProfileName = txtWakuFolder.Text
+        MasterLoadFolder = txtWakuFolder.Text
 
         If fname = "" Then
-            fname = StdUtilities.GetFName(Lang.LoadedSentences.VI128, ProfileName, "JPGBMP")
+            fname = StdUtilities.GetFName(Lang.LoadedSentences.VI128, MasterLoadFolder, "JPGBMP")
             If fname = "" Then Exit Function
         End If
 
@@ -552,7 +552,7 @@ SkipFlag1:
         InspectionEngine.PatternBitmap = ImageProcessor.CreateBitmapFromBytes(InspectionEngine.PatternImageBytes, InspectionEngine.ImageSize.Width, InspectionEngine.ImageSize.Height, PixelFormat.Format24bppRgb)
         InspectionEngine.MouseRectangle.SetImage(InspectionEngine.PatternBitmap)
 
-        ProfileName = StdUtilities.DeleteStrAfterCharX(fname, "\")
+        MasterLoadFolder = StdUtilities.DeleteStrAfterCharX(fname, "\")
 
         ImageProcessor.ConvertToGrayscale(InspectionEngine.PatternImageBytes, InspectionEngine.ThumbnailBytes, InspectionEngine.ImageSize.Width, InspectionEngine.ImageSize.Height)
         If (Not IsNothing(InspectionEngine.MaskBitmap)) Then
@@ -575,10 +575,10 @@ SkipFlag1:
 
         Dim img_h, img_w As Integer
 
-        MasterName = txtWakuFolder.Text
+        MaskLoadFolder = txtWakuFolder.Text
 
         If fname = "" Then
-            fname = StdUtilities.GetFName(Lang.LoadedSentences.VI129, MasterName, "BMP")
+            fname = StdUtilities.GetFName(Lang.LoadedSentences.VI129, MaskLoadFolder, "BMP")
             If fname = "" Then Exit Function
         End If
 
@@ -587,7 +587,7 @@ SkipFlag1:
             Return -1
         End If
 
-        MasterName = StdUtilities.DeleteStrAfterCharX(fname, "\")
+        MaskLoadFolder = StdUtilities.DeleteStrAfterCharX(fname, "\")
 
         Dim maskedImage() As Byte
 

@@ -207,8 +207,8 @@ Partial Public Class FrmMain
             End If
         End If
 
-        OcrFontName = txtWakuFolder.Text
-        Dim folder = StdUtilities.GetFName(Lang.LoadedSentences.VI146, OcrFontName, "JPGBMP")
+        MasterOpenFolder = txtWakuFolder.Text
+        Dim folder = StdUtilities.GetFName(Lang.LoadedSentences.VI146, MasterOpenFolder, "JPGBMP")
         ' An empty name means the dialog was cancelled.
         If folder = "" Then Exit Function
         If OpenMasterAndSettings(folder) Then Exit Function
@@ -534,10 +534,10 @@ Partial Public Class FrmMain
             SaveMasterImage2("")
         End If
 
-        OcrResultText = txtWakuFolder.Text
+        NewMasterFolder = txtWakuFolder.Text
         ' An empty name means the dialog was cancelled. The new master is captured, saved, then
         ' reopened so all state is reloaded from the new files.
-        Dim folder = StdUtilities.MakeFName(Lang.LoadedSentences.VI152, OcrResultText, "JPGBMP")
+        Dim folder = StdUtilities.MakeFName(Lang.LoadedSentences.VI152, NewMasterFolder, "JPGBMP")
         If folder = "" Then Exit Sub
         CaptureMasterImage()
         SaveMasterImage(folder)

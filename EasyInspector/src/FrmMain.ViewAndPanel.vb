@@ -221,25 +221,25 @@ Partial Public Class FrmMain
     End Sub
 
     Private Sub SaveMasterImage(Optional ByVal fileName As String = "")
-        DutName = txtWakuFolder.Text
+        MasterSaveFolder = txtWakuFolder.Text
         ' An empty name opens the save dialog, and an empty result means it was cancelled.
         If fileName = "" Then fileName =
-            StdUtilities.MakeFName(Lang.LoadedSentences.VI131, DutName, "JPGBMP")
+            StdUtilities.MakeFName(Lang.LoadedSentences.VI131, MasterSaveFolder, "JPGBMP")
         If fileName = "" Then Exit Sub
 
         ImageProcessor.SaveBytesAsImage(InspectionEngine.PatternImageBytes, fileName, InspectionEngine.ImageSize.Width, InspectionEngine.ImageSize.Height, 100)
-        DutName = StdUtilities.DeleteStrAfterCharX(fileName, "\")
+        MasterSaveFolder = StdUtilities.DeleteStrAfterCharX(fileName, "\")
     End Sub
 
     Private Sub Btn_MaskSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
         Handles Btn_MaskSave.Click
 
-        LampName = txtWakuFolder.Text
-        Dim filename As String = StdUtilities.MakeFName(Lang.LoadedSentences.VI132, LampName, "BMP")
+        MaskSaveFolder = txtWakuFolder.Text
+        Dim filename As String = StdUtilities.MakeFName(Lang.LoadedSentences.VI132, MaskSaveFolder, "BMP")
         If filename = "" Then Exit Sub
 
         ImageProcessor.SaveBytesAsImage(InspectionEngine.MaskImageBytes, filename, InspectionEngine.ImageSize.Width, InspectionEngine.ImageSize.Height, 100)
-        LampName = StdUtilities.DeleteStrAfterCharX(filename, "\")
+        MaskSaveFolder = StdUtilities.DeleteStrAfterCharX(filename, "\")
     End Sub
 
     Private Sub Btn_MaskRotShift_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn_MaskRotShift.Click
@@ -529,14 +529,14 @@ TryAgain:
             Exit Sub
         End If
 
-        If GaugeName = "" Then GaugeName = InspectionEngine.AppRootDir
+        If TableCsvFolder = "" Then TableCsvFolder = InspectionEngine.AppRootDir
         Dim filename As String =
             StdUtilities.MakeFName(Lang.LoadedSentences.VI136,
-                          GaugeName, "CSV")
+                          TableCsvFolder, "CSV")
 
         If filename = "" Then Exit Sub
 
-        GaugeName = StdUtilities.DeleteStrAfterCharX(filename, "\")
+        TableCsvFolder = StdUtilities.DeleteStrAfterCharX(filename, "\")
 
         Dim y As Integer
         Dim x As Integer
@@ -572,10 +572,10 @@ TryAgain:
 
         Dim w As Integer = InspectionEngine.ImageSize.Width
         Dim h As Integer = InspectionEngine.ImageSize.Height
-        PresetName = txtWakuFolder.Text
+        InspectFileFolder = txtWakuFolder.Text
 
         If fileName = "" Then fileName =
-            StdUtilities.GetFName(Lang.LoadedSentences.VI137, PresetName, "JPGBMP")
+            StdUtilities.GetFName(Lang.LoadedSentences.VI137, InspectFileFolder, "JPGBMP")
 
         If fileName = "" Then Exit Function
 
@@ -583,7 +583,7 @@ TryAgain:
         Dim time As DateTime = Now
         Btn_Snap.Enabled = False
 
-        PresetName = StdUtilities.DeleteStrAfterCharX(fileName, "\")
+        InspectFileFolder = StdUtilities.DeleteStrAfterCharX(fileName, "\")
 
         ' The buffer holds 3 bytes per pixel at the engine image size. VB gives the upper bound,
         ' hence the -1. For example, 640 x 480 gives 921,600 bytes.
