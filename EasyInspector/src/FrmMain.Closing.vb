@@ -27,7 +27,7 @@ Partial Public Class FrmMain
     ''' The checks run in priority order and the first match wins, so with several flags set only
     ''' the earliest code is returned. Returns Nothing when no camera flag is set.
     ''' </summary>
-    Friend Function GetModeCode() As String
+    Friend Function GetCameraTypeCode() As String
         If IsBaumer Or IsBaumerHardTrigger Then
             Return "BM"
         End If
@@ -187,7 +187,7 @@ Partial Public Class FrmMain
         End If
 
         ' Only the first matching camera type is released, following nearly the same priority as
-        ' GetModeCode.
+        ' GetCameraTypeCode.
         If IsEpix Then
             FrameGrabber.StopLive()
             FrameGrabber.CloseCamera()

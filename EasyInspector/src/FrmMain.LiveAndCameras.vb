@@ -92,7 +92,7 @@ Partial Public Class FrmMain
 
     End Sub 'bgwListener_DoWork
 
-    Private Sub OnTimerElapsed(ByVal sender As Object, ByVal e As System.EventArgs) Handles pr_tabProfItemSelect.SelectedIndexChanged
+    Private Sub pr_tabProfItemSelect_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles pr_tabProfItemSelect.SelectedIndexChanged
         UpdateMeasureOverlay(True)
     End Sub
 
@@ -395,7 +395,7 @@ Partial Public Class FrmMain
         Return scale
     End Function
 
-    Private Sub OnZoomIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Pnl_Pic.ClientSizeChanged
+    Private Sub Pnl_Pic_ClientSizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Pnl_Pic.ClientSizeChanged
         ApplyZoomLevel(cboZoom.SelectedIndex)
     End Sub
 

@@ -1065,7 +1065,7 @@ goIOTypeCheck:
             Me.Text = Me.Text & " (" & InspectionEngine.ImageSize.Width.ToString & "x" & InspectionEngine.ImageSize.Height.ToString & ")"
 
         End If
-        Me.Text = Me.Text & " " & GetModeCode()
+        Me.Text = Me.Text & " " & GetCameraTypeCode()
 
         ' First digit is the OS and second the process: "6" for 64-bit, "3" for 32-bit. A 32-bit
         ' process on 64-bit Windows gives "63".

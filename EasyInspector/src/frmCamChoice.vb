@@ -27,7 +27,7 @@ Public Class frmCamChoice
     End Sub
 
     Private Sub frmCamChoice_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
-        Select Case My.Forms.FrmMain.GetModeCode()
+        Select Case My.Forms.FrmMain.GetCameraTypeCode()
 
             ' BM, EP and unknown codes check nothing, so the designer default, Basler, stays
             ' selected.

@@ -130,7 +130,7 @@ Public Class BaslerCameraTests
     <Fact>
     Public Sub LiveViewMasterInspectionAndExposure()
         TestApp.Ui(Sub()
-                       Assert.Equal("BL", program.Main.GetModeCode())
+                       Assert.Equal("BL", program.Main.GetCameraTypeCode())
                        program.LiveMasterInspectExposure(20000, 7)
                    End Sub)
     End Sub
@@ -193,7 +193,7 @@ Public Class ICubeCameraTests
     <Fact>
     Public Sub LiveViewMasterInspectionAndExposure()
         TestApp.Ui(Sub()
-                       Assert.Equal("IC", program.Main.GetModeCode())
+                       Assert.Equal("IC", program.Main.GetCameraTypeCode())
                        program.LiveMasterInspectExposure(250, 40)
                    End Sub)
     End Sub
@@ -228,7 +228,7 @@ Public Class CameraTypeTests
     <Fact>
     Public Sub TeliLiveViewMasterInspectionAndExposure()
         Run("TELI_SW", Sub(p)
-                           Assert.Equal("TL", p.Main.GetModeCode())
+                           Assert.Equal("TL", p.Main.GetCameraTypeCode())
                            p.LiveMasterInspectExposure(5000, 6)
                        End Sub)
     End Sub
@@ -240,7 +240,7 @@ Public Class CameraTypeTests
     <Fact>
     Public Sub BaumerLiveViewMasterAndInspection()
         Run("TXG", Sub(p)
-                       Assert.Equal("BM", p.Main.GetModeCode())
+                       Assert.Equal("BM", p.Main.GetCameraTypeCode())
                        Assert.True(p.LiveAndReady(), "live view")
                        p.Main.Btn_MasterRefresh.PerformClick()
                        Assert.True(CameraProgram.MasterIsPicture(), "master")
@@ -261,7 +261,7 @@ Public Class CameraTypeTests
     <Fact>
     Public Sub FrameGrabberLiveViewMasterAndInspection()
         Run("EPIX", Sub(p)
-                        Assert.Equal("EP", p.Main.GetModeCode())
+                        Assert.Equal("EP", p.Main.GetCameraTypeCode())
                         Dim view As PictureBox = p.Main.Pic_View
                         Using shot As New Bitmap(view.Width, view.Height)
                             view.DrawToBitmap(shot, New Rectangle(0, 0, view.Width, view.Height))
@@ -319,7 +319,7 @@ Public Class CameraTypeTests
             Dim settings As String = "<?xml version=""1.0""?><KensaPar_Com xmlns:xsd=""http://www.w3.org/2001/XMLSchema"" xmlns:xsi=""http://www.w3.org/2001/XMLSchema-instance"">" &
                 "<txtNWCamURL>" & url & "</txtNWCamURL><txtNWCamID>inspector</txtNWCamID><txtNWCamPasswd>secret</txtNWCamPasswd></KensaPar_Com>"
             Run("NETWORK_CAM", Sub(p)
-                                   Assert.Equal("NW", p.Main.GetModeCode())
+                                   Assert.Equal("NW", p.Main.GetCameraTypeCode())
                                    Assert.True(p.LiveAndReady(), "live view")
                                    p.Main.Btn_MasterRefresh.PerformClick()
                                    Assert.True(CameraProgram.MasterIsPicture(), "master")
@@ -342,7 +342,7 @@ Public Class CameraTypeTests
     Public Sub NoCameraModeWhenDirectShowOrTheCameraIsMissing()
         For Each start As String() In {New String() {"BASLER_HW", "DS"}, New String() {"BASLER_SW", Nothing}}
             Run(start(0), Sub(p)
-                              Assert.Equal(start(1), p.Main.GetModeCode())
+                              Assert.Equal(start(1), p.Main.GetCameraTypeCode())
                               Assert.True(EasyInspector.My.MyProject.Forms.FrmNoCamMode.Visible)
                               Assert.False(p.Main.btnNewMaster.Enabled)
                               Assert.False(p.Main.Btn_MasterRefresh.Enabled)
