@@ -433,15 +433,10 @@ namespace Basler
                     {
                         throw new Exception("Failed to find the buffer associated with the handle returned in grab result.");
                     }
-                    int b = CallBack();
-                    // The buffer goes back to the queue here when the callback returns 0. Any
-                    // other return, or a status other than Grabbed, requeues it below.
-                    if (b == 0)
-                    {
-                        Pylon.StreamGrabberQueueBuffer(hGrabber, grabResult.hBuffer, context);
-                        return;
-                    }
+                    CallBack();
                 }
+                // The buffer goes back to the queue whatever the callback returns and whatever
+                // the grab status was.
                 Pylon.StreamGrabberQueueBuffer(hGrabber, grabResult.hBuffer, context);
                 return;
             }

@@ -21,7 +21,6 @@ class CModel
             using (FileStream fs = new FileStream(filename, FileMode.Open))
             {
                 mp = (CModelParam)serializer.Deserialize(fs);
-                fs.Close();
             }
             return mp;
         }

@@ -765,7 +765,6 @@ namespace Teli
                 if (this.IsHandleCreated == true)
                     pictureBox.Image = bmp;
             }
-            event_processing = false;
 		}
 		#endregion
 
