@@ -80,6 +80,9 @@ Partial Module CameraController
                             Else
                                 MsgBox("Error {0} while setImage. " + error_AP.ToString)
                             End If
+                            If error_AP <> 1 Then
+                                BGAPI.EntryPoint.releaseImage(image_AP1)
+                            End If
                         Else
                             MsgBox("Error {0} while createImage. " + error_AP.ToString)
                         End If
@@ -88,6 +91,9 @@ Partial Module CameraController
                     End If
                 Else
                     MsgBox("init_camera Errorcode: " + error_AP.ToString)
+                End If
+                If error_AP <> 1 Then
+                    release_systems(m_system_count_AP1, m_system_AP0)
                 End If
             Else
                 MsgBox("init_systems Errorcode: " + error_AP.ToString)
@@ -177,17 +183,17 @@ Partial Module CameraController
     End Function
 
     ''' <summary>
-    ''' If setImage fails, this returns IntPtr.Zero instead of an image pointer.
+    ''' If getImage or setImage fails, this returns IntPtr.Zero instead of an image pointer.
     ''' </summary>
     Friend Function CaptureFrame() As IntPtr
         Dim result_AP As Integer = 0
 
-        result_AP = cam_AP.getImage(image_AP1, 1000)
+        Dim get_result_AP As Integer = cam_AP.getImage(image_AP1, 1000)
 
         'Setting the image again is necessary to grab the next image 
         'Otherwise the system repeats sending the same image, but each getImage resets the timeout, too
         result_AP = cam_AP.setImage(image_AP1)
-        If result_AP <> 1 Then
+        If result_AP <> 1 OrElse get_result_AP <> 1 Then
             Return Nothing
         End If
 
@@ -226,6 +232,7 @@ Partial Module CameraController
             MsgBox("Failed to release a camera." + vbNewLine + ex.Message)
 
         End Try
+        Return error_AP
 
     End Function
 
@@ -305,6 +312,7 @@ Partial Module CameraController
                     MsgBox("\n")
 
                     MsgBox("getDeviceInformation Errorcode: " + error_AP.ToString)
+                    system_AP(system_number_AP).releaseCamera(camera_AP)
                     Return 0
                 End If
 
@@ -315,6 +323,7 @@ Partial Module CameraController
         Next
 
         next_cam_AP = 0
+        error_AP = 0
         For system_number_AP = 0 To system_count_AP - 1
             For camera_number_AP = 0 To camera_count_AP(system_number_AP) - 1
                 next_cam_AP = next_cam_AP + 1
