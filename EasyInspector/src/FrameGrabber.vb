@@ -284,6 +284,7 @@ Module FrameGrabber
         ' Closes any earlier session before opening, so a second OpenCamera starts from a closed
         ' board. This runs even when _isOpen is False, and its result is ignored.
         PXD_PIXCICLOSE()
+        _isOpen = False
         Dim ret As Int32
         Dim driverParms As String = ""
         Dim formatName As String = ""
@@ -332,7 +333,7 @@ Module FrameGrabber
     ''' </summary>
     Friend Function StartLive() As Int32
         Dim ret As Int32 = PXD_GOLIVE(1, 1)
-        ret = PXD_IMAGEBDIM()
+        PXD_IMAGEBDIM()
         If ret < 0 Then
             MsgBox(("SV9T.LiveStart() ret = " & ret.ToString), MsgBoxStyle.OkOnly, Nothing)
         End If
