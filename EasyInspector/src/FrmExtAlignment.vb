@@ -101,8 +101,8 @@ Public Class frmExtAlignment
                 ' A single target forces the count to 1 and locks the count controls.
                 If method = 0 Then
                     al360_chkKosuu.Enabled = False
-                    al360_nudKosuu.Enabled = False
                     al360_chkKosuu.Checked = True
+                    al360_nudKosuu.Enabled = False
                     al360_nudKosuu.Value = 1
                 Else
                     al360_chkKosuu.Enabled = True
@@ -114,8 +114,8 @@ Public Class frmExtAlignment
 
                 If method = 2 Then
                     al2D_chkKosuu.Enabled = False
-                    al2D_nudKosuu.Enabled = False
                     al2D_chkKosuu.Checked = True
+                    al2D_nudKosuu.Enabled = False
                     al2D_nudKosuu.Value = 1
                 Else
                     al2D_chkKosuu.Enabled = True
