@@ -357,7 +357,7 @@ Partial Public Class FrmMain
                 End Select
             Case "c"
                 'ブロブ計算(先頭と末尾の座標は同じ幅をもつので)
-                InspectionEngine.InspectionResults(frameIndex).Values(5) = (edgePoints(0, 1) - edgePoints(0, 0) + (edgePoints(1, 2) - edgePoints(1, 3)) / 2) * InspectionEngine.InspectionParamsList(frameIndex).da_lencalib
+                InspectionEngine.InspectionResults(frameIndex).Values(5) = ((edgePoints(0, 1) - edgePoints(0, 0) + (edgePoints(1, 3) - edgePoints(1, 2))) / 2) * InspectionEngine.InspectionParamsList(frameIndex).da_lencalib
 
                 ' The blob center uses the point sets of all four edges. This kind therefore
                 ' relies on da_itemname having "a" at position 3, because with fewer edges the
@@ -458,6 +458,8 @@ Partial Public Class FrmMain
                 ' A 15 x 15 circle starting 7 pixels up and left of the intersection pixel is
                 ' centred on it.
                 crossGraphics.DrawEllipse(crossPen, CInt(crossPoint.X) - 7, CInt(crossPoint.Y) - 7, 15, 15)
+                crossPen.Dispose()
+                crossGraphics.Dispose()
             End If
 
             ' This replaces any X/Y result set above, so the X and Y ranges judge the intersection
@@ -538,9 +540,9 @@ Partial Public Class FrmMain
                     guideGraphics.DrawLine(guidePen, waku_left, waku_top + CType((edgePoints(1, 2) + edgePoints(1, 3)) / 2, Integer), waku_left + frameWidth, waku_top + CType((edgePoints(1, 2) + edgePoints(1, 3)) / 2, Integer))
                     guideGraphics.DrawLine(guidePen, waku_left + CType((edgePoints(0, 0) + edgePoints(0, 1)) / 2, Integer), waku_top, waku_left + CType((edgePoints(0, 0) + edgePoints(0, 1)) / 2, Integer), waku_top + frameHeight)
                 End If
-                guidePen.Dispose()
-                guideGraphics.Dispose()
             End If
+            guidePen.Dispose()
+            guideGraphics.Dispose()
         End If
 
         '描画完了

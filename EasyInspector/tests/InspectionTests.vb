@@ -291,6 +291,10 @@ Public Class MethodTests
                                       common(p) : p.da_itemname = "rx---"   ' circle: radius and centre
                                       p.waku_left = 400 : p.waku_top = 170 : p.waku_right = 540 : p.waku_bottom = 310
                                       p.da_chk_jud_x = True : p.da_txt_range_xl = "49" : p.da_txt_range_xh = "51"
+                                  End Sub,
+                                  Sub(p)
+                                      common(p) : p.da_itemname = "c--ab"   ' blob: the square's four edges
+                                      p.waku_left = 80 : p.waku_right = 320 : p.waku_top = 100 : p.waku_bottom = 340
                                   End Sub)
                        Assert.Equal(0, Snap(Picture(0, 0)))
                        Assert.Equal(200, Result().values(0))
@@ -298,6 +302,9 @@ Public Class MethodTests
                        Assert.InRange(Result(1).values(2), 89.5, 90.5)
                        Assert.Equal(50, Result(2).values(0))
                        Assert.Equal(470, Result(2).values(3))
+                       ' The blob's size is the mean of its width and height, about the square's 200.
+                       Assert.Equal((Result(3).values(0) + Result(3).values(1)) / 2, Result(3).values(5))
+                       Assert.InRange(Result(3).values(5), 198, 202)
                        ' The range decides.
                        Par().da_txt_range_xh = "199.5"
                        Assert.Equal(1, Snap(Picture(0, 0)))
