@@ -53,7 +53,7 @@ Partial Public Class FrmMain
                 midPoints(i).Y = centers(i)
             Next i
         End If
-        ReDim states(points1.Length - 1)
+        ReDim Preserve states(points1.Length - 1)
         For i = 0 To points1.Length - 1
             ' The band is compared with the sample index i, not the coordinate value, so
             ' rangeStart and rangeEnd are in index units.
@@ -335,7 +335,7 @@ Partial Public Class FrmMain
         ReDim cells(cellCount)
         '結果のカウントを１としてループ
         Dim index As Integer
-        For index = 0 To (UBound(points, 1) - 1) / 2
+        For index = 0 To UBound(points, 1)
             For angleIndex = 0 To angleCount * angleStep - 1
                 Dim offsetX As Double  '補正後の座標（中心が原点）
                 Dim offsetY As Double  '補正後の座標（中心が原点）
