@@ -16,6 +16,7 @@ Partial Public Class FrmMain
         ' frame's params first.
         If Pnl_Settings.Visible AndAlso InspectionEngine.CaptureFormToParams(Me, SelectedFrameIndex) <> 0 Then
 
+            CurrentState = CurrentState And Not &H1US
             Return -1
 
         End If
@@ -429,6 +430,7 @@ nextExtAligment:
                 okPen.Dispose()
                 ngPen.Dispose()
                 gr.Dispose()
+                labelFont.Dispose()
 
                 Pic_DUT.Invalidate()
 
@@ -437,6 +439,7 @@ nextExtAligment:
                 Dim viewBitmap24 As Bitmap = ImageProcessor.CopyBMP32toBMP24(viewBitmap32)
                 ImageProcessor.CopyBitmap24ToByteArray(viewBitmap24, resultBytes)
                 viewBitmap32.Dispose()
+                viewBitmap24.Dispose()
 
             End If
             '全点検：画像に枠とNGマーク、番号描画　ここまで
@@ -621,6 +624,7 @@ nextExtAligment:
             Dim flipBitmap24 As Bitmap = ImageProcessor.CopyBMP32toBMP24(flipBitmap32)
             ImageProcessor.CopyBitmap24ToByteArray(flipBitmap24, resultBytes)
             flipBitmap32.Dispose()
+            flipBitmap24.Dispose()
         End If
 
         ' While the hold form is shown, the run is always NG.
@@ -999,7 +1003,7 @@ Done_kensa:
         ' With extended alignment, loop back for the next position unless the operator halted
         ' a failing visual check, by stop-on-fail or answer 2. The forced collections release
         ' the bitmaps of the finished pass before the next alignment.
-        If InspectionEngine.InspectionParamsList(0).extal_chkenable Then
+        If InspectionEngine.InspectionParamsList(0).extal_chkenable AndAlso Not IsNothing(extalalgn_cls) Then
             extal_cnt += 1
             If extal_cnt < extalalgn_cls.Positions.Length Then
                 'ゴミ収集後にアライメント画像を更新
@@ -1039,7 +1043,6 @@ Done_kensa:
                     algntoohidoku = True
                 Else
                     txtExtAlNumber.BackColor = Color.SkyBlue
-                    algntoohidoku = False
                 End If
             End If
 
