@@ -114,11 +114,11 @@ but_end:
     End Sub
     Private Sub OpenSerialPort(ByVal portName As String)
         Try
-            SP.PortName = portName
-
             If SP.IsOpen Then
                 MsgBox(Lang.LoadedSentences.VI163 & SP.PortName & Lang.LoadedSentences.VI164)
+                Exit Sub
             End If
+            SP.PortName = portName
             SP.Open()
             ' Mono's SerialPort never raises DataReceived; there a worker waits for the input.
             If Type.GetType("Mono.Runtime") IsNot Nothing Then
@@ -618,7 +618,6 @@ sw_end:
                                             .Width = .Left + .Width - e.X
                                             .Left = e.X
                                         End If
-                                        If e.Y < ey Then .Height = e.Y - .Top
                                     Case 8
                                         Me.Pic_Master.Cursor = Cursors.SizeWE
                                         If e.X > sx And LimitWidthPixel < (.Left + .Width - e.X) Then
