@@ -49,11 +49,13 @@ Partial Public Class FrmMain
         'Start Listening
         listener.Start()
 
+        Try
         'Enter the listening loop.
         Do While True
 
             'Accept the connection. 
             Dim client As TcpClient = listener.AcceptTcpClient
+            Try
             Dim networkStream As NetworkStream = client.GetStream()
 
             Dim ms As New System.IO.MemoryStream
@@ -72,7 +74,7 @@ Partial Public Class FrmMain
                 If Not networkStream.DataAvailable Then Exit Do
 
             Loop
-            If numberOfBytesRead = 0 Then Exit Do
+            If numberOfBytesRead = 0 Then Continue Do
 
             Dim strMsg As String = encoding.GetString(ms.ToArray)
             ms.Close()
@@ -85,8 +87,15 @@ Partial Public Class FrmMain
             networkStream.Write(bufferOut, 0, bufferOut.Length)
             client.Close()
 
+            Catch ex As System.IO.IOException
+            Finally
+                client.Close()
+            End Try
 
         Loop
+        Finally
+            listener.Stop()
+        End Try
 
         MsgBox("The connection has been disconnected.")
 
@@ -522,7 +531,10 @@ Partial Public Class FrmMain
         MasterSaveAsFolder = txtWakuFolder.Text
         CurrentState = CurrentState Or 1US
         fileName = StdUtilities.MakeFName(Lang.LoadedSentences.VI150, MasterSaveAsFolder, "JPGBMP")
-        If fileName = "" Then Exit Sub
+        If fileName = "" Then
+            CurrentState = CurrentState And Not 1US
+            Exit Sub
+        End If
         SaveMasterImage2(fileName)
         txtMasterGazou.Text = StdUtilities.DeletePathNameFromFileName(fileName)
         txtWakuFolder.Text = StdUtilities.DeleteStrAfterCharX(fileName, "\")
@@ -574,6 +586,8 @@ Partial Public Class FrmMain
 
             End If
         Catch ex As Exception
+            tmr_IOChk.Enabled = False
+            CameraInterface = 0
         End Try
 
 

@@ -129,6 +129,10 @@ Public Class RemoteTests
                        Assert.Equal("1" & vbCrLf, AskSocket(SocketProgram.Port, "T1," & FailingPicture(program.Root) & vbCrLf))
                        Assert.Equal("ECHO" & vbCrLf, AskSocket(SocketProgram.Port, "ECHO"))
                        Assert.Equal("-1" & vbCrLf, AskSocket(SocketProgram.Port, "NOSUCHCOMMAND" & vbCrLf))
+                       ' A client that closes without a word leaves the link serving the next one.
+                       Using silent As New TcpClient("127.0.0.1", SocketProgram.Port)
+                       End Using
+                       Assert.Equal("ECHO" & vbCrLf, AskSocket(SocketProgram.Port, "ECHO"))
                    End Sub)
     End Sub
 
