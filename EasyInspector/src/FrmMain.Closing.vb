@@ -37,7 +37,7 @@ Partial Public Class FrmMain
         If BaslerActive Or IsBaslerHardTrigger Then
             Return "BL"
         End If
-        If CubeActive Then
+        If CubeActive Or IsICubeHardTrigger Then
             Return "IC"
         End If
         If IsTeli Or IsTeliHardTrigger Then
