@@ -566,7 +566,7 @@ Partial Public Class FrmMain
                 offsetX(angleIndex) = radii(radiusIndex) * Cos(angleStep * angleIndex * degToRad)
                 offsetY(angleIndex) = radii(radiusIndex) * Sin(angleStep * angleIndex * degToRad)
             Next angleIndex
-            For pointIndex = 0 To edgePoints.Length / 2 - 1
+            For pointIndex = 0 To edgePoints.Length - 1
                 For angleIndex = 0 To angleCount Step angleIncrement
                     posX = edgePoints(pointIndex).X + offsetX(angleIndex)
                     posY = edgePoints(pointIndex).Y + offsetY(angleIndex)
