@@ -201,9 +201,13 @@ Partial Public Class FrmSettings
                     myipaddr.lstIPAddr.Items.Add(addr.ToString)
                 End If
             Next
-            myipaddr.lstIPAddr.SelectedIndex = 0
-            myipaddr.ShowDialog()
-            txtSocetIP.Text = myipaddr.lstIPAddr.Text
+            If myipaddr.lstIPAddr.Items.Count = 0 Then
+                MsgBox(Lang.LoadedSentences.SE005, vbInformation)
+            Else
+                myipaddr.lstIPAddr.SelectedIndex = 0
+                myipaddr.ShowDialog()
+                txtSocetIP.Text = myipaddr.lstIPAddr.Text
+            End If
             ' A form shown with ShowDialog is not disposed when it closes, so it is disposed here
             ' explicitly.
             myipaddr.Dispose()
@@ -269,6 +273,8 @@ Partial Public Class FrmSettings
             cboSocketDelimiter.Enabled = False
             txtTxtExchCommand.Enabled = False
             txtTxtExchResp.Enabled = False
+            btnCommTxtCmd.Enabled = False
+            btnCommTxtResp.Enabled = False
             cboComPort.Enabled = True
         End If
     End Sub
