@@ -16,7 +16,8 @@ Partial Public Class FrmSettings
     Private Sub cboCamRotFlip_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboCamRotFlip.SelectedIndexChanged
         If cboCamRotFlip.SelectedIndex > 0 Then
             If chkResolArb.Checked Then
-                If CInt(txtResolH.Text) Mod 4 = 0 Then
+                Dim resolH As Integer
+                If Integer.TryParse(txtResolH.Text, resolH) AndAlso resolH Mod 4 = 0 Then
                     Exit Sub
                 End If
             Else
@@ -159,14 +160,14 @@ Partial Public Class FrmSettings
                 MessageBox.Show(Lang.LoadedSentences.SE063 + vbNewLine + outputDir)
             End If
             If withScreenshots Then
+                ' Current values kept so they can be put back after the run.
+                Dim kekkaGazouFmt As Integer = Me.cboKekkagazouJpegQuality.SelectedIndex
+                Dim oldStrPathOK As String = Me.txtKekkaGazouPathOk.Text
+                Dim oldStrPathNG As String = Me.txtKekkaGazouPathNg.Text
+                Dim oldChkHozonOK As Boolean = Me.Chk_HozonOK.Checked
+                Dim oldChkHozonNG As Boolean = Me.Chk_HozonNG.Checked
+                Dim id_SaveImgItem As Integer = Me.cboSaveImgItem.SelectedIndex
                 Try
-                    ' Current values kept so they can be put back after the run.
-                    Dim kekkaGazouFmt As Integer = Me.cboKekkagazouJpegQuality.SelectedIndex
-                    Dim oldStrPathOK As String = Me.txtKekkaGazouPathOk.Text
-                    Dim oldStrPathNG As String = Me.txtKekkaGazouPathNg.Text
-                    Dim oldChkHozonOK As Boolean = Me.Chk_HozonOK.Checked
-                    Dim oldChkHozonNG As Boolean = Me.Chk_HozonNG.Checked
-                    Dim id_SaveImgItem As Integer = Me.cboSaveImgItem.SelectedIndex
                     ' Result saving is redirected for one run: both OK and NG saving on, quality
                     ' index 9, save item index 2, both paths set to outputDir.
                     Me.cboKekkagazouJpegQuality.SelectedIndex = 9
@@ -176,14 +177,15 @@ Partial Public Class FrmSettings
                     Me.Chk_HozonNG.Checked = True
                     Me.cboSaveImgItem.SelectedIndex = 2
                     My.Forms.FrmMain.RunInspection(0)
+                Catch exception As Exception
+                    MessageBox.Show("Inspection failed while saving support data." + vbNewLine + exception.Message)
+                Finally
                     cboKekkagazouJpegQuality.SelectedIndex = kekkaGazouFmt
                     txtKekkaGazouPathOk.Text = oldStrPathOK
                     txtKekkaGazouPathNg.Text = oldStrPathNG
                     Chk_HozonOK.Checked = oldChkHozonOK
                     Chk_HozonNG.Checked = oldChkHozonNG
                     Me.cboSaveImgItem.SelectedIndex = id_SaveImgItem
-                Catch exception As Exception
-                    MessageBox.Show("Inspection failed while saving support data." + vbNewLine + exception.Message)
                 End Try
             End If
             Me.Enabled = True
@@ -208,13 +210,16 @@ Partial Public Class FrmSettings
     Private Function GetProcessorDetails() As String
         Try
             Dim str As String = ""
-            Dim searcher As New ManagementObjectSearcher("SELECT * FROM Win32_Processor")
-            For Each obj As ManagementObject In searcher.Get
-                str = str & "    CreationClassName:" & obj.Item("CreationClassName").ToString() & vbNewLine
-                str = str & "    MaxClockSpeed:" & obj.Item("MaxClockSpeed").ToString() & vbNewLine
-                str = str & "    ExtClock[MHz]:" & obj.Item("ExtClock").ToString() & vbNewLine
-                str = str & "    Caption:" & obj.Item("Caption").ToString() & vbNewLine
-            Next
+            Using searcher As New ManagementObjectSearcher("SELECT * FROM Win32_Processor")
+                Using results As ManagementObjectCollection = searcher.Get
+                    For Each obj As ManagementObject In results
+                        str = str & "    CreationClassName:" & obj.Item("CreationClassName").ToString() & vbNewLine
+                        str = str & "    MaxClockSpeed:" & obj.Item("MaxClockSpeed").ToString() & vbNewLine
+                        str = str & "    ExtClock[MHz]:" & obj.Item("ExtClock").ToString() & vbNewLine
+                        str = str & "    Caption:" & obj.Item("Caption").ToString() & vbNewLine
+                    Next
+                End Using
+            End Using
             Return str
         Catch
             Return "Error"
@@ -322,7 +327,7 @@ Partial Public Class FrmSettings
                     parts = bkInfostr.Split(","c)
                     datestr = parts(0).Trim()
                     ' MM/dd/yyyy HH:mm:ss
-                    If Not DateTime.TryParseExact(datestr, "MM/dd/yyyy HH:mm:ss", Nothing,
+                    If Not DateTime.TryParseExact(datestr, "MM/dd/yyyy HH:mm:ss", CultureInfo.InvariantCulture,
                                           DateTimeStyles.AllowWhiteSpaces, dtCreate) Then
                         ' Current-culture parse for text not in the exact invariant format.
                         If Not DateTime.TryParse(datestr, dtCreate) Then
