@@ -178,6 +178,7 @@ Public Class ICube
             rv = ICubeApi.ICubeSDK_SetTrigger(A_SN, trigger_mode)
             If rv <> 0 Then
                 System.Windows.Forms.MessageBox.Show("Error SetTrigger", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                Return False
             End If
 
         Catch ex As Exception
@@ -280,6 +281,7 @@ Public Class ICube
 
         If rv <> 0 Then
             System.Windows.Forms.MessageBox.Show("Error Start", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            Return False
         End If
         Return True
     End Function
