@@ -429,7 +429,7 @@ Public Class ICube
         Try
             If min_max_step_current = "current" Then
                 '--- current
-                Dim gain As Long
+                Dim gain As Integer
                 If ICubeApi.ICubeSDK_GetCamParameter(A_SN, ICubeApi.NewCamParameter.CAM_PARAM_GAIN, gain) <> 0 Then
                     System.Windows.Forms.MessageBox.Show("Error GetGain", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     Return (-1)

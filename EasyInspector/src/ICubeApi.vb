@@ -508,7 +508,7 @@ Public Class ICubeApi
 
 
     <System.Runtime.InteropServices.DllImport("ICubeSDK64", entrypoint:="ICubeSDK_SetResolutionParam", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)> _
-    Public Shared Function ICubeSDK_SetResolutionParam(ByVal nCamIndex As Long, ByVal ImgHandle As Long, ByVal Preview As Long, ByVal Callback As Long) As Long
+    Public Shared Function ICubeSDK_SetResolutionParam(ByVal nCamIndex As Long, ByVal ImgHandle As Long, ByVal Preview As Long, ByVal Callback As Long) As Integer
     End Function
 
 
@@ -581,7 +581,7 @@ Public Class ICubeApi
 
 
     <System.Runtime.InteropServices.DllImport("ICubeSDK64", entrypoint:="ICubeSDK_GetCamParameter", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)> _
-    Public Shared Function ICubeSDK_GetCamParameter(ByVal nCamIndex As Integer, ByVal Type As Integer, ByRef Value As Long) As Integer
+    Public Shared Function ICubeSDK_GetCamParameter(ByVal nCamIndex As Integer, ByVal Type As Integer, ByRef Value As Integer) As Integer
     End Function
 
 

@@ -278,7 +278,7 @@ int ICubeSDK_GetCamParameterRange(int index, int type, ParamProperty *range)
     return IC_SUCCESS;
 }
 
-int ICubeSDK_GetCamParameter(int index, int type, long *value)
+int ICubeSDK_GetCamParameter(int index, int type, int *value)
 {
     int rc = check(index);
     if (rc != IC_SUCCESS)
