@@ -208,15 +208,19 @@ Public Class InspectionEngine
                     Bln_ErrLoad = True   '2011.2.19 kensaparのバージョン間の差に対応できなくても処理続行
                 End If
 
-                ' Each numbered file is deleted right after it is read. Once the loop ends, the
-                ' only copy on disk is the combined file written below.
-                System.IO.File.Delete(lstr_fname)
                 li += 1
                 lstr_fname = ldir_dir & "\init" & StdUtilities.DelExt(ldir_fname) & "_" & Format(li + 1, "000") & ".xml"
             Loop
 
             ' Writes the combined _s.xml so the next load takes the first branch.
             SaveBackupParams(ldir_dir & "\" & ldir_fname)
+            ' The numbered files are deleted only when every file read cleanly and the combined
+            ' file now exists on disk.
+            If Not Bln_ErrLoad AndAlso System.IO.File.Exists(ldir_dir & "\" & StdUtilities.DelExt(ldir_fname) & "_s.xml") Then
+                For lk As Integer = 1 To li
+                    System.IO.File.Delete(ldir_dir & "\init" & StdUtilities.DelExt(ldir_fname) & "_" & Format(lk, "000") & ".xml")
+                Next
+            End If
         Else
             ' With no settings file at all, the setup starts with one default slot, and li = 1
             ' lets the spinner allow frame 1 only.
@@ -264,7 +268,9 @@ Public Class InspectionEngine
             InspectionParamsList(il).pixelkyoyou_blue = .Trk_B.Value
             ' Tolerances are stored multiplied by 100000, so "0.00125" is stored as 125.
             ' ApplyParamsToForm divides by the same factor.
+            If Not IsNumeric(.Txt_ToleL.Text) Then MsgBox(".Txt_ToleL.Text is not numeric.") : Return -1
             InspectionParamsList(il).txtToleL = CSng(.Txt_ToleL.Text) * 100000
+            If Not IsNumeric(.Txt_ToleU.Text) Then MsgBox(".Txt_ToleU.Text is not numeric.") : Return -1
             InspectionParamsList(il).txtToleU = CSng(.Txt_ToleU.Text) * 100000
             InspectionParamsList(il).txtNGStrL = .txtNGStrL.Text
             InspectionParamsList(il).txtNGStrU = .txtNGStrU.Text
@@ -950,11 +956,12 @@ Public Class InspectionEngine
                 angle_s = Atan0to2PI(InspectionParamsList(li).gau_pos_scalemin, InspectionParamsList(li).gau_pos_ptrrotcenter)
                 angle_e = Atan0to2PI(InspectionParamsList(li).gau_pos_scalemax, InspectionParamsList(li).gau_pos_ptrrotcenter)
                 ' The start angle moves 10° counter-clockwise and the end angle 10° clockwise, in
-                ' the sense of Atan0to2PI. Neither is wrapped back into 0..2π. A value pushed past
-                ' 2π or below 0 is therefore never crossed by any pair of outline points in the
-                ' loop below.
+                ' the sense of Atan0to2PI. Both are wrapped back into 0..2π so the outline points
+                ' in the loop below can cross them.
                 angle_s += System.Math.PI / 180 * 10
                 angle_e -= System.Math.PI / 180 * 10
+                If angle_s >= 2 * System.Math.PI Then angle_s -= 2 * System.Math.PI
+                If angle_e < 0 Then angle_e += 2 * System.Math.PI
 
                 ReDim InspectionParamsList(li).SelectedIndices(rt - rb)
                 For r = rb To rt
@@ -2578,7 +2585,7 @@ Public Class InspectionEngine
 
 
         If CommonParams.kekkagazouformat_ok_lidx = -1 Then MsgBox("kekkagazouformat_ok_lidx = -1.") : Exit Sub
-        If CommonParams.kekkagazouformat_ok_lidx = -1 Then MsgBox("kekkagazouformat_ok_lidx = -1.") : Exit Sub
+        If CommonParams.kekkagazouformat_ng_lidx = -1 Then MsgBox("kekkagazouformat_ng_lidx = -1.") : Exit Sub
         If CommonParams.comm_socket_cbo_pc = -1 Then MsgBox("comm_socket_cbo_pc = -1.") : Exit Sub
         If CommonParams.cboLang = -1 Then MsgBox("cboLang = -1.") : Exit Sub
         If CommonParams.cboSaveImgItem = -1 Then MsgBox("cboSaveImgItem = -1.") : Exit Sub
