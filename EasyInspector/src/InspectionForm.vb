@@ -19,6 +19,7 @@ Partial Public Class InspectionForm
         bmpTrim = New Bitmap(rect.Width, rect.Height, Imaging.PixelFormat.Format24bppRgb)
         Dim g As Graphics = Graphics.FromImage(bmpTrim)
         g.DrawImage(InspectionEngine.PatternBitmap, New Rectangle(0, 0, rect.Width, rect.Height), rect, GraphicsUnit.Pixel)
+        g.Dispose()
 
         If Not IsNothing(bmpDisp) Then bmpDisp.Dispose()
         ' The display bitmap is a separate clone, so binarization can replace and dispose it while
@@ -155,12 +156,12 @@ Partial Public Class InspectionForm
 
         Dim cnt As Integer = 0
 
-        ' The corners are tested on the green byte. Three or four corners below the threshold make
-        ' the reversed mode the choice.
-        If bmpTrim.GetPixel(0, 0).G < bin Then cnt += 1 'left-top
-        If bmpTrim.GetPixel(bmpTrim.Width - 1, 0).G < bin Then cnt += 1 'right-top
-        If bmpTrim.GetPixel(0, bmpTrim.Height - 1).G < bin Then cnt += 1 'left-bottom
-        If bmpTrim.GetPixel(bmpTrim.Width - 1, bmpTrim.Height - 1).G < bin Then cnt += 1 'right-bottom
+        ' The corners are tested on the target color byte. Three or four corners below the
+        ' threshold make the reversed mode the choice.
+        If TargetChannel(bmpTrim.GetPixel(0, 0)) < bin Then cnt += 1 'left-top
+        If TargetChannel(bmpTrim.GetPixel(bmpTrim.Width - 1, 0)) < bin Then cnt += 1 'right-top
+        If TargetChannel(bmpTrim.GetPixel(0, bmpTrim.Height - 1)) < bin Then cnt += 1 'left-bottom
+        If TargetChannel(bmpTrim.GetPixel(bmpTrim.Width - 1, bmpTrim.Height - 1)) < bin Then cnt += 1 'right-bottom
 
         If cnt > 2 Then
             ' In reversed mode brighter pixels are marked, so the slider is mirrored. An Otsu
@@ -191,6 +192,11 @@ Partial Public Class InspectionForm
         Else
             Return 1
         End If
+    End Function
+
+    Private Function TargetChannel(ByVal c As Color) As Byte
+        If GetTargetColor() = 2 Then Return c.R
+        Return c.G
     End Function
 
 #End Region
