@@ -45,10 +45,11 @@ Public Class LedControlForm
     ''' </summary>
     Friend Function OpenPort(ByVal COM_Port As String) As Integer
         Try
-            Me.SPLED.PortName = COM_Port
             If SPLED.IsOpen = True Then
                 MsgBox(Lang.LoadedSentences.VI163 & Me.SPLED.PortName & Lang.LoadedSentences.VI164, MsgBoxStyle.Exclamation)
+                Return 0
             End If
+            Me.SPLED.PortName = COM_Port
             Me.SPLED.Open()
 
             Return 0
