@@ -198,6 +198,7 @@ Public Class MouseRect
                 sBrush.Color = Color.FromArgb(64, 0, 255, 255)
                 g.FillPie(sBrush, paramDisp.BoundingRectangle, 360 - radiants * 180 / Math.PI, sss * 180 / Math.PI)
             End If
+            sBrush.Dispose()
             pen.Width = printsize / 2
             pen.Color = Color.Red
             ' Crosses 15 pixels wide mark the pivot and the pointer tip.
@@ -223,8 +224,10 @@ Public Class MouseRect
                 Call DrawArrow(g, paramDisp.pt_scalemid2, paramDisp.pt_pointer_rotcenter, arrowlen, arrowtick, cl)
                 g.DrawString("MID2: " + paramDisp.scalemid2.ToString, printfont, btbr, paramDisp.pt_scalemid2)
             End If
+            btbr.Dispose()
         End If
         pen.Dispose()
+        printfont.Dispose()
         g.Dispose()
         dstpbx.Invalidate()
     End Sub
@@ -244,6 +247,8 @@ Public Class MouseRect
         pen.Width = arrowtick
         pen.CustomEndCap = cap
         g.DrawLine(pen, pt4, pt3)
+        pen.Dispose()
+        cap.Dispose()
     End Sub
     Private Sub dstpbx_Paint(sender As Object, e As PaintEventArgs) Handles dstpbx.Paint
     End Sub
@@ -307,11 +312,12 @@ Public Class MouseRect
                 g.SetClip(rct)
                 g.DrawImageUnscaled(image, 0, 0, 0, 0)
                 g.ResetClip()
+                g.Dispose()
                 If bmouseMode Then
                     ' Width snaps through AlignDownTo4 but height does not. A rectangle reaching
                     ' the last column is pulled back by 4 pixels.
                     If iStart_X <= ptSht.X Then
-                        mrect.Width = AlignDownTo4(ptSht.X - mrect.X + 1) - 1
+                        mrect.Width = AlignDownTo4(ptSht.X - iStart_X + 1) - 1
                         mrect.X = iStart_X
                         If mrect.X + mrect.Width >= ImageSize.Width - 1 Then
                             mrect.Width -= 4
@@ -325,7 +331,7 @@ Public Class MouseRect
                     End If
 
                     If iStart_Y <= ptSht.Y Then
-                        mrect.Height = ptSht.Y - mrect.Y
+                        mrect.Height = ptSht.Y - iStart_Y
                         mrect.Y = iStart_Y
                     Else
                         mrect.Height = iStart_Y - ptSht.Y
