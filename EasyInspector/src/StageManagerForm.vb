@@ -120,7 +120,7 @@ Partial Public Class StageManagerForm
     ''' timeGetTime counts milliseconds since Windows started and wraps to zero after 2^32 ms,
     ''' about 49.7 days.
     ''' </summary>
-    Public Declare Ansi Function timeGetTime Lib "winmm.dll" () As Long
+    Public Declare Ansi Function timeGetTime Lib "winmm.dll" () As Integer
 
     ''' <summary>
     ''' InitializeComponent must run first, because every control field above is Nothing until
