@@ -24,9 +24,10 @@ Public Class TesseractRunner
         Dim pi As New System.Diagnostics.ProcessStartInfo(command, arg)
         pi.CreateNoWindow = True
         pi.UseShellExecute = False
-        Dim p As System.Diagnostics.Process = System.Diagnostics.Process.Start(pi)
-        ' Blocks with no timeout until the process exits.
-        p.WaitForExit()
+        Using p As System.Diagnostics.Process = System.Diagnostics.Process.Start(pi)
+            ' Blocks with no timeout until the process exits.
+            p.WaitForExit()
+        End Using
         Dim contentstr As String = ""
         Try
             Using sr As StreamReader = New StreamReader(stroutfile)
