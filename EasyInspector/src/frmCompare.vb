@@ -141,6 +141,8 @@ Public Class frmCompare
                 ' The arrow runs from the top edge straight down to 5 pixels above posStart, on
                 ' the result copy only.
                 g1.DrawLine(p, posStart.X - p_rectWaku.X, 0, posStart.X - p_rectWaku.X, posStart.Y - p_rectWaku.Y - 5)
+                p.Dispose()
+                adjCap.Dispose()
             End If
 
             Call ShowCompareImages()
