@@ -61,6 +61,8 @@ Public Class frmDIO_C
 
         Dim i As Integer
 
+        WriteOutputBits = True
+
 
         For i = 0 To UBound(nOutByte)
 
@@ -69,6 +71,7 @@ Public Class frmDIO_C
 
                 'デジタル出力
                 nErr = DioDriver.DioOutBit(nPortNo, CShort(i), nOutByte(i))
+                If nErr <> 0 Then WriteOutputBits = False
             End If
 
         Next
@@ -83,6 +86,7 @@ Public Class frmDIO_C
 
         'デジタル出力
         nErr = DioDriver.DioOutBit(nPortNo, nOutPort, nOutBit)
+        SetOutputBit = (nErr = 0)
 
 
     End Function
