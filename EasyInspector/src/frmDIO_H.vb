@@ -34,13 +34,13 @@ Partial Public Class frmDIO_H
         ' The mask is built with CInt(2 ^ intPort), so intPort must be 0 to 30.
         Dim intMask As Integer = CInt(2 ^ intPort)
         Dim intGetData As Integer
+        Dim intRet As Integer
         ' The input is always sampled at least once, even when dblTimeout is zero or negative. The
         ' result is 0 when the bit reaches the wanted state and -1 on timeout or read failure.
         Do
-            intGetData = ReadInputWord()
-            ' A negative result from ReadInputWord is taken as a read failure and ends the wait
-            ' with -1.
-            If intGetData < 0 Then Return -1
+            intRet = dio464_rInDW(lngHandle, intGetData)
+            ' A read failure ends the wait with -1.
+            If intRet <> 0 Then Error_Main(intRet) : Return -1
             If intData = 1 Then
                 If (intGetData And intMask) > 0 Then Return 0
             Else
@@ -296,12 +296,13 @@ Partial Public Class frmDIO_H
             If intRet <> 0 Then Error_Main(intRet) : Return intRet
         Catch ex As Exception
             MessageBox.Show(ex.Message)
-            Exit Function
+            Return -1
         End Try
         ' The info array holds CNCMDLVL + 1 = 17 entries (indices 0 to 16). The count check keeps
         ' the driver from being asked for more boards than the array can hold.
         If intDeviceCount = 0 Then
             MsgBox("HUSB-DIO464ボードがありません")
+            Return -1
         ElseIf intDeviceCount > CNCMDLVL Then
             MsgBox("HUSB-DIO464ボードが17枚以上")
         Else
@@ -337,6 +338,7 @@ Partial Public Class frmDIO_H
             LblIn(intLoopX).Visible = True
             LblOut(intLoopX).Visible = True
         Next
+        TmrInOut.Enabled = True
         ' ボタンコンボの設定
         CmbInfo.Enabled = False
         BtnOpen.Enabled = False
