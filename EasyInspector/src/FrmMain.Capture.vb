@@ -106,10 +106,10 @@ lb01retry:
 
                     For Each frminfo In formatlist
                         If DirectShowUtility.CompGUIDString(frminfo.SubType.ToString, strtofind) Then
-                            validmedia = True
                             Dim tempdistnow As Integer = Math.Abs(frminfo.Size.Width * frminfo.Size.Height)
-                            If formatcounter = 0 Then
-                                idxbase = 0
+                            If Not validmedia Then
+                                validmedia = True
+                                idxbase = formatcounter
                                 tempdist = tempdistnow
                                 tempdelta = Math.Abs(tempdistnow - desired_pixels)
                             Else
@@ -141,10 +141,10 @@ lb01retry:
                     validpin = False
                     For Each frminfo In formatlist
                         If DirectShowUtility.SupportedSubType(frminfo.SubType) Then
-                            validpin = True
                             Dim tempdistnow As Integer = Math.Abs(frminfo.Size.Width * frminfo.Size.Height)
-                            If formatcounter = 0 Then
-                                idxbase = 0
+                            If Not validpin Then
+                                validpin = True
+                                idxbase = formatcounter
                                 tempdist = tempdistnow
                                 tempdelta = Math.Abs(tempdistnow - desired_pixels)
                             Else
@@ -305,6 +305,7 @@ lb01retry:
         Dim pBmp As IntPtr
 
         Btn_Snap.Enabled = False 'ダブルクリック対策
+        Try
         start = Now
         SetLblStatus("", Color.Black)
         ' nudDelay and nudResultDispSec are in seconds, multiplied to milliseconds for Sleep.
@@ -398,6 +399,7 @@ lb01retry:
                     ' GetCurrentBuffer: Get the image data
                     ret = SampleGrabber.GetCurrentBuffer(pulbyteCount, rawbuf)
                     If ret <> DirectShowDefine.S_OK Then
+                        Marshal.FreeHGlobal(rawbuf)
                         Throw New DirectShowUtility.DirectShowException(ret, Lang.LoadedSentences.VI126)
                     End If
                 Else
@@ -412,6 +414,7 @@ lbGrabRetry:
                         ret = SampleGrabber.GetCurrentBuffer(pulbyteCount, rawbuf)
 
                         If ret <> DirectShowDefine.S_OK Then
+                            Marshal.FreeHGlobal(rawbuf)
                             Throw New DirectShowUtility.DirectShowException(ret, Lang.LoadedSentences.VI126)
                         End If
 
@@ -479,6 +482,7 @@ lbGrabRetry:
                     Marshal.FreeHGlobal(rawbuf)
                 Else
                     MsgBox(Lang.LoadedSentences.VI127 + DirectShowUtility.GetMediaTypeName(tmt.subType.ToString()), MsgBoxStyle.Information)
+                    Marshal.FreeHGlobal(rawbuf)
                 End If
 
 
@@ -547,10 +551,12 @@ lbGrabRetry:
                 End If
             End If
         End If
-        Btn_Snap.Enabled = True
 
         lblInspTime.Text = "Time = " & Format((Now - start).TotalMilliseconds / 1000, "0.00") & " sec"
         Return Value1
+        Finally
+            Btn_Snap.Enabled = True
+        End Try
 
     End Function
 
