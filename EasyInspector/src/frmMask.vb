@@ -166,7 +166,6 @@ Public Class frmMask
     End Sub
 
     Private Sub Btn_MaskClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn_MaskClear.Click
-        UndoStore()
 
         Dim layer As Integer = FrmMain.cboMaskNo.SelectedIndex
 
@@ -177,13 +176,16 @@ Public Class frmMask
         If intReturnValue = vbNo Then
             Exit Sub
         End If
+        UndoStore()
 
         ' The picture is reset to the blank mask, so storing it finds no pixels in the layer color
         ' and clears the whole layer.
         FrmMain.Pic_Mask.Image.Dispose()
         FrmMain.Pic_Mask.Image = CType(MaskBitmap.Clone, Image)
 
-        StoreMaskLayer(layer)
+        If currentLayer < 3 Then
+            StoreMaskLayer(layer)
+        End If
     End Sub
 
     Public Sub DispMaskLayer(ByVal layer As Integer, ByRef arrmask As Byte())
@@ -218,6 +220,7 @@ Public Class frmMask
 
         Dim srcbmp As Bitmap = CopyImage32ToBitmap24(FrmMain.Pic_Mask.Image)
         CopyBitmap24ToByteArray(srcbmp, srcBuffer)
+        srcbmp.Dispose()
         Dim intWidth As Integer = ImageSize.Width
         Dim intHeight As Integer = ImageSize.Height
 
@@ -268,6 +271,7 @@ Public Class frmMask
             gr.DrawRectangle(myPen, rec)
 
             gr.Dispose()
+            myPen.Dispose()
 
             FrmMain.Pic_Mask.Refresh()
             FrmMain.Cursor = Cursors.Cross
