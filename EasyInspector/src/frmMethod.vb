@@ -113,7 +113,10 @@ Public Class frmMethod
         My.Forms.FrmMain.Activate()
     End Sub
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
-        ItemName = LV.SelectedItems(0).Name
+        ' With no selection, ItemName keeps its previous value.
+        If LV.SelectedItems.Count > 0 Then
+            ItemName = LV.SelectedItems(0).Name
+        End If
         Me.DialogResult = DialogResult.OK
         Me.Hide()
         My.Forms.FrmMain.Activate()
