@@ -37,7 +37,7 @@ Public Class frmMethod_pr
         My.Forms.FrmMain.Activate()
     End Sub
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
-        selected_method = LV.SelectedItems(0).Index
+        If LV.SelectedItems.Count > 0 Then selected_method = LV.SelectedItems(0).Index
         Me.DialogResult = DialogResult.OK
         Me.Hide()
         My.Forms.FrmMain.Activate()
