@@ -368,6 +368,7 @@ Public Class frmStgPtsCmd
                 chkOrgZ.Checked = txtComment.Text.IndexOf("Z") >= 0
             '
             Case Else
+                Text = ""
                 MessageBox.Show("Command:" & words(0) & " is not defined.")
         End Select
     End Function
@@ -586,8 +587,19 @@ Public Class frmStgPtsCmd
     Private Sub btnSetX_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSetX.Click, btnSetY.Click, btnSetZ.Click
         Dim axis As Integer
         Dim target As TextBox
-        ' Reads positions from StageControlForm whatever tgt_robo is, whereas btnSetAll chooses
-        ' the form by tgt_robo.
+        ' Chooses the form by tgt_robo, as btnSetAll does.
+        If FrmRobo.tgt_robo = 1 Then
+            With StageManagerForm
+                If sender.Equals(btnSetX) Then
+                    txtAddrX.Text = CStr(.QueryAxisValue(.AxisXIndex))
+                ElseIf sender.Equals(btnSetY) Then
+                    txtAddrY.Text = CStr(.QueryAxisValue(.AxisYIndex))
+                Else
+                    txtAddrZ.Text = CStr(.QueryAxisValue(.AxisZIndex))
+                End If
+            End With
+            Return
+        End If
         If sender.Equals(btnSetX) Then
             axis = StageControlForm.XAxisIndex : target = txtAddrX
         ElseIf sender.Equals(btnSetY) Then

@@ -192,6 +192,12 @@ Public Class StageTests
                            Assert.Equal(0, f.frmStgPtsCmd.ExecuteRowCommand("TES" & vbTab & vbTab & "1000" & vbTab & vbTab & vbTab))
                            Assert.Equal(1000, stage.QueryAxisValue(stage.AxisXIndex))
                            Assert.Equal(runs + 1, main.Dgv_Result.Rows.Count)
+                           ' Set X takes the position from this controller, as Set all does.
+                           f.frmStgPtsCmd.Show()
+                           f.frmStgPtsCmd.txtAddrX.Text = ""
+                           f.frmStgPtsCmd.btnSetX.PerformClick()
+                           Assert.Equal("1000", f.frmStgPtsCmd.txtAddrX.Text)
+                           f.frmStgPtsCmd.Hide()
                            Assert.Equal(0, f.frmStgPtsCmd.ExecuteRowCommand("ORG" & vbTab & vbTab & vbTab & vbTab & vbTab & "XY"))
                            Assert.Equal(0, stage.QueryAxisValue(stage.AxisXIndex))
 
