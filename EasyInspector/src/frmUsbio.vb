@@ -6,7 +6,7 @@ Partial Public Class frmUsbio
     Public Declare Function CloseHandle Lib "kernel32" (ByVal hObject As Integer) As Integer
     Public Declare Function CreateFileA Lib "kernel32" (ByVal lpFileName As String, ByVal dwDesiredAccess As Integer, ByVal dwShareMode As Integer, ByRef lpSecurityAttributes As SECURITY_ATTRIBUTES, ByVal dwCreationDisposition As Integer, ByVal dwFlagsAndAttributes As Integer, ByVal hTemplateFile As Integer) As Integer
     Public Declare Function FormatMessageA Lib "kernel32" (ByVal dwFlags As Integer, ByRef lpSource As Integer, ByVal dwMessageId As Integer, ByVal dwLanguageZId As Integer, ByVal lpBuffer As String, ByVal nSize As Integer, ByVal Arguments As Integer) As Integer
-    Public Declare Function HidD_FreePreparsedData Lib "hid.dll" (ByRef PreparsedData As Integer) As Integer
+    Public Declare Function HidD_FreePreparsedData Lib "hid.dll" (ByVal PreparsedData As Integer) As Integer
     Public Declare Function HidD_GetAttributes Lib "hid.dll" (ByVal HidDeviceObject As Integer, ByRef Attributes As HIDD_ATTRIBUTES) As Integer
     Public Declare Function HidD_GetHidGuid Lib "hid.dll" (ByRef HidGuid As GUID) As Integer
     Public Declare Function HidD_GetPreparsedData Lib "hid.dll" (ByVal HidDeviceObject As Integer, ByRef PreparsedData As Integer) As Integer
@@ -173,6 +173,7 @@ Partial Public Class frmUsbio
                 If Result = 0 Then
                     ' When enumeration ends with no matching unit, the function returns early.
                     ' Capabilities stay unread and the connect button stays enabled.
+                    SetupDiDestroyDeviceInfoList(DevInfo)
                     Exit Function
                 End If
 
@@ -201,6 +202,7 @@ Partial Public Class frmUsbio
 
                 ' Transfer the first 4 bytes into the array. These hold the size as an integer
                 RtlMoveMemory(detailDataBuffer(0), detailDataBufferHandle, 4)
+                Marshal.FreeHGlobal(detailDataBufferHandle)
                 ' Find out where the memory allocated to the array is stored
                 Dim pDevicePathName As GCHandle = GCHandle.Alloc(detailDataBuffer, GCHandleType.Pinned)
                 Dim detailDataBuffPtr As IntPtr = pDevicePathName.AddrOfPinnedObject()
@@ -257,11 +259,13 @@ Partial Public Class frmUsbio
                     Else
                         ' Close the handle and continue looking
                         Result = CloseHandle(HidDevice)
+                        HidDevice = INVALID_HANDLE_VALUE
                     End If
                 End If
 
                 MemberIndex = MemberIndex + 1
             Loop
+            SetupDiDestroyDeviceInfoList(DevInfo)
 
             ' API function: 'HidD_GetPreparsedData 
             ' Read in a pointer to a structure 
@@ -275,6 +279,7 @@ Partial Public Class frmUsbio
             ' and can determine the parameters to use in the 'HidP_SetData and 
             ' HidP_GetData calls, such as 'ByteLength.
             HidP_GetCaps(PreparsedData, Capabilities)
+            HidD_FreePreparsedData(PreparsedData)
 
             ' The button is disabled only after the capabilities are read, so a failed search can
             ' be retried.
@@ -293,6 +298,7 @@ Partial Public Class frmUsbio
         ' -1 means no handle was ever assigned.
         If HidDevice <> -1 Then
             CloseHandle(HidDevice)
+            HidDevice = -1
         End If
     End Function
 
@@ -344,7 +350,7 @@ Partial Public Class frmUsbio
             End If
             SendAndReceiveReport = byteRecv
         Catch ex As Exception
-            MsgBox("I/O controller SendAndRecv failed.  Check connection to USB I/O unit." & vbCrLf & ex.Message, MsgBoxStyle.Exclamation, MsgBoxStyle.Exclamation)
+            MsgBox("I/O controller SendAndRecv failed.  Check connection to USB I/O unit." & vbCrLf & ex.Message, MsgBoxStyle.Exclamation)
             ' The receive buffer is returned as it stands, all zeros if no read completed.
             SendAndReceiveReport = byteRecv
         End Try
@@ -364,6 +370,7 @@ Partial Public Class frmUsbio
         Dim byteRecv(Capabilities.InputReportByteLength - 1) As Byte
         Dim a_sTmp() As String = Split(txtSendData.Text, ",")
         Dim bytesWritten, bytesRead As Integer
+        Dim nRetry As Integer = 0
         Dim i As Integer
 
         byteSend(0) = 0
@@ -378,9 +385,10 @@ Partial Public Class frmUsbio
 
         WriteFile(HidDevice, byteSend(0), Capabilities.OutputReportByteLength, bytesWritten, 0)
         Do
-            ' Reading repeats until byte 64 equals the entered sequence.
+            ' Reading repeats until byte 64 equals the entered sequence, up to 100 reads.
             ReadFile(HidDevice, byteRecv(0), Capabilities.InputReportByteLength, bytesRead, 0)
-        Loop Until CByte(txtSendSeq.Text) = byteRecv(64)
+            nRetry += 1
+        Loop Until CByte(txtSendSeq.Text) = byteRecv(64) OrElse nRetry >= 100
 
         ' Prefixing "0" and keeping the last two characters pads to two hex digits. For example, 5
         ' gives "05" and 171 gives "AB".
@@ -456,7 +464,7 @@ ErrHandler:
             ' P1Byte holds the last value passed to either SetPort1Output or SetPort2Output.
             m_P1Byte = byOutput
         Catch ex As Exception
-            MsgBox("I/O: P2OutCont failed.  Check connection to USB I/O unit." & vbCrLf & ex.Message, MsgBoxStyle.Exclamation, MsgBoxStyle.Exclamation)
+            MsgBox("I/O: P2OutCont failed.  Check connection to USB I/O unit." & vbCrLf & ex.Message, MsgBoxStyle.Exclamation)
         End Try
     End Function
 

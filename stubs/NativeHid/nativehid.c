@@ -1,10 +1,10 @@
 /*
  * Stand-in for the parts of Windows' hid.dll, setupapi.dll and kernel32 that frmUsbio calls
- * (HidD_GetHidGuid, HidD_GetAttributes, HidD_GetPreparsedData, HidP_GetCaps,
- * SetupDiGetClassDevsA, SetupDiEnumDeviceInterfaces, SetupDiGetDeviceInterfaceDetailA,
- * CreateFileA, ReadFile, WriteFile, CloseHandle, RtlMoveMemory), acting as the one device that
- * frmUsbio looks for: a USB-HID I/O board, vendor 0x1352, product 0x0121. EasyInspector.exe.config
- * maps those names to this library (libnativehid.so) under Mono.
+ * (HidD_GetHidGuid, HidD_GetAttributes, HidD_GetPreparsedData, HidD_FreePreparsedData,
+ * HidP_GetCaps, SetupDiGetClassDevsA, SetupDiEnumDeviceInterfaces, SetupDiGetDeviceInterfaceDetailA,
+ * SetupDiDestroyDeviceInfoList, CreateFileA, ReadFile, WriteFile, CloseHandle, RtlMoveMemory),
+ * acting as the one device that frmUsbio looks for: a USB-HID I/O board, vendor 0x1352, product
+ * 0x0121. EasyInspector.exe.config maps those names to this library (libnativehid.so) under Mono.
  *
  * The board has two ports. Port 1 is 8 output pins: they take the values written to port 1 and
  * read back as written. Port 2 is 8 input pins with pull-ups: a pin reads 1 while its input is
@@ -170,6 +170,11 @@ int32_t HidD_GetPreparsedData(int32_t device, int32_t *preparsed)
     return 1;
 }
 
+int32_t HidD_FreePreparsedData(int32_t preparsed)
+{
+    return preparsed == PREPARSED_TOKEN;
+}
+
 #define HIDP_STATUS_SUCCESS 0x00110000
 #define HIDP_STATUS_INVALID_PREPARSED_DATA ((int32_t)0xC0110001)
 
@@ -216,6 +221,11 @@ int32_t SetupDiGetDeviceInterfaceDetailA(int32_t devinfo, InterfaceData *data, u
     if (cb_size != 5) return 0;
     memcpy(detail + 4, device_path, sizeof(device_path));
     return 1;
+}
+
+int32_t SetupDiDestroyDeviceInfoList(int32_t devinfo)
+{
+    return devinfo == DEVINFO_TOKEN;
 }
 
 /* ---- kernel32 ---- */
