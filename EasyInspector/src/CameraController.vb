@@ -6,7 +6,7 @@ Partial Module CameraController
     Private Const Triggermode As Integer = 0
 
     Private WithEvents picboxSenderAP0 As PictureBox
-    Private m_BayerFormatAP0 As Integer
+    Private m_camera_id_AP0 As Integer
     Private m_system_AP0() As BGAPI.System
 
     Private m_system_count_AP1 As Integer = 0
@@ -31,7 +31,7 @@ Partial Module CameraController
     ''' </summary>
     Friend ReadOnly Property GetCameraId() As Integer
         Get
-            Return m_BayerFormatAP0
+            Return m_camera_id_AP0
         End Get
     End Property
 
@@ -47,7 +47,7 @@ Partial Module CameraController
 
         Try
 
-            m_BayerFormatAP0 = camera_id_AP
+            m_camera_id_AP0 = camera_id_AP
             error_AP = init_systems(m_system_count_AP1, m_system_AP0)
             If error_AP = 1 Then
                 ' A literal is passed for the ByRef camera_counter_AP, so the system index written
@@ -327,9 +327,9 @@ Partial Module CameraController
         For system_number_AP = 0 To system_count_AP - 1
             For camera_number_AP = 0 To camera_count_AP(system_number_AP) - 1
                 next_cam_AP = next_cam_AP + 1
-                ' The id is read from the module field m_BayerFormatAP0, so InitializeCamera has
+                ' The id is read from the module field m_camera_id_AP0, so InitializeCamera has
                 ' to set that field before this runs.
-                If next_cam_AP = m_BayerFormatAP0 Then
+                If next_cam_AP = m_camera_id_AP0 Then
                     camera_counter_AP = system_number_AP
                     error_AP = system_AP(camera_counter_AP).createCamera(camera_number_AP, camera_AP)
                     If (error_AP <> 1) Then
