@@ -168,11 +168,11 @@ Public Class MouseRect
                 angleJmpMax = MeterInterpolation(angle_scale, angleRad, paramDisp.judgmax, False, True)
             End If
             pen.Width = printsize / 4
-            Dim radiants As Double = Atan0to2PI(paramDisp.pt_scalemin, paramDisp.pt_pointer_rotcenter)
-            Dim radiantl As Double = Atan0to2PI(paramDisp.pt_scalemax, paramDisp.pt_pointer_rotcenter)
+            Dim radianMin As Double = Atan0to2PI(paramDisp.pt_scalemin, paramDisp.pt_pointer_rotcenter)
+            Dim radianMax As Double = Atan0to2PI(paramDisp.pt_scalemax, paramDisp.pt_pointer_rotcenter)
             ' Declared Object, so the Color assignments below are late-bound.
             Dim sBrush As Object = New SolidBrush(Color.FromArgb(64, 0, 0, 0))
-            Dim sss As Double = 0
+            Dim sweep As Double = 0
             ' Points not set yet (pivot and tip both at 0,0) give an empty rectangle, which has no
             ' pie to draw and which GDI+ refuses.
             If paramDisp.BoundingRectangle.Width > 0 AndAlso paramDisp.chk_judge Then
@@ -180,23 +180,23 @@ Public Class MouseRect
                 ' turns them into GDI+ clockwise start angles. The sweep runs clockwise from min
                 ' to max, wrapped by 2π. Min at 225° and max at 315° give -90°, so the sweep is
                 ' 270°, starting at GDI+ 135°.
-                sss = radiants - radiantl
-                If sss < 0 Then sss += 2 * Math.PI
+                sweep = radianMin - radianMax
+                If sweep < 0 Then sweep += 2 * Math.PI
                 ' The red pie marks the whole scale. The cyan pass zone from judgmin to judgmax is
                 ' painted over it, with an aqua outline.
                 sBrush.Color = Color.FromArgb(64, 255, 0, 0)
-                g.FillPie(sBrush, paramDisp.BoundingRectangle, 360 - radiants * 180 / Math.PI, sss * 180 / Math.PI)
-                sss = angleJmpMin - angleJmpMax
-                If sss < 0 Then sss += 2 * Math.PI
+                g.FillPie(sBrush, paramDisp.BoundingRectangle, 360 - radianMin * 180 / Math.PI, sweep * 180 / Math.PI)
+                sweep = angleJmpMin - angleJmpMax
+                If sweep < 0 Then sweep += 2 * Math.PI
                 sBrush.Color = Color.FromArgb(64, 0, 255, 255)
-                g.FillPie(sBrush, paramDisp.BoundingRectangle, 360 - angleJmpMin * 180 / Math.PI, sss * 180 / Math.PI)
+                g.FillPie(sBrush, paramDisp.BoundingRectangle, 360 - angleJmpMin * 180 / Math.PI, sweep * 180 / Math.PI)
                 pen.Color = Color.Aqua
-                g.DrawPie(pen, paramDisp.BoundingRectangle, CSng(360 - angleJmpMin * 180 / Math.PI), CSng(sss * 180 / Math.PI))
+                g.DrawPie(pen, paramDisp.BoundingRectangle, CSng(360 - angleJmpMin * 180 / Math.PI), CSng(sweep * 180 / Math.PI))
             ElseIf paramDisp.BoundingRectangle.Width > 0 Then
-                sss = radiants - radiantl
-                If sss < 0 Then sss += 2 * Math.PI
+                sweep = radianMin - radianMax
+                If sweep < 0 Then sweep += 2 * Math.PI
                 sBrush.Color = Color.FromArgb(64, 0, 255, 255)
-                g.FillPie(sBrush, paramDisp.BoundingRectangle, 360 - radiants * 180 / Math.PI, sss * 180 / Math.PI)
+                g.FillPie(sBrush, paramDisp.BoundingRectangle, 360 - radianMin * 180 / Math.PI, sweep * 180 / Math.PI)
             End If
             sBrush.Dispose()
             pen.Width = printsize / 2
