@@ -79,9 +79,9 @@ Partial Public Class FrmMain
             Dim strMsg As String = encoding.GetString(ms.ToArray)
             ms.Close()
 
-            Dim strReplay As String = Me.Invoke(New dlgMsgReceived(AddressOf Me.HandleReceivedMessage), strMsg)
+            Dim strReply As String = Me.Invoke(New dlgMsgReceived(AddressOf Me.HandleReceivedMessage), strMsg)
 
-            Dim bufferOut As Byte() = encoding.GetBytes(strReplay)
+            Dim bufferOut As Byte() = encoding.GetBytes(strReply)
 
             client.SendBufferSize = 32768
             networkStream.Write(bufferOut, 0, bufferOut.Length)
