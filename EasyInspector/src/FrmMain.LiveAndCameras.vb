@@ -85,7 +85,6 @@ Partial Public Class FrmMain
 
             client.SendBufferSize = 32768
             networkStream.Write(bufferOut, 0, bufferOut.Length)
-            client.Close()
 
             Catch ex As System.IO.IOException
             Finally
