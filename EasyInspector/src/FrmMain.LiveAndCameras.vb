@@ -96,8 +96,6 @@ Partial Public Class FrmMain
             listener.Stop()
         End Try
 
-        MsgBox("The connection has been disconnected.")
-
     End Sub 'bgwListener_DoWork
 
     Private Sub pr_tabProfItemSelect_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles pr_tabProfItemSelect.SelectedIndexChanged

@@ -587,27 +587,20 @@ Public Class frmStgPtsCmd
     Private Sub btnSetX_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSetX.Click, btnSetY.Click, btnSetZ.Click
         Dim axis As Integer
         Dim target As TextBox
-        ' Chooses the form by tgt_robo, as btnSetAll does.
-        If FrmRobo.tgt_robo = 1 Then
-            With StageManagerForm
-                If sender.Equals(btnSetX) Then
-                    txtAddrX.Text = CStr(.QueryAxisValue(.AxisXIndex))
-                ElseIf sender.Equals(btnSetY) Then
-                    txtAddrY.Text = CStr(.QueryAxisValue(.AxisYIndex))
-                Else
-                    txtAddrZ.Text = CStr(.QueryAxisValue(.AxisZIndex))
-                End If
-            End With
-            Return
-        End If
+        Dim manager As Boolean = FrmRobo.tgt_robo = 1
+        ' The form is chosen by tgt_robo, as btnSetAll does, and each has its own axis numbers.
         If sender.Equals(btnSetX) Then
-            axis = StageControlForm.XAxisIndex : target = txtAddrX
+            axis = If(manager, StageManagerForm.AxisXIndex, StageControlForm.XAxisIndex) : target = txtAddrX
         ElseIf sender.Equals(btnSetY) Then
-            axis = StageControlForm.YAxisIndex : target = txtAddrY
+            axis = If(manager, StageManagerForm.AxisYIndex, StageControlForm.YAxisIndex) : target = txtAddrY
         Else
-            axis = StageControlForm.ZAxisIndex : target = txtAddrZ
+            axis = If(manager, StageManagerForm.AxisZIndex, StageControlForm.ZAxisIndex) : target = txtAddrZ
         End If
-        target.Text = CStr(StageControlForm.ReadAxisPosition(axis))
+        If manager Then
+            target.Text = CStr(StageManagerForm.QueryAxisValue(axis))
+        Else
+            target.Text = CStr(StageControlForm.ReadAxisPosition(axis))
+        End If
     End Sub
     '
     Private Sub btnSetAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSetAll.Click
