@@ -248,10 +248,6 @@ Partial Public Class FrmMain
                     ' to apply, not the rotation seen.
                     angleDiff = -(shiftedAngle - baseAngle) * 180 / Math.PI
 
-                    ' RotationAngle takes the value before the fold below, so it can differ by 180
-                    ' from the rotation actually applied.
-                    RotationAngle = RotationAngle + angleDiff
-
                     ' Fold the correction into -90..90, because Atan gives the same angle for a
                     ' line and its reverse. Example: a base slope of 80 degrees that now reads -85
                     ' gives 165, which folds to -15.
@@ -261,6 +257,7 @@ Partial Public Class FrmMain
                     ElseIf angleDiff > 90 Then
                         angleDiff = angleDiff - 180
                     End If
+                    RotationAngle = RotationAngle + angleDiff
 
 
                     If alignPass = 0 Then

@@ -799,11 +799,11 @@ ocr_result:
             fontImageFolder = fontName & "\" & InspectionEngine.InspectionParamsList(waku).ocr_cbofonts & "_images"
             fontWeight = fontName & "\" & InspectionEngine.InspectionParamsList(waku).ocr_cbofonts & ".fpf"
 
-            ' When OpenWeightData returns True, the default font folder is copied into this font's
+            ' When OpenWeightData returns True, the default font folder is copied into the Fonts
             ' folder and the frame is switched to Font_default. The dictionary view is then
             ' refreshed if it is open.
             If ocrEngines(waku).OpenWeightData(fontWeight) Then
-                InspectionEngine.CopyDirectoryRecursive(InspectionEngine.AppRootDir & "\SetupFiles\Font_default", fontName)
+                InspectionEngine.CopyDirectoryRecursive(InspectionEngine.AppRootDir & "\SetupFiles\Font_default", fontsFolder)
                 InspectionEngine.InspectionParamsList(waku).ocr_cbofonts = "Font_default"
 
                 If ocr_TabFunc.SelectedTab.Equals(ocr_tabpageDictionary) Then

@@ -476,7 +476,8 @@ Partial Public Class FrmMain
                                 byte_diff = InspectionEngine.PatternImageBytes(int_pixelnum + SpiralByteOffsets(int_pixelhyouji) + int_selectcolor) - byte_img_comp(int_pixelnum + int_selectcolor)
 
                             End If
-                            If byte_diff <= byte_pixelkyoyou(int_selectcolor) Then
+                            ' Both directions, as with all channels: the reverse comparison must pass too.
+                            If byte_diff <= byte_pixelkyoyou(int_selectcolor) And Math.Abs(CInt(byte_img_comp(int_pixelnum + SpiralByteOffsets(int_pixelhyouji) + int_selectcolor)) - InspectionEngine.PatternImageBytes(int_pixelnum + int_selectcolor)) <= byte_pixelkyoyou(int_selectcolor) Then
                                 Exit For
                             Else
                                 If int_pixelhyouji = int_pixelhyoujihaba Then

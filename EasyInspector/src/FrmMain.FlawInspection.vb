@@ -596,12 +596,13 @@ Partial Public Class FrmMain
 
                         For ptIdx = 0 To lastPt
 
-                            ' The mask byte is read at pos + masklayer, and pos already includes
-                            ' colorOffset. Only points whose mask byte is 0 are compared.
+                            ' The mask byte is read at the pixel's own byte plus masklayer, so
+                            ' colorOffset is taken off pos. Only points whose mask byte is 0 are
+                            ' compared.
                             pos = (InspectionParamsList(kensaIdx).BoundaryPoints(i)(ptIdx).Y * imgWidth + InspectionParamsList(kensaIdx).BoundaryPoints(i)(ptIdx).X) * 3 + colorOffset
 
                             'マスク画像がOKの時
-                            If MaskImageBytes(pos + InspectionParamsList(kensaIdx).masklayer) = 0 Then
+                            If MaskImageBytes(pos - colorOffset + InspectionParamsList(kensaIdx).masklayer) = 0 Then
 
                                 If quarterLen < halfWidth Then
                                     prevIdx = ptIdx - quarterLen
@@ -656,7 +657,7 @@ Partial Public Class FrmMain
 
                             pos = (InspectionParamsList(kensaIdx).BoundaryPoints(i)(ptIdx).Y * imgWidth + InspectionParamsList(kensaIdx).BoundaryPoints(i)(ptIdx).X) * 3 + colorOffset
                             'マスク画像がOKの時
-                            If MaskImageBytes(pos + InspectionParamsList(kensaIdx).masklayer) = 0 Then
+                            If MaskImageBytes(pos - colorOffset + InspectionParamsList(kensaIdx).masklayer) = 0 Then
 
                                 If quarterLen < halfWidth Then
                                     prevIdx = ptIdx - quarterLen

@@ -302,17 +302,17 @@ Partial Public Class FrmMain
                 If (My.Forms.FrmNoCamMode.txtNCMaster.Text = "") And (InspectionEngine.InstanceNumber <> 101) Then
                     MessageBox.Show(Lang.LoadedSentences.VI099, "", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Btn_Snap.Enabled = True
-                    Return False
+                    Return -1
                 End If
                 If My.Forms.FrmNoCamMode.txtNCDUT.Text = "" Then
                     MessageBox.Show(Lang.LoadedSentences.VI100, "", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Btn_Snap.Enabled = True
-                    Return False
+                    Return -1
                 End If
                 If File.Exists(My.Forms.FrmNoCamMode.txtNCDUT.Text) = False Then
                     MessageBox.Show(Lang.LoadedSentences.VI217, "", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Btn_Snap.Enabled = True
-                    Return False
+                    Return -1
                 End If
                 result = InspectImageFile(My.Forms.FrmNoCamMode.txtNCDUT.Text, mode)
             End If

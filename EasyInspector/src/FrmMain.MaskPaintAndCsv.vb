@@ -95,7 +95,7 @@ Partial Public Class FrmMain
         ' FillMask
         If My.Forms.frmMask.chkFill.Checked = True Then
             ' Indices 0 to 2 are the three mask layers. Anything else counts as no mask selected.
-            If Me.cboMaskNo.SelectedIndex < 3 Then
+            If Me.cboMaskNo.SelectedIndex >= 0 And Me.cboMaskNo.SelectedIndex < 3 Then
                 My.Forms.frmMask.FillMask(Me.cboMaskNo.SelectedIndex, pos)
                 Me.SetLblStatus("", Color.Black)
             Else

@@ -308,7 +308,8 @@ SkipFlag1:
         Try
             Dim capturedBitmap As Bitmap = Nothing
             Dim buffer As IntPtr
-            ' In alignment state 3 no frame is grabbed and capturedBitmap stays Nothing.
+            ' In alignment state 3 no frame is grabbed, capturedBitmap stays Nothing and the master
+            ' is kept.
             If InspectionEngine.AlignmentState <> 3 Then
                 'IMAGE READ
                 If IsEpix Then
@@ -467,6 +468,7 @@ SkipFlag1:
                     g.Dispose()
                 End If
             End If
+            If capturedBitmap Is Nothing Then Exit Sub
 
             If (Not IsNothing(Pic_Master.Image)) Then
                 Pic_Master.Image.Dispose()

@@ -106,6 +106,7 @@ Partial Public Class FrmMain
         s_maskfpath = txtWakuFolder.Text & "\" & StdUtilities.DelExt(fileName) & "_ovl.png"
         If Not IsNothing(InspectionEngine.ThumbnailBitmap) Then
             InspectionEngine.ThumbnailBitmap.Dispose()
+            InspectionEngine.ThumbnailBitmap = Nothing
         End If
         If File.Exists(s_maskfpath) Then
             InspectionEngine.ThumbnailBitmap = ImageProcessor.LoadBitmapFromFile(s_maskfpath)

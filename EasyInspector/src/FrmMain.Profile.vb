@@ -538,7 +538,7 @@ Partial Public Class FrmMain
                 If cg_Y + y_pos_s < 0 Then
                     y_pos_s = 0
                 End If
-                If cg_Y + y_pos_e > height Then
+                If cg_Y + y_pos_e >= height Then
                     y_pos_e = 0
                 End If
 
@@ -554,7 +554,7 @@ Partial Public Class FrmMain
                 If cg_X + y_pos_s < 0 Then
                     y_pos_s = 0
                 End If
-                If cg_X + y_pos_e > width Then
+                If cg_X + y_pos_e >= width Then
                     y_pos_e = 0
                 End If
 
@@ -593,7 +593,7 @@ Partial Public Class FrmMain
                     threshold_y = CInt(threshold_value) : Exit Select
             End Select
             ''------------------------------------------------------------------------------
-            Dim i_pk As Integer = 0
+            Dim i_pk As Integer = width - 1
             For i As Integer = pk_pos To width - 1
                 If prf_Y(i) < threshold_y Then
                     i_pk = i - 1
@@ -628,7 +628,7 @@ Partial Public Class FrmMain
                     threshold_y = CInt(threshold_value) : Exit Select
             End Select
             ''------------------------------------------------------------------------------
-            Dim i_pk2 As Integer = 0
+            Dim i_pk2 As Integer = height - 1
             For i As Integer = pk_pos To height - 1
                 If prf_X(i) < threshold_y Then
                     i_pk2 = i - 1
@@ -1116,12 +1116,14 @@ Partial Public Class FrmMain
                         Me.AlignShiftX = 0
                         Me.AlignShiftY = 0
                         Me.RotationAngle = 0
+                        Return False
                     End If
                     If InspectionEngine.InspectionParamsList(0).ichiawase_rot = True AndAlso (InspectionEngine.InspectionParamsList(0).rect1_l >= InspectionEngine.InspectionParamsList(0).rect1_r Or InspectionEngine.InspectionParamsList(0).rect1_t >= InspectionEngine.InspectionParamsList(0).rect1_b) Then
                         MsgBox("Alignment Frame (aqua) is not properly set." + vbNewLine + "Frame No. = " + Format(1, "000"), MsgBoxStyle.Information)
                         Me.AlignShiftX = 0
                         Me.AlignShiftY = 0
                         Me.RotationAngle = 0
+                        Return False
                     End If
 
                     If InspectionEngine.InspectionParamsList(0).ichiawase_rot = False Then

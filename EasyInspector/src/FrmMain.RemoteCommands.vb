@@ -104,7 +104,7 @@ Partial Public Class FrmMain
                         If InspectionEngine.InspectionParamsList(i).inspmode = 0 Then
                             str1 = str1 & InspectionEngine.InspectionResults(i).passfail.ToString & "," & Format(InspectionEngine.InspectionResults(i).values(0), "0.00000")
                             If InspectionEngine.InspectionParamsList(i).chkjudgblob_enable Then '判定面積が有効なら
-                                str1 = str1 & InspectionEngine.InspectionResults(i).passfail.ToString & "," & Format(InspectionEngine.InspectionResults(i).values(1), "0")
+                                str1 = str1 & "," & Format(InspectionEngine.InspectionResults(i).values(1), "0")
                             End If
                             If i < UBound(InspectionEngine.InspectionParamsList) Then
                                 str1 = str1 & " "

@@ -339,7 +339,7 @@ Partial Public Class FrmSettings
                 Exit Function
             End If
         ElseIf rdoComm232C.Checked Then
-            If Not IsNumeric(txtSocetPort.Text) Then
+            If cboComPort.Text = "" Then
                 MsgBox(Lang.LoadedSentences.SE010, MsgBoxStyle.Exclamation)
                 ValidateCommSettings = -1
                 Exit Function

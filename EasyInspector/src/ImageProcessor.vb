@@ -1492,14 +1492,14 @@ Public Class ImageProcessor
         ReDim sum_data(num - 1)
 
         ' This is the shading correction. It takes a per-channel mean over the sample points
-        ' at the template rectangle of imgbytes. For each candidate, its own mean minus this
-        ' reference is subtracted before comparing, so a uniform brightness shift does not
+        ' at the template rectangle of imgbytes_master. For each candidate, its own mean minus
+        ' this reference is subtracted before comparing, so a uniform brightness shift does not
         ' count as a difference.
         If par_shadingcorr = True Then
             For idx = 0 To ptsIntTmp_temp.Length - 1
-                sumr_mplt += imgbytes(idxSt + ptsIntTmp_temp(idx) + 0)
-                sumg_mplt += imgbytes(idxSt + ptsIntTmp_temp(idx) + 1)
-                sumb_mplt += imgbytes(idxSt + ptsIntTmp_temp(idx) + 2)
+                sumr_mplt += imgbytes_master(idxSt + ptsIntTmp_temp(idx) + 0)
+                sumg_mplt += imgbytes_master(idxSt + ptsIntTmp_temp(idx) + 1)
+                sumb_mplt += imgbytes_master(idxSt + ptsIntTmp_temp(idx) + 2)
             Next
             sumr_mplt = CInt(sumr_mplt / ptsIntTmp_temp.Length)
             sumg_mplt = CInt(sumg_mplt / ptsIntTmp_temp.Length)
@@ -1600,13 +1600,14 @@ Public Class ImageProcessor
         ' neighbours stay flagged.
         Do
             foundHazure = False
-            sumMin = sumMAX
+            sumMin = sumMAX + 1
             For n = 0 To sum_data.Length - 1
                 If flgs(n) = False AndAlso sumMin > sum_data(n) Then
                     sumMin = sum_data(n)
                     bestIdx = n
                 End If
             Next
+            If sumMin > sumMAX Then Exit Do
             ' After the first pick, the loop stops once the best remaining SAD exceeds a blend
             ' of the worst SAD and the first pick's SAD. For example, sumMAX = 10000, a first
             ' pick of 1000 and par_dthresh = 0.8 give 2000 + 800 = 2800. When par_dnum > 0

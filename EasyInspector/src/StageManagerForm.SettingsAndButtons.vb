@@ -604,13 +604,13 @@ Partial Public Class StageManagerForm
                 Next axisIdx
 
                 Dim posIdx As Integer
-                ' This loop has no other exit. It keeps refreshing the position labels until the
-                ' controller answers "B" with "0". DoEvents keeps the form painting and responding
-                ' while it waits.
+                ' It keeps refreshing the position labels until the controller's answer to "B" is
+                ' no longer "1" (busy). DoEvents keeps the form painting and responding while it
+                ' waits.
                 Do
                     For posIdx = 0 To cboNoAxes.SelectedIndex
                         CType(_addressLabels(posIdx), Label).Text = SendCommand("Q" & _axisNames(posIdx))
-                        If SendCommand("B") = "0" Then
+                        If SendCommand("B") <> "1" Then
                             Exit Do
                         End If
                         Application.DoEvents()

@@ -99,6 +99,12 @@ Public Class CameraProgram
         Assert.True(LiveAndReady(), "live view")
         Main.Btn_MasterRefresh.PerformClick()
         Assert.True(MasterIsPicture(), "master")
+        ' In alignment state 3 no frame is grabbed, and the master stays.
+        Dim state As Integer = InspectionEngine.AlignmentState
+        InspectionEngine.AlignmentState = 3
+        Main.Btn_MasterRefresh.PerformClick()
+        InspectionEngine.AlignmentState = state
+        Assert.True(MasterIsPicture(), "master kept")
         Main.Btn_Snap.PerformClick()
         Assert.Equal(0, InspectionEngine.InspectionResults(0).passfail)
         Environment.SetEnvironmentVariable("STUB_CAMERA_IMAGE", Picture(Root, False))

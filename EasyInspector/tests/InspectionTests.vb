@@ -188,8 +188,8 @@ Public Class FileInspectionTests
                        Assert.Equal(-1, Snap(New Bitmap(320, 240, PixelFormat.Format24bppRgb)))
                        Assert.Equal(dialogs + 1, TestApp.Dialogs.Count)
                        Assert.Equal(rows, Main.Dgv_Result.Rows.Count)
-                       ' A missing file gets its message too, and Snap works again afterwards.
-                       Snap(Pic("none.bmp"))
+                       ' A missing file gets its message too and no pass, and Snap works again afterwards.
+                       Assert.Equal(-1, Snap(Pic("none.bmp")))
                        Assert.Equal(dialogs + 2, TestApp.Dialogs.Count)
                        Assert.True(Main.Btn_Snap.Enabled)
                        Assert.Equal(0, Snap(Picture(0, 0)))
@@ -212,6 +212,20 @@ Public Class FileInspectionTests
                        Par().txtToleL = 1
                        Assert.Equal(1, Snap(Picture(0, 0)))
                        Assert.Equal(-1, Result().passfail)
+
+                       ' Appearance and disappearance on blue alone: the bar's top row, gone from the
+                       ' picture, is marked, though the grey above it matches the picture's grey.
+                       OpenMaster(Sub(p)
+                                      p.txtToleU = 1000 : p.matchlevel = 1
+                                      p.kensataishou_all = False : p.kensataishou_blue = True
+                                      p.waku_left = 150 : p.waku_top = 40 : p.waku_right = 300 : p.waku_bottom = 90
+                                  End Sub)
+                       Dim gone As Bitmap = Picture(0, 0)
+                       Using g As Graphics = Graphics.FromImage(gone)
+                           g.FillRectangle(New SolidBrush(Color.FromArgb(200, 200, 200)), 200, 60, 60, 10)
+                       End Using
+                       Assert.Equal(1, Snap(gone))
+                       Assert.Equal(NGColor, ResultPixel(230, 60))
                    End Sub)
     End Sub
 
@@ -343,6 +357,16 @@ Public Class FlawAndAlignmentTests
                        ' Flaws smaller than the minimum size do not count.
                        Par().kb_nuddetectszmin = 30
                        Assert.Equal(0, Snap(Picture(0, 0, Spot)))
+                       ' Contour points (the rings of an elliptic frame) on green find it too, and a mask
+                       ' on a layer the frame does not use leaves it found.
+                       Par().kb_nuddetectszmin = 1 : Par().kb_bgstripe = 3 : Par().kb_cbobasecolor = 1 : Par().chk_elliptic_waku = True : Par().nud_ellip_perc = 0
+                       For y As Integer = 195 To 210
+                           For x As Integer = 175 To 190
+                               InspectionEngine.MaskImageBytes((y * 640 + x) * 3 + 1) = 255
+                           Next
+                       Next
+                       InspectionEngine.BuildInspectionMask(0, InspectionEngine.MaskImageBytes)
+                       Assert.Equal(1, Snap(Picture(0, 0, Spot)))
                    End Sub)
     End Sub
 
@@ -385,6 +409,15 @@ Public Class FlawAndAlignmentTests
                        Assert.Equal(-3, Main.AlignShiftX)
                        Assert.Equal(2, Main.AlignShiftY)
                        Assert.Equal(0, Result(1).passfail)
+                       ' A red frame drawn right to left is warned of, and the offsets-only run then finds
+                       ' no turn from it and the aqua frame.
+                       Par().algn_waku_edge = False : Par().algn_waku_pattern = True : Par().ichiawase_rot = True
+                       Par().rect0_l = 540 : Par().rect0_r = 400
+                       Par().rect1_l = 500 : Par().rect1_t = 40 : Par().rect1_r = 600 : Par().rect1_b = 90
+                       EasyInspector.My.MyProject.Forms.FrmNoCamMode.txtNCDUT.Text = SavePicture("dut.bmp", Picture(-3, 2))
+                       Main.RunInspection(2)
+                       Assert.Equal(0.0, Main.RotationAngle)
+                       Par().ichiawase_rot = False
                        ' Edge alignment: the red strip across the square's left edge gives x, the aqua
                        ' strip across its top edge gives y.
                        Par().algn_waku_pattern = False : Par().algn_waku_edge = True
@@ -404,7 +437,15 @@ Public Class FlawAndAlignmentTests
                            g.TranslateTransform(320, 240) : g.RotateTransform(2) : g.TranslateTransform(-320, -240)
                            g.DrawImage(master, 0, 0, 640, 480)
                        End Using
-                       Snap(turned)
+                       Dim turnedFile As String = SavePicture("turned.bmp", turned)
+                       Snap(turnedFile)
+                       Assert.InRange(Main.RotationAngle, -2.5, -1.5)
+                       ' So does a pair one above the other (the square's left corners), where the
+                       ' turn takes the line between them past the vertical.
+                       Par().rect0_l = 80 : Par().rect0_t = 100 : Par().rect0_r = 130 : Par().rect0_b = 150
+                       Par().rect1_l = 80 : Par().rect1_t = 290 : Par().rect1_r = 130 : Par().rect1_b = 340
+                       Par().algn_schrange = 1
+                       Snap(turnedFile)
                        Assert.InRange(Main.RotationAngle, -2.5, -1.5)
                    End Sub)
     End Sub

@@ -126,6 +126,16 @@ Public Class MasterTests
                        Assert.True(File.Exists(master.Replace("\", "/").Replace("m1.jpg", "m2_s.xml")))
                        Assert.True(File.Exists(master.Replace("\", "/").Replace("m1.jpg", "m2_mask.png")))
                        Assert.Equal(oldMask, File.ReadAllBytes(master.Replace("\", "/").Replace(".jpg", "_mask.png")))
+
+                       ' An overlay comes with its master and goes with the next master that has none.
+                       Dim withOverlay As String = NewMaster("o1.jpg")
+                       Using overlay As New System.Drawing.Bitmap(640, 480)
+                           overlay.Save(withOverlay.Replace("\", "/").Replace(".jpg", "_ovl.png"), System.Drawing.Imaging.ImageFormat.Png)
+                       End Using
+                       Main.OpenMasterAndSettings(withOverlay)
+                       Assert.NotNull(InspectionEngine.ThumbnailBitmap)
+                       Main.OpenMasterAndSettings(NewMaster("o2.jpg"))
+                       Assert.Null(InspectionEngine.ThumbnailBitmap)
                    End Sub)
     End Sub
 

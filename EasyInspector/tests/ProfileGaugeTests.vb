@@ -106,6 +106,24 @@ Public Class ProfileGaugeTests
                    End Sub)
     End Sub
 
+    <Fact>
+    Public Sub SpotProfileMeasuresTheSpotUpToTheFrameEdge()
+        TestApp.Ui(Sub()
+                       ' A 2 x 2 spot in the frame's bottom-right corner: its brightest pixel lies on
+                       ' the second-to-last row and column.
+                       UsePicture("spot.bmp", Sub(g)
+                                                  g.Clear(Color.Black)
+                                                  g.FillRectangle(Brushes.White, 198, 198, 2, 2)
+                                              End Sub)
+                       Dim par As KensaPar = Frame(2, Rectangle.FromLTRB(100, 100, 199, 199))
+                       par.pr_tab_idx = 1
+                       par.pr_rdoP_peak = True
+                       Dim result As KensaResult = Inspect()
+                       Assert.Equal(1.0F, result.values(0))
+                       Assert.Equal(1.0F, result.values(1))
+                   End Sub)
+    End Sub
+
     ''' <summary>A black pointer of length 100 from (320, 240) at the math angle degrees.</summary>
     Private Sub UseDial(ByVal degrees As Double)
         UsePicture("dial.bmp", Sub(g)

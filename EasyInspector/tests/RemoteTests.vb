@@ -147,6 +147,10 @@ Public Class RemoteTests
                        Assert.Equal("lot7", main.txtID.Text)
                        Assert.Equal(FailingPicture(program.Root), EasyInspector.My.MyProject.Forms.FrmNoCamMode.txtNCDUT.Text)
                        Assert.Matches("^1,\d+\.\d{5}$", Ask("T2," & FailingPicture(program.Root)))
+                       ' With blob judging the blob area follows as a third field.
+                       InspectionEngine.InspectionParamsList(0).chkjudgblob_enable = True
+                       Assert.Matches("^1,\d+\.\d{5},\d+$", Ask("T2," & FailingPicture(program.Root)))
+                       InspectionEngine.InspectionParamsList(0).chkjudgblob_enable = False
                        Assert.Matches("^-?\d+(\.\d+)?$", Ask("LJ"))
                        ' No blob frame in the setup, so T10 has nothing to reply.
                        Assert.Equal("-1", Ask("T10,0," & FailingPicture(program.Root)))

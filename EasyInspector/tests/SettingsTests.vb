@@ -62,10 +62,16 @@ Public Class SettingsTests
                        Dim root As String = TestApp.NewAppRoot(TestApp.NoCameraSettings())
                        Dim main As FrmMain = StartWithPanel(root)
                        Dim cmdFile As String = Path.Combine(root, "cmd.txt")
-                       Dim refused As Boolean
+                       Dim refused, serialRefused As Boolean
                        WhenShown(AddressOf Settings,
                                  Sub()
                                      With Settings()
+                                         ' Serial: OK is refused while no COM port is chosen.
+                                         .rdoComm232C.Checked = True
+                                         .txtSocetPort.Text = "8870"
+                                         .cboComPort.SelectedIndex = -1
+                                         .btnOK.PerformClick()
+                                         serialRefused = .Visible
                                          .chkDispCrossLine.Checked = True
                                          .nudTableMax.Value = 321
                                          .nudRetry.Value = 3
@@ -82,6 +88,7 @@ Public Class SettingsTests
                                      End With
                                  End Sub)
                        main.btnSettings.PerformClick()
+                       Assert.True(serialRefused)
                        Assert.True(refused)
                        Assert.False(Settings().Visible)
                        ' The main window takes input again once the dialog is gone.

@@ -204,14 +204,14 @@ class CNeural
         }
         else if (e.Error != null)
         {
-
+            MessageBox.Show(e.Error.Message);
         }
         else
         {
             bw.Dispose();
 
-            // err is delivered only on normal completion; when training is cancelled or fails,
-            // nothing is reported to parent.
+            // err is delivered only on normal completion; when training is cancelled, nothing is
+            // reported to parent, and a failure is shown.
             parent.BackPropCompleted(bgwa.err);
 
         }
