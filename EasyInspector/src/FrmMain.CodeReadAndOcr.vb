@@ -219,6 +219,9 @@ Partial Public Class FrmMain
             binImage.Dispose()
 
         Next fc
+        ' A successful read leaves the loop before its Dispose.
+        If fc < thCount Then binImage.Dispose()
+        cropedBitmap.Dispose()
 
         ' The checks are exclusive and tried in order: include string, then other frame, then
         ' numeric range. With none enabled a successful read passes.
@@ -635,8 +638,10 @@ ocr_judge:
         ImageProcessor.CopyBitmap24ToByteArray(bmp, dstBytes)
 
         bmp.Dispose()
+        resultBitmap.Dispose()
 
 ocr_result:
+        frameBitmap.Dispose()
         If ngFlag <> 0 Then
             ngCount += 1
         End If

@@ -682,10 +682,13 @@ Public Class ImageProcessor
         Return destBmp
     End Function
 
+    ''' <summary>
+    ''' The bitmap reads its stream for as long as it lives, so the stream holds the file's bytes
+    ''' and the file itself is not kept open.
+    ''' </summary>
     Friend Shared Function LoadBitmapFromFile(ByVal filename As String) As Bitmap
-        Dim fs As New FileStream(filename, FileMode.Open, FileAccess.Read)
+        Dim fs As New MemoryStream(File.ReadAllBytes(filename))
         Dim bmp As Bitmap = CType(Image.FromStream(fs), Bitmap)
-        fs.Close()
         Return bmp
     End Function
 

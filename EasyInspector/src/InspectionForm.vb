@@ -638,10 +638,9 @@ Partial Public Class InspectionForm
             'check whether the NG or not
             For i As Integer = 0 To radii.Length - 1
 
-                ' Both this jump and the normal path end at the same Return, so the value returned
-                ' is pattern_center either way.
+                ' A ring in use whose curve never formed a valley fails the search.
                 If EffectivePattern(i) = 0 And int360_matchPattern_min(i) = -1 Then
-                    GoTo exit1
+                    Return -1
                 End If
 
             Next i
@@ -655,8 +654,6 @@ Partial Public Class InspectionForm
                     End If
                 End If
             Next
-
-exit1:
 
             Return pattern_center
 

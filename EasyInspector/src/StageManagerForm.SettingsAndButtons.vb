@@ -358,7 +358,12 @@ Partial Public Class StageManagerForm
 
                     strResult = SendCommand("R" + _axisNames(i))
                     ' The acceleration reply is hexadecimal. With the "&H" prefix it becomes the
-                    ' combo index, so a reply of "0A" selects index 10.
+                    ' combo index, so a reply of "0A" selects index 10. Any other reply is an error
+                    ' text.
+                    If Not IsNumeric("&H" & strResult) Then
+                        MsgBox("Controller returned: " + strResult)
+                        Return -1
+                    End If
                     CType(_accelComboBoxes(i), ComboBox).SelectedIndex = "&H" & strResult
                 Else
                     MsgBox("Controller returned: " + strResult)

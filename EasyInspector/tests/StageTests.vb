@@ -201,6 +201,26 @@ Public Class StageTests
                            Assert.Equal(0, f.frmStgPtsCmd.ExecuteRowCommand("ORG" & vbTab & vbTab & vbTab & vbTab & vbTab & "XY"))
                            Assert.Equal(0, stage.QueryAxisValue(stage.AxisXIndex))
 
+                           ' A controller that answers the acceleration query with an error text:
+                           ' Get shows the reply in one message and stops there.
+                           SerialTry.Halt(controller)
+                           Dim shown As Integer = TestApp.Dialogs.Count
+                           Using fake As New IO.Ports.SerialPort(root & "/stage_ctrl", 19200) With {.NewLine = vbCrLf}
+                               fake.Open()
+                               Dim answers As New Threading.Thread(Sub()
+                                                                       Try
+                                                                           Do
+                                                                               fake.WriteLine(If(fake.ReadLine().StartsWith("V"), "5000,100", "NG"))
+                                                                           Loop
+                                                                       Catch
+                                                                       End Try
+                                                                   End Sub)
+                               answers.Start()
+                               stage.btnParamGet.PerformClick()
+                           End Using
+                           Assert.Equal("5000", stage.txtMaxSpdX.Text)
+                           Assert.Equal(shown + 1, TestApp.Dialogs.Count)
+
                            ' Close keeps the form's settings; the program writes them on closing.
                            stage.txtStepX.Text = "2500"
                            stage.btnClose.PerformClick()
